@@ -1,0 +1,6 @@
+''' <summary>
+''' Read-only text viewer; all of its layout is in the designer file.
+''' </summary>
+Public Class frmText
+
+End Class

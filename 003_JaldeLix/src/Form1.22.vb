@@ -1,0 +1,534 @@
+Imports ZalraDor
+Imports System.Data.Odbc
+
+Partial Public Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents butRefreshSS As System.Windows.Forms.ToolStripButton
+    Friend WithEvents butImportSS As System.Windows.Forms.ToolStripButton
+    Friend WithEvents butExportShpSS As System.Windows.Forms.ToolStripButton
+
+    Private Sub m_importSnapshot_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs)
+        Dim dx, dy, uq As Double
+        Dim ODBCCon As New clsSQLTools
+
+        For Each li In m_tmpList2
+            ' The worker mutates only these clones. The text becomes the table name: "my file"
+            ' becomes "ss_my_file", while Name still holds the snapshot file path.
+            li.Text = "ss_" & Replace(li.Text, " ", "_")
+
+            Try
+                ' Any existing table of that name is dropped before re-import. A failure here,
+                ' such as the table not existing yet, is ignored.
+                ODBCCon.DropTable(g_CS, g_DB & ".dbo.[" & li.Text.Replace("]", "]]") & "]")
+            Catch ex As Exception
+            End Try
+
+            ''from table
+
+            Dim dstable As New DataSet
+
+            dstable.ReadXml(li.Name)
+
+
+
+            If Not dstable Is Nothing Then
+
+
+                Try
+
+                    ' Adding a column that already exists throws DuplicateNameException. The catch
+                    ' swallows it, so a snapshot that already carries dx, dy or dshift keeps its
+                    ' own columns.
+                    dstable.Tables(0).Columns.Add("dx", GetType(Double))
+                    dstable.Tables(0).Columns.Add("dy", GetType(Double))
+                    dstable.Tables(0).Columns.Add("dshift", GetType(Double))
+
+                Catch ex As Exception
+
+                End Try
+
+
+                CreateTableWF(dstable, li.Text)
+
+
+                ''Import Data
+                Try
+
+                    Dim SQLImport As String = ""
+
+                    ' gsid comes first. Geometry, arc, shift and geolist columns are skipped in
+                    ' the loop and appended once at the end, so each appears exactly once even if
+                    ' the snapshot lacks them.
+                    SQLImport = "select gsid, "
+                    Dim Col As String
+                    For Each sdCol As DataColumn In dstable.Tables(0).Columns
+
+                        Col = sdCol.Caption.ToLower
+                        If Col = "geometry" OrElse Col = "geometrytype" OrElse Col = "geo" Then
+
+                        ElseIf Col = "gsid" Then
+                        ElseIf Col = "m_arc" OrElse Col = "m_arctype" Then
+                        ElseIf Col = "dx" OrElse Col = "dy" OrElse Col = "dshift" Then
+                        ElseIf Col = "geolist" Then
+                        Else
+
+                            SQLImport = SQLImport & "[" & sdCol.Caption.Replace("]", "]]") & "],"
+                        End If
+                    Next
+
+                    SQLImport = SQLImport & "[dx],[dy],[dshift],[geolist],"
+                    ' This removes the trailing comma left by the last appended column.
+                    SQLImport = SQLImport.TrimEnd(","c)
+                    SQLImport = SQLImport & " from " & g_DB & ".dbo.[" & li.Text.Replace("]", "]]") & "]"
+                    ' The fill gives the adapter the table's schema, which the command builder
+                    ' needs to generate the INSERT used by Update.
+                    Dim da As New System.Data.Odbc.OdbcDataAdapter(SQLImport, New OdbcConnection(g_CS))
+                    Dim Ds As New DataSet
+                    da.Fill(Ds, "import")
+
+                    Dim sCB As New System.Data.Odbc.OdbcCommandBuilder(da)
+
+                    ' Bracket quoting lets the generated INSERT handle column names containing
+                    ' spaces.
+                    sCB.QuotePrefix = "["
+                    sCB.QuoteSuffix = "]"
+
+                    For Each r As DataRow In dstable.Tables(0).Rows
+                        Dim rs As DataRow = Ds.Tables(0).Rows.Add
+
+                        For Each c As DataColumn In Ds.Tables(0).Columns
+
+                            ' Every other column is copied by name. If the snapshot lacks one, the
+                            ' exception goes to the outer catch and the whole file is abandoned.
+                            Select Case c.Caption.ToLower
+                                Case "geom", "gsid"
+                                Case "dx" : Case "dy" : Case "dshift"
+                                Case "geolist"
+                                Case Else
+                                    rs(c.Caption) = r(c.Caption)
+                            End Select
+
+                        Next
+
+                        ' rs is a new row whose geolist was never copied, so this branch always
+                        ' runs. The point is first built from x1 and y1 in "x y" order.
+                        If IsDBNull(rs("geolist")) Then
+
+                            rs("geolist") = "point (" & rs("x1") & " " & rs("y1") & ")"
+
+                            If modJaldeLix.DataTableColumnExists(dstable.Tables(0), "engineType") Then
+
+                                If Not IsDBNull(r("enginetype")) Then
+                                    Dim engineType As String = r("enginetype").ToString.ToLower
+
+                                    If engineType = "sbas" Then
+                                        ' Only SBAS rows are corrected. They use the source row's
+                                        ' geolist, not x1/y1.
+                                        Dim sPoint As PNT2D = modJaldeLix.GeoListtoPNT2d(r("geolist"))
+
+                                        Dim pp As PNT2D = modJaldeLix.WGS84toNAD83(sPoint, dx, dy, uq)
+
+                                        rs("geolist") = "point (" & pp.X.ToString & " " & pp.Y.ToString & ")"
+                                        ' The shifts are scaled by 1,000,000, so a shift of
+                                        ' 0.0000012 is stored as 1.2.
+                                        rs("dx") = dx * 1000000.0#
+                                        rs("dy") = dy * 1000000.0#
+                                        rs("dshift") = uq
+
+
+                                    Else
+
+                                    End If
+
+                                Else
+
+                                End If
+
+                            Else
+
+
+                            End If
+                        End If
+
+                    Next
+
+                    ' All rows for this file are inserted in one Update call.
+                    da.Update(Ds, "import")
+
+
+                    ' geom is built from the WKT in GEOLIST with SRID 4269, matching the NAD83
+                    ' conversion above.
+                    SQLImport = "update " & g_DB & ".dbo.[" & li.Text.Replace("]", "]]") & "] set geom = geometry::STGeomFromText(GEOLIST, 4269)"
+
+                    ' MakeValid and the column drops run only if geom was built. geolist must not
+                    ' be dropped before that, since it is the only source for geom.
+                    If ODBCCon.UpdateODBCTable2(g_CS, li.Text, SQLImport) Then
+
+                        SQLImport = "update " & g_DB & ".dbo.[" & li.Text.Replace("]", "]]") & "] set geom = geom.MakeValid()"
+
+
+                        ODBCCon.UpdateODBCTable2(g_CS, li.Text, SQLImport)
+
+                        ODBCCon.DropField(g_CS, g_DB & ".dbo.[" & li.Text.Replace("]", "]]") & "]", "geolist")
+                        ODBCCon.DropField(g_CS, g_DB & ".dbo.[" & li.Text.Replace("]", "]]") & "]", "ylat")
+                        ODBCCon.DropField(g_CS, g_DB & ".dbo.[" & li.Text.Replace("]", "]]") & "]", "xlong")
+
+
+
+                    End If
+
+
+                Catch ex As Exception
+                End Try
+
+
+            End If
+
+        Next
+
+    End Sub
+
+    Private Sub m_importSnapshot_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs)
+
+        butImportSS.Enabled = True
+        labelRunningSS.Visible = True
+        labelRunningSS.Text = "Complete..."
+        labelRunningSS.ForeColor = Color.Green
+    End Sub
+
+    Private Sub butImportSS_Click(sender As System.Object, e As System.EventArgs)
+
+        labelRunningSS.Visible = True
+        labelRunningSS.Text = "Running..."
+        labelRunningSS.ForeColor = Color.Red
+
+
+        m_importSnapshot.WorkerReportsProgress = True
+        m_importSnapshot.WorkerSupportsCancellation = True
+
+        ' The checked items are cloned, and Name is copied explicitly, so the background thread
+        ' never touches the ListView's own items.
+        Dim lstTemp As New List(Of ListViewItem)
+        For Each objItem As ListViewItem In ListView6.CheckedItems
+            Dim newItem As ListViewItem = objItem.Clone()
+            newItem.Name = objItem.Name
+
+            lstTemp.Add(newItem)
+        Next
+
+        m_tmpList2 = lstTemp
+
+        ' This throws if the worker is still busy from a previous import.
+        m_importSnapshot.RunWorkerAsync()
+
+    End Sub
+
+    Private Sub DeleteCheckedTablesToolStripMenuItem1_Click(sender As System.Object, e As System.EventArgs)
+
+        Dim msg As New frmMessage
+        msg.label1.Text = "Are you sure you want to delete checked tables?"
+
+        msg.ShowDialog()
+
+        If Not msg.Cancel Then
+
+            Me.Cursor = Cursors.WaitCursor
+            Dim ODBCCon As New clsSQLTools
+
+            For Each li As ListViewItem In ListView1.CheckedItems
+                ' Closing brackets are doubled so a table name containing "]" stays one quoted
+                ' identifier.
+                ODBCCon.DropTable(g_CS, g_DB & ".dbo.[" & li.Text.Replace("]", "]]") & "]")
+            Next
+
+            Me.Cursor = Cursors.Default
+            ' The table list is refreshed after the drops so deleted tables disappear from the
+            ' view.
+            RefreshTableList_Click(RefreshTableList, New System.EventArgs)
+        Else
+
+        End If
+        msg.Dispose()
+        msg = Nothing
+    End Sub
+
+    Private Sub ListView6_SelectedIndexChanged(sender As System.Object, e As System.EventArgs)
+
+        DataGridView7.DataSource = Nothing
+
+        If ListView6.SelectedItems.Count > 0 Then
+
+            DataGridView7.DataSource = Nothing
+
+            If butSplitSS.Checked Then
+
+                If ListView6.SelectedItems.Count > 0 Then
+
+                    Dim fl As String = ListView6.SelectedItems.Item(0).Name
+
+
+                    Dim myData As DataSet = New DataSet
+
+                    ' The grid preview only runs when split mode is on. ReadSchema uses the schema
+                    ' embedded in the file.
+                    myData.ReadXml(fl, XmlReadMode.ReadSchema)
+
+
+                    DataGridView7.DataSource = myData.Tables(0)
+
+                End If
+
+            Else
+
+            End If
+
+        End If
+    End Sub
+
+    Private Sub ListView6_SizeChanged(sender As Object, e As System.EventArgs)
+
+    End Sub
+
+    Private Sub butRunBuilder_Click(sender As System.Object, e As System.EventArgs)
+
+        Try
+            Dim eDir As String = "C:\Program Files (x86)\IxtaVik\DalneRex Go Pro911\GeoSearchBuilder.exe"
+            Dim projectFile As String = txtBuilderProject.Text
+
+            ' The 32-bit install path is tried first, then the 64-bit one. If neither exists,
+            ' nothing is launched and nothing is reported.
+            If Not IO.File.Exists(eDir) Then
+                eDir = "C:\Program Files\IxtaVik\DalneRex Go Pro911\GeoSearchBuilder.exe"
+            End If
+
+
+            If IO.File.Exists(eDir) Then
+                Dim psInfo As System.Diagnostics.ProcessStartInfo
+                psInfo = New System.Diagnostics.ProcessStartInfo
+
+                psInfo.Arguments = projectFile
+                psInfo.FileName = eDir
+
+                Dim procScreenShot As System.Diagnostics.Process = System.Diagnostics.Process.Start(psInfo)
+                procScreenShot = Nothing
+            Else
+
+            End If
+
+        Catch ex As Exception
+            AddGsGOErr("Form1", "butRunBuilder_Click", ex.Message)
+        End Try
+
+    End Sub
+
+    ''' <summary>
+    ''' The field is cleared so the next dashboard click creates a fresh window.
+    ''' </summary>
+    Private Sub m_Dashboard_FormClosed(sender As Object, e As System.Windows.Forms.FormClosedEventArgs)
+
+        Try
+            m_Dashboard.Dispose()
+            m_Dashboard = Nothing
+        Catch ex As Exception
+            AddGsGOErr("frmDesktop", "m_Dashboard_FormClosed", ex.Message)
+        End Try
+    End Sub
+
+    Private Sub m_Dashboard_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs)
+
+    End Sub
+
+    Private Sub tlDashboard_Click(sender As System.Object, e As System.EventArgs)
+
+        If m_Dashboard Is Nothing Then
+            m_Dashboard = New frmDashboard
+
+            Me.Cursor = Cursors.WaitCursor
+
+            m_Dashboard.ShowInTaskbar = True
+
+
+            Dim sCS As String = g_GoContainer.ConnectionString
+
+            Dim ar2 As String() = sCS.Split(";")
+
+            Dim cs As String = g_GoContainer.ConnectionString
+
+            ' The concrete database name is replaced by a placeholder. With webID "abc",
+            ' "Database=abcL" becomes "Database=[WEBID]L".
+            cs = cs.Replace("Database=" & g_GoContainer.webID & "L", "Database=[WEBID]L")
+
+            m_Dashboard.SetServerName("GalveRioSQL", cs)
+
+
+            m_Dashboard.SetWebIDPath(g_RootWebIDPath)
+
+            m_Dashboard.SetConnectionUID("", "")
+
+            m_Dashboard.SetMediaPath(g_RootMediaMapFolder)
+
+
+            ' Failure to set the project UID is ignored, and the dashboard still opens.
+            Try
+                m_Dashboard.SetGoUID(g_GoProject.GoUID)
+            Catch ex As Exception
+
+            End Try
+
+            If g_IsManager Then
+
+
+                m_Dashboard.SetIxtaVikType(g_Blob.GoUser.IxtaVikType, True)
+
+                m_Dashboard.GetMainPanel(g_Blob.GoUser.WebID, "DSN=GsGoCMCloud")
+            Else
+
+            End If
+
+            ''set start extent if has.
+
+
+            Try
+                ''start up
+                Dim location As String = GetMapSetting("StartupLatLng", "")
+
+                ' The setting is expected as "lat,lng". If it is empty, Split returns one element,
+                ' so ar(1) throws and the error is logged. The default position is then not set.
+                Dim ar As String() = location.Split(",")
+
+                m_Dashboard.SetDefaultLatLon(Val(ar(0)), Val(ar(1)))
+
+            Catch ex As Exception
+                AddGsGOErr("frmDesktop", "tlDashboard_Click_1", ex.Message)
+            End Try
+
+
+            m_Dashboard.Enabled = True
+            m_Dashboard.Show()
+
+
+        End If
+
+        ' This runs on every click, including when the dashboard already exists.
+        m_Dashboard.GetMainPanel("", "")
+
+        Me.Cursor = Cursors.Default
+
+    End Sub
+
+    Private Sub m_E911Analyzer_ProcessRunning(argTrue As Boolean)
+        If argTrue Then
+            Me.Cursor = Cursors.WaitCursor
+        Else
+
+            Me.Cursor = Cursors.Default
+        End If
+    End Sub
+
+    Private Sub cboSSType_SelectedIndexChanged(sender As Object, e As System.EventArgs)
+
+        ' The match is case-sensitive. Any other text leaves the buttons unchanged but still
+        ' refreshes the list.
+        Select Case cboSSType.Text
+            Case "CSV"
+
+                butExportShpSS.Enabled = True
+                butImportSS.Enabled = True
+
+                butSSExportJson.Enabled = False
+
+                butSplitSS.Enabled = True
+
+            Case "GEOJSON"
+                butExportShpSS.Enabled = True
+                butImportSS.Enabled = True
+                butSSExportJson.Enabled = True
+                butSplitSS.Checked = False
+                butSplitSS.Enabled = True
+
+            Case "KML"
+                butExportShpSS.Enabled = False
+                butImportSS.Enabled = False
+                butSSExportJson.Enabled = True
+                butSplitSS.Checked = False
+
+                butSplitSS.Enabled = False
+
+        End Select
+        butRefreshSS_Click(butRefreshSS, New System.EventArgs)
+    End Sub
+
+    Private Sub cboSSType_TextChanged(sender As Object, e As System.EventArgs)
+
+    End Sub
+
+    Private Sub butSSExportJson_Click(sender As System.Object, e As System.EventArgs) Handles butSSExportJson.Click
+
+        labelRunning.Visible = False
+
+        If ListView6.CheckedItems.Count = 0 Then
+            Return
+        End If
+
+        pbar_ss.Visible = True
+
+        Dim count As Integer = 0
+
+        Dim objToExportName As String = ""
+
+        Dim snapShotType As String = cboSSType.Text.ToUpper
+
+        modJaldeLix.CreateFolder(Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\DalneRex Go\Export")
+        modJaldeLix.CreateFolder(Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\DalneRex Go\Export\" & snapShotType)
+
+
+        ' The folder name is year-month-day-millisecond without padding. The millisecond part, 0
+        ' to 999, is the only thing separating exports made on the same day.
+        Dim filename1 As String = DateTime.Now.Year.ToString & "-" & DateTime.Now.Month.ToString & "-" & DateTime.Now.Day.ToString & "-" & DateTime.Now.Millisecond.ToString
+
+        ' If that folder already exists, the name is rebuilt from the current clock before the
+        ' folder is created.
+        If System.IO.Directory.Exists(Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\DalneRex Go\Export\" & snapShotType & "\exp-" & filename1) Then
+
+
+            ''then create new file name.
+            filename1 = DateTime.Now.Year.ToString & "-" & DateTime.Now.Month.ToString & "-" & DateTime.Now.Day.ToString & "-" & DateTime.Now.Millisecond.ToString
+
+            modJaldeLix.CreateFolder(Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\DalneRex Go\Export\" & snapShotType & "\exp-" & filename1)
+
+        Else
+            modJaldeLix.CreateFolder(Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\DalneRex Go\Export\" & snapShotType & "\exp-" & filename1)
+
+        End If
+
+        objToExportName = Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\DalneRex Go\Export\" & snapShotType & "\exp-" & filename1
+
+
+        Me.Cursor = Cursors.WaitCursor
+
+        For Each li As ListViewItem In ListView6.CheckedItems
+
+            ' Copy followed by delete acts as a move. If the copy throws, the delete is never
+            ' reached and the source file stays.
+            FileCopy(li.Name, objToExportName & "\" & li.Text)
+
+            modJaldeLix.DeleteFile2(li.Name)
+
+            count += 1
+            ' This is a whole percentage: the 1st of 3 files gives 33.33, stored as 33.
+            pbar_ss.Value = (100 * count) / ListView6.CheckedItems.Count
+
+            ' DoEvents lets the progress bar repaint during the synchronous loop.
+            Application.DoEvents()
+        Next
+
+        Me.Cursor = Cursors.Default
+
+        butRefreshSS_Click(butRefreshSS, New System.EventArgs)
+
+
+        ShowExportComplete(objToExportName, "")
+    End Sub
+
+End Class

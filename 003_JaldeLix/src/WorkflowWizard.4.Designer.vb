@@ -1,0 +1,73 @@
+Imports ZalraDor
+
+Partial Class WorkflowWizard
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ListView5 As System.Windows.Forms.ListView
+    Friend WithEvents ColumnHeader12 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents butRefreshLayers As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents butAddCustomLayer As System.Windows.Forms.ToolStripButton
+    Friend WithEvents butDeleteCustomlayer As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents butPreviewData As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator12 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents butBuildCustomLayer As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator14 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents butBuildAllLayers As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ColumnHeader13 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents Button4 As System.Windows.Forms.Button
+    Friend WithEvents txtRelates As System.Windows.Forms.TextBox
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents chkAutoPublish As System.Windows.Forms.CheckBox
+    Friend WithEvents chkCustomPublish As System.Windows.Forms.CheckBox
+    Friend WithEvents chkCustomEdit As System.Windows.Forms.CheckBox
+    Friend WithEvents ToolStrip10 As System.Windows.Forms.ToolStrip
+    Friend WithEvents butAddColumn As System.Windows.Forms.ToolStripButton
+    Friend WithEvents butDeleteColumn As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator15 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents butMoveColUp As System.Windows.Forms.ToolStripButton
+    Friend WithEvents butMoveColDown As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator16 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator17 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents butPickoptions As System.Windows.Forms.ToolStripButton
+    Friend WithEvents butImportColumns As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ComboBox1 As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents ColumnHeader14 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader15 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents field As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents prompt As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents fieldtype As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents fieldlist As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents fieldkey As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents fielddefault As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents fieldrequired As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ToolStripButton1 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator18 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator19 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator20 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator21 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator22 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents TabControl3 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage9 As System.Windows.Forms.TabPage
+    Friend WithEvents RadioButton3 As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton2 As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton1 As System.Windows.Forms.RadioButton
+    Friend WithEvents llExportTemplate As System.Windows.Forms.LinkLabel
+    Friend WithEvents txtMapDefaults As System.Windows.Forms.TextBox
+    Friend WithEvents llAddEditUpdateProcess As System.Windows.Forms.LinkLabel
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents cboWfType As System.Windows.Forms.ComboBox
+    Friend WithEvents butUpdateWF As System.Windows.Forms.Button
+    Friend WithEvents txtWFDesc As System.Windows.Forms.TextBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents txtWFTable As System.Windows.Forms.TextBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents txtWFName As System.Windows.Forms.TextBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents TabPage11 As System.Windows.Forms.TabPage
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents txtWF As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripSeparator23 As System.Windows.Forms.ToolStripSeparator
+End Class

@@ -1,0 +1,54 @@
+Partial Class frmZMap
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents MainMap As GMap.NET.WindowsForms.GMapControl
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents statusLatLng As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents paninfo As System.Windows.Forms.Panel
+    Friend WithEvents txtBuffer As System.Windows.Forms.TextBox
+    Friend WithEvents Button7 As System.Windows.Forms.Button
+    Friend WithEvents Button6 As System.Windows.Forms.Button
+    Friend WithEvents Button5 As System.Windows.Forms.Button
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents linkGoogleMaps As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents linkNationalMap As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents Button4 As System.Windows.Forms.Button
+    Friend WithEvents Button8 As System.Windows.Forms.Button
+    Friend WithEvents statusZM As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents linkCheckforLidar As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents LinkLabel1 As System.Windows.Forms.LinkLabel
+    Friend WithEvents butClearAll As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents linkFindLIDAR As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents cboState As System.Windows.Forms.ComboBox
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents butZoomIN As System.Windows.Forms.ToolStripButton
+    Friend WithEvents butZoomOut As System.Windows.Forms.ToolStripButton
+    Friend WithEvents butSaveLocation As System.Windows.Forms.ToolStripButton
+    Friend WithEvents butFind As System.Windows.Forms.ToolStripButton
+    Friend WithEvents checkBox1 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents chkAutoDraw As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents chkDemActive As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents linkOpenXML As System.Windows.Forms.ToolStripButton
+    Friend WithEvents butHideTools As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Panel5 As System.Windows.Forms.Panel
+    Friend WithEvents butQuickTip As System.Windows.Forms.Button
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents butHelp As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Button11 As System.Windows.Forms.Button
+    Friend WithEvents ToolStripDropDownButton2 As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents CustomMapToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents linkPublishtoPublicShare As System.Windows.Forms.LinkLabel
+    Friend WithEvents mapTools As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents CopyMapToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MakeMapToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class
