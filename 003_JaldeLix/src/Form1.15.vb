@@ -10,7 +10,6 @@ Partial Public Class Form1
     Friend WithEvents butRefreshXMLProject As System.Windows.Forms.ToolStripButton
     Friend WithEvents txtFolderProject As System.Windows.Forms.TextBox
     Friend WithEvents StatusLabelProject As System.Windows.Forms.ToolStripStatusLabel
-    Private Property m_Export As frmExportXML
 
     ''' <summary>
     ''' Runs on the worker thread. For each listed sync file it upserts rows by muid_g into

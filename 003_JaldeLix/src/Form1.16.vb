@@ -39,7 +39,7 @@ Partial Public Class Form1
         Dim sMsg As String
         Dim sPrefix As String
         Dim WF As clsWorkFlows
-        Dim odbcCon As ODBCConnection
+        Dim odbcCon As ODBCConnectionInfo
         Dim sTable As String, sName As String = ""
         Dim nRow As Integer
         Dim sErr As String = ""

@@ -16,7 +16,6 @@ Partial Public Class Form1
     Friend WithEvents butBackupSQLITE As ToolStripButton
 
     Private WithEvents m_ZToolsProcess As Diagnostics.Process
-    Private WithEvents m_TimerGetMedia As Timer
 
     ''' <summary>
     ''' Each selection rebuilds the hosted tool panels for the chosen database. An empty selection

@@ -52,7 +52,6 @@ Partial Public Class Form1
     Private WithEvents m_Map As frmZMap
     Private WithEvents m_Dashboard As ZalraDor.frmDashboard
     Private WithEvents m_NetMap As frmNetMap
-    Private WithEvents m_TimerCheckforChanges As System.Windows.Forms.Timer
 
 #Region "Dashboard / Background Workers"
 

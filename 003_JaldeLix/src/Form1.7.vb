@@ -10,7 +10,7 @@ Imports System.Web
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Private m_INILookupList As frmINILookupList = Nothing
+    Private m_INILookupList As String() = Nothing
     Dim m_ZToolsProcessTimer As Timer = Nothing
     Dim m_gis1SourceID As String = ""
     Dim m_workflowSourceID As String = ""
@@ -23,8 +23,8 @@ Partial Public Class Form1
     Dim WithEvents m_WorkerTestDB As New System.ComponentModel.BackgroundWorker
     Dim WithEvents m_workerpotree As New System.ComponentModel.BackgroundWorker
     Dim WithEvents m_workerCountStorage As New System.ComponentModel.BackgroundWorker
-    Dim m_TimerGetMedia As New System.Windows.Forms.Timer
-    Dim m_TimerCheckforChanges As New System.Windows.Forms.Timer
+    Dim WithEvents m_TimerGetMedia As New System.Windows.Forms.Timer
+    Dim WithEvents m_TimerCheckforChanges As New System.Windows.Forms.Timer
     Dim WithEvents m_publishWorker As New System.ComponentModel.BackgroundWorker
     Dim WithEvents m_publishWorkerSQLite As New System.ComponentModel.BackgroundWorker
     Dim WithEvents m_publishWorkerPOSTGIS As New System.ComponentModel.BackgroundWorker

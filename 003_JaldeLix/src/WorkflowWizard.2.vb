@@ -89,7 +89,7 @@ Partial Public Class WorkflowWizard
     ''' Call this before GetForms. The connection passed here replaces the one built in the
     ''' constructor.
     ''' </summary>
-    Friend Sub SetODBC(ByVal argODBC As ODBCConnection)
+    Friend Sub SetODBC(ByVal argODBC As ODBCConnectionInfo)
         m_ODBC = argODBC
 
         FillWorkflows()

@@ -347,7 +347,7 @@ Partial Public Class WorkflowWizard
                 .Items.Clear()
                 .Items.Add("User")
             End With
-            Dim X As modJaldeLix.ODBCConnection
+            Dim X As modJaldeLix.ODBCConnectionInfo
             For Each X In g_ODBCList
                 ofrm.ComboBox2.Items.Add(X.Name)
             Next
@@ -495,7 +495,7 @@ Partial Public Class WorkflowWizard
                 .Items.Clear()
                 .Items.Add("User")
             End With
-            Dim X As modJaldeLix.ODBCConnection
+            Dim X As modJaldeLix.ODBCConnectionInfo
             For Each X In g_ODBCList
                 ofrm.ComboBox2.Items.Add(X.Name)
             Next
@@ -552,7 +552,7 @@ Partial Public Class WorkflowWizard
                 .Items.Clear()
                 .Items.Add("User")
             End With
-            Dim X As modJaldeLix.ODBCConnection
+            Dim X As modJaldeLix.ODBCConnectionInfo
             For Each X In g_ODBCList
                 ofrm.ComboBox2.Items.Add(X.Name)
             Next

@@ -45,7 +45,7 @@ Partial Public Class WorkflowWizard
     ''' table in it is read.
     ''' </summary>
     Dim m_WFDs As DataSet
-    Dim m_ODBC As ODBCConnection
+    Dim m_ODBC As ODBCConnectionInfo
 
     ''' <summary>
     ''' The list is Nothing until assigned, so a For Each over it before assignment throws a

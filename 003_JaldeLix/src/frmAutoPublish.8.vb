@@ -1,7 +1,7 @@
 Partial Class frmAutoPublish
     Inherits System.Windows.Forms.Form
 
-    Friend Delegate Sub PublishStatusEventHandler(ByVal argRunning As Boolean)
+    Public Delegate Sub PublishStatusEventHandler(ByVal argRunning As Boolean)
 
     Private Sub m_DeleteTiles_PubDeleteProcessComplete(ByVal argCancelled As Boolean) Handles m_DeleteTiles.PubDeleteProcessComplete
 

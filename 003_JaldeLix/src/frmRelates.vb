@@ -7,7 +7,7 @@ Imports System.Windows.Forms
 ''' </summary>
 Public Class frmRelates
 
-    Friend m_ODBC As modJaldeLix.ODBCConnection
+    Friend m_ODBC As modJaldeLix.ODBCConnectionInfo
     Friend m_WFTable As String
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click

@@ -120,7 +120,7 @@ Partial Public Class frmRoadsTool
             Me.ListView2.Tag = Nothing
             Me.ListView2.SmallImageList = Me.ImageList1
             Me.ListView2.CheckBoxes = False
-            Me.ListView2.Sorting = SortOrder.None
+            Me.ListView2.Sorting = System.Windows.Forms.SortOrder.None
 
             nCount = 0
             sVal = ""

@@ -6,7 +6,7 @@ Imports System.IO
 Partial Public Class frmSQLShapeImport
     Inherits System.Windows.Forms.Form
 
-    Friend Sub SetODBC(argODBC As ODBCConnection)
+    Friend Sub SetODBC(argODBC As ODBCConnectionInfo)
         m_ODBC = argODBC
         ' The import folder sits under My Documents and is kept apart by g_Blob.GoUID.
         Dim clientfn As String = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)

@@ -9,6 +9,6 @@ Partial Public Class frmSQLShapeImport
     Private m_Transformer As Object = Nothing
     Private m_DsGPS As DataSet
     Private m_DsGIS As DataSet
-    Private m_ODBC As modJaldeLix.ODBCConnection
+    Private m_ODBC As modJaldeLix.ODBCConnectionInfo
 
 End Class

@@ -228,7 +228,7 @@ Partial Module modJaldeLix
 
 
     End Structure
-    Public Structure ODBCConnection
+    Public Structure ODBCConnectionInfo
         Dim DSN As String
         Dim UID As String
         Dim PWD As String
