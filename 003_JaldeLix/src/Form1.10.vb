@@ -10,7 +10,7 @@ Imports System.IO.Compression
 Partial Public Class Form1
 	Inherits System.Windows.Forms.Form
 
-    Private Sub m_publishWorker_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub m_publishWorker_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles m_publishWorker.DoWork
 
         Dim pSQLTools As New clsSQLTools
         For Each lvi In m_tmpList
@@ -206,13 +206,13 @@ Partial Public Class Form1
     ''' <summary>
     ''' This runs after DoWork returns, whether or not the work succeeded.
     ''' </summary>
-    Private Sub m_publishWorker_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub m_publishWorker_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_publishWorker.RunWorkerCompleted
         labelPublishing.Text = "Publish Complete..."
         labelPublishing.ForeColor = System.Drawing.Color.Green
         butPublishLayers.Enabled = True
         butPublishSync.Enabled = True
     End Sub
-    Private Sub m_importWorker_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub m_importWorker_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles m_importWorker.DoWork
         ' These hold the outputs of WGS84toNAD83 and are not reset between rows; they are stored
         ' only on rows that were converted.
         Dim dx As Double
@@ -354,7 +354,7 @@ Partial Public Class Form1
 
 
 
-    Private Sub m_importWorker_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub m_importWorker_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_importWorker.RunWorkerCompleted
         butSyncWF.Enabled = True
         butImportWF.Enabled = True
         labelRunning.Visible = True

@@ -17,7 +17,7 @@ Partial Public Class Form1
 
 #Region "Import Sync"
 
-    Private Sub m_importSyncWorker_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub m_importSyncWorker_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles m_importSyncWorker.DoWork
         ' now we will loop through the layers and do this over again...so we will get either all objects
         ' since the last update in FGDC or all objects since the global last update if not present in FGDC
         ' with inserts/updates
@@ -196,7 +196,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub m_importSyncWorker_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub m_importSyncWorker_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_importSyncWorker.RunWorkerCompleted
         butSyncWF.Enabled = True
         butImportWF.Enabled = True
         labelRunning.Visible = True
@@ -275,7 +275,7 @@ Partial Public Class Form1
 
 #Region "Layers Tab"
 
-    Private Sub butRefreshLayers_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub butRefreshLayers_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butRefreshLayers.Click
         pbar_wf.Visible = False
         Me.Cursor = Cursors.WaitCursor
         Try

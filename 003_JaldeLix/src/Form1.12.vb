@@ -23,7 +23,7 @@ Partial Public Class Form1
 
     Friend WithEvents txtFolder As System.Windows.Forms.TextBox
 
-    Private Sub m_publishSyncWorker_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub m_publishSyncWorker_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles m_publishSyncWorker.DoWork
         Dim SQLTools As New clsSQLTools
         Dim tableName As String
         Dim publiclayerTable As String
@@ -289,7 +289,7 @@ Partial Public Class Form1
     End Sub
 
 
-    Private Sub butPublishSync_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub butPublishSync_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butPublishSync.Click
         ' Both buttons stay disabled while the worker runs, because RunWorkerAsync throws if the
         ' worker is already busy.
         butPublishLayers.Enabled = False
@@ -312,7 +312,7 @@ Partial Public Class Form1
         m_publishSyncWorker.RunWorkerAsync()
     End Sub
 
-    Private Sub m_publishSyncWorker_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub m_publishSyncWorker_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_publishSyncWorker.RunWorkerCompleted
         ' This also runs when DoWork ended with an exception, so the label shows complete either
         ' way.
         labelPublishing.Text = "Sync Complete..."

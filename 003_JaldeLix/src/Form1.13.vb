@@ -11,7 +11,7 @@ Partial Public Class Form1
     Private m_tmpList3 As List(Of ListViewItem)
 
     '-------------------------------------
-    Private Sub butRefreshXML_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub butRefreshXML_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butRefreshXML.Click
         ' Clearing first keeps rows from an earlier scan out of the new listing.
         ListView4.Items.Clear()
         DataGridView5.DataSource = Nothing
@@ -95,7 +95,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub butPublishXML_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub butPublishXML_Click(sender As System.Object, e As System.EventArgs) Handles butPublishXML.Click
         ' The source IDs are captured before the worker starts, so the background code reads these
         ' fields instead of the text boxes.
         m_gis1SourceID = txtGIS1SourceID.Text
@@ -133,7 +133,7 @@ Partial Public Class Form1
     End Sub
 
     '----------------- Sync Publishing-------------------------
-    Private Sub butPublishSyncXML_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub butPublishSyncXML_Click(sender As System.Object, e As System.EventArgs) Handles butPublishSyncXML.Click
 
         butPublishXML.Enabled = False
         butPublishSyncXML.Enabled = False

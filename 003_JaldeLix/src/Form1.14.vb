@@ -15,7 +15,7 @@ Partial Public Class Form1
     ''' layer file: Name holds the file path, Text the display name and SubItems(1) the geometry
     ''' type.
     ''' </summary>
-    Private Sub m_publishXMLWorker_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub m_publishXMLWorker_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles m_publishXMLWorker.DoWork
         Dim ds As DataSet
 
         Dim sql As New clsSQLTools
@@ -278,7 +278,7 @@ Partial Public Class Form1
     ''' Raised on the thread that started the worker after every file is done, so the labels and
     ''' buttons can be set here.
     ''' </summary>
-    Private Sub m_publishXMLWorker_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub m_publishXMLWorker_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_publishXMLWorker.RunWorkerCompleted
         labelPublishingXML.Text = "Publish Complete..."
         labelPublishingXML2.Text = "Publish Complete..."
         labelPublishingXML.ForeColor = Color.Green

@@ -16,7 +16,7 @@ Partial Public Class Form1
     ''' xmllayer&lt;name&gt;, deletes rows missing from the file, and rebuilds geo. Errors for a
     ''' layer are swallowed, and UpdateGsLayer still runs for it.
     ''' </summary>
-    Private Sub m_publishSyncXMLWorker_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub m_publishSyncXMLWorker_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles m_publishSyncXMLWorker.DoWork
         Dim GsGoTools As New clsSQLTools
         Dim sync_dset As Data.DataSet
         Dim dsfdsf As Data.DataSet
@@ -281,7 +281,7 @@ Partial Public Class Form1
     ''' Always reports completion, because DoWork swallows its errors. The buttons are
     ''' re-enabled so another publish can start.
     ''' </summary>
-    Private Sub m_publishSyncXMLWorker_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub m_publishSyncXMLWorker_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_publishSyncXMLWorker.RunWorkerCompleted
         labelPublishingXML.Text = "Publish Complete..."
         labelPublishingXML2.Text = "Publish Complete..."
         labelPublishingXML.ForeColor = Color.Green
@@ -292,7 +292,7 @@ Partial Public Class Form1
         butPublishSyncXML.Enabled = True
     End Sub
 
-    Private Sub cboProjects_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cboProjects_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboProjects.SelectedIndexChanged
         ' The first project whose GoProjectID appears anywhere in the combo text wins. If none
         ' matches, the last project in m_Projects stays selected.
         For Each pj As GalveRio.GoProjectEntity In m_Projects
@@ -414,7 +414,7 @@ Partial Public Class Form1
     ''' Every change is written back through g_Blob.UpdateGoProject, including text set from
     ''' code. Text other than ON or OFF saves KeyWord unchanged.
     ''' </summary>
-    Private Sub cboAutoProcess_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cboAutoProcess_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboAutoProcess.TextChanged
         If g_GoProject Is Nothing Then Exit Sub
         Select Case cboAutoProcess.Text
             Case "ON"
@@ -429,7 +429,7 @@ Partial Public Class Form1
         g_Blob.UpdateGoProject(g_GoProject)
     End Sub
 
-    Private Sub CreateNewProjectToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub CreateNewProjectToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CreateNewProjectToolStripMenuItem.Click
         Dim myForm As New frmCreateProject
 
         myForm.ShowDialog()

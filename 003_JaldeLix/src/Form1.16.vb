@@ -26,7 +26,7 @@ Partial Public Class Form1
     ''' <summary>
     ''' Runs the workflow wizard against the workflow database connection.
     ''' </summary>
-    Private Sub butWorkflowWizard_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub butWorkflowWizard_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butWorkflowWizard.Click
         Me.Cursor = Windows.Forms.Cursors.WaitCursor
 
         Dim lKey As String = ""
@@ -59,7 +59,7 @@ Partial Public Class Form1
         Me.Cursor = Windows.Forms.Cursors.Default
     End Sub
 
-    Private Sub ManageDevicesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ManageDevicesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ManageDevicesToolStripMenuItem.Click
         Try
             ''manage disabled devices
             Dim frm As New frmDevices
@@ -90,7 +90,7 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub PendingReportsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PendingReportsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PendingReportsToolStripMenuItem.Click
         Dim frmReports As New frmReportsPending
         frmReports.SetProjects(m_Projects)
         frmReports.GetSummary()
@@ -313,7 +313,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub butRefreshDashboardTree_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub butRefreshDashboardTree_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butRefreshDashboardTree.Click
         ' A non-empty cloud media ID always selects the radDalneRex option.
         If txtCloudMediaID.Text <> "" Then radDalneRex.Checked = True
         ' Without a field project every table and source is listed; with one, the field tree
@@ -334,7 +334,7 @@ Partial Public Class Form1
 
 #End Region
 
-    Private Sub cboViewCols_DropDown(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboViewCols_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboViewCols.DropDown
         Dim cb As ToolStripComboBox = CType(sender, ToolStripComboBox)
         Dim dg As DataGridView = DataGridView1 'DataGridView
 
@@ -352,7 +352,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub butViewFilter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub butViewFilter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butViewFilter.Click
         ' Cleared first so the Tag never keeps the previous filter text when this click applies no
         ' filter.
         butViewFilter.Tag = Nothing

@@ -108,7 +108,7 @@ Partial Public Class Form1
 
         End Try
     End Sub
-    Private Sub butViewClearFilter_Click(sender As Object, e As EventArgs)
+    Private Sub butViewClearFilter_Click(sender As Object, e As EventArgs) Handles butViewClearFilter.Click
         butViewFilter.Tag = Nothing
 
         ' Closes and releases the expression builder so that a later filter opens a fresh one.
@@ -128,7 +128,7 @@ Partial Public Class Form1
             sender.getcurrentparent.backcolor = Color.DarkGray
         End With
     End Sub
-    Private Sub cboViewValues_DropDown(sender As Object, e As EventArgs)
+    Private Sub cboViewValues_DropDown(sender As Object, e As EventArgs) Handles cboViewValues.DropDown
         Dim cboV As ToolStripComboBox = CType(sender, ToolStripComboBox)
         Dim sCol As String = ""
         With DataGridView1

@@ -427,13 +427,13 @@ Partial Public Class Form1
         Me.Cursor = Cursors.Default
     End Sub
 
-    Private Sub TreeView2_AfterSelect(sender As Object, e As TreeViewEventArgs)
+    Private Sub TreeView2_AfterSelect(sender As Object, e As TreeViewEventArgs) Handles TreeView2.AfterSelect
         ' Only the workflow branch sets the tracking flag, so it is cleared before every load.
         m_DalneRexCloudHistoryTracking = False
         TreeviewSelect(e.Node)
     End Sub
 
-    Private Sub butViewExport_Click(sender As Object, e As EventArgs)
+    Private Sub butViewExport_Click(sender As Object, e As EventArgs) Handles butViewExport.Click
 
         Me.Cursor = Cursors.WaitCursor
         '

@@ -138,7 +138,7 @@ Partial Public Class Form1
     ''' Lists the project's ".gse.xml" files, matched ignoring case. Each file must have a second
     ''' table with a first row holding "geometrytype", because that read is outside the Try.
     ''' </summary>
-    Private Sub butRefreshXMLProject_Click(sender As Object, e As EventArgs)
+    Private Sub butRefreshXMLProject_Click(sender As Object, e As EventArgs) Handles butRefreshXMLProject.Click
         ListView5.Items.Clear()
         If System.IO.Directory.Exists(txtFolderProject.Text) Then
             Dim arrFiles As String() = IO.Directory.GetFiles(txtFolderProject.Text)
@@ -200,7 +200,7 @@ Partial Public Class Form1
     ''' Builds Documents\DalneRex GO\Manager\GSGO\&lt;GoUID&gt;\GcSearch, creating one folder level
     ''' at a time.
     ''' </summary>
-    Private Sub butSendtoProject_Click(sender As Object, e As EventArgs)
+    Private Sub butSendtoProject_Click(sender As Object, e As EventArgs) Handles butSendtoProject.Click
         Dim root As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
         root += "\DalneRex GO"
         root += "\Manager"
@@ -252,7 +252,7 @@ Partial Public Class Form1
     ''' The link's name picks the target. The media link does nothing until lsvImage.Tag holds a
     ''' path. An unknown link leaves the file name empty, so Start throws and the error is logged.
     ''' </summary>
-    Private Sub LinkLabel1_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel1_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
         Dim l As LinkLabel = CType(sender, LinkLabel)
         Dim f As String = ""
         Select Case l.Name.ToLower
@@ -288,7 +288,7 @@ Partial Public Class Form1
     ''' CheckAuthorization runs. This way nothing from the previous account is used while the
     ''' account is checked again.
     ''' </summary>
-    Private Sub butAuthorize_Click(sender As Object, e As EventArgs)
+    Private Sub butAuthorize_Click(sender As Object, e As EventArgs) Handles butAuthorize.Click
 
         ListView1.Items.Clear()
 
@@ -410,7 +410,7 @@ Partial Public Class Form1
     ''' when it is not already in the _temp folder, and the machine's bitness picks the x64 or x86
     ''' file.
     ''' </summary>
-    Private Sub m_GetUpdates_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub m_GetUpdates_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles m_GetUpdates.DoWork
         GetUpdates()
         Dim fName As String
         If Is64Bit() = True Then
@@ -448,7 +448,7 @@ Partial Public Class Form1
     ''' The completed event updates the controls after the worker ends. txtSQLPackage keeps its old
     ''' text when the expected installer file is missing.
     ''' </summary>
-    Private Sub m_GetUpdates_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub m_GetUpdates_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_GetUpdates.RunWorkerCompleted
         If flgUpdateAvailable = True Then
             Me.labelUpdateisAvailable.Visible = True
         Else

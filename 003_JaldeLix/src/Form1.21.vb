@@ -45,7 +45,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub ListView4_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ListView4_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ListView4.SelectedIndexChanged
         Me.DataGridView5.DataSource = Nothing
         Dim ds As DataSet
         If Me.ListView4.SelectedItems.Count > 0 Then
@@ -77,7 +77,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub ListView5_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ListView5_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ListView5.SelectedIndexChanged
         Me.DataGridView6.DataSource = Nothing
         Dim ds As DataSet
         If Me.ListView5.SelectedItems.Count > 0 Then
@@ -119,7 +119,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub butInstallSQL_Click(sender As Object, e As EventArgs)
+    Private Sub butInstallSQL_Click(sender As Object, e As EventArgs) Handles butInstallSQL.Click
         Me.butInstallSQL.Enabled = False
         Dim startInfo As New ProcessStartInfo
 
@@ -142,15 +142,15 @@ Partial Public Class Form1
         Me.Close()
     End Sub
 
-    Private Sub Button5_Click(sender As Object, e As EventArgs)
+    Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button5.Click
         Me.TextBox1.Text = modJaldeLix.TestLocalDBConnection(modJaldeLix.g_Acct)
     End Sub
 
-    Private Sub Button6_Click(sender As Object, e As EventArgs)
+    Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
         Me.TextBox2.Text = modJaldeLix.TestWFConnection(modJaldeLix.g_Acct)
     End Sub
 
-    Private Sub butUninstallInstance_Click(sender As Object, e As EventArgs)
+    Private Sub butUninstallInstance_Click(sender As Object, e As EventArgs) Handles butUninstallInstance.Click
         Dim startInfo As New ProcessStartInfo
 
         If File.Exists(Me.txtSQLPackage.Text) = True Then
@@ -165,7 +165,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub butRefreshSettings_Click(sender As Object, e As EventArgs)
+    Private Sub butRefreshSettings_Click(sender As Object, e As EventArgs) Handles butRefreshSettings.Click
         Me.cbosettings.Items.Clear()
         Dim ds As DataSet = modJaldeLix.GetODBCDataSet(modJaldeLix.g_CS, "select * from gsgosettings.dbo.am_settings", "test")
         If Not ds Is Nothing Then
@@ -179,7 +179,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub butUpdateSettings_Click(sender As Object, e As EventArgs)
+    Private Sub butUpdateSettings_Click(sender As Object, e As EventArgs) Handles butUpdateSettings.Click
         Dim s As String = Me.cbosettings.Text
         Dim wf As clsWorkFlows
 
@@ -196,7 +196,7 @@ Partial Public Class Form1
         End If
 
     End Sub
-    Private Sub m_WorkerCheckforChanges_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub m_WorkerCheckforChanges_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles m_WorkerCheckforChanges.DoWork
         ' The flag is reset on every pass. Any table whose count differs sets it, and nothing else
         ' clears it.
         m_FlgChanges = False
@@ -251,7 +251,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub m_WorkerCheckforChanges_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub m_WorkerCheckforChanges_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_WorkerCheckforChanges.RunWorkerCompleted
         Me.labelWFChanges.Visible = False
         If m_FlgChanges = True Then
             Me.labelWFChanges.Visible = True
@@ -279,7 +279,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub m_TimerCheckforChanges_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub m_TimerCheckforChanges_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m_TimerCheckforChanges.Tick
         Try
             m_TimerCheckforChanges.Enabled = False
 
@@ -298,7 +298,7 @@ Partial Public Class Form1
     End Sub
 
 
-    Private Sub butCreateNewLocalDB_Click(sender As Object, e As EventArgs)
+    Private Sub butCreateNewLocalDB_Click(sender As Object, e As EventArgs) Handles butCreateNewLocalDB.Click
         Dim wf As New clsWorkFlows
         Dim msg As String
         ' Success or failure is shown the same way, through frmMessage.
@@ -319,7 +319,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub PublishMapTilesToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub PublishMapTilesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PublishMapTilesToolStripMenuItem.Click
         If Me.m_PublishTiles Is Nothing Then
             ' The form is built once and reused until it is closed.
             Me.m_PublishTiles = New frmAutoPublish
@@ -337,7 +337,7 @@ Partial Public Class Form1
     End Sub
 
 
-    Private Sub m_PublishTiles_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
+    Private Sub m_PublishTiles_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles m_PublishTiles.FormClosed
         Try
             Me.m_PublishTiles.Dispose()
         Catch ex As Exception
@@ -349,7 +349,7 @@ Partial Public Class Form1
 
 
     End Sub
-    Private Sub butComManagementConsole_Click(sender As Object, e As EventArgs)
+    Private Sub butComManagementConsole_Click(sender As Object, e As EventArgs) Handles butComManagementConsole.Click
         Dim fpath As String = Environment.GetFolderPath(Environment.SpecialFolder.System)
         Try
             Process.Start(fpath + "\compmgmt.msc")
@@ -359,7 +359,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub butSaveAltPwd_Click(sender As Object, e As EventArgs)
+    Private Sub butSaveAltPwd_Click(sender As Object, e As EventArgs) Handles butSaveAltPwd.Click
         ' An empty entry is stored as an empty string rather than encrypted.
         If Me.txtAltPwd.Text = "" Then
             SaveSetting("DalneRex GO", "AM Tools", "Alternate", "")
@@ -373,7 +373,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub DeleteCheckedTablesToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub DeleteCheckedTablesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DeleteCheckedTablesToolStripMenuItem.Click
         ' The check runs before the confirmation, so a checked gcvw item blocks the whole batch.
         If HasGCVWChecked(Me.ListView3) = True Then
             ShowFormMessage("gcvw* Data Sources are not supported. Uncheck and try again.")
@@ -401,7 +401,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub butSplitSS_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub butSplitSS_CheckedChanged(sender As Object, e As EventArgs) Handles butSplitSS.CheckedChanged
         If Me.butSplitSS.Checked = True Then
             Me.butSplitSS.Image = My.Resources.window_split_ver
             Me.SplitContainer11.Panel2Collapsed = False
@@ -415,7 +415,7 @@ Partial Public Class Form1
     End Sub
 
 
-    Private Sub butRefreshSS_Click(sender As Object, e As EventArgs)
+    Private Sub butRefreshSS_Click(sender As Object, e As EventArgs) Handles butRefreshSS.Click
         Me.labelRunningSS.Visible = True
         Me.labelRunningSS.Text = "Running..."
         Me.labelRunningSS.ForeColor = Color.Red
@@ -431,7 +431,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub butExportShpSS_Click(sender As Object, e As EventArgs)
+    Private Sub butExportShpSS_Click(sender As Object, e As EventArgs) Handles butExportShpSS.Click
 
         Me.labelRunning.Visible = False
 

@@ -8,7 +8,7 @@ Partial Public Class Form1
     Friend WithEvents butImportSS As System.Windows.Forms.ToolStripButton
     Friend WithEvents butExportShpSS As System.Windows.Forms.ToolStripButton
 
-    Private Sub m_importSnapshot_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub m_importSnapshot_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles m_importSnapshot.DoWork
         Dim dx, dy, uq As Double
         Dim ODBCCon As New clsSQLTools
 
@@ -189,7 +189,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub m_importSnapshot_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub m_importSnapshot_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_importSnapshot.RunWorkerCompleted
 
         butImportSS.Enabled = True
         labelRunningSS.Visible = True
@@ -197,7 +197,7 @@ Partial Public Class Form1
         labelRunningSS.ForeColor = Color.Green
     End Sub
 
-    Private Sub butImportSS_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub butImportSS_Click(sender As System.Object, e As System.EventArgs) Handles butImportSS.Click
 
         labelRunningSS.Visible = True
         labelRunningSS.Text = "Running..."
@@ -224,7 +224,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub DeleteCheckedTablesToolStripMenuItem1_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub DeleteCheckedTablesToolStripMenuItem1_Click(sender As System.Object, e As System.EventArgs) Handles DeleteCheckedTablesToolStripMenuItem1.Click
 
         Dim msg As New frmMessage
         msg.label1.Text = "Are you sure you want to delete checked tables?"
@@ -253,7 +253,7 @@ Partial Public Class Form1
         msg = Nothing
     End Sub
 
-    Private Sub ListView6_SelectedIndexChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub ListView6_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles ListView6.SelectedIndexChanged
 
         DataGridView7.DataSource = Nothing
 
@@ -286,11 +286,11 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub ListView6_SizeChanged(sender As Object, e As System.EventArgs)
+    Private Sub ListView6_SizeChanged(sender As Object, e As System.EventArgs) Handles ListView6.SizeChanged
 
     End Sub
 
-    Private Sub butRunBuilder_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub butRunBuilder_Click(sender As System.Object, e As System.EventArgs) Handles butRunBuilder.Click
 
         Try
             Dim eDir As String = "C:\Program Files (x86)\IxtaVik\DalneRex Go Pro911\GeoSearchBuilder.exe"
@@ -325,7 +325,7 @@ Partial Public Class Form1
     ''' <summary>
     ''' The field is cleared so the next dashboard click creates a fresh window.
     ''' </summary>
-    Private Sub m_Dashboard_FormClosed(sender As Object, e As System.Windows.Forms.FormClosedEventArgs)
+    Private Sub m_Dashboard_FormClosed(sender As Object, e As System.Windows.Forms.FormClosedEventArgs) Handles m_Dashboard.FormClosed
 
         Try
             m_Dashboard.Dispose()
@@ -335,11 +335,11 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub m_Dashboard_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub m_Dashboard_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles m_Dashboard.FormClosing
 
     End Sub
 
-    Private Sub tlDashboard_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub tlDashboard_Click(sender As System.Object, e As System.EventArgs) Handles tlDashboard.Click
 
         If m_Dashboard Is Nothing Then
             m_Dashboard = New frmDashboard
@@ -426,7 +426,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub cboSSType_SelectedIndexChanged(sender As Object, e As System.EventArgs)
+    Private Sub cboSSType_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles cboSSType.SelectedIndexChanged
 
         ' The match is case-sensitive. Any other text leaves the buttons unchanged but still
         ' refreshes the list.
@@ -459,7 +459,7 @@ Partial Public Class Form1
         butRefreshSS_Click(butRefreshSS, New System.EventArgs)
     End Sub
 
-    Private Sub cboSSType_TextChanged(sender As Object, e As System.EventArgs)
+    Private Sub cboSSType_TextChanged(sender As Object, e As System.EventArgs) Handles cboSSType.TextChanged
 
     End Sub
 

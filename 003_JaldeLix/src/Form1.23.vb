@@ -6,7 +6,7 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
   'Import SQLite layers to GsGO Cloud
-  Private Sub m_publishWorkerSQLite_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+  Private Sub m_publishWorkerSQLite_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles m_publishWorkerSQLite.DoWork
 
     Dim tmpPNT As PNT2D
     Dim tmpDS As DataSet

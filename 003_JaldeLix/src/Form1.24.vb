@@ -21,7 +21,7 @@ Partial Public Class Form1
     ''' <summary>
     ''' Re-enabling both publish buttons allows a new publish only after the worker has finished.
     ''' </summary>
-    Private Sub m_publishWorkerSQLite_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub m_publishWorkerSQLite_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_publishWorkerSQLite.RunWorkerCompleted
         labelPublishing.Text = "Publish Complete..."
         labelPublishing.ForeColor = Color.Green
         butPublishLayers.Enabled = True

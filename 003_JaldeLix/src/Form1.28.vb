@@ -28,7 +28,7 @@ Imports System.Environment
 Partial Public Class Form1
 
 
-  Private Sub Button8_Click(sender As System.Object, e As System.EventArgs)
+  Private Sub Button8_Click(sender As System.Object, e As System.EventArgs) Handles Button8.Click
     Dim Svc As New GalveRio.GsGoBlobService
     Dim strPath As String
     Dim strDirs() As String
@@ -83,7 +83,7 @@ Partial Public Class Form1
     Svc = Nothing
   End Sub
 
-  Private Sub Button9_Click(sender As System.Object, e As System.EventArgs)
+  Private Sub Button9_Click(sender As System.Object, e As System.EventArgs) Handles Button9.Click
     Dim strPath As String
     Dim strPathroot As String
 
@@ -133,7 +133,7 @@ Partial Public Class Form1
     m_search = Nothing
   End Sub
 
-  Private Sub Button10_Click(sender As System.Object, e As System.EventArgs)
+  Private Sub Button10_Click(sender As System.Object, e As System.EventArgs) Handles Button10.Click
     Dim Svc As New GalveRio.GsGoBlobService
     Dim strPath As String
     Dim strDirs() As String
@@ -161,7 +161,7 @@ Partial Public Class Form1
 
   End Sub
 
-  Private Sub Button11_Click(sender As System.Object, e As System.EventArgs)
+  Private Sub Button11_Click(sender As System.Object, e As System.EventArgs) Handles Button11.Click
     'upload potree 3d
     Dim strPath As String
     Dim strPathroot As String
@@ -197,17 +197,17 @@ Partial Public Class Form1
     m_search = Nothing
   End Sub
 
-  Private Sub Button12_Click(sender As System.Object, e As System.EventArgs)
+  Private Sub Button12_Click(sender As System.Object, e As System.EventArgs) Handles Button12.Click
     Return
   End Sub
 
-  Private Sub Button13_Click(sender As System.Object, e As System.EventArgs)
+  Private Sub Button13_Click(sender As System.Object, e As System.EventArgs) Handles Button13.Click
     Me.Cursor = Cursors.WaitCursor
     ' A BackgroundWorker throws if RunWorkerAsync is called while it is still busy, so only one
     ' conversion can run at a time.
     m_workerpotree.RunWorkerAsync()
   End Sub
-  Private Sub m_workerpotree_DoWork(sender As System.Object, e As System.ComponentModel.DoWorkEventArgs)
+  Private Sub m_workerpotree_DoWork(sender As System.Object, e As System.ComponentModel.DoWorkEventArgs) Handles m_workerpotree.DoWork
     Dim m_Process As New Process
     ' Chr(34) wraps the projection in double quotes so the converter receives the whole
     ' space-separated definition as one argument.
@@ -222,7 +222,7 @@ Partial Public Class Form1
     m_Process.WaitForExit()
   End Sub
 
-  Private Sub m_workerpotree_RunWorkerCompleted(sender As System.Object, e As System.ComponentModel.RunWorkerCompletedEventArgs)
+  Private Sub m_workerpotree_RunWorkerCompleted(sender As System.Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_workerpotree.RunWorkerCompleted
     Debug.WriteLine("finished")
     ' This event runs on the UI thread when the worker was started from it, so the form's cursor
     ' can be reset here.

@@ -19,7 +19,7 @@ Partial Public Class Form1
     ''' read the source rows, copy them into a new table, build the geo column, index it, clear the
     ''' cache and register the layer.
     ''' </summary>
-    Private Sub m_publishWorkerPOSTGIS_DoWork(sender As Object, e As DoWorkEventArgs)
+    Private Sub m_publishWorkerPOSTGIS_DoWork(sender As Object, e As DoWorkEventArgs) Handles m_publishWorkerPOSTGIS.DoWork
 
         Dim sqlTools As New clsSQLTools
         Dim gsGestorGeometryField As String
@@ -307,7 +307,7 @@ Partial Public Class Form1
     ''' This is raised whether DoWork finished or threw. e.Error is not read, so the label shows
     ''' complete in both cases.
     ''' </summary>
-    Private Sub m_publishWorkerPOSTGIS_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs)
+    Private Sub m_publishWorkerPOSTGIS_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles m_publishWorkerPOSTGIS.RunWorkerCompleted
 
         Me.labelPublishing.Text = "Publish Complete..."
         Me.labelPublishing.ForeColor = Color.Green
@@ -323,7 +323,7 @@ Partial Public Class Form1
     ''' The dialog list is the ListView2 texts plus "gcvw" tables from both table lists. Duplicates
     ''' are not removed.
     ''' </summary>
-    Private Sub ManageFieldDashboardToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub ManageFieldDashboardToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ManageFieldDashboardToolStripMenuItem.Click
         Dim listForm1 As frmFieldProjects = New frmFieldProjects
 
         For Each listitem1 As ListViewItem In ListView2.Items

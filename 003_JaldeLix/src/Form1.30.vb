@@ -35,7 +35,7 @@ Partial Public Class Form1
     Friend WithEvents panDashMedia As System.Windows.Forms.Panel
     Friend WithEvents radGoPlus As System.Windows.Forms.RadioButton
 
-    Private Sub butDashSyncCloud_Click(sender As Object, e As EventArgs)
+    Private Sub butDashSyncCloud_Click(sender As Object, e As EventArgs) Handles butDashSyncCloud.Click
 
         'Process the current cloud media
         If panDashMedia.Tag Is Nothing Then Return
@@ -132,7 +132,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub butDashSyncLocal_Click(sender As Object, e As EventArgs)
+    Private Sub butDashSyncLocal_Click(sender As Object, e As EventArgs) Handles butDashSyncLocal.Click
 
         'Process the current cloud media
         If panDashMedia.Tag Is Nothing Then Return
@@ -300,7 +300,7 @@ Partial Public Class Form1
         Me.Cursor = Cursors.Default
 
     End Sub
-    Private Sub butWFExportXML_Click(sender As Object, e As EventArgs)
+    Private Sub butWFExportXML_Click(sender As Object, e As EventArgs) Handles butWFExportXML.Click
 
 
         ' Exports stop before any work if a gcvw* source is checked.

@@ -296,7 +296,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub butExportPublishedXML_Click(sender As Object, e As EventArgs)
+    Private Sub butExportPublishedXML_Click(sender As Object, e As EventArgs) Handles butExportPublishedXML.Click
         ' gcvw* sources are refused before any folder is cleared or file written.
         If HasGCVWChecked(ListView3) Then
             ShowFormMessage("gcvw* Data Sources are not supported. Uncheck and try again.")

@@ -177,7 +177,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub butDashExportShp_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub butDashExportShp_Click(sender As System.Object, e As System.EventArgs) Handles butDashExportShp.Click
         Me.labelRunning.Visible = False
         Dim m_oSQLTools As New clsSQLTools
 
@@ -446,15 +446,15 @@ Partial Public Class Form1
 
     End Function
 
-    Private Sub m_workerCountStorage_DoWork(sender As System.Object, e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub m_workerCountStorage_DoWork(sender As System.Object, e As System.ComponentModel.DoWorkEventArgs) Handles m_workerCountStorage.DoWork
 
     End Sub
 
-    Private Sub m_workerCountStorage_RunWorkerCompleted(sender As System.Object, e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub m_workerCountStorage_RunWorkerCompleted(sender As System.Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_workerCountStorage.RunWorkerCompleted
 
     End Sub
 
-    Private Sub butHelp_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub butHelp_Click(sender As System.Object, e As System.EventArgs) Handles butHelp.Click
 
         Dim browser As New Process
 
@@ -468,7 +468,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub DArticlesToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub DArticlesToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles DArticlesToolStripMenuItem.Click
         Dim browser As New Process
         Dim cmnuHelp As ToolStripMenuItem
         ' All help items share this handler. The item's Name must match one of these cases
@@ -498,7 +498,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub butgalverio_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub butgalverio_Click(sender As System.Object, e As System.EventArgs) Handles butgalverio.Click
 
         Dim browser As New Process
 
@@ -511,7 +511,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub Panel13_DragDrop(sender As System.Object, e As System.Windows.Forms.DragEventArgs)
+    Private Sub Panel13_DragDrop(sender As System.Object, e As System.Windows.Forms.DragEventArgs) Handles Panel13.DragDrop
     End Sub
 
 End Class

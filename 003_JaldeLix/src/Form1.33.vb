@@ -25,7 +25,7 @@ Partial Public Class Form1
     Friend WithEvents butQGISExport As System.Windows.Forms.Button
 
 #Region "Panel13"
-    Private Sub Panel13_DragEnter(sender As Object, e As System.Windows.Forms.DragEventArgs)
+    Private Sub Panel13_DragEnter(sender As Object, e As System.Windows.Forms.DragEventArgs) Handles Panel13.DragEnter
         ' Only file drops get the Copy effect. Other data leaves Effect as it was.
         If e.Data.GetDataPresent(DataFormats.FileDrop) Then
             e.Effect = DragDropEffects.Copy
@@ -34,12 +34,12 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub Panel13_Paint(sender As Object, e As PaintEventArgs)
+    Private Sub Panel13_Paint(sender As Object, e As PaintEventArgs) Handles Panel13.Paint
 
     End Sub
 
 
-    Private Sub Button14_Click(sender As Object, e As EventArgs)
+    Private Sub Button14_Click(sender As Object, e As EventArgs) Handles Button14.Click
 
         Dim l_exe As String
         l_exe = modJaldeLix.CheckforSlash(modJaldeLix.g_RootData) & "Common\EM\Damage_initialreport2.exe"
@@ -61,7 +61,7 @@ Partial Public Class Form1
 #Region "Panel10"
 
 
-    Private Sub butPublishGPKG_Click(sender As Object, e As EventArgs)
+    Private Sub butPublishGPKG_Click(sender As Object, e As EventArgs) Handles butPublishGPKG.Click
         ' This rejects the selection before any temp folder is cleared, so a refused run leaves
         ' the previous output in place.
         If HasGCVWChecked(ListView3) = True Then
@@ -135,7 +135,7 @@ Partial Public Class Form1
         Me.pbar_gis1.Visible = False
     End Sub
 
-    Private Sub butWFPublishGPKG_Click(sender As Object, e As EventArgs)
+    Private Sub butWFPublishGPKG_Click(sender As Object, e As EventArgs) Handles butWFPublishGPKG.Click
         If HasGCVWChecked(ListView2) = True Then
             ShowFormMessage("gcvw* Data Sources are not supported. Uncheck and try again.")
             Exit Sub
@@ -191,7 +191,7 @@ Partial Public Class Form1
         Me.pbar_wf.Visible = False
     End Sub
 
-    Private Sub butOsGeoFolder_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub butOsGeoFolder_Click(sender As System.Object, e As System.EventArgs) Handles butOsGeoFolder.Click
         Dim folderDlg As New FolderBrowserDialog
         Dim l_button As Button = sender
         folderDlg.SelectedPath = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex GO"
@@ -207,7 +207,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub butExportSQLiteShp_Click(sender As Object, e As EventArgs)
+    Private Sub butExportSQLiteShp_Click(sender As Object, e As EventArgs) Handles butExportSQLiteShp.Click
         Me.Cursor = Cursors.WaitCursor
         Dim l_long_name As String = txtExportFolder.Text
         l_long_name = l_long_name & "\_shptemp"
@@ -234,12 +234,12 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub cboConnection_Click(sender As Object, e As EventArgs)
+    Private Sub cboConnection_Click(sender As Object, e As EventArgs) Handles cboConnection.Click
 
     End Sub
 
 
-    Private Sub butGsBuild_Click(sender As Object, e As EventArgs)
+    Private Sub butGsBuild_Click(sender As Object, e As EventArgs) Handles butGsBuild.Click
         Dim l_fname1 As String = txtExportFolder.Text
         Dim l_fname2 As String
         Dim l_fname3 As String
@@ -265,11 +265,11 @@ Partial Public Class Form1
 
 #End Region
 #Region "Panel1"
-    Private Sub DataGridView1_CellContentClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub DataGridView1_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.CellContentClick
 
     End Sub
 
-    Private Sub DataGridView1_CellMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs)
+    Private Sub DataGridView1_CellMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles DataGridView1.CellMouseClick
 
     End Sub
 #End Region
@@ -277,7 +277,7 @@ Partial Public Class Form1
     Private Sub DataGridView8_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView8.CellContentClick
 
     End Sub
-    Private Sub ToolStripcboMedia_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ToolStripcboMedia_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ToolStripcboMedia.SelectedIndexChanged
 
         ' The grid is cleared on every change, so old rows never show under a new media choice.
         DataGridView8.DataSource = Nothing
@@ -294,11 +294,11 @@ Partial Public Class Form1
     End Sub
 
 
-    Private Sub Tools_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Tools_Click(sender As System.Object, e As System.EventArgs) Handles Tools.Click
 
     End Sub
 
-    Private Sub DownloadGPSLogsToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub DownloadGPSLogsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DownloadGPSLogsToolStripMenuItem.Click
         Me.Cursor = Cursors.WaitCursor
         DownloadGPSLogFiles()
         Me.Cursor = Cursors.Default
@@ -308,11 +308,11 @@ Partial Public Class Form1
 #End Region
 #Region "Panel3"
 
-    Private Sub cboViewValues_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub cboViewValues_Click(sender As System.Object, e As System.EventArgs) Handles cboViewValues.Click
 
     End Sub
 
-    Private Sub ListView3_DoubleClick(sender As Object, e As EventArgs)
+    Private Sub ListView3_DoubleClick(sender As Object, e As EventArgs) Handles ListView3.DoubleClick
         If Me.ListView3.SelectedItems.Count > 0 Then
             ' Items without a Tag show nothing. The Tag text is what the viewer displays.
             If Me.ListView3.SelectedItems(0).Tag Is Nothing Then Exit Sub
@@ -326,16 +326,16 @@ Partial Public Class Form1
     End Sub
 #End Region
 
-    Private Sub butCopy_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub butCopy_Click(sender As System.Object, e As System.EventArgs) Handles butCopy.Click
         ' Clipboard.SetText throws on an empty string, so an empty text box raises here.
         Clipboard.SetText(Me.txtsql5.Text)
     End Sub
 
-    Private Sub Label41_Click(sender As Object, e As EventArgs)
+    Private Sub Label41_Click(sender As Object, e As EventArgs) Handles Label41.Click
 
     End Sub
 
-    Private Sub Button15_Click(sender As Object, e As EventArgs)
+    Private Sub Button15_Click(sender As Object, e As EventArgs) Handles Button15.Click
 
         ' The output has exactly two lines: one header row built from every input row, and one
         ' value row holding the values of all input rows side by side.
@@ -387,7 +387,7 @@ Partial Public Class Form1
         System.IO.File.WriteAllLines("T:\gsgo3d\Projects\client_project\gis\kfics\schema_kfics_1992.csv", lout.ToArray)
     End Sub
 
-    Private Sub UndeleteAllRecordsToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub UndeleteAllRecordsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles UndeleteAllRecordsToolStripMenuItem.Click
         Try
             Dim l_wf As New clsWorkFlows
             For Each l_layer In Me.ListView2.CheckedItems
@@ -408,7 +408,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub linkLabelMarkDeleted_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub linkLabelMarkDeleted_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles linkLabelMarkDeleted.LinkClicked
         Try
             ' Only the first selected layer is used. The table name drops "lyr", the same way as
             ' in the undelete handler.
@@ -438,7 +438,7 @@ Partial Public Class Form1
 
 
 #Region "GIS-1"
-    Private Sub butGISExpShp_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub butGISExpShp_Click(sender As System.Object, e As System.EventArgs) Handles butGISExpShp.Click
 
         If HasGCVWChecked(ListView3) = True Then
             ShowFormMessage("gcvw* Data Sources are not supported. Uncheck and try again.")
@@ -516,7 +516,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub butUpdateNE_Click(sender As Object, e As EventArgs)
+    Private Sub butUpdateNE_Click(sender As Object, e As EventArgs) Handles butUpdateNE.Click
         Dim l_project_has_northing_easting As Boolean = False
         If Me.cboNEZone.Text = "" Then
             Exit Sub
@@ -558,7 +558,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub butQGISExport_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub butQGISExport_Click(sender As System.Object, e As System.EventArgs) Handles butQGISExport.Click
         Dim folderDlg As New FolderBrowserDialog
         Dim l_button As Button = sender
         folderDlg.SelectedPath = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex GO"
@@ -572,7 +572,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub butAnalyzer_Click(sender As Object, e As EventArgs)
+    Private Sub butAnalyzer_Click(sender As Object, e As EventArgs) Handles butAnalyzer.Click
         ' Each click creates a new analyzer. The field, and its event handlers, follow only the
         ' newest one.
         m_E911Analyzer = New frmE911Analyzer
@@ -581,7 +581,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub CreateSummaryViewOfCheckedTablesToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub CreateSummaryViewOfCheckedTablesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CreateSummaryViewOfCheckedTablesToolStripMenuItem.Click
         If HasGCVWChecked(ListView3) = True Then
             ShowFormMessage("gcvw* Data Sources are not supported. Uncheck and try again.")
             Exit Sub

@@ -16,7 +16,7 @@ Partial Public Class Form1
     Friend WithEvents DataGridView12 As System.Windows.Forms.DataGridView
     Friend WithEvents lsvMediaVersion As System.Windows.Forms.ListView
 
-    Private Sub CreateWFSummaryViewToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub CreateWFSummaryViewToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CreateWFSummaryViewToolStripMenuItem.Click
         ' gcvw sources are rejected before any work or cursor change.
         Dim bHasGCVW = HasGCVWChecked(ListView2)
         If bHasGCVW Then
@@ -40,7 +40,7 @@ Partial Public Class Form1
         Me.Cursor = Cursors.Default
     End Sub
 
-    Private Sub DalneRexCloudReportBuilderToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub DalneRexCloudReportBuilderToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DalneRexCloudReportBuilderToolStripMenuItem.Click
         Dim frm = New frmCreateViews
         ' The dialog is modal, and a form shown with ShowDialog is not disposed on close, so it is
         ' disposed here.
@@ -49,11 +49,11 @@ Partial Public Class Form1
         frm = Nothing
     End Sub
 
-    Private Sub butHydrantCalcs_Click(sender As Object, e As EventArgs)
+    Private Sub butHydrantCalcs_Click(sender As Object, e As EventArgs) Handles butHydrantCalcs.Click
 
     End Sub
 
-    Private Sub FlowGPMToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub FlowGPMToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles FlowGPMToolStripMenuItem.Click
         Dim dt As DataTable
         Dim bCanUpdate As Boolean
         Dim sError As String
@@ -77,16 +77,16 @@ Partial Public Class Form1
 
         End Try
     End Sub
-    Private Sub Flow20PSIToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub Flow20PSIToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles Flow20PSIToolStripMenuItem.Click
 
     End Sub
 
-    Private Sub RatingColorToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub RatingColorToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RatingColorToolStripMenuItem.Click
 
     End Sub
 
 
-    Private Sub ClearCheckedTablesToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub ClearCheckedTablesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ClearCheckedTablesToolStripMenuItem.Click
         Dim sResponse As New frmMessage
         sResponse.label1.Text = "Are you sure you want to clear checked tables?"
         sResponse.ShowDialog()
@@ -108,7 +108,7 @@ Partial Public Class Form1
         sResponse = Nothing
     End Sub
 
-    Private Sub TabControl8_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub TabControl8_SelectedIndexChanged(sender As Object, e As EventArgs) Handles TabControl8.SelectedIndexChanged
         ' The grid is cleared first so an early exit never leaves the previous asset's history
         ' showing.
         DataGridView12.DataSource = Nothing
@@ -160,7 +160,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub FilterbyMapBoundary_Click(sender As Object, e As EventArgs)
+    Private Sub FilterbyMapBoundary_Click(sender As Object, e As EventArgs) Handles FilterbyMapBoundary.Click
         ' The boundary is read from the per-user settings store. An empty value means no polygon
         ' has been drawn, so the grid is left as it is.
         Dim sGeolist = GetSetting("DalneRex GO", "AM Tools", "ZToolsPolygon", "")
@@ -191,7 +191,7 @@ Partial Public Class Form1
         ToolStrip6.BackColor = Color.OrangeRed
     End Sub
 
-    Private Sub SendToMapToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub SendToMapToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SendToMapToolStripMenuItem.Click
         'This function will copy the datatable to the web map folder as a geojson dataset.
         'get the target folder
 
@@ -287,17 +287,17 @@ Partial Public Class Form1
         File.WriteAllText(sMapFolder & "\zmapbnd.txt", sText)
     End Sub
 
-    Private Sub ClearMapFilterToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub ClearMapFilterToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ClearMapFilterToolStripMenuItem.Click
 
     End Sub
 
-    Private Sub m_ZToolsProcess_Exited(sender As Object, e As EventArgs)
+    Private Sub m_ZToolsProcess_Exited(sender As Object, e As EventArgs) Handles m_ZToolsProcess.Exited
         ' The reference is cleared once the process has exited, so a new process can be assigned.
         m_ZToolsProcess.Dispose()
         m_ZToolsProcess = Nothing
     End Sub
 
-    Private Sub m_ZToolsProcessTimer_Tick(sender As Object, e As EventArgs)
+    Private Sub m_ZToolsProcessTimer_Tick(sender As Object, e As EventArgs) Handles m_ZToolsProcessTimer.Tick
         ' The check matches by process name, so any running GsGoZTools instance keeps the Map
         ' button disabled, including one this form did not start.
         Dim p() = Process.GetProcessesByName("GsGoZTools")
@@ -308,11 +308,11 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub DataGridView12_CellContentClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub DataGridView12_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView12.CellContentClick
 
     End Sub
 
-    Private Sub DataGridView12_CurrentCellChanged(sender As Object, e As EventArgs)
+    Private Sub DataGridView12_CurrentCellChanged(sender As Object, e As EventArgs) Handles DataGridView12.CurrentCellChanged
         If radDalneRex.Checked Then
             lsvMediaVersion.Items.Clear()
             If panDashMedia.Tag Is Nothing Then Exit Sub
@@ -363,13 +363,13 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub DataGridView12_DataError(sender As Object, e As DataGridViewDataErrorEventArgs)
+    Private Sub DataGridView12_DataError(sender As Object, e As DataGridViewDataErrorEventArgs) Handles DataGridView12.DataError
         ' Cancelling suppresses the default error dialog for history cells whose values the grid
         ' cannot display.
         e.Cancel = True
     End Sub
 
-    Private Sub LeakRatesToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub LeakRatesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles LeakRatesToolStripMenuItem.Click
         Dim dt As DataTable = Nothing
         Dim bCanUpdate As Boolean
         Dim sError As String
@@ -466,7 +466,7 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub LeakRateSelectedToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub LeakRateSelectedToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles LeakRateSelectedToolStripMenuItem.Click
         Dim dt As DataTable = Nothing
         Dim bCanUpdate As Boolean
         Dim sError As String

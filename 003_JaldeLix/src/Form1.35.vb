@@ -49,7 +49,7 @@ Partial Public Class Form1
 
         End Try
     End Sub
-    Private Sub butSavePaths_Click(sender As Object, e As EventArgs)
+    Private Sub butSavePaths_Click(sender As Object, e As EventArgs) Handles butSavePaths.Click
         ' Settings are kept per container under Documents\DalneRex GO\Manager\GSGO\<GoUID>. Each
         ' level is created before the next is appended.
         Dim strProjFolder As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.MyDocuments)
@@ -82,7 +82,7 @@ Partial Public Class Form1
         bSuccess = API.ClearLayer(argID, argTable)
         API = Nothing
     End Sub
-    Private Sub ClearCloudCacheToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub ClearCloudCacheToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles ClearCloudCacheToolStripMenuItem.Click
 
         If txtWFSourceID.Text = "" Then
             Exit Sub
@@ -95,11 +95,11 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub cboSource_Click(sender As Object, e As EventArgs)
+    Private Sub cboSource_Click(sender As Object, e As EventArgs) Handles cboSource.Click
 
     End Sub
 
-    Private Sub ToolStripMenuItem1_Click(sender As Object, e As EventArgs)
+    Private Sub ToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem1.Click
         If txtGIS1SourceID.Text = "" Then
             Exit Sub
         End If
@@ -108,7 +108,7 @@ Partial Public Class Form1
         Next
     End Sub
 
-    Private Sub butBackupSQLITE_Click(sender As Object, e As EventArgs)
+    Private Sub butBackupSQLITE_Click(sender As Object, e As EventArgs) Handles butBackupSQLITE.Click
         Dim frm As New frmBackup
         Dim strRoot As String
         Dim tmpLvi As ListViewItem
@@ -132,7 +132,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub butWFAddTool_Click_1(sender As Object, e As EventArgs)
+    Private Sub butWFAddTool_Click_1(sender As Object, e As EventArgs) Handles butWFAddTool.Click
 
         Dim strProjFolder As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.MyDocuments)
         strProjFolder += "\DalneRex GO"
@@ -193,7 +193,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub radGoPlus_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub radGoPlus_CheckedChanged(sender As Object, e As EventArgs) Handles radGoPlus.CheckedChanged
         ' lsvImage.Tag must already be set before any listing happens. Both media handlers change
         ' it only after a folder is found.
         If lsvImage.Tag Is Nothing Then Exit Sub
@@ -250,7 +250,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub radDalneRex_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub radDalneRex_CheckedChanged(sender As Object, e As EventArgs) Handles radDalneRex.CheckedChanged
 
         If lsvImage.Tag Is Nothing Then Exit Sub
         Dim subfolder As String
@@ -352,7 +352,7 @@ Partial Public Class Form1
     ''' <summary>
     ''' Both handlers ignore sender, so passing radDalneRex to either is harmless.
     ''' </summary>
-    Private Sub butDashMediaRefresh_Click(sender As Object, e As EventArgs)
+    Private Sub butDashMediaRefresh_Click(sender As Object, e As EventArgs) Handles butDashMediaRefresh.Click
 
         If radDalneRex.Checked Then
             radDalneRex_CheckedChanged(radDalneRex, New System.EventArgs)
@@ -362,14 +362,14 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub DataGridView1_CellErrorTextNeeded(sender As Object, e As DataGridViewCellErrorTextNeededEventArgs)
+    Private Sub DataGridView1_CellErrorTextNeeded(sender As Object, e As DataGridViewCellErrorTextNeededEventArgs) Handles DataGridView1.CellErrorTextNeeded
 
     End Sub
 
-    Private Sub DataGridView1_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs)
+    Private Sub DataGridView1_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs) Handles DataGridView1.CellFormatting
     End Sub
 
-    Private Sub lsvMediaVersion_MouseDoubleClick(sender As Object, e As System.Windows.Forms.MouseEventArgs)
+    Private Sub lsvMediaVersion_MouseDoubleClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles lsvMediaVersion.MouseDoubleClick
 
         Try
 
@@ -394,11 +394,11 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub lsvMediaVersion_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub lsvMediaVersion_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lsvMediaVersion.SelectedIndexChanged
 
     End Sub
 
-    Private Sub linkClearCache_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs)
+    Private Sub linkClearCache_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles linkClearCache.LinkClicked
 
         If txtWFSourceID.Text = "" Then
             Exit Sub
@@ -422,7 +422,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub butPublishXML2_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub butPublishXML2_Click(sender As System.Object, e As System.EventArgs) Handles butPublishXML2.Click
 
         ' The source IDs are copied to fields so the worker can use them without touching controls
         ' from its thread.
@@ -452,7 +452,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub butCIS2GIS_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub butCIS2GIS_Click(sender As System.Object, e As System.EventArgs) Handles butCIS2GIS.Click
 
         Dim frm As New frmCIS2GIS
         frm.ShowDialog()
@@ -460,11 +460,11 @@ Partial Public Class Form1
         frm = Nothing
 
     End Sub
-    Private Sub TabPage42_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub TabPage42_Click(sender As System.Object, e As System.EventArgs) Handles TabPage42.Click
 
     End Sub
 
-    Private Sub Button16_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Button16_Click(sender As System.Object, e As System.EventArgs) Handles Button16.Click
         TextBox3.Text = Guid.NewGuid.ToString
         Dim WF As clsWorkFlows
 
@@ -487,7 +487,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub UpdateQgeomFromXYToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub UpdateQgeomFromXYToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles UpdateQgeomFromXYToolStripMenuItem.Click
         Dim WF As New clsWorkFlows
         Dim ds As DataSet
         Dim sql As String
@@ -514,7 +514,7 @@ Partial Public Class Form1
         WF = Nothing
     End Sub
 
-    Private Sub UpdateXYFromQgeomToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub UpdateXYFromQgeomToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles UpdateXYFromQgeomToolStripMenuItem.Click
         Dim WF As New clsWorkFlows
         Dim ds As DataSet
         Dim sql As String
@@ -541,7 +541,7 @@ Partial Public Class Form1
         WF = Nothing
     End Sub
 
-    Private Sub butExportGPKG_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub butExportGPKG_Click(sender As System.Object, e As System.EventArgs) Handles butExportGPKG.Click
         ' gcvw* sources are rejected before any folder is touched.
         If HasGCVWChecked(ListView2) Then
             ShowFormMessage("gcvw* Data Sources are not supported. Uncheck and try again.")
@@ -612,7 +612,7 @@ Partial Public Class Form1
             End If
         End If
     End Sub
-    Private Sub Button17_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Button17_Click(sender As System.Object, e As System.EventArgs) Handles Button17.Click
         Dim txt As String = ""
 
         Dim lines() As String = System.IO.File.ReadAllLines("C:\_support\Contoso_New\gcvwwatMeterDupsCnt-latitudes.csv")
@@ -625,7 +625,7 @@ Partial Public Class Form1
     ''' <summary>
     ''' Only one address-duplicates window is kept. Clicking again while it is open does nothing.
     ''' </summary>
-    Private Sub AddressDupsToolToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub AddressDupsToolToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles AddressDupsToolToolStripMenuItem.Click
         If Me.m_DupsAddressTool Is Nothing Then
             Me.m_DupsAddressTool = New frmAddressDupsTool
             m_DupsAddressTool.Show()
@@ -649,7 +649,7 @@ Partial Public Class Form1
     ''' <summary>
     ''' Clearing the reference lets the menu open a new window after this one closes.
     ''' </summary>
-    Private Sub m_DupsAddressTool_FormClosed(sender As Object, e As FormClosedEventArgs)
+    Private Sub m_DupsAddressTool_FormClosed(sender As Object, e As FormClosedEventArgs) Handles m_DupsAddressTool.FormClosed
         Try
 
             Me.m_DupsAddressTool = Nothing

@@ -218,7 +218,7 @@ Partial Public Class Form1
     ''' <summary>
     ''' Disposes the form and drops the reference. Any error during disposal is ignored.
     ''' </summary>
-    Private Sub m_GPS2GIS_FormClosed(sender As Object, e As System.Windows.Forms.FormClosedEventArgs)
+    Private Sub m_GPS2GIS_FormClosed(sender As Object, e As System.Windows.Forms.FormClosedEventArgs) Handles m_GPS2GIS.FormClosed
         Try
             m_GPS2GIS.Dispose()
             m_GPS2GIS = Nothing

@@ -354,12 +354,12 @@ Partial Public Class Form1
     ''' Disposing and clearing the reference means nothing is left pointing at the closed export
     ''' form.
     ''' </summary>
-    Private Sub m_Export_FormClosed(sender As Object, e As System.Windows.Forms.FormClosedEventArgs)
+    Private Sub m_Export_FormClosed(sender As Object, e As System.Windows.Forms.FormClosedEventArgs) Handles m_Export.FormClosed
         Me.m_Export.Dispose()
         Me.m_Export = Nothing
     End Sub
 
-    Private Sub m_Export_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub m_Export_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles m_Export.FormClosing
 
     End Sub
 

@@ -11,7 +11,7 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
     Private m_INILookupList As String() = Nothing
-    Dim m_ZToolsProcessTimer As Timer = Nothing
+    Dim WithEvents m_ZToolsProcessTimer As Timer = Nothing
     Dim m_gis1SourceID As String = ""
     Dim m_workflowSourceID As String = ""
     Public m_isDalneRexCloudHistoryTable As Boolean = False

@@ -262,7 +262,7 @@ Partial Public Class Form1
     End Sub
 
 
-    Private Sub butWFRefresh_Click(sender As Object, e As EventArgs)
+    Private Sub butWFRefresh_Click(sender As Object, e As EventArgs) Handles butRefreshWF.Click
         Me.pbar_wf.Visible = False
         Me.DataGridView2.DataSource = Nothing
         Me.Cursor = Cursors.WaitCursor

@@ -28,7 +28,7 @@ Partial Public Class Form1
     ''' Exports each checked ListView2 layer to shapefiles in a new exp-&lt;stamp&gt; folder under
     ''' Documents. gcvw sources are refused, and an empty selection does nothing.
     ''' </summary>
-    Private Sub butWFExport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub butWFExport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butWFExport.Click
         If HasGCVWChecked(Me.ListView2) Then
             ShowFormMessage("gcvw* Data Sources are not supported. Uncheck and try again.")
             Exit Sub
@@ -365,7 +365,7 @@ Partial Public Class Form1
     ''' Source IDs and checked items are copied into fields here. The worker thread must not read
     ''' controls owned by the UI thread.
     ''' </summary>
-    Private Sub butPublishLayers_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub butPublishLayers_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butPublishLayers.Click
 
         m_gis1SourceID = txtGIS1SourceID.Text
         m_workflowSourceID = txtWFSourceID.Text

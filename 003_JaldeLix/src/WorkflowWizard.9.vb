@@ -212,7 +212,7 @@ Partial Public Class WorkflowWizard
         End If
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
 
         If m_ActiveLayer Is Nothing = False Then
             Dim strLayerName As String

@@ -19,7 +19,7 @@ Partial Public Class Form1
     ''' ends early when sync is off, the blob client is not connected, the user query fails, or the
     ''' local media root is missing.
     ''' </summary>
-    Private Sub m_WorkerGetMedia_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub m_WorkerGetMedia_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles m_WorkerGetMedia.DoWork
         Dim m_Images As List(Of String) = New List(Of String)
         ' A missing setting counts as "True". This only ever turns g_MediaSync on, so a stored
         ' "False" leaves the current value as it is.
@@ -286,7 +286,7 @@ Partial Public Class Form1
     ''' Runs on the UI thread. The size is shown in decimal GB: 2,500,000,000 bytes shows as "2.500
     ''' GB". In manual mode, sync is turned off again and the start button is re-enabled.
     ''' </summary>
-    Private Sub m_WorkerGetMedia_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub m_WorkerGetMedia_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_WorkerGetMedia.RunWorkerCompleted
         Dim m_size = g_bytes / 1000000000
         labGB.Text = Format(m_size, "0.000") & " GB"
         txtSyncRunning.Text = "Waiting..."
@@ -338,7 +338,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub m_TimerGetMedia_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub m_TimerGetMedia_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m_TimerGetMedia.Tick
         ' The timer is disabled first and only re-enabled on completion. If the worker is busy or
         ' Nothing, the timer stays off.
         m_TimerGetMedia.Enabled = False
@@ -356,7 +356,7 @@ Partial Public Class Form1
 #Region " DATAGRID "
 
 
-    Private Sub DataGridView1_CellClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub DataGridView1_CellClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellClick
 
     End Sub
 
@@ -420,7 +420,7 @@ Partial Public Class Form1
     ''' CurrentCell is Nothing when the grid empties. The Try swallows missing "muid_g" or "dupflg"
     ''' columns and a missing tree selection.
     ''' </summary>
-    Private Sub DataGridView1_CurrentCellChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DataGridView1_CurrentCellChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridView1.CurrentCellChanged
         lsvImage.Items.Clear()
         PictureBox1.Visible = False
         lsvImage.Tag = Nothing
