@@ -171,7 +171,7 @@ Partial Public Class Form1
                             If dr Is Nothing Then
                                 ' so we gotta kill in the BA
                                 Dim sDeleteSQL As String = "delete from " & g_DB & ".dbo.[" & item.Text & "] where muid_g = '" & row & "'"
-                                RunDeleteQuery(sDeleteSQL, True, False)
+                                RunDeleteQuery(g_CS, sDeleteSQL, True)
                             End If
                         Next
                     End If

@@ -155,7 +155,7 @@ Partial Public Class Form1
                     qry = "update " & g_DB & ".dbo.[" & lyr.Replace("]", "]]") & "] set geom = geom.MakeValid()"
                     ' A failed read triggers one MakeValid pass over every row, then one retry.
                     ' This changes stored data.
-                    RunQuery(qry, True, False)
+                    RunQuery(g_CS, qry, True)
                     ds = GetODBCDataSet(g_CS, "select *, geom.STSrid as SRID, geom.STGeometryType() as geom_type from " & g_DB & ".dbo.[" & lyr.Replace("]", "]]") & "]", lyr)
 
                     ' If the retry also fails, the layer is left out of the list altogether.

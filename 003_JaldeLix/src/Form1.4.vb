@@ -239,7 +239,15 @@ Partial Public Class Form1
         txtSQLMsg.Text = ""
         DataGridView3.DataSource = Nothing
         Dim str As String = txtSQL.Text
-
+        If str.ToLower.StartsWith("select") Then
+            RunSelectQuery(g_CS, str)
+        ElseIf str.ToLower.StartsWith("delete") Then
+            RunDeleteQuery(g_CS, str)
+        ElseIf str.ToLower.StartsWith("update") Then
+            RunUpdateQuery(g_CS, str)
+        Else
+            RunQuery(g_CS, str)
+        End If
     End Sub
     ''' <summary>
     ''' The grid is cleared first, so a failed query leaves it empty. blSuppress hides only the

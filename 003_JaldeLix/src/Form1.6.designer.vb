@@ -94,6 +94,7 @@ Partial Class Form1
         '
         'butMap
         '
+        Me.butMap.CheckOnClick = True
         Me.butMap.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
         Me.butMap.Image = My.Resources.Resources.map
         Me.butMap.ImageTransparentColor = System.Drawing.Color.Magenta

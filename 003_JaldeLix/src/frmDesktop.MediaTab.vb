@@ -374,7 +374,7 @@ Partial Public Class Form1
     ''' Editing is allowed only for the "Workflows" and "GC Reports" sources, and never when the
     ''' field project's Edit flag is false. A negative RowIndex means the header row.
     ''' </summary>
-    Private Sub DataGridView1_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView2.CellDoubleClick
+    Private Sub DataGridView1_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellDoubleClick
         Select Case cboSource.Text
             Case "Workflows", "GC Reports"
             Case Else
