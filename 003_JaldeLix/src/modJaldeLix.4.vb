@@ -16,7 +16,6 @@ Imports System.Drawing.Imaging
 Imports System.Web
 Imports DotSpatial.Projections
 Imports JaldeLix.GeoSgnDNCLib.DNC.Geometry
-Imports MapSync.GeoLib
 
 Partial Module modJaldeLix
 

@@ -1,0 +1,32 @@
+' Stand-in for DotSpatial.Projections.Datum, Spheroid, DatumType and Proj4Ellipsoid (the library can't
+' be had here). The program only fills a datum's settings (Form1.8 Button4); nothing reads them back,
+' so they are plain holders and hand nothing on.
+Namespace DotSpatial.Projections
+
+    Public Enum DatumType
+        Unknown
+        Param3
+        Param7
+        GridShift
+        WGS84
+    End Enum
+
+    Public Enum Proj4Ellipsoid
+        Custom
+        GRS_1980
+        WGS_1984
+        Clarke_1866
+    End Enum
+
+    Public Class Spheroid
+        Public Property KnownEllipsoid As Proj4Ellipsoid
+    End Class
+
+    Public Class Datum
+        Public Property DatumType As DatumType
+        Public Property Spheroid As Spheroid
+        ''' <summary>Three shifts, three rotations and the scale, in PROJ.4 towgs84 order.</summary>
+        Public Property ToWGS84 As Double()
+    End Class
+
+End Namespace
