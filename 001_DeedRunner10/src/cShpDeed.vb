@@ -29,7 +29,7 @@ Friend Class cShpDeed
     Private m_Version As Integer
     Private m_ContentLength As Integer
     Private m_TotalFileSize As Integer
-    Private m_Conversion As Double
+    Private m_Conversion As Double = 1
     Private m_Deed As Deed
 
     Public WriteOnly Property Deed As Deed

@@ -59,9 +59,7 @@ Public Class frmCheckforUpdate
                         Dim elv As String = System.IO.File.ReadAllText(blob.CheckforSlash(g_RootData) & "temp" & "\" & aitem.Name)
                         Dim elvArray() As String = elv.Split("|"c)
 
-                        Dim CurrVersion As String = Application.ProductVersion.ToString.Replace("1.0.", "")
-                        Dim ServerVersion As String = elvArray(0).Replace("1.0.", "")
-                        If ServerVersion > CurrVersion Then
+                        If New Version(elvArray(0).Trim) > New Version(Application.ProductVersion) Then
 
                             Return True
 

@@ -12,7 +12,7 @@ Imports System.Data.SqlClient
 Imports System.Drawing.Imaging
 Imports System.Xml
 Imports System.Text
-Imports DeedRun10
+Imports DeedRunner10
 Imports Microsoft.SqlServer.Dac
 Imports Microsoft.WindowsAzure.Storage
 Imports Microsoft.WindowsAzure.Storage.Blob

@@ -1,6 +1,6 @@
 Imports System.Data.Odbc
 Imports System.Collections.Generic
-Imports DeedRun10.DeedMatchModule
+Imports DeedRunner10
 Imports System.IO
 Imports System.Security.Permissions
 Imports System.Web.HttpUtility

@@ -2,7 +2,7 @@ Imports System.Data.SQLite
 Imports System.ComponentModel
 Imports System.IO
 Imports Newtonsoft
-Imports DeedRun10
+Imports DeedRunner10
 Imports System.Data.Services.Client
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form

@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Data.SqlClient
 Imports System.Xml
 Imports Newtonsoft.Json
-Imports DeedRun10
+Imports DeedRunner10
 
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form

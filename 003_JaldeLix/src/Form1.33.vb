@@ -10,7 +10,7 @@ Imports JaldeLix.modGeometry
 Imports JaldeLix.modOverPassAPI
 Imports Microsoft.WindowsAzure.StorageClient
 Imports DotSpatial.Topology
-Imports DeedRun
+Imports DeedRunner10
 Imports System.ServiceModel.Syndication
 Imports System.Xml
 Imports System.Windows.Forms.DataVisualization.Charting

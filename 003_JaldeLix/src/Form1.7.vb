@@ -1,5 +1,5 @@
 Imports System.IO
-Imports DeedRun10
+Imports DeedRunner10
 Imports System.ComponentModel
 Imports System.Data.SQLite
 Imports System.Data.OleDb

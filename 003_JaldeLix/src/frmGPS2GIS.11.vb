@@ -17,7 +17,7 @@ Imports System.CodeDom.Compiler
 Imports System.Threading.Thread
 Imports System.Drawing.Drawing2D
 Imports System.Windows.Forms.DataVisualization.Charting
-Imports DeedRun
+Imports DeedRunner10
 Imports GsGo.classExcelExport
 
 Partial Public Class frmGPS2GIS

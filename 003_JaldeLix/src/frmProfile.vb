@@ -10,7 +10,7 @@ Imports ExifLib
 Imports System.Data.DataTableExtensions
 Imports System.Drawing.Drawing2D
 Imports System.Web
-Imports DeedRun10
+Imports DeedRunner10
 Imports GMap.NET
 Imports GMap.NET.MapProviders
 Imports GMap.NET.Projections

@@ -23,7 +23,7 @@ Imports Microsoft.VisualBasic.FileIO
 Imports GeoGrid_EGM2008
 Imports DotSpatial.Projections
 Imports DotSpatial.Topology
-Imports DeedRun1
+Imports DeedRunner10
 
 Imports System.ComponentModel
 Imports System.IO
