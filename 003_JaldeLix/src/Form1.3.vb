@@ -52,7 +52,6 @@ Partial Public Class Form1
     Private WithEvents m_Map As frmZMap
     Private WithEvents m_Dashboard As ZalraDor.frmDashboard
     Private WithEvents m_NetMap As frmNetMap
-    Private WithEvents m_TimerCheckforChanges As System.Windows.Forms.Timer
 
 #Region "Dashboard / Background Workers"
 
@@ -156,7 +155,7 @@ Partial Public Class Form1
                     qry = "update " & g_DB & ".dbo.[" & lyr.Replace("]", "]]") & "] set geom = geom.MakeValid()"
                     ' A failed read triggers one MakeValid pass over every row, then one retry.
                     ' This changes stored data.
-                    RunQuery(qry, True, False)
+                    RunQuery(g_CS, qry, True)
                     ds = GetODBCDataSet(g_CS, "select *, geom.STSrid as SRID, geom.STGeometryType() as geom_type from " & g_DB & ".dbo.[" & lyr.Replace("]", "]]") & "]", lyr)
 
                     ' If the retry also fails, the layer is left out of the list altogether.

@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Data.SqlClient
 Imports System.Xml
 Imports Newtonsoft.Json
-Imports DeedRun10
+Imports DeedRunner10
 
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
@@ -296,7 +296,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub butExportPublishedXML_Click(sender As Object, e As EventArgs)
+    Private Sub butExportPublishedXML_Click(sender As Object, e As EventArgs) Handles butExportPublishedXML.Click
         ' gcvw* sources are refused before any folder is cleared or file written.
         If HasGCVWChecked(ListView3) Then
             ShowFormMessage("gcvw* Data Sources are not supported. Uncheck and try again.")

@@ -218,7 +218,7 @@ Partial Public Class Form1
     ''' <summary>
     ''' Disposes the form and drops the reference. Any error during disposal is ignored.
     ''' </summary>
-    Private Sub m_GPS2GIS_FormClosed(sender As Object, e As System.Windows.Forms.FormClosedEventArgs)
+    Private Sub m_GPS2GIS_FormClosed(sender As Object, e As System.Windows.Forms.FormClosedEventArgs) Handles m_GPS2GIS.FormClosed
         Try
             m_GPS2GIS.Dispose()
             m_GPS2GIS = Nothing
@@ -239,7 +239,15 @@ Partial Public Class Form1
         txtSQLMsg.Text = ""
         DataGridView3.DataSource = Nothing
         Dim str As String = txtSQL.Text
-
+        If str.ToLower.StartsWith("select") Then
+            RunSelectQuery(g_CS, str)
+        ElseIf str.ToLower.StartsWith("delete") Then
+            RunDeleteQuery(g_CS, str)
+        ElseIf str.ToLower.StartsWith("update") Then
+            RunUpdateQuery(g_CS, str)
+        Else
+            RunQuery(g_CS, str)
+        End If
     End Sub
     ''' <summary>
     ''' The grid is cleared first, so a failed query leaves it empty. blSuppress hides only the

@@ -1,5 +1,5 @@
 Imports System.IO
-Imports DeedRun10
+Imports DeedRunner10
 Imports System.ComponentModel
 Imports System.Data.SQLite
 Imports System.Data.OleDb
@@ -10,8 +10,8 @@ Imports System.Web
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Private m_INILookupList As frmINILookupList = Nothing
-    Dim m_ZToolsProcessTimer As Timer = Nothing
+    Private m_INILookupList As String() = Nothing
+    Dim WithEvents m_ZToolsProcessTimer As Timer = Nothing
     Dim m_gis1SourceID As String = ""
     Dim m_workflowSourceID As String = ""
     Public m_isDalneRexCloudHistoryTable As Boolean = False
@@ -23,8 +23,8 @@ Partial Public Class Form1
     Dim WithEvents m_WorkerTestDB As New System.ComponentModel.BackgroundWorker
     Dim WithEvents m_workerpotree As New System.ComponentModel.BackgroundWorker
     Dim WithEvents m_workerCountStorage As New System.ComponentModel.BackgroundWorker
-    Dim m_TimerGetMedia As New System.Windows.Forms.Timer
-    Dim m_TimerCheckforChanges As New System.Windows.Forms.Timer
+    Dim WithEvents m_TimerGetMedia As New System.Windows.Forms.Timer
+    Dim WithEvents m_TimerCheckforChanges As New System.Windows.Forms.Timer
     Dim WithEvents m_publishWorker As New System.ComponentModel.BackgroundWorker
     Dim WithEvents m_publishWorkerSQLite As New System.ComponentModel.BackgroundWorker
     Dim WithEvents m_publishWorkerPOSTGIS As New System.ComponentModel.BackgroundWorker
