@@ -217,7 +217,7 @@ Partial Public Class frmZMap
 
     End Sub
 
-    Private Sub linkOpenXML_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles linkOpenXML.LinkClicked
+    Private Sub linkOpenXML_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs)
 
     End Sub
 
