@@ -18,12 +18,12 @@ Public Class frmCheckforUpdate
 
             'Download the Package
 
-            Dim bblobs As List(Of clsPublicBlob.GoCloudBlob)
+            Dim bblobs As List(Of GoCloudBlob)
             bblobs = blob.QueryBlobs(m_CloudFolder)
             If argTarget = "" Then
                 argTarget = blob.CheckforSlash(g_RootData) & "temp"
             End If
-            For Each aItem As clsPublicBlob.GoCloudBlob In bblobs
+            For Each aItem As GoCloudBlob In bblobs
                 If aItem.Name = "SetupGsGoPublish.msi" Then
                     Return blob.DownloadTo(m_CloudFolder, aItem.Name, argTarget)
                 End If
@@ -52,8 +52,8 @@ Public Class frmCheckforUpdate
                 Dim projID = blob.QueryGoProjects(True)(0).GoProjectID
                 Dim ProjFolder = projID & "/a"
                 m_CloudFolder = ProjFolder
-                Dim bbArray As List(Of clsPublicBlob.GoCloudBlob) = blob.QueryBlobs(ProjFolder)
-                For Each aitem As clsPublicBlob.GoCloudBlob In bbArray
+                Dim bbArray As List(Of GoCloudBlob) = blob.QueryBlobs(ProjFolder)
+                For Each aitem As GoCloudBlob In bbArray
                     If aitem.Name = "SetupGsGoPublish.msi.txt" Then
                         blob.DownloadTo(ProjFolder, aitem.Name, blob.CheckforSlash(g_RootData) & "temp")
                         Dim elv As String = System.IO.File.ReadAllText(blob.CheckforSlash(g_RootData) & "temp" & "\" & aitem.Name)

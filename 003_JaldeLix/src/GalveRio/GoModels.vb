@@ -1,6 +1,7 @@
 Imports Microsoft.WindowsAzure.StorageClient
 
-Namespace GalveRio
+' Built into DeedRunner10 (001), whose sign-in and update check share these classes with JaldeLix.
+Namespace Global.JaldeLix.GalveRio
 ''' <summary>
 ''' Active user record, keyed by account (partition) and product slot (row).
 ''' </summary>

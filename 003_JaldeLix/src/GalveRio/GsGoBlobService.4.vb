@@ -11,7 +11,7 @@ Imports Microsoft.WindowsAzure.CloudStorageAccount
 Namespace GalveRio
 Partial Class GsGoBlobService
 
-    Friend ReadOnly Property GoUser As GoContainerEntity
+    ' GoUser is declared in the base class, DeedRunner10.clsPublicBlob.
 
 
 #Region "Queries"
@@ -97,7 +97,7 @@ Partial Class GsGoBlobService
             Dim cloudtableclient As CloudTableClient = cloudaccount.CreateCloudTableClient
             Dim cloudtablectx As TableServiceContext = cloudtableclient.GetDataServiceContext()
 
-            Dim query = (From t In cloudtablectx.CreateQuery(Of GoMessageEntity)("goposts")
+            Dim query = (From t In cloudtablectx.CreateQuery(Of GoMessageEntity)("goinbox")
                           Where t.PartitionKey = argGoMessage.PartitionKey AndAlso t.RowKey = argGoMessage.RowKey Select t).FirstOrDefault
 
             cloudtablectx.DeleteObject(query)
@@ -118,7 +118,7 @@ Partial Class GsGoBlobService
             Dim cloudtableclient As CloudTableClient = cloudaccount.CreateCloudTableClient
             Dim cloudtablectx As TableServiceContext = cloudtableclient.GetDataServiceContext()
 
-            Dim query = (From t In cloudtablectx.CreateQuery(Of GoMessageEntity)("goposts")
+            Dim query = (From t In cloudtablectx.CreateQuery(Of GoMessageEntity)("goinbox")
                          Where t.PartitionKey = WebID.ToLower AndAlso t.RowKey = MessageID.ToLower Select t).FirstOrDefault
 
             Return query

@@ -17,16 +17,15 @@ Imports Newtonsoft
 
 Namespace GalveRio
     Partial Class GsGoBlobService
-        Friend cloudContainer As CloudBlobContainer
+        ' cloudContainer and GoUID are declared in the base class, DeedRunner10.clsPublicBlob.
 
         Private m_BlobNames As List(Of String)
-        Private Property m_WorkerDownload As System.ComponentModel.BackgroundWorker
-        Private Property m_WorkerUpload As System.ComponentModel.BackgroundWorker
+        Private WithEvents m_WorkerDownload As System.ComponentModel.BackgroundWorker
+        Private WithEvents m_WorkerUpload As System.ComponentModel.BackgroundWorker
 
         Public Event DownloadComplete As DownloadCompleteEventHandler
         Public Event UploadComplete As UploadCompleteEventHandler
         Friend Property WorkerComplete As Boolean
-        Friend Property GoUID As String
 
         Friend Function DeleteGoLine(ByVal argGoLine As GoLineEntity) As Boolean
             Try
@@ -188,7 +187,7 @@ Namespace GalveRio
         ''' Runs on the worker thread. The first failing blob stops the loop, and its error is kept
         ''' only in m_LastErrorEx; DownloadComplete is still raised.
         ''' </summary>
-        Private Sub m_WorkerDownload_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+        Private Sub m_WorkerDownload_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles m_WorkerDownload.DoWork
             Try
                 For Each blobName In m_BlobNames
                     ' The project folder is trimmed of "/" and lowercased, e.g. "Proj1/" and
@@ -220,7 +219,7 @@ Namespace GalveRio
         ''' WorkerComplete is set before the event so handlers see it as True. The worker is
         ''' disposed and cleared, so each download needs a new one.
         ''' </summary>
-        Private Sub m_WorkerDownload_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+        Private Sub m_WorkerDownload_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_WorkerDownload.RunWorkerCompleted
 
             WorkerComplete = True
             m_WorkerDownload.Dispose()
@@ -233,7 +232,7 @@ Namespace GalveRio
         ''' The first failing file stops the loop, and its error is kept only in m_LastErrorEx;
         ''' UploadComplete is still raised.
         ''' </summary>
-        Private Sub m_WorkerUpload_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+        Private Sub m_WorkerUpload_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles m_WorkerUpload.DoWork
             Try
                 Dim cpath As String
                 Dim lname As String = ""
@@ -280,7 +279,7 @@ Namespace GalveRio
         ''' WorkerComplete is set before the event so handlers see it as True. The worker is
         ''' disposed and cleared, so each upload needs a new one.
         ''' </summary>
-        Private Sub m_WorkerUpload_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+        Private Sub m_WorkerUpload_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_WorkerUpload.RunWorkerCompleted
 
             WorkerComplete = True
             m_WorkerUpload.Dispose()

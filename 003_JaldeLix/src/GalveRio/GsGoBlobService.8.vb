@@ -3,13 +3,11 @@ Imports Microsoft.WindowsAzure.StorageClient
 Namespace GalveRio
     Partial Friend Class GsGoBlobService
 
-        Friend cloudClient As CloudBlobClient
+        ' cloudClient, m_isConnected and m_GoUID are declared in the base class, DeedRunner10.clsPublicBlob.
         Friend cloudContainerPub As CloudBlobContainer
-        Dim m_isConnected As Boolean = False
         Dim m_TargetFolder As String = ""
         Dim m_ProjectFolder As String = ""
         Dim m_BlobName As String = ""
-        Private m_GoUID As String = ""
 
 
         ''' <summary>

@@ -8,8 +8,7 @@ Imports Newtonsoft.Json
 
 Namespace GalveRio
     Partial Friend Class GsGoBlobService
-        Friend cloudaccount As CloudStorageAccount
-        Private m_LastErrorEx As System.Exception
+        ' cloudaccount and m_LastErrorEx are declared in the base class, DeedRunner10.clsPublicBlob.
 
 
 #Region "own3d User"

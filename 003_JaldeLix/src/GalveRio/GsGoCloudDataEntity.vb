@@ -1,6 +1,7 @@
 Imports Microsoft.WindowsAzure
 Imports Microsoft.WindowsAzure.StorageClient
-Namespace GalveRio
+' Built into DeedRunner10 (001), whose sign-in and update check share these classes with JaldeLix.
+Namespace Global.JaldeLix.GalveRio
 ''' <summary>
 ''' A user account record keyed by WebID (PartitionKey) and GoUID (RowKey). It holds plan, storage,
 ''' connection and view limits for that user.
@@ -342,6 +343,18 @@ Public Class GoContainerEntity
         End Set
     End Property
     Private m_User3d2 As String
+    ''' <summary>
+    ''' The account's dashboard type, such as "ma" or "ma2".
+    ''' </summary>
+    Public Property IxtaVikType As String
+        Get
+            Return m_IxtaVikType
+        End Get
+        Set(value As String)
+            m_IxtaVikType = value
+        End Set
+    End Property
+    Private m_IxtaVikType As String
 End Class
 
 ''' <summary>
@@ -678,12 +691,17 @@ Public Class GoProjectEntity
             ' later read on this instance. If the query itself returns Nothing, each read queries
             ' again. The result is fixed to the g_DeviceID in effect at the first successful read,
             ' and a later change of device is not picked up.
-            If m_CurrentPermissions Is Nothing Then m_CurrentPermissions = g_Blob.QueryGoDevicePermissions(g_DeviceID, Me.RowKey)
+            If m_CurrentPermissions Is Nothing Then m_CurrentPermissions = DevicePermissionsLookup(Me.RowKey)
             Return m_CurrentPermissions
         End Get
     End Property
     'Have to initialize
     Private m_CurrentPermissions As String = Nothing
+    ''' <summary>
+    ''' Built into DeedRunner10, this class cannot see JaldeLix's g_Blob and g_DeviceID; JaldeLix's
+    ''' GsGoBlobService sets this to g_Blob.QueryGoDevicePermissions(g_DeviceID, projectID).
+    ''' </summary>
+    Friend Shared DevicePermissionsLookup As Func(Of String, String)
 
     Public Property WebEnabled As Boolean
         Get
