@@ -88,7 +88,7 @@ Partial Public Class Form1
         Try
 
             Dim r_BlobNames = g_Blob.QueryBlobsFolders("lm")
-            For Each name In r_BlobNames
+            For Each name As String In r_BlobNames
                 ' Folder names that start with an encoded brace are turned back into braces, so
                 ' local folder names match the feature IDs.
                 If name.StartsWith("%7B") Then
