@@ -64,7 +64,7 @@ Partial Public Class Form1
     Dim llHASGSID As Boolean
     Dim lnArrayMax, lnArray, lnIDx As Integer
     Dim lcName As String
-    Dim laRecords(), laRecords2() As modJaldeLix.PNT2D
+    Dim laRecords(), larRecords2() As modJaldeLix.PNT2D
     Dim ldBLLatLon As modJaldeLix.PNT2D
     Dim ldTRLatLon As modJaldeLix.PNT2D
     Dim larAllRecords() As modJaldeLix.PNT2D

@@ -60,7 +60,7 @@ Partial Public Class Form1
     Private Sub CreateTableGIS1(ByVal argDS As DataSet, ByVal argTable As String, Optional ByVal argFldFilter As String = "")
         Dim da As New Odbc.OdbcDataAdapter
         Dim cmd As Odbc.OdbcCommand
-        Dim conn As New Odbc.OdbcConnection(modJaldeLix.ValreRen_CS(True, "60"))
+        Dim conn As New Odbc.OdbcConnection(modJaldeLix.GsGO_CS(True, "60"))
         Dim TableName As String
         ' Doubling "]" keeps the name inside its bracketed identifier. The same escaping is
         ' applied to every caption.

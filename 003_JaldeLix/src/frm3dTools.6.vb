@@ -26,7 +26,7 @@ Partial Public Class frm3dTools
                 Process.Start(sInfo)
             End If
         Catch ex As Exception
-            AddValreRenErr("frmMap", "ListView2_MouseDoubleClick", ex.Message)
+            AddGsGOErr("frmMap", "ListView2_MouseDoubleClick", ex.Message)
         End Try
     End Sub
 
