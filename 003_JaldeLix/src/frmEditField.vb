@@ -10,7 +10,7 @@ Public Class frmEditField
     ''' <summary>
     ''' The workflow connection of the form being edited.
     ''' </summary>
-    Friend ODBC As ODBCConnection
+    Friend ODBC As ODBCConnectionInfo
 
     Friend ReadOnly Property Cancel() As Boolean
         Get

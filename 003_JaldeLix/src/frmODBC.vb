@@ -25,7 +25,7 @@ Public Class frmODBC
         If ComboBox2.SelectedIndex <= 0 Then Exit Sub
         If g_ODBCList Is Nothing Then Exit Sub
         If ComboBox2.SelectedIndex > g_ODBCList.Count Then Exit Sub
-        Dim X As ODBCConnection = g_ODBCList(ComboBox2.SelectedIndex - 1)
+        Dim X As ODBCConnectionInfo = g_ODBCList(ComboBox2.SelectedIndex - 1)
         txtDSN.Text = X.DSN
         TextBox1.Text = X.UID
         TextBox2.Text = X.PWD

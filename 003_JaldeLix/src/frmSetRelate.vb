@@ -6,7 +6,7 @@
 ''' </summary>
 Public Class frmSetRelate
 
-    Friend m_ODBC As ODBCConnection
+    Friend m_ODBC As ODBCConnectionInfo
     Friend m_WFTable As String
 
     Private Sub frmSetRelate_Load(sender As Object, e As EventArgs) Handles Me.Load
