@@ -120,25 +120,11 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Sets flgUpdateAvailable when the release text at the registry setting UpdateURL names a
-    ''' version newer than this program, e.g. "3.2.0.5|notes". Without the setting nothing is
-    ''' checked. This runs on the update worker, so it touches no controls.
+    ''' Sets flgUpdateAvailable from DeedRunner10's update check, which compares the version in the
+    ''' cloud store's SetupGsGoPublish.msi.txt with this program's version.
     ''' </summary>
     Private Sub GetUpdates()
-        flgUpdateAvailable = False
-        Dim strURL As String = GetSetting("DalneRex GO", "AM Tools", "UpdateURL", "")
-        If strURL = "" Then Exit Sub
-        Try
-            Dim wc As New WebClient
-            Dim strRelease As String = wc.DownloadString(strURL)
-            wc.Dispose()
-            Dim vServer As System.Version = Nothing
-            If System.Version.TryParse(strRelease.Split("|"c)(0).Trim, vServer) Then
-                If vServer > New System.Version(Windows.Forms.Application.ProductVersion) Then flgUpdateAvailable = True
-            End If
-        Catch ex As Exception
-            AddGsGOErr("frmDesktop", "GetUpdates", ex.Message)
-        End Try
+        flgUpdateAvailable = New DeedRunner10.frmCheckforUpdate().CheckforUpdate()
     End Sub
 
     ''' <summary>
