@@ -289,10 +289,10 @@ Friend Class clsCN
 
                         ConnectionString = server
 
-                        If g_IxtaVikType.ToLower = "ma" Then
+                        If g_MapSyncType.ToLower = "ma" Then
 
                             ConnectionString = ConnectionString.Replace("[WEBID]", "GsGoMA")
-                        ElseIf g_IxtaVikType.ToLower = "ma2" Then
+                        ElseIf g_MapSyncType.ToLower = "ma2" Then
                             ConnectionString = ConnectionString.Replace("[WEBID]", "GsGoMA2")
                         Else
                             ConnectionString = ConnectionString.Replace("[WEBID]", g_WebID)

@@ -306,7 +306,7 @@ Partial Public Class frmDashboard
     End Sub
 
     Private Sub butLinkMedia_Click(ByVal sender As Object, ByVal e As EventArgs) Handles butLinkMedia.Click
-        ' Only one media panel exists at a time. A click while one is open takes the other branch.
+        ' Only one media panel exists at a time. A click while one is open does nothing.
         If m_LinkMedia Is Nothing Then
             panLinks.Visible = False
             DataGridView4.Visible = False
@@ -340,8 +340,6 @@ Partial Public Class frmDashboard
             ' The form's Panel1 is moved into the related-view pane. The form itself is never
             ' shown.
             m_LinkMedia.Panel1.Parent = SplitContainer10.Panel2
-        Else
-            Stop
         End If
     End Sub
 

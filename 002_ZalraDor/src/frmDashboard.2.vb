@@ -142,7 +142,7 @@ Partial Public Class frmDashboard
     Public Sub SetWebIDPath(ByVal argWebIDPath As String)
         g_RootWebIDPath = argWebIDPath
     End Sub
-    Public Sub SetMapSyncType(ByVal argType As String, Optional ByVal argAllowTools As Boolean = True)
+    Public Sub SetIxtaVikType(ByVal argType As String, Optional ByVal argAllowTools As Boolean = True)
         g_MapSyncType = argType
         g_AllowTools = argAllowTools
         ToolStripButton1.Enabled = g_AllowTools
@@ -171,8 +171,9 @@ Partial Public Class frmDashboard
     End Sub
 
     Friend Sub LoadSettings()
-        ' This local hides the field nObj. Each call appends another panel to m_List, so repeated
-        ' calls add duplicates.
+        ' This local hides the field nObj, the view panel. The list is cleared first, so repeated
+        ' calls keep a single activity panel.
+        m_List.Clear()
         Dim nObj As New clsPanel
         With nObj
             .CN = g_CN

@@ -126,7 +126,7 @@ Partial Public Class frmDashboard
             opencn.Close()
             opencn.Dispose()
         Catch ex As Exception
-
+            m_LastErr = ex
             Return False
         End Try
 

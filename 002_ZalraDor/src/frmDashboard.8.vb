@@ -304,7 +304,7 @@ Partial Public Class frmDashboard
 #End Region
 #Region "ToZalraDorToolStripMenuItem_Click"
 
-    Private Sub ActivityMonitoringToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ActivityMonitorSettingsToolStripMenuItem.Click
+    Private Sub ActivityMonitoringToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ActivityMonitoringToolStripMenuItem.Click
         Try
             Dim sFld As String = ""
             Dim sFile As String = ""

@@ -439,7 +439,7 @@ Partial Public Class frmDashboard
     End Sub
 
     Private Sub FillRelatedGrid(ByVal argMUIDG As String)
-        DataGridView3.DataSource = Nothing
+        DataGridView4.DataSource = Nothing
         ' Nothing loads without an id, with the related panel collapsed, or with no workflow. The
         ' table name is "repnew" plus the workflow, with "Inspection" added when checked, for
         ' example "repnewXInspection".

@@ -40,11 +40,6 @@ Partial Public Class frmDashboard
     Public Event FromZalraDorSettings As FromZalraDorSettingsEventHandler
 
     ''' <summary>
-    ''' The same rule as the other events applies: raising it without a listener does nothing.
-    ''' </summary>
-    Public Event SaveGridImageEvent As SaveGridImageEventHandler
-
-    ''' <summary>
     ''' This stays Nothing until an exception is stored, so readers must check for Nothing first.
     ''' </summary>
     Private m_LastErr As Exception

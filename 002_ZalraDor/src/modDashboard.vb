@@ -260,7 +260,7 @@ Module modDashboard
         End Try
     End Function
 
-    Friend Sub SendValreRenUsage()
+    Friend Sub SendGsGOUsage()
         Exit Sub
     End Sub
 
