@@ -1,7 +1,9 @@
 ' Stand-in for the GMap.NET map library (no package of it can be had here).
 ' This file: the geographic value types, the global settings object and the Web Mercator
 ' projection (spherical Mercator, 256-pixel tiles) that the map screens and the tile/index jobs
-' of JaldeLix compute with. Only the members that JaldeLix calls are here.
+' of JaldeLix compute with, and the tile-fetch path (GMaps.GetImageFrom, GMapProvider.GetTileImage)
+' that the tile-cache job goes through: the stand-in downloads no tiles, so a fetch always fails
+' with an error naming the tile address. Only the members that JaldeLix calls are here.
 
 Namespace GMap.NET
 
@@ -222,6 +224,11 @@ Namespace GMap.NET
         End Property
     End Class
 
+    ''' <summary>The bytes of one map tile image.</summary>
+    Public Class PureImage
+        Public Property Data As IO.MemoryStream
+    End Class
+
     ''' <summary>
     ''' The global map settings. The stand-in fetches no tiles, so Mode and UseMemoryCache are only
     ''' kept.
@@ -235,6 +242,20 @@ Namespace GMap.NET
                 Return Singleton(Of GMaps).Instance
             End Get
         End Property
+
+        ''' <summary>
+        ''' One tile (tile numbers pos at zoom) from the provider; Nothing, with the reason in result,
+        ''' when it can't be had.
+        ''' </summary>
+        Public Function GetImageFrom(provider As MapProviders.GMapProvider, pos As GPoint, zoom As Integer, ByRef result As Exception) As PureImage
+            result = Nothing
+            Try
+                Return provider.GetTileImage(pos, zoom)
+            Catch ex As Exception
+                result = ex
+                Return Nothing
+            End Try
+        End Function
     End Class
 
     ''' <summary>
@@ -314,8 +335,9 @@ End Namespace
 Namespace GMap.NET.MapProviders
 
     ''' <summary>
-    ''' A map source. The stand-in draws no tiles, so a provider only carries its projection and
-    ''' its copyright text.
+    ''' A map source. The stand-in draws and downloads no tiles, so a provider carries its
+    ''' projection and its copyright text, and a provider that names its tile addresses passes them
+    ''' to GetTileImageUsingHttp, which refuses.
     ''' </summary>
     Public MustInherit Class GMapProvider
         Private Shared ReadOnly m_Projection As New MercatorProjection
@@ -327,6 +349,16 @@ Namespace GMap.NET.MapProviders
                 Return m_Projection
             End Get
         End Property
+
+        ''' <summary>The tile at tile numbers pos and zoom; the stand-in has none to give.</summary>
+        Public Overridable Function GetTileImage(pos As GPoint, zoom As Integer) As PureImage
+            Throw New NotSupportedException("The GMap.NET stand-in downloads no map tiles.")
+        End Function
+
+        ''' <summary>Would fetch the tile at url; the stand-in downloads nothing and says so.</summary>
+        Protected Function GetTileImageUsingHttp(url As String) As PureImage
+            Throw New NotSupportedException("The GMap.NET stand-in downloads no map tiles: " & url)
+        End Function
     End Class
 
     Public Class OpenStreetMapProvider
