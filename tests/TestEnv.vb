@@ -1,0 +1,56 @@
+Imports Microsoft.WindowsAzure
+Imports Microsoft.WindowsAzure.StorageClient
+Imports JaldeLix.GalveRio
+
+''' <summary>
+''' What the tests share: the repository's folders, and an account in the local cloud store (Azurite).
+''' The store starts empty; the sign-in (the maker's licence service) always refuses here, so a test puts
+''' the account there with its own call and begins behind the sign-in, as CheckAuthorization leaves things.
+''' </summary>
+Friend Module TestEnv
+
+    Friend Function RepoPath(ParamArray parts() As String) As String
+        Dim d As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        Do Until IO.File.Exists(IO.Path.Combine(d.FullName, "JaldeLix.slnx"))
+            d = d.Parent
+        Loop
+        Return IO.Path.Combine({d.FullName}.Concat(parts).ToArray())
+    End Function
+
+    ''' <summary>A new empty folder under the system's temp folder.</summary>
+    Friend Function NewFolder() As String
+        Dim p As String = IO.Path.Combine(IO.Path.GetTempPath(), "jltest-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(p)
+        Return p
+    End Function
+
+    ''' <summary>Adds an account record (WebID, GoUID, password) to the store's gocontainers table.</summary>
+    Friend Function AddAccount(webID As String, goUID As String, Optional password As String = "pw") As GoContainerEntity
+        Dim account As CloudStorageAccount = CloudStorageAccount.Parse(Configuration.ConfigurationManager.AppSettings("GoStorageConnectionString"))
+        Dim context As TableServiceContext = account.CreateCloudTableClient().GetDataServiceContext()
+        Dim user As New GoContainerEntity(webID, goUID) With {.GoPlan = "Gold", .Expires = Now.AddYears(1), .Storage = 1000,
+                                                              .Password = password, .SecurePassword = "s-" & password}
+        context.AddObject("gocontainers", user)
+        context.SaveChangesWithRetries()
+        Return user
+    End Function
+
+    ''' <summary>
+    ''' A new account in the store, signed in the way CheckAuthorization does once the licence check has
+    ''' passed: g_Blob connected with GoUser set, and the account globals; its SQL database is the stand-in's
+    ''' data/db/demoL (made by data/schema/make-db.sh).
+    ''' </summary>
+    Friend Function SignedIn() As GsGoBlobService
+        Dim webID As String = "t" & Guid.NewGuid().ToString("N").Substring(0, 10)
+        AddAccount(webID, webID & "-uid")
+        JaldeLix.g_Blob = New GsGoBlobService
+        JaldeLix.g_Blob.ConnecttoAzure()
+        JaldeLix.g_Blob.QueryGoUserbyWebID(webID, "")
+        JaldeLix.g_Acct = webID
+        JaldeLix.g_GoUID = webID & "-uid"
+        JaldeLix.g_GoContainer = New JaldeLix.GoContainer With {.WebID = webID, .GoUID = webID & "-uid", .GoPlan = "Gold",
+            .ConnectionString = "Driver={SQL Server};Server=127.0.0.1;Database=" & RepoPath("data", "db", "demoL") & ";Uid=gsgo;Pwd=gsgo;"}
+        Return JaldeLix.g_Blob
+    End Function
+
+End Module
