@@ -267,14 +267,14 @@ Partial Public Class frmSQLShapeImport
                     Exit Sub
                 End If
                 ' The .shp and its .dbf are copied under the fixed name temp, overwriting any
-                ' earlier copy, so the query can always name its table "temp".
+                ' earlier copy, so ReadShapeFile always finds them there.
                 CreateFolder(g_RootData & "\_temp")
                 File.Copy(ipsMUID, g_RootData & "\_temp\temp.shp", True)
                 ' The last three characters of the path are replaced, so "C:\data\roads.shp"
                 ' becomes "C:\data\roads.dbf". A missing .dbf throws and is logged as FAILED.
                 File.Copy(ipsMUID.Substring(0, ipsMUID.Length - 3) & "dbf", g_RootData & "\_temp\temp.dbf", True)
                 ds = Nothing
-                ds = GetODBCDataSet(g_RootData & "\_temp\temp.dbf", "select * from temp", "temp")
+                ds = ReadShapeFile(g_RootData & "\_temp\temp.shp")
                 Dim dt As DataTable
                 If Not ds Is Nothing Then
                     dt = ds.Tables(0)

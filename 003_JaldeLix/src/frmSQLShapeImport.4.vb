@@ -112,8 +112,51 @@ Partial Public Class frmSQLShapeImport
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Imports the shapefile that ConnectSHP copied to _temp\temp.shp into the table in cboSQL, the
+    ''' same way UpdateTableSQLITE imports a SQLite layer.
+    ''' </summary>
     Private Sub UpdateTable(ByVal argUpdate As Boolean)
+        Try
+            UpdateTableSQLITE(argUpdate, ReadShapeFile(g_RootData & "\_temp\temp.shp"))
+        Catch ex As Exception
+            ListBox1.Items.Add("Error:" & ex.Message)
+            ListBox1.Items.Add("FAILED")
+        End Try
     End Sub
+
+    ''' <summary>
+    ''' A shapefile (.shp with its .dbf) as a table: one column per dBase field, and wkt_geometry,
+    ''' the shape as WKT in the file's coordinates, as a SQLite layer holds it.
+    ''' </summary>
+    Private Function ReadShapeFile(ByVal argShp As String) As DataSet
+        Dim ds As New DataSet
+        Dim dt As DataTable = ds.Tables.Add("temp")
+        Using shp = NetTopologySuite.IO.Esri.Shapefile.OpenRead(argShp)
+            For Each fld In shp.Fields
+                Select Case fld.FieldType
+                    Case NetTopologySuite.IO.Esri.Dbf.DbfType.Character
+                        dt.Columns.Add(fld.Name, GetType(String)).MaxLength = fld.Length
+                    Case NetTopologySuite.IO.Esri.Dbf.DbfType.Date
+                        dt.Columns.Add(fld.Name, GetType(Date))
+                    Case NetTopologySuite.IO.Esri.Dbf.DbfType.Logical
+                        dt.Columns.Add(fld.Name, GetType(Boolean))
+                    Case Else
+                        dt.Columns.Add(fld.Name, GetType(Double))
+                End Select
+            Next
+            dt.Columns.Add("wkt_geometry", GetType(String))
+            While shp.Read()
+                Dim dr As DataRow = dt.NewRow
+                For Each fld In shp.Fields
+                    If Not fld.Value Is Nothing Then dr(fld.Name) = fld.Value
+                Next
+                dr("wkt_geometry") = shp.Geometry.AsText()
+                dt.Rows.Add(dr)
+            End While
+        End Using
+        Return ds
+    End Function
 
     ''' <summary>
     ''' Imports features from the spatial table named in cboShp into the table named in cboSQL. Only

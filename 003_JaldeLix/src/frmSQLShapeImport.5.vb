@@ -10,7 +10,7 @@ Partial Public Class frmSQLShapeImport
     ''' written, and they are written over the existing row. With argUpdate False, only rows with a
     ''' new key are added.
     ''' </summary>
-    Private Sub UpdateTableSQLITE(argUpdate As Boolean)
+    Private Sub UpdateTableSQLITE(argUpdate As Boolean, Optional argFrom As DataSet = Nothing)
         Dim sFile As String = ""
         Dim sSheet As String
         Dim sInsertSQL As String
@@ -142,7 +142,12 @@ Partial Public Class frmSQLShapeImport
             Dim bFirstPass As Boolean = True
             Dim DSFrom As New DataSet
 
-            DSFrom = GetSQLite(sImportPath, "select * from [" & sSheet & "]", sSheet)
+            ' A shapefile import (UpdateTable) passes its rows in the same layout.
+            If argFrom Is Nothing Then
+                DSFrom = GetSQLite(sImportPath, "select * from [" & sSheet & "]", sSheet)
+            Else
+                DSFrom = argFrom
+            End If
 
             Dim s_geometrytype = ""
 

@@ -386,9 +386,11 @@ Partial Public Class frmZMap
                 m_PickPnt.ToolTip.Fill = Brushes.LightBlue
 
                 Dim myelev As String = ""
-                ' While a user DEM is active and loaded, no web lookup is made.
+                ' While a user DEM is active and loaded, it gives the elevation and no web lookup
+                ' is made.
                 If Me.chkDemActive.Checked And Not (m_UserDem Is Nothing) Then
-
+                    Dim myPNT As PNT2D = NAD83toPROJ4(m_PickPnt.Position.Lng, m_PickPnt.Position.Lat, m_UserDem.Proj4)
+                    myelev = m_UserDem.GetDemValue(myPNT.X, myPNT.Y)
                 Else
                     myelev = GetKYAPEDElevation(m_PickPnt.Position.Lat.ToString, m_PickPnt.Position.Lng.ToString)
                 End If

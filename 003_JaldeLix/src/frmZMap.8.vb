@@ -287,6 +287,16 @@ Partial Public Class frmZMap
         m_UserDem = Nothing
         If cboAscDEM.Text = "KY DEM Web Service" Then
             Me.chkDemActive.Visible = False
+        Else
+            ' A folder under xyz_tiles: its first .asc grid becomes the user DEM.
+            Dim demFiles() As String = System.IO.Directory.GetFiles(modJaldeLix.g_ZTMapFolder & "\xyz_tiles\" & cboAscDEM.Text, "*.asc")
+            If demFiles.Length > 0 Then
+                m_UserDem = New clsAsciiDEM
+                m_UserDem.InitializeDem(demFiles(0))
+                m_UserDem.FindMaxMinElevation()
+                m_UserDem.FillLSV(lsvDEM)
+                Me.chkDemActive.Visible = True
+            End If
         End If
         g_Form.Cursor = Cursors.Default
     End Sub

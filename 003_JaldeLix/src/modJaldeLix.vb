@@ -53,7 +53,7 @@ Partial Module modJaldeLix
     Friend g_NoLocalSQL As Boolean = False
 
 
-    Friend g_ODBCList As List(Of ODBCConnectionInfo)
+    Friend g_ODBCList As New List(Of ODBCConnectionInfo)
     Friend g_SQLiteFilterFields As String = ""
     Friend g_SQLiteLySettings As New List(Of clsSQLiteLySettings)
 
