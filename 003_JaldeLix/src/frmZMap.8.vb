@@ -279,7 +279,16 @@ Partial Public Class frmZMap
     End Sub
 
     Private Sub cboAscDEM_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboAscDEM.SelectedIndexChanged
-
+        ' A folder under xyz_tiles: its first .asc grid becomes the user DEM.
+        If cboAscDEM.Text = "KY DEM Web Service" Then Exit Sub
+        Dim demFiles() As String = System.IO.Directory.GetFiles(modJaldeLix.g_ZTMapFolder & "\xyz_tiles\" & cboAscDEM.Text, "*.asc")
+        If demFiles.Length > 0 Then
+            m_UserDem = New clsAsciiDEM
+            m_UserDem.InitializeDem(demFiles(0))
+            m_UserDem.FindMaxMinElevation()
+            m_UserDem.FillLSV(lsvDEM)
+            Me.chkDemActive.Visible = True
+        End If
     End Sub
 
     Private Sub cboAscDEM_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboAscDEM.TextChanged
@@ -287,16 +296,6 @@ Partial Public Class frmZMap
         m_UserDem = Nothing
         If cboAscDEM.Text = "KY DEM Web Service" Then
             Me.chkDemActive.Visible = False
-        Else
-            ' A folder under xyz_tiles: its first .asc grid becomes the user DEM.
-            Dim demFiles() As String = System.IO.Directory.GetFiles(modJaldeLix.g_ZTMapFolder & "\xyz_tiles\" & cboAscDEM.Text, "*.asc")
-            If demFiles.Length > 0 Then
-                m_UserDem = New clsAsciiDEM
-                m_UserDem.InitializeDem(demFiles(0))
-                m_UserDem.FindMaxMinElevation()
-                m_UserDem.FillLSV(lsvDEM)
-                Me.chkDemActive.Visible = True
-            End If
         End If
         g_Form.Cursor = Cursors.Default
     End Sub
