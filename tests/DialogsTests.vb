@@ -1,7 +1,10 @@
 Imports System.Data.Odbc
 Imports System.Reflection
 Imports System.Windows.Forms
+Imports Microsoft.WindowsAzure
+Imports Microsoft.WindowsAzure.StorageClient
 Imports JaldeLix
+Imports JaldeLix.GalveRio
 Imports Xunit
 
 ''' <summary>
@@ -60,6 +63,20 @@ Friend Module GapsTestKit
         End Try
     End Function
 
+    ''' <summary>A wizard behind the sign-in, as Form1's Workflow Wizard button opens it.</summary>
+    Friend Function NewWizard() As WorkflowWizard
+        SignedIn()
+        SetKey()
+        g_RootData = NewFolder()
+        g_GoPlan = "Gold"
+        g_GoProject = New GoProjectEntity(g_GoUID, "p1") With {.MapSyncType = "gs", .WebID = g_Acct}
+        Return New WorkflowWizard
+    End Function
+
+    Friend Sub SetODBC(argWizard As WorkflowWizard, argCS As String)
+        argWizard.GetType().GetField("m_ODBC", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(argWizard, New ODBCConnectionInfo With {.CS = argCS})
+    End Sub
+
     Friend Function Field(Of T)(argObj As Object, argName As String) As T
         Return CType(argObj.GetType().GetField(argName, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(argObj), T)
     End Function
@@ -70,6 +87,7 @@ End Module
 ''' The dialogs that the code opens, each driven through the form or job that opens it, checking
 ''' what that caller reads back.
 ''' </summary>
+<Collection("JaldeLix globals")>
 Public Class DialogsTests
 
     ''' <summary>frmMessage: Yes goes on; No, and closing the box any other way, stops.</summary>
@@ -120,6 +138,161 @@ Public Class DialogsTests
         Finally
             postConnection.SetValue(Nothing, "")
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' frmEditField from the form designer's Add Field: the name, prompt, type and list options
+    ''' entered become a new row of the form's field grid; Cancel adds none.
+    ''' </summary>
+    <Theory>
+    <InlineData(True)>
+    <InlineData(False)>
+    Public Sub EditFieldAddsTheFieldEntered(argOK As Boolean)
+        Dim wiz As WorkflowWizard = NewWizard()
+        wiz.GetForms()
+        WhenShown(Of frmEditField)(Sub(f)
+                                       f.txtName.Text = "Color"
+                                       f.txtPrompt.Text = "Colour"
+                                       f.cboType.SelectedItem = "List"
+                                       f.txtItem.Text = "Red"
+                                       f.butAddItem.PerformClick()
+                                       f.txtItem.Text = "1;Blue"
+                                       f.butAddItem.PerformClick()
+                                       If argOK Then f.Button2.PerformClick() Else f.Button1.PerformClick()
+                                   End Sub)
+        CallPrivate(wiz, "butAddField_Click", Nothing, EventArgs.Empty)
+        Dim rows = wiz.DataGridView1.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).ToList
+        If argOK Then
+            Assert.Equal({"Color", "Colour", "List", "Red;Red,1;Blue"}, Enumerable.Range(0, 4).Select(Function(i) CStr(rows.Single.Cells(i).Value)).ToArray)
+        Else
+            Assert.Empty(rows)
+        End If
+        wiz.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' frmODBC from Send to Field Options: choosing a configured connection fills its DSN and user,
+    ''' and OK sends the form's list options to that source; Cancel sends nothing.
+    ''' </summary>
+    <Theory>
+    <InlineData(True)>
+    <InlineData(False)>
+    Public Sub OdbcPickerReturnsTheChosenConnection(argOK As Boolean)
+        Dim wiz As WorkflowWizard = NewWizard()
+        wiz.GetForms()
+        Dim db As String = IO.Path.Combine(NewFolder(), "options.db")
+        NewDb("create table x (a)")
+        Dim cs As String = "Driver={SQLite3};Database=" & db & ";"
+        Using cn As New OdbcConnection(cs)
+            cn.Open()
+            Using cmd As New OdbcCommand("create table gsgofieldoptions (gsid integer primary key, gsfieldname text, gsfieldoption text, webid text)", cn)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+        g_Blob.GoUser.MapSyncType = "gs"
+        g_ODBCList.Clear()
+        g_ODBCList.Add(New ODBCConnectionInfo With {.Name = "Options", .DSN = "GsGoCMCloud;Database=" & db, .UID = "u1", .PWD = "p1"})
+        wiz.DataGridView1.Rows.Add("Color", "Colour", "List", "Red;Red,1;Blue")
+        Dim filled As String = ""
+        WhenShown(Of frmODBC)(Sub(f)
+                                  f.ComboBox2.SelectedIndex = 1
+                                  filled = f.txtDSN.Text & "|" & f.TextBox1.Text
+                                  If argOK Then f.Button2.PerformClick() Else f.Button1.PerformClick()
+                              End Sub)
+        CallPrivate(wiz, "SendToFieldOptionsToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+        Assert.Equal("GsGoCMCloud;Database=" & db & "|u1", filled)
+        Dim rows As DataTable = Query(cs, "select gsfieldname, gsfieldoption from gsgofieldoptions")
+        If argOK Then
+            Assert.Equal({"Color", "Red;Red,1;Blue"}, rows.Rows.Cast(Of DataRow).Single.ItemArray.Select(Function(v) v.ToString).ToArray)
+        Else
+            Assert.Equal(0, rows.Rows.Count)
+        End If
+        wiz.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' frmSetRelate from the relates list's Add: the layer's fields are offered, picking a related
+    ''' table lists its fields, and the chosen fields make the new relate row.
+    ''' </summary>
+    <Fact>
+    Public Sub SetRelateGivesTheRelateChosen()
+        Dim cs As String = NewDb("create table Poles (MUID_G text, LINKID text, Height real)", "create table PoleRepairs (PoleID text, Note text)")
+        Using rel As New frmRelates
+            rel.m_ODBC = New ODBCConnectionInfo With {.CS = cs}
+            rel.m_WFTable = "Poles"
+            Dim offered As String = "", related As String = ""
+            WhenShown(Of frmSetRelate)(Sub(f)
+                                           offered = String.Join(",", f.cboLayerFields.Items.Cast(Of String))
+                                           f.cboTables.Items.Add("PoleRepairs")
+                                           f.cboTables.SelectedItem = "PoleRepairs"
+                                           related = String.Join(",", f.cboRelateField.Items.Cast(Of String))
+                                           f.cboLayerFields.Text = "MUID_G"
+                                           f.cboRelateField.Text = "PoleID"
+                                           f.Button2.PerformClick()
+                                       End Sub)
+            CallPrivate(rel, "butAdd_Click", Nothing, EventArgs.Empty)
+            Assert.Equal("MUID_G,LINKID,Height", offered)
+            Assert.Equal("PoleID,Note", related)
+            Dim li As ListViewItem = rel.ListView1.Items(0)
+            Assert.Equal({"PoleRepairs", "MUID_G", "PoleID"}, {li.Text, li.SubItems(1).Text, li.SubItems(2).Text})
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' frmSetInspDate from a feature's Next inspection button: a past date comes back into the field
+    ''' and marks it red (overdue); Cancel leaves the field.
+    ''' </summary>
+    <Theory>
+    <InlineData(True)>
+    <InlineData(False)>
+    Public Sub InspectionDateComesBackMarkedOverdue(argOK As Boolean)
+        Using ef As New frmEditFeature
+            Dim field As New TextBox With {.Text = "1/1/2030"}
+            Dim nextButton As New Button With {.Tag = "<next_insp>"}
+            field.Controls.Add(nextButton)
+            Dim picked As String = ""
+            WhenShown(Of frmSetInspDate)(Sub(f)
+                                             f.DateTimePicker1.Value = Date.Today.AddDays(-3)
+                                             picked = f.DateTimePicker1.Text
+                                             If argOK Then f.Button2.PerformClick() Else f.Button1.PerformClick()
+                                         End Sub)
+            CallPrivate(ef, "OptionButtonClick", nextButton, EventArgs.Empty)
+            If argOK Then
+                Assert.Equal(picked, field.Text)
+                Assert.Equal(Drawing.Color.Red, field.BackColor)
+            Else
+                Assert.Equal("1/1/2030", field.Text)
+            End If
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' frmDevices as Manage Devices opens it: the account's devices are listed, and a device edited
+    ''' in frmEditDevice is saved to the cloud store and shown changed.
+    ''' </summary>
+    <Fact>
+    Public Sub DevicesListedAndEdited()
+        SignedIn()
+        Dim account As CloudStorageAccount = CloudStorageAccount.Parse(Configuration.ConfigurationManager.AppSettings("GoStorageConnectionString"))
+        Dim context As TableServiceContext = account.CreateCloudTableClient().GetDataServiceContext()
+        context.AddObject("godevicelist", New GoDeviceEntity(g_Blob.GoUser.WebID, "dev1") With {.DeviceDesc = "Truck", .DeviceType = "Android", .IsActive = 1})
+        context.SaveChangesWithRetries()
+        Using frm As New frmDevices
+            frm.FillDeviceList()
+            Dim itm As ListViewItem = frm.ListView1.Items.Cast(Of ListViewItem).Single
+            Assert.Equal({"dev1", "Truck", "Android", "Yes"}, itm.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text).ToArray)
+            WhenShown(Of frmDevices)(Sub(f)
+                                         f.ListView1.Items(0).Selected = True
+                                         WhenShown(Of frmEditDevice)(Sub(d)
+                                                                         d.txtPrompt.Text = "Truck 2"
+                                                                         d.Button2.PerformClick()
+                                                                     End Sub)
+                                         f.butEdit.PerformClick()
+                                     End Sub)
+            frm.ShowDialog()
+            Assert.Equal("Truck 2", frm.ListView1.Items(0).SubItems(1).Text)
+        End Using
+        Assert.Equal("Truck 2", g_Blob.QueryGoDevices2(g_Blob.GoUser.WebID).Single.DeviceDesc)
     End Sub
 
 End Class

@@ -11,6 +11,7 @@ Imports Xunit
 ''' The module functions, classes and empty members filled for JaldeLix, each run through the job
 ''' that calls it.
 ''' </summary>
+<Collection("JaldeLix globals")>
 Public Class ModuleGapsTests
 
     ''' <summary>
@@ -167,28 +168,11 @@ Public Class ModuleGapsTests
         End Using
     End Sub
 
-    ''' <summary>A wizard behind the sign-in, as Form1's Workflow Wizard button opens it.</summary>
-    Private Function NewWizard() As WorkflowWizard
-        SignedIn()
-        SetKey()
-        g_RootData = NewFolder()
-        g_GoPlan = "Gold"
-        g_GoProject = New GoProjectEntity(g_GoUID, "p1") With {.MapSyncType = "gs", .WebID = g_Acct}
-        Return New WorkflowWizard
-    End Function
-
-    Private Sub SetODBC(argWizard As WorkflowWizard, argCS As String)
-        argWizard.GetType().GetField("m_ODBC", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(argWizard, New ODBCConnectionInfo With {.CS = argCS})
-    End Sub
-
     ''' <summary>A project of the signed-in account in the cloud store's goprojects table.</summary>
     Private Sub AddProject(argID As String, argDescription As String)
-        g_Blob.AddGoProject(argID)
         Dim account As CloudStorageAccount = CloudStorageAccount.Parse(Configuration.ConfigurationManager.AppSettings("GoStorageConnectionString"))
         Dim context As TableServiceContext = account.CreateCloudTableClient().GetDataServiceContext()
-        Dim p As GoProjectEntity = context.CreateQuery(Of GoProjectEntity)("goprojects").Where(Function(t) t.PartitionKey = g_Blob.GoUser.GoUID And t.RowKey = argID.ToLower).First()
-        p.Description = argDescription
-        context.UpdateObject(p)
+        context.AddObject("goprojects", New GoProjectEntity(g_Blob.GoUser.GoUID, argID.ToLower) With {.Description = argDescription})
         context.SaveChangesWithRetries()
     End Sub
 

@@ -47,3 +47,20 @@ Public Class frmSetInspDate
         Me.Close()
     End Sub
 End Class
+
+''' <summary>
+''' The date picker of frmSetInspDate (short format). Its Text stays the date shown after the dialog
+''' has closed, when the caller reads it; Mono empties a DateTimePicker's Text with its window.
+''' </summary>
+Friend Class InspDatePicker
+    Inherits DateTimePicker
+
+    Public Overrides Property Text As String
+        Get
+            Return Value.ToShortDateString
+        End Get
+        Set(ByVal value As String)
+            MyBase.Text = value
+        End Set
+    End Property
+End Class
