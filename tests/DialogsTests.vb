@@ -295,4 +295,43 @@ Public Class DialogsTests
         Assert.Equal("Truck 2", g_Blob.QueryGoDevices2(g_Blob.GoUser.WebID).Single.DeviceDesc)
     End Sub
 
+    ''' <summary>
+    ''' frmPickFile from the import's Save/Open field map: Save writes the grid's mapping to the file
+    ''' named; Open lists the FieldMap folder and reads the picked file back into the grid.
+    ''' </summary>
+    <Fact>
+    Public Sub PickFileSavesAndOpensTheFieldMap()
+        Using imp As New frmSQLShapeImport
+            imp.txtShpPath.Text = NewFolder()
+            For Each c As String In {"Fields", "Source Match", "Constant", "Target", "Source", "Warnings"}
+                imp.DataGridView3.Columns.Add(c, c)
+            Next
+            imp.DataGridView3.AllowUserToAddRows = False
+            For Each values As String() In {New String() {"NAME", "NAME", ""}, New String() {"TYPE", "None", "pole"}}
+                Dim row As DataGridViewRow = imp.DataGridView3.Rows(imp.DataGridView3.Rows.Add())
+                For i As Integer = 0 To 2
+                    row.Cells(i).Value = values(i)
+                Next
+            Next
+            WhenShown(Of frmPickFile)(Sub(f)
+                                          f.TextBox1.Text = "map1.txt"
+                                          f.Button2.PerformClick()
+                                      End Sub)
+            CallPrivate(imp, "butSaveLookup_Click", Nothing, EventArgs.Empty)
+            Dim mapFile As String = IO.Path.Combine(imp.txtShpPath.Text, "FieldMap", "map1.txt")
+            Assert.Equal("[NAME]" & vbCrLf & "NAME" & vbCrLf & "[TYPE]" & vbCrLf & "c:pole" & vbCrLf, IO.File.ReadAllText(mapFile))
+
+            imp.DataGridView3.Rows(0).Cells(1).Value = "OTHER"
+            Dim listed As String = ""
+            WhenShown(Of frmPickFile)(Sub(f)
+                                          listed = String.Join(",", f.ListBox1.Items.Cast(Of String))
+                                          f.ListBox1.SelectedIndex = 0
+                                          f.Button2.PerformClick()
+                                      End Sub)
+            CallPrivate(imp, "butOpenLookup_Click", Nothing, EventArgs.Empty)
+            Assert.Equal("map1.txt", listed)
+            Assert.Equal({"NAME", "", "None", "pole"}, {imp.DataGridView3.Rows(0).Cells(1).Value, imp.DataGridView3.Rows(0).Cells(2).Value, imp.DataGridView3.Rows(1).Cells(1).Value, imp.DataGridView3.Rows(1).Cells(2).Value})
+        End Using
+    End Sub
+
 End Class
