@@ -217,8 +217,8 @@ Partial Public Class frmDashboard
             Dim state As String = ""
 
             For Each r As DataRow In argObj.DS.Tables(0).Rows
-                ' Rows whose cell is DBNull are skipped for every operator.
-                If Not IsDBNull(r.Item(argCol)) Then
+                ' Rows whose cell is DBNull are skipped for every operator but "Is Empty".
+                If Not IsDBNull(r.Item(argCol)) Or LCase(argOper) = "is empty" Then
                     If argOper = "" Or argOper = "=" Then
                         If r.Item(argCol).ToString.ToLower = argFilter.ToLower Then
                             nr = dt.Rows.Add()
