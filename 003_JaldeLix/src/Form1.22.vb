@@ -339,6 +339,95 @@ Partial Public Class Form1
 
     End Sub
 
+    ''' <summary>
+    ''' A dashboard point is marked and centred on the internal map, which the map button opens.
+    ''' </summary>
+    Private Sub m_Dashboard_ZoomToEvent(ByVal argLat As Double, ByVal argLong As Double) Handles m_Dashboard.ZoomToEvent
+        butMap.Checked = True
+        m_Map.m_PickPnt.Position = New GMap.NET.PointLatLng(argLat, argLong)
+        m_Map.m_PickPnt.IsVisible = True
+        m_Map.MainMap.ZoomAndCenterMarkers(m_Map.m_Top.Id)
+    End Sub
+
+    ''' <summary>
+    ''' A dashboard row with an edittable column opens in the feature editor, as a row of the
+    ''' Dashboard tab's grid does, on the dashboard's connection.
+    ''' </summary>
+    Private Sub m_Dashboard_EditRowEvent(ByVal argRow As DataGridViewRow, ByVal CS As String) Handles m_Dashboard.EditRowEvent
+        If Not argRow.DataGridView.Columns.Contains("edittable") Then Exit Sub
+        Dim m_editFeatureFRM As New frmEditFeature
+        m_editFeatureFRM.LoadDataGridRow(argRow, argRow.Cells("edittable").Value.ToString, CS)
+        m_editFeatureFRM.ShowDialog()
+        If m_editFeatureFRM.FlagDeleted Then argRow.DataGridView.Rows.Remove(argRow)
+        m_editFeatureFRM.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' The dashboard's table goes to the reporter, as the Dashboard tab's Reporter button sends its grid.
+    ''' </summary>
+    Private Sub m_Dashboard_LaunchReporter(ByVal argDS As DataSet, ByVal argName As String) Handles m_Dashboard.LaunchReporter
+        Dim frmReporter As New frmReporter
+        frmReporter.SetLayer(argDS, argName)
+        frmReporter.ShowDialog()
+        frmReporter.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' The dashboard has already copied the files into the feature's media folder; they go up to
+    ''' its cloud folder as the media tools upload local media.
+    ''' </summary>
+    Private Sub m_Dashboard_AddRelateMedia(ByVal argFiles As List(Of String), ByVal argMUIDG As String) Handles m_Dashboard.AddRelateMedia
+        For Each sFile As String In argFiles
+            g_Blob.UploadTo("lm/" & argMUIDG, sFile, "", "")
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' As the hosted tools' ProcessRunning does here, the wait cursor shows while the dashboard works.
+    ''' </summary>
+    Private Sub m_Dashboard_ShowWorking(ByVal argMsg As String, ByVal argVisible As Boolean) Handles m_Dashboard.ShowWorking
+        If argVisible Then
+            m_Dashboard.Cursor = Cursors.WaitCursor
+        Else
+            m_Dashboard.Cursor = Cursors.Default
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' "To GsGo": a dashboard settings file goes up to the account's gcreport cloud folder.
+    ''' </summary>
+    Private Sub m_Dashboard_ToZalraDorSettings(ByVal argFile As String) Handles m_Dashboard.ToZalraDorSettings
+        g_Blob.UploadTo("gcreport", argFile, "", "")
+    End Sub
+
+    ''' <summary>
+    ''' "From GsGo": the file of that name comes back from gcreport over the local one.
+    ''' </summary>
+    Private Sub m_Dashboard_FromZalraDorSettings(ByVal argFile As String) Handles m_Dashboard.FromZalraDorSettings
+        Dim sName As String = ""
+        Dim sFolder As String = ""
+        GetFileName(argFile, sName, sFolder)
+        g_Blob.DownloadTo("gcreport", sName, sFolder)
+    End Sub
+
+    ''' <summary>
+    ''' The dashboard has staged PrintFeature.xml for a grid print; the grid's picture is saved
+    ''' beside it and the folder prints as the Generic Report.
+    ''' </summary>
+    Private Sub m_Dashboard_SaveGridImage(ByVal argGrid As DataGridView, ByVal argFile As String) Handles m_Dashboard.SaveGridImage
+        Dim bmp As New Bitmap(argGrid.Width, argGrid.Height)
+        argGrid.DrawToBitmap(bmp, New Rectangle(0, 0, argGrid.Width, argGrid.Height))
+        bmp.Save(argFile, Imaging.ImageFormat.Png)
+        bmp.Dispose()
+        Dim sName As String = ""
+        Dim sFolder As String = ""
+        GetFileName(argFile, sName, sFolder)
+        Dim f2 As New GsGoGenericPrint.Form1
+        f2.ReportPath = sFolder
+        f2.ShowDialog()
+        f2.Dispose()
+    End Sub
+
     Private Sub tlDashboard_Click(sender As System.Object, e As System.EventArgs) Handles tlDashboard.Click
 
         If m_Dashboard Is Nothing Then

@@ -213,7 +213,14 @@ Partial Public Class Form1
 
         End Try
         Try
-
+            ' As in standard mode, plans with "-3d" get the 3D tools, here as the first tab.
+            If g_Blob.GoUser.GoPlan.ToLower.Contains("-3d") Then
+                m_3dTools = New frm3dTools
+                TabControl1.TabPages.Insert(0, "3D Tools")
+                m_3dTools.Panel1.Parent = TabControl1.TabPages(0)
+                m_3dTools.Hide()
+                TabControl1.SelectedIndex = 0
+            End If
         Catch ex As Exception
 
         End Try
@@ -514,13 +521,19 @@ Partial Public Class Form1
             m_GridBuilder = New frmBuildGrids
             m_GridBuilder.Panel1.Parent = panGridBuilder
             m_GridBuilder.Hide()
+            ' Lists the cache folders and, with no selected area, no levels yet.
+            m_GridBuilder.LoadForm()
         Catch ex As Exception
 
         End Try
 
         Try
             If g_Blob.GoUser.GoPlan.ToLower.Contains("-3d") Then
-
+                ' The 3D tools get a tab of their own; Close3dTools takes their panel back.
+                m_3dTools = New frm3dTools
+                TabControl1.TabPages.Add("3D Tools")
+                m_3dTools.Panel1.Parent = TabControl1.TabPages(TabControl1.TabPages.Count - 1)
+                m_3dTools.Hide()
             End If
         Catch ex As Exception
 
@@ -563,8 +576,16 @@ Partial Public Class Form1
             End Try
         End If
         Try
+            m_Profile = New frmProfile
+            m_Profile.Panel1.Parent = panProfile
+            m_Profile.Hide()
+        Catch ex As Exception
 
-
+        End Try
+        Try
+            m_DRun = New frmDrunManage
+            m_DRun.Panel1.Parent = panDRun
+            m_DRun.Hide()
         Catch ex As Exception
 
         End Try

@@ -13,9 +13,14 @@ Partial Public Class WorkflowWizard
     Inherits System.Windows.Forms.Form
 
 #Region "Inspection Layer"
-    Private Sub butBuildInspLayer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butBuildInspLayer.Click
+    Private Sub butBuildInspLayer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butBuildInspLayer.Click, butBuildLayer.Click
         Try
             Application.DoEvents()
+            ' "Build and Save Layer" builds the layer of the table chosen in cboMapLayerType and saves
+            ' the checked columns, in list order, as its maplayer view; the inspection button always
+            ' builds the inspection layer.
+            Dim sLayer As String = "Inspection"
+            If sender Is butBuildLayer AndAlso cboMapLayerType.SelectedIndex = MapLayerType.Feature Then sLayer = ""
             Dim flds As String = ""
             Dim wf As New clsWorkFlows
 
@@ -42,8 +47,10 @@ Partial Public Class WorkflowWizard
                 i += 1
             Next
 
+            If sender Is butBuildLayer Then wf.CreateMapLayerView(m_ODBC.CS, txtWFTable.Text & sLayer, flds)
+
             ' The existing GsGo map layer is cleared before any project's config is rewritten.
-            ClearGsGoMapLayer(True)
+            ClearGsGoMapLayer(sLayer <> "")
 
             Dim strPath As String = g_RootData + "\GsGo\" + g_Blob.GoUser.GoUID() + "\"
             Dim strConfigFile As String = ""
@@ -65,10 +72,10 @@ Partial Public Class WorkflowWizard
                     ' One file per checked project. Example: root C:\Data, user U1, project P1,
                     ' name Pipe gives C:\Data\GsGo\U1\P1\GeoSearchLayers\PipeInspection.gse.xml. A
                     ' rebuild overwrites that file.
-                    strConfigFile = strPath + prj.GoProjectID + "\GeoSearchLayers\" + txtWFName.Text + "Inspection.gse.xml"
-                    ' The layer is named "lyr" + table + "Inspection" with key field MUID_G. The
+                    strConfigFile = strPath + prj.GoProjectID + "\GeoSearchLayers\" + txtWFName.Text + sLayer + ".gse.xml"
+                    ' The layer is named "lyr" + table + sLayer with key field MUID_G. The
                     ' auto-publish checkbox is passed as 0 or 1 in the last argument.
-                    WriteODBCtoXML(m_Array, m_ODBC.CS, "lyr" + txtWFTable.Text + "Inspection", 1, "MUID_G", strConfigFile, m_Prec, m_AssociateImage, m_MapDefaults, txtRelates.Text, "", txtWFTable.Text + "Inspection", intAuto)
+                    WriteODBCtoXML(m_Array, m_ODBC.CS, "lyr" + txtWFTable.Text + sLayer, 1, "MUID_G", strConfigFile, m_Prec, m_AssociateImage, m_MapDefaults, txtRelates.Text, "", txtWFTable.Text + sLayer, intAuto)
                 End If
             Next
             g_AllowXMLEdit = AllowXMLEdit
@@ -186,12 +193,14 @@ Partial Public Class WorkflowWizard
         flgLoading = False
     End Sub
 
-    Private Sub lsvInsp_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lsvInsp.DragDrop
-        If lsvInsp.SelectedItems.Count = 0 Then
+    Private Sub lsvInsp_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lsvInsp.DragDrop, lsvFeature.DragDrop
+        ' The inspection and feature column lists reorder the same way; lsv is the list dropped on.
+        Dim lsv As ListView = CType(sender, ListView)
+        If lsv.SelectedItems.Count = 0 Then
             Return
         End If
-        Dim p As Point = lsvInsp.PointToClient(New Point(e.X, e.Y))
-        Dim item As ListViewItem = lsvInsp.GetItemAt(p.X, p.Y)
+        Dim p As Point = lsv.PointToClient(New Point(e.X, e.Y))
+        Dim item As ListViewItem = lsv.GetItemAt(p.X, p.Y)
         If item Is Nothing Then
             Return
         End If
@@ -202,13 +211,13 @@ Partial Public Class WorkflowWizard
         Dim firstSelectedItemIndex As Integer = item.Index
 
         ' convert the selected items to an array
-        Dim orderedItems(lsvInsp.SelectedItems.Count) As ListViewItem
-        For j As Integer = 0 To lsvInsp.SelectedItems.Count - 1
-            orderedItems(j) = lsvInsp.SelectedItems(j)
+        Dim orderedItems(lsv.SelectedItems.Count) As ListViewItem
+        For j As Integer = 0 To lsv.SelectedItems.Count - 1
+            orderedItems(j) = lsv.SelectedItems(j)
         Next
 
         ' insert the selected items in the new locations
-        For i As Integer = 0 To lsvInsp.SelectedItems.Count - 1
+        For i As Integer = 0 To lsv.SelectedItems.Count - 1
             ' i is the index of the new items to be inserted
             Dim o As ListViewItem = orderedItems(i)
 
@@ -233,8 +242,8 @@ Partial Public Class WorkflowWizard
             Dim itm As ListViewItem = o.Clone
             ' The clone is inserted before the original is removed, so the target index is still
             ' valid when the insert happens.
-            lsvInsp.Items.Insert(j, itm)
-            lsvInsp.Items.Remove(o) 'Moved it to after the insert into the new location for drag-and-drop to work
+            lsv.Items.Insert(j, itm)
+            lsv.Items.Remove(o) 'Moved it to after the insert into the new location for drag-and-drop to work
         Next
 
         flgLoading = False
@@ -243,7 +252,7 @@ Partial Public Class WorkflowWizard
 
     End Sub
 
-    Private Sub lsvInsp_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lsvInsp.DragEnter
+    Private Sub lsvInsp_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lsvInsp.DragEnter, lsvFeature.DragEnter
         For i As Integer = 0 To e.Data.GetFormats().Length - 1
             ' Only a drag carrying a ListView selection, the payload passed by ItemDrag, gets the
             ' Move effect. Any other data keeps the default effect of None.
@@ -256,16 +265,16 @@ Partial Public Class WorkflowWizard
     ''' <summary>
     ''' Re-enables the save on check changes once the user is back in the list.
     ''' </summary>
-    Private Sub lsvInsp_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles lsvInsp.GotFocus
+    Private Sub lsvInsp_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles lsvInsp.GotFocus, lsvFeature.GotFocus
         flgLoading = False
     End Sub
 
-    Private Sub lsvInsp_ItemChecked(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckedEventArgs) Handles lsvInsp.ItemChecked
+    Private Sub lsvInsp_ItemChecked(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckedEventArgs) Handles lsvInsp.ItemChecked, lsvFeature.ItemChecked
         ' With several items selected, one check click raises one ItemChecked per item. The save
         ' runs only on the event where m_CheckCount equals the selection size minus one. With 3
         ' selected, that is the event where m_CheckCount is 2.
-        If lsvInsp.SelectedItems.Count > 1 Then
-            If m_CheckCount = lsvInsp.SelectedItems.Count - 1 Then
+        If CType(sender, ListView).SelectedItems.Count > 1 Then
+            If m_CheckCount = CType(sender, ListView).SelectedItems.Count - 1 Then
                 If flgLoading = False Then
                     SaveViews()
                 End If
@@ -617,8 +626,9 @@ Partial Public Class WorkflowWizard
 
     End Sub
 
-    Private Sub RadioButton4_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton4.CheckedChanged
+    Private Sub RadioButton4_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton4.CheckedChanged, TabControl1.SelectedIndexChanged
         'Radio button changed.. then read in the print templates
+        ' A tab change reads them too, so the Print Templates tab opens on the checked radio's list.
         If txtWFTable.Text = "" Then Exit Sub
         Dim m_PrintPath As String = GetPrintTemplatePath(txtWFTable.Text)
 
@@ -683,6 +693,20 @@ Partial Public Class WorkflowWizard
                 Button4.Enabled = False
 
         End Select
+    End Sub
+
+    ''' <summary>
+    ''' Moves the selected map layer column one place up or down; Build and Save Layer keeps the
+    ''' list order.
+    ''' </summary>
+    Private Sub butMapUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butMapUp.Click, butMapDown.Click
+        If ListView3.SelectedItems.Count = 0 Then Exit Sub
+        Dim Itm As ListViewItem = ListView3.SelectedItems(0)
+        Dim m_ItemIndex As Integer = Itm.Index + If(sender Is butMapUp, -1, 1)
+        If m_ItemIndex < 0 Or m_ItemIndex >= ListView3.Items.Count Then Exit Sub
+        ListView3.Items.Remove(Itm)
+        ListView3.Items.Insert(m_ItemIndex, Itm)
+        Itm.Selected = True
     End Sub
 
 #End Region

@@ -108,6 +108,18 @@ Partial Public Class WorkflowWizard
 
     End Sub
 
+    ''' <summary>
+    ''' The Data Import tab's "Workflow Import": the SQL layer import, on the wizard's workflow
+    ''' database, loads shapefile layers into its tables.
+    ''' </summary>
+    Private Sub butSQLImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butSQLImport.Click
+        Dim f As New frmSQLShapeImport
+        f.SetODBC(m_ODBC)
+        f.ShowDialog()
+        f.Dispose()
+        f = Nothing
+    End Sub
+
 #Region "Coding"
     ''' <summary>
     ''' Resets the reminder editor to its defaults. It then loads recurring reminders for the

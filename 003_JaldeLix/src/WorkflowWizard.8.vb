@@ -372,7 +372,8 @@ Partial Public Class WorkflowWizard
 
 #End Region
 
-    Private Sub butUpdate_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butUpdate.Click
+    ' The Save button of the form definition toolbar saves the form as Update does.
+    Private Sub butUpdate_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butUpdate.Click, butSave.Click
         Dim frmEnt As GoFormEntity
         If m_ActiveItem Is Nothing Then Exit Sub
         If lsvForms.Items.Count = 0 Then Exit Sub

@@ -138,6 +138,60 @@ Partial Public Class WorkflowWizard
 
     End Sub
 
+    ''' <summary>
+    ''' The selected custom layer becomes the active layer, shown in the panel beside the list for
+    ''' Apply (Button1), Delete and Preview.
+    ''' </summary>
+    Private Sub ListView5_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListView5.SelectedIndexChanged
+        If ListView5.SelectedItems.Count = 0 Then Exit Sub
+        m_ActiveLayer = ListView5.SelectedItems(0)
+        txtLayerName.Text = m_ActiveLayer.Text
+        txtWhere.Text = m_ActiveLayer.SubItems(1).Text
+        chkCustomEdit.Checked = (m_ActiveLayer.SubItems(2).Text = "1")
+        chkCustomPublish.Checked = (m_ActiveLayer.SubItems(3).Text = "1")
+    End Sub
+
+    ''' <summary>
+    ''' A new custom layer of the workflow, with no filter, not editable and not published. It is
+    ''' named and filtered in the panel and written by Build and Save.
+    ''' </summary>
+    Private Sub butAddCustomLayer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butAddCustomLayer.Click
+        Dim oLV As ListViewItem = ListView5.Items.Add(txtWFTable.Text & "-" & (ListView5.Items.Count + 1).ToString & ".gse.xml")
+        oLV.SubItems.Add("")
+        oLV.SubItems.Add(0)
+        oLV.SubItems.Add(0)
+        oLV.ImageIndex = 0
+        oLV.Selected = True
+    End Sub
+
+    ''' <summary>
+    ''' Writes every listed custom layer, with its where filter and its edit and publish flags, into
+    ''' the GeoSearchLayers folder of each checked project, then lists the layers again.
+    ''' </summary>
+    Private Sub butBuildCustomLayer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butBuildCustomLayer.Click
+        Try
+            Dim sTable As String = txtWFTable.Text
+            If cboMapLayerType.SelectedIndex = MapLayerType.Inspection Then sTable = txtWFTable.Text & "Inspection"
+            Dim sFieldList() As String = GetMapLayerFieldList()
+            Dim sProjectFolder As String = g_RootData & "\GsGo\" & g_Blob.GoUser.GoUID & "\"
+            Dim AllowODBCEdit As Boolean = g_AllowODBCEdit
+            For Each PR As ListViewItem In ListView4.Items
+                If PR.Checked Then
+                    Dim op As GalveRio.GoProjectEntity = PR.Tag
+                    For Each oLV As ListViewItem In ListView5.Items
+                        g_AllowODBCEdit = (oLV.SubItems(2).Text = "1")
+                        WriteODBCtoXML(sFieldList, m_ODBC.CS, "lyr" & sTable, 1, "MUID_G", sProjectFolder & op.GoProjectID & "\GeoSearchLayers\" & oLV.Text, New String() {"xlong", "ylat"}, New List(Of String), txtMapDefaults.Text, txtRelates.Text, oLV.SubItems(1).Text, txtWFTable.Text, Val(oLV.SubItems(3).Text))
+                    Next
+                End If
+            Next
+            g_AllowODBCEdit = AllowODBCEdit
+        Catch ex As Exception
+            AddGsGOErr("WorkflowWizard", "butBuildCustomLayer_Click", ex.Message)
+        End Try
+
+        butRefreshLayers_Click(butRefreshLayers, New System.EventArgs)
+    End Sub
+
     Private Function GetMapLayerFieldList() As String()
         Dim n As Integer = 0
         Try
@@ -226,6 +280,8 @@ Partial Public Class WorkflowWizard
                 m_ActiveLayer.Text = m_ActiveLayer.Text & ".gse.xml"
             End If
             m_ActiveLayer.SubItems(1).Text = txtWhere.Text
+            m_ActiveLayer.SubItems(2).Text = If(chkCustomEdit.Checked, "1", "0")
+            m_ActiveLayer.SubItems(3).Text = If(chkCustomPublish.Checked, "1", "0")
         End If
 
     End Sub
