@@ -417,7 +417,10 @@ Partial Public Class Form1
     Private Sub m_Dashboard_SaveGridImage(ByVal argGrid As DataGridView, ByVal argFile As String) Handles m_Dashboard.SaveGridImage
         Dim bmp As New Bitmap(argGrid.Width, argGrid.Height)
         argGrid.DrawToBitmap(bmp, New Rectangle(0, 0, argGrid.Width, argGrid.Height))
-        bmp.Save(argFile, Imaging.ImageFormat.Png)
+        ' Written through IO.File, which takes the dashboard's backslash path under Mono too.
+        Dim ms As New IO.MemoryStream
+        bmp.Save(ms, Imaging.ImageFormat.Png)
+        IO.File.WriteAllBytes(argFile, ms.ToArray)
         bmp.Dispose()
         Dim sName As String = ""
         Dim sFolder As String = ""
