@@ -381,7 +381,7 @@ Partial Public Class Form1
 
 
 
-    Private Sub m_Deploy_ProcessRunning(argTrue As Boolean)
+    Private Sub m_Deploy_ProcessRunning(argTrue As Boolean) Handles m_Deploy.ProcessRunning
         If argTrue = True Then
             Me.Cursor = Cursors.WaitCursor
         Else

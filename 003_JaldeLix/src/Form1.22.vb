@@ -509,7 +509,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub m_E911Analyzer_ProcessRunning(argTrue As Boolean)
+    Private Sub m_E911Analyzer_ProcessRunning(argTrue As Boolean) Handles m_E911Analyzer.ProcessRunning
         If argTrue Then
             Me.Cursor = Cursors.WaitCursor
         Else

@@ -635,7 +635,7 @@ Partial Public Class Form1
     ''' The flag is written to the "dupflg" cell of the grid's current row. If that column is
     ''' missing, the error is swallowed.
     ''' </summary>
-    Private Sub m_DupsAddressTool_FeatureUpdated(argMUIDG As String, argFLAG As String)
+    Private Sub m_DupsAddressTool_FeatureUpdated(argMUIDG As String, argFLAG As String) Handles m_DupsAddressTool.FeatureUpdated
         Try
             If Not Me.DataGridView1.CurrentCell Is Nothing Then
                 Me.DataGridView1.CurrentCell.OwningRow.Cells("dupflg").Value = argFLAG

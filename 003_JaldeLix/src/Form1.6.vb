@@ -366,7 +366,7 @@ Partial Public Class Form1
     ''' <summary>
     ''' Shows the wait cursor while the export reports that it is running.
     ''' </summary>
-    Private Sub m_Export_Running(ByVal argTrue As Boolean)
+    Private Sub m_Export_Running(ByVal argTrue As Boolean) Handles m_Export.Running
         If argTrue Then
             Me.Cursor = Cursors.WaitCursor
         Else
@@ -388,7 +388,7 @@ Partial Public Class Form1
     End Sub
 
 
-    Private Sub m_RoadTool_ProcessRunning(ByVal argTrue As Boolean)
+    Private Sub m_RoadTool_ProcessRunning(ByVal argTrue As Boolean) Handles m_RoadTool.ProcessRunning
         If argTrue Then
             Me.Cursor = Cursors.WaitCursor
         Else
@@ -397,7 +397,7 @@ Partial Public Class Form1
     End Sub
 
 
-    Private Sub m_AddTool_ProcessRunning(ByVal argTrue As Boolean)
+    Private Sub m_AddTool_ProcessRunning(ByVal argTrue As Boolean) Handles m_AddTool.ProcessRunning
         If argTrue Then
             Me.Cursor = Cursors.WaitCursor
         Else

@@ -340,7 +340,7 @@ Partial Public Class Form1
         Me.m_importSyncWorker.RunWorkerAsync()
     End Sub
 
-    Private Sub m_GPS2GIS_ProcessRunning(argTrue As Boolean)
+    Private Sub m_GPS2GIS_ProcessRunning(argTrue As Boolean) Handles m_GPS2GIS.ProcessRunning
         If argTrue Then
             Me.Cursor = Cursors.WaitCursor
         Else

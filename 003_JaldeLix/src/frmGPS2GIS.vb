@@ -86,7 +86,7 @@ Partial Public Class frmGPS2GIS
     ''' <summary>
     ''' This event is Private, so it can only be raised and handled inside this form.
     ''' </summary>
-    Private Event ProcessRunning As ProcessRunningEventHandler
+    Friend Event ProcessRunning As ProcessRunningEventHandler
     ''' <summary>
     ''' These arrays are Nothing until assigned, so check for Nothing before reading a length or
     ''' index.

@@ -87,7 +87,7 @@ Partial Public Class frmRoadsTool
     ''' does nothing when no handler is attached, so raising it before any AddHandler call is
     ''' harmless.
     ''' </summary>
-    Private Event ProcessRunning As ProcessRunningEventHandler
+    Friend Event ProcessRunning As ProcessRunningEventHandler
 
     ''' <summary>
     ''' InitializeComponent must run first in the constructor. Until it does, every control field is
