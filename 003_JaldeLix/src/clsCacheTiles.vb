@@ -118,6 +118,7 @@ Partial Public Class clsCacheTiles
                     blobs = g_Blob.QueryBlobsPub(m_CacheFolder + "/" + l + "/" + f)
 
                     For Each b As GoCloudBlob In blobs
+                        If pubworkerdelete.CancellationPending Then e.Cancel = True
                         If e.Cancel Then
                             Return
                         End If
@@ -138,6 +139,10 @@ Partial Public Class clsCacheTiles
         Catch ex As Exception
 
         End Try
+    End Sub
+
+    Friend Sub CancelDeleting()
+        pubworkerdelete.CancelAsync()
     End Sub
 
     Private Sub pubworkerdelete_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles pubworkerdelete.ProgressChanged

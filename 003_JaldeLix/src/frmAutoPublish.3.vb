@@ -196,7 +196,7 @@ Partial Public Class frmAutoPublish
                             Dim dsTemp As New DataSet
                             dsTemp.ReadXml(sFile, XmlReadMode.ReadSchema)
                             If dsTemp.Tables.Count > 0 Then
-                                If dsTemp.Tables.Count = 0 Then
+                                If dsTemp.Tables.Count > 1 AndAlso DataTableColumnExists(dsTemp.Tables(1), "connectionstring") AndAlso dsTemp.Tables(1).Rows(0).Item("connectionstring").ToString.Trim("'"c) <> "" Then
                                     Dim sWorkflowID As String = ""
                                     If DataTableColumnExists(dsTemp.Tables(1), "Workflowid") Then
                                         sWorkflowID = dsTemp.Tables(1).Rows(0).Item("workflowid")

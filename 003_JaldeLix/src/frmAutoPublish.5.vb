@@ -40,7 +40,7 @@ Partial Public Class frmAutoPublish
                 Else
                     ' On cancellation this loop keeps iterating but does nothing, whereas the
                     ' second loop returns at once.
-                    If e.Cancel = False Then
+                    If m_PubWorker.CancellationPending = False Then
                         ' Files ending in .gse and .rdsearch.xml are uploaded as they stand,
                         ' without a rebuild. Missing files are skipped silently.
                         If thisFile.ToLower.EndsWith(".gse") Then
@@ -205,7 +205,7 @@ Partial Public Class frmAutoPublish
             ' unpublished.
             For Each cont In m_PubList2
 
-                If e.Cancel = False Then
+                If m_PubWorker.CancellationPending = False Then
                     strArray = cont.Split(New Char() {"|"c})
                     tmpFolder = strArray(0)
                     thisFile = strArray(1)
@@ -323,7 +323,7 @@ Partial Public Class frmAutoPublish
 
                                                     Dim keyArray As New List(Of String)
                                                     Dim keepgoing As Boolean = False
-                                                    If tmpds Is Nothing Then
+                                                    If tmpds IsNot Nothing Then
                                                         modJaldeLix.WriteODBCtoXML(strColumns, clmName, clmSource, 1, "MUID_G", tmpPath & "\" & tmpFilename, cval, keyArray, mz, relates, filter, workflowid, 0)
                                                     End If
 
@@ -336,13 +336,10 @@ Partial Public Class frmAutoPublish
 
                                 End If
                             Next
-                            ' BuildGsGoSearch writes its result to m_File, but the upload
-                            ' below reads tmpMainfile\GalveRio.search.xml. The two paths must
-                            ' name the same file, or the upload will send whatever index was
-                            ' already on disk.
+                            ' BuildGsGoSearch writes its result to m_File, which is uploaded.
                             BuildGsGoSearch(searchDs)
 
-                            g_Blob.UploadTo(tmpFolder, tmpMainfile & "\" & "GalveRio.search.xml", "", "")
+                            g_Blob.UploadTo(tmpFolder, m_File, "", "")
 
                         Catch ex As System.Exception
                             AddGsGOErr("frmAutoPublish", "m_PubWorker_DoWork", ex.Message)

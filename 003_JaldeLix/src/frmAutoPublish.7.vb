@@ -352,6 +352,12 @@ Partial Public Class frmAutoPublish
 
     End Sub
 
+    Private Sub butCancelDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butCancelDelete.Click
+
+        m_DeleteTiles.CancelDeleting()
+
+    End Sub
+
     Private Sub DeleteTileStatus(ByVal argFile As String, ByVal argSize As Double)
 
         argFile = argFile.ToLower()

@@ -179,8 +179,8 @@ Public Class frmBacPac
         ' This call is required by the designer.
         InitializeComponent()
         If (Directory.Exists(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex GO\SQLBackup")) Then
-            ' Only this folder is searched, not its exp-* subfolders.
-            Dim BacPacFiles() As String = System.IO.Directory.GetFiles(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex GO\SQLBackup", "*.bacpac")
+            ' This folder and its exp-* subfolders are searched.
+            Dim BacPacFiles() As String = System.IO.Directory.GetFiles(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex GO\SQLBackup", "*.bacpac", SearchOption.AllDirectories)
             For Each s As String In BacPacFiles
                 ComboBox1.Items.Add(s)
             Next

@@ -109,7 +109,7 @@ Public Class frmCreateViews
                 If ToolStripComboBox1.SelectedIndex = 1 Then
                     Dim gio As New clsWorkFlows
                     ' The view name gets the "gcvw" prefix here. The returned text is shown as-is,
-                    ' and a result starting with "ERROR" skips the local and blob copies.
+                    ' and any result but "Save successful..." skips the local and blob copies.
                     TextBox2.Text = gio.CreateGCView(GsGO_CS(False, "60"), "gcvw" & ToolStripTextBox1.Text, TextBox1.Text)
                     gio = Nothing
                 ElseIf ToolStripComboBox1.SelectedIndex = 0 Then
@@ -117,7 +117,7 @@ Public Class frmCreateViews
                     TextBox2.Text = gio.CreateGCView(GsGO_CS(True, "60"), "gcvw" & ToolStripTextBox1.Text, TextBox1.Text)
                     gio = Nothing
                 End If
-                If Not TextBox2.Text.ToUpper.StartsWith("ERROR") Then
+                If TextBox2.Text = "Save successful..." Then
                     ' Both project folders are created in either mode. The dropdown and import
                     ' read whichever folder matches the current mode.
                     CreateFolder(g_RootData & "\_temp\" & g_GoProject.WebID)

@@ -269,10 +269,6 @@ Friend Class frmE911Analyzer
         For Each row As DataRow In rdNames.Tables(0).Rows
             frename = row("fullname")
 
-            If frename.Contains("'") Then
-                Stop
-            End If
-
             Dim rdList = queryRoadsByName(frename)
 
             ' With no matching rows the array is empty and nothing is written for this name.
@@ -499,7 +495,7 @@ Friend Class frmE911Analyzer
         Me.Cursor = Cursors.WaitCursor
         Dim ds = GetODBCDataSet(g_CS, "select * from " & m_RoadTable, "RoadTable")
         Dim xds As New DataSet
-        xds.ReadXml("C:\Users\user\Documents\DalneRex Go\Export\GeoSearchLayer\FromArcMap\County_Roads_KYTC_Join.shp.gse.xml", XmlReadMode.ReadSchema)
+        xds.ReadXml(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Export\GeoSearchLayer\FromArcMap\County_Roads_KYTC_Join.shp.gse.xml", XmlReadMode.ReadSchema)
 
         For Each seg In ds.Tables(0).Rows
             Dim muid As String = seg("muid_g")

@@ -362,7 +362,9 @@ Partial Public Class frmGPS2GIS
                     ConnectWFPOSTGIS()
                 Case 2
                     'SHP files are still processed into SQLITE separately
-                    ConnectSHPSQLite()
+                    ListBox1.Items.Clear()
+                    ListBox1.Items.Add("Shapefiles load into SQLite layers only, not PostGIS...")
+                    ListBox1.Items.Add("FAILED")
 
             End Select
         Else   'must be one of our existing options

@@ -259,6 +259,17 @@ Partial Public Class frmGPS2GIS
           End If
         End If
       End If
+      'Workflow table
+    ElseIf lk.Name.ToLower = "linklabel2" Then
+      Dim WFDS As DataSet = modJaldeLix.GetODBCDataSet(modJaldeLix.GsGO_CS(False, "60"), "select * from " & cboWorkflowTables.Text, "source")
+      If WFDS IsNot Nothing AndAlso modJaldeLix.DataTableColumnExists(WFDS.Tables(0), "muid_g") Then
+        Dim FileContent As String = ""
+        For Each XRow As DataRow In WFDS.Tables(0).Rows
+          FileContent = FileContent & (XRow.Item("ylat").ToString & " " & XRow.Item("xlong").ToString.TrimStart("-")).PadRight(32) & XRow.Item("muid_g").ToString & vbCrLf
+        Next
+        File.WriteAllText(GeoidExportFolder & "\WF_" & cboWorkflowTables.Text & ".txt", FileContent)
+        Successful = True
+      End If
       'SQLITE
     ElseIf lk.Name.ToLower = "linklabel3" Then
       Dim TargetSqLite() As String

@@ -309,6 +309,7 @@ Partial Public Class frmGPS2GIS
             While drWFX.Read
 
                 sWF_MUIG_G = ""
+                bNewOnly = False
                 Dim sWFMUID_G As String = ""
 
                 ' A source without a geometrytype column treats every row as a point.

@@ -295,7 +295,7 @@ Public Class frmIPSPublish
     Private Sub m_publishXMLWorker_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_publishXMLWorker.RunWorkerCompleted
         AddtoLog("Process Complete...")
         ' m_Stop ends the chain between stages. It is set by the Stop checkbox or by a connection
-        ' failure, and Button1 does not reset it. The worker is no longer busy when this event
+        ' failure, and Button1 resets it. The worker is no longer busy when this event
         ' fires, which is why RunWorkerAsync can be called again below.
         If m_Stop Then
             AddtoLog("Process Stopped...")
@@ -396,6 +396,8 @@ Public Class frmIPSPublish
         m_logTimer.Stop()
         Button1.Enabled = False
         SaveSetting("DalneRex GO", "AM Tools", "IPSSVR", txtSVR.Text)
+        CheckBox1.Checked = False
+        m_Stop = False
 
 
 

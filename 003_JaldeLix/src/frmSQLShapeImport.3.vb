@@ -274,7 +274,7 @@ Partial Public Class frmSQLShapeImport
                 ' becomes "C:\data\roads.dbf". A missing .dbf throws and is logged as FAILED.
                 File.Copy(ipsMUID.Substring(0, ipsMUID.Length - 3) & "dbf", g_RootData & "\_temp\temp.dbf", True)
                 ds = Nothing
-                ds = GetODBCDataSet(g_RootData & "\_temp\temp.dbf", "select * from temp", "temp")
+                ds = GetDBFDataSet(g_RootData & "\_temp", "select * from temp")
                 Dim dt As DataTable
                 If Not ds Is Nothing Then
                     dt = ds.Tables(0)

@@ -29,7 +29,7 @@ Partial Public Class frmSQLShapeImport
 
             Dim strFieldName As String = ""
 
-            m_DsGPS = modJaldeLix.GetODBCDataSetSchema(modJaldeLix.g_RootData & "\_temp\temp.dbf", "select * from temp", "temp")
+            m_DsGPS = modJaldeLix.GetDBFDataSetSchema(modJaldeLix.g_RootData & "\_temp", "select * from temp")
             m_DsGIS = modJaldeLix.GetODBCDataSetSchema(m_ODBC.CS, "select * from " & cboSQL.Text, "import")
 
             ' Source fields whose names start with m_ are left out of the match list, using a
