@@ -117,6 +117,7 @@ Partial Public Class frmGPS2GIS
 
                 Else
                     .Items.Add("Unable to connect to Layer Attributes...")
+                    .Items.Add("Layer attributes (.dbf) are read through Jet OLE DB, which only Windows has...")
                     .Items.Add("FAILED")
                     Exit Sub
                 End If

@@ -281,7 +281,7 @@ Partial Public Class frmGPS2GIS
                     Dim aRowT As DataRow
                     If nval >= 0 Then
                         If nval >= 0 Then
-                            aRowT = aDataTable.Rows(aList2(nval))
+                            aRowT = aDataTable.Rows(aList2(aList.IndexOf(argList(nval))))
                         Else
                             aRowT = aDataTable.Rows.Add()
                             If DataTableColumnExists(aDataTable, "costfactor") Then

@@ -291,6 +291,7 @@ Partial Public Class frmSQLShapeImport
                     CreateLookupGrid()
                 Else
                     .Items.Add("Unable to connect to Layer Attributes...")
+                    .Items.Add("Layer attributes (.dbf) are read through Jet OLE DB, which only Windows has...")
                     .Items.Add("FAILED")
                     Exit Sub
                 End If
@@ -358,6 +359,7 @@ Partial Public Class frmSQLShapeImport
                     CreateLookupGridCSV()
                 Else
                     .Items.Add("Unable to connect to Layer Attributes...")
+                    .Items.Add("Layer attributes (.csv) are read through Jet OLE DB, which only Windows has...")
                     .Items.Add("FAILED")
                     Exit Sub
                 End If

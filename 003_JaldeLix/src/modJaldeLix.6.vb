@@ -176,6 +176,8 @@ Partial Module modJaldeLix
             ' HDR=YES makes the first line the column names.
             sConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0; Data Source=" & sFolder & ";Extended Properties=""Text;HDR=YES;FMT=Delimited"""
             Try
+                ' Mono has no OLE DB: its connection throws when built and again when collected.
+                If Type.GetType("Mono.Runtime") IsNot Nothing Then Throw New NotSupportedException("Jet OLE DB")
                 Dim cAdapter As New OleDb.OleDbDataAdapter
                 cAdapter.SelectCommand = New OleDb.OleDbCommand(argSQL, New OleDb.OleDbConnection(sConnectionString))
                 ' The filled table is named after argTableName in lower case with ".csv" removed,

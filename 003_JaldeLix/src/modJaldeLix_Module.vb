@@ -559,6 +559,8 @@ Partial Module modJaldeLix
 
             l_DS = New DataSet
             l_OleDA = New OleDbDataAdapter
+            ' Mono has no OLE DB: its connection throws when built and again when collected.
+            If Type.GetType("Mono.Runtime") IsNot Nothing Then Throw New NotSupportedException("Jet OLE DB")
             l_ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0; Data Source=" & argPath.Trim("\") & ";Extended Properties=dBase III"
             l_OleDA.SelectCommand = New OleDbCommand(argSQL, New OleDbConnection(l_ConnectionString))
             l_OleDA.FillSchema(l_DS, SchemaType.Source, "schema")
@@ -582,6 +584,8 @@ Partial Module modJaldeLix
 
             l_DS = New DataSet
             l_OleDA = New OleDbDataAdapter
+            ' Mono has no OLE DB: its connection throws when built and again when collected.
+            If Type.GetType("Mono.Runtime") IsNot Nothing Then Throw New NotSupportedException("Jet OLE DB")
             l_ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0; Data Source=" & argPath.Trim("\") & ";Extended Properties=dBase III"
             l_OleDA.SelectCommand = New OleDbCommand(argSQL, New OleDbConnection(l_ConnectionString))
             l_OleDA.Fill(l_DS, "tmp")
