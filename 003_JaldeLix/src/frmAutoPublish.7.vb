@@ -564,8 +564,8 @@ Partial Public Class frmAutoPublish
 
                 For Each _file In _list
 
-                    ' The blob query uses the entry exactly as it is listed.
-                    _blobs = g_Blob.QueryBlobsPub(_path & "/" & _item & "/" & _file)
+                    ' The blob query takes the level without its padding, as the folder query does.
+                    _blobs = g_Blob.QueryBlobsPub(_path & "/" & _item.trimstart("0") & "/" & _file)
 
                     For Each _blob In _blobs
                         _total += 1
