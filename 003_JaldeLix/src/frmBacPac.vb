@@ -178,9 +178,9 @@ Public Class frmBacPac
 
         ' This call is required by the designer.
         InitializeComponent()
-        If (Directory.Exists(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex GO\SQLBackup")) Then
+        If (Directory.Exists(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\SQLBackup")) Then
             ' This folder and its exp-* subfolders are searched.
-            Dim BacPacFiles() As String = System.IO.Directory.GetFiles(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex GO\SQLBackup", "*.bacpac", SearchOption.AllDirectories)
+            Dim BacPacFiles() As String = System.IO.Directory.GetFiles(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\SQLBackup", "*.bacpac", SearchOption.AllDirectories)
             For Each s As String In BacPacFiles
                 ComboBox1.Items.Add(s)
             Next

@@ -1,0 +1,418 @@
+Imports System.Data.SQLite
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+Imports JaldeLix
+Imports JaldeLix.GalveRio
+
+''' <summary>
+''' The GPS-to-GIS, publishing, backup, project, duplicates and view jobs (issue 15), run from Form1
+''' as the program joins them: signed in, the form opened by its menu item or button, its controls
+''' used as the user would, and the layer rows, files and cloud blobs they leave checked.
+''' </summary>
+Public Class PublishJobsTests
+
+    Private Const Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+
+    ''' <summary>
+    ''' Form1 behind the sign-in, with its SQLite layers folder set: the sign-in dialog refuses here,
+    ''' so it is closed and the account is left as CheckAuthorization leaves it when the licence
+    ''' check passes (globals set, tabs enabled).
+    ''' </summary>
+    Private Shared Function OpenForm1(exportFolder As String) As Form1
+        Dim blob As GsGoBlobService = SignedIn()
+        Dim acct As String = g_Acct, uid As String = g_GoUID, con As GoContainer = g_GoContainer
+        Dim closer As Timer = WhenShown(Of frmAuthentication)(Sub(f) f.Close())
+        Dim main As New Form1
+        closer.Stop()
+        g_Blob = blob : g_Acct = acct : g_GoUID = uid : g_GoContainer = con
+        g_GoContainer.Description = "Test account"
+        g_GoPlan = blob.GoUser.GoPlan : g_IsBronze = False : g_Expires = blob.GoUser.Expires
+        main.TabControl1.Enabled = True
+        For Each strip As ToolStrip In {main.ToolStrip1, main.ToolStrip2, main.ToolStrip4, main.ToolStrip9}
+            strip.Enabled = True
+        Next
+        main.txtExportFolder.Text = exportFolder
+        main.Show()
+        Application.DoEvents()
+        Return main
+    End Function
+
+    ''' <summary>Runs the action on each form of type T that opens while the timer runs (modal ones too).</summary>
+    Private Shared Function WhenShown(Of T As Form)(action As Action(Of T)) As Timer
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As T In Application.OpenForms.OfType(Of T)().ToList()
+                                       If f.Visible Then action(f)
+                                   Next
+                               End Sub
+        timer.Start()
+        Return timer
+    End Function
+
+    ''' <summary>Answers every frmMessage with its go-on button and keeps its text.</summary>
+    Private Shared Function AnswerMessages(texts As List(Of String)) As Timer
+        Return WhenShown(Of frmMessage)(Sub(m)
+                                            texts.Add(m.label1.Text)
+                                            m.Button2.PerformClick()
+                                        End Sub)
+    End Function
+
+    ''' <summary>Brings the tab pages holding the control to the front, as the user would.</summary>
+    Private Shared Sub ShowTabsOf(control As Control)
+        Dim c As Control = control
+        Do Until c Is Nothing
+            If TypeOf c Is TabPage Then CType(c.Parent, TabControl).SelectedTab = CType(c, TabPage)
+            c = c.Parent
+        Loop
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Sub WaitFor(done As Func(Of Boolean))
+        Dim clock As Stopwatch = Stopwatch.StartNew()
+        Do Until done() OrElse clock.ElapsedMilliseconds > 30000
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        Loop
+    End Sub
+
+    Private Shared Sub Handler(target As Object, name As String, sender As Object, Optional e As EventArgs = Nothing)
+        target.GetType().GetMethod(name, Flags).Invoke(target, {sender, If(e, EventArgs.Empty)})
+    End Sub
+
+    Private Shared Function Field(Of T)(target As Object, name As String) As T
+        Dim p As PropertyInfo = target.GetType().GetProperty(name, Flags)
+        Return CType(If(p IsNot Nothing, p.GetValue(target), target.GetType().GetField(name, Flags).GetValue(target)), T)
+    End Function
+
+    Private Shared Function Sqlite(file As String, sql As String) As DataTable
+        Dim table As New DataTable
+        Using adapter As New SQLiteDataAdapter(sql, "Data Source=" & file & ";Version=3;")
+            adapter.Fill(table)
+        End Using
+        Return table
+    End Function
+
+    ''' <summary>A SQLite layer as the "SQLite Layers" source lists it: one file a table, wkt_geometry, one row.</summary>
+    Private Shared Function SqliteLayer(folder As String, name As String) As String
+        Dim file As String = IO.Path.Combine(folder, name & ".sqlite")
+        Sqlite(file, "create table " & name & " (ogc_fid integer primary key, muid_g text, name text, wkt_geometry text)")
+        Sqlite(file, "insert into " & name & " (muid_g, name, wkt_geometry) values ('old-1', 'Old', 'POINT (-84.4 38.1)')")
+        Return file
+    End Function
+
+    ''' <summary>A field XML export (table 0 with its schema): a new point and one already in the layer.</summary>
+    Private Shared Function FieldExport(folder As String, newID As String, Optional attribute As String = "name", Optional withOld As Boolean = True) As String
+        Dim ds As New DataSet("export")
+        Dim t As DataTable = ds.Tables.Add("points")
+        t.Columns.Add("muid_g") : t.Columns.Add(attribute) : t.Columns.Add("geometrytype")
+        t.Columns.Add("x1", GetType(Double)) : t.Columns.Add("y1", GetType(Double))
+        t.Rows.Add(newID, "New " & newID, "point", -84.5, 38.2)
+        If withOld Then t.Rows.Add("old-1", "Renamed", "point", -84.4, 38.1)
+        ds.WriteXml(IO.Path.Combine(folder, "points.gse.xml"), XmlWriteMode.WriteSchema)
+        Return "points.gse.xml"
+    End Function
+
+    ''' <summary>The GPS2GIS panel Form1 hosts, with the XML tab on the export and the first target picked.</summary>
+    Private Shared Function Gps2GisOnExport(main As Form1, exportFolder As String, exportFile As String) As frmGPS2GIS
+        Dim gps As frmGPS2GIS = Field(Of frmGPS2GIS)(main, "m_GPS2GIS")
+        ShowTabsOf(gps.Panel1)
+        gps.TabControl1.SelectedIndex = 0
+        gps.radUser.Checked = True
+        gps.txtExportFolder.Text = exportFolder
+        Handler(gps, "cboExportFiles_DropDown", gps.cboExportFiles)
+        gps.cboExportFiles.SelectedItem = exportFile
+        Handler(gps, "cboTargetFeature_DropDown", gps.cboTargetFeature)
+        If gps.cboTargetFeature.Items.Count > 0 Then gps.cboTargetFeature.SelectedIndex = 0
+        Return gps
+    End Function
+
+    Private Shared Sub ConnectMatchRun(gps As frmGPS2GIS)
+        gps.butConnect.PerformClick()
+        gps.butAutoMatch.PerformClick()
+        gps.butRun.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub FieldXmlExportAppendsToSqliteLayerOnce()
+        Dim layers As String = NewFolder(), exports As String = NewFolder()
+        Dim file As String = SqliteLayer(layers, "valves")
+        Dim main As Form1 = OpenForm1(layers)
+        Dim gps As frmGPS2GIS = Gps2GisOnExport(main, exports, FieldExport(exports, "new-1"))
+        ConnectMatchRun(gps)
+        Assert.Contains("Connection successful...", gps.ListBox1.Items.Cast(Of String))
+        ConnectMatchRun(gps)
+        Dim rows As DataTable = Sqlite(file, "select muid_g, name, wkt_geometry from valves order by ogc_fid")
+        Assert.Equal(2, rows.Rows.Count)
+        Assert.Equal({"old-1", "Old", "POINT (-84.4 38.1)"}, rows.Rows(0).ItemArray.Select(Function(v) v.ToString))
+        Assert.Equal({"new-1", "New new-1", "POINT (-84.5 38.2)"}, rows.Rows(1).ItemArray.Select(Function(v) v.ToString))
+        main.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Into PostGIS the geometry goes in first and the attributes then go to the row of the same
+    ''' muid_g; a rerun adds nothing. A shapefile can't go to PostGIS, and Connect says so.
+    ''' </summary>
+    <Fact>
+    Public Sub FieldXmlExportAppendsToPostgisLayerWithItsAttributes()
+        Dim layers As String = NewFolder(), exports As String = NewFolder()
+        Dim start As Process = Process.Start(New ProcessStartInfo("bash", RepoPath("data", "postgis", "start.sh") & " " & layers) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        start.StandardOutput.ReadToEnd() : start.WaitForExit()
+        Dim id As String = Guid.NewGuid().ToString("N")
+        Dim main As Form1 = OpenForm1(layers)
+        main.cboConnection.SelectedItem = "POSTGIS"
+        Application.DoEvents()
+        Dim gps As frmGPS2GIS = Gps2GisOnExport(main, exports, FieldExport(exports, id, "hydranttype", False))
+        ConnectMatchRun(gps)
+        ConnectMatchRun(gps)
+        Using cn As New Odbc.OdbcConnection(g_PostGIS)
+            cn.Open()
+            Dim cmd As New Odbc.OdbcCommand("select hydranttype, ST_AsText(geom) from hydrants where muid_g = ?", cn)
+            cmd.Parameters.AddWithValue("muid_g", id)
+            Dim rows As New DataTable
+            rows.Load(cmd.ExecuteReader())
+            Assert.Equal(1, rows.Rows.Count)
+            Assert.Equal("New " & id, rows.Rows(0)(0).ToString)
+            Assert.Equal("POINT(-84.5 38.2)", rows.Rows(0)(1).ToString)
+            cmd.CommandText = "delete from hydrants where muid_g = ?"
+            cmd.ExecuteNonQuery()
+        End Using
+        gps.TabControl1.SelectedIndex = 2
+        gps.butConnect.PerformClick()
+        Assert.Equal({"Shapefiles load into SQLite layers only, not PostGIS...", "FAILED"}, gps.ListBox1.Items.Cast(Of String))
+        main.Close()
+    End Sub
+
+    ''' <summary>.dbf attributes are read through Jet OLE DB, which Mono lacks: Connect says so and nothing crashes later.</summary>
+    <Fact>
+    Public Sub ShapefileConnectSaysJetIsMissing()
+        Dim layers As String = NewFolder(), shapes As String = NewFolder()
+        SqliteLayer(layers, "valves")
+        IO.File.WriteAllBytes(IO.Path.Combine(shapes, "pts.shp"), New Byte(99) {})
+        IO.File.WriteAllBytes(IO.Path.Combine(shapes, "pts.dbf"), New Byte(32) {})
+        IO.File.WriteAllText(IO.Path.Combine(shapes, "pts.prj"), "GEOGCS[""GCS_WGS_1984"",DATUM[""D_WGS_1984"",SPHEROID[""WGS_1984"",6378137,298.257223563]]]")
+        Dim main As Form1 = OpenForm1(layers)
+        Dim gps As frmGPS2GIS = Field(Of frmGPS2GIS)(main, "m_GPS2GIS")
+        ShowTabsOf(gps.Panel1)
+        gps.TabControl1.SelectedIndex = 2
+        gps.txtSHPFolder.Text = shapes
+        Handler(gps, "cboSHPfiles_DropDown", gps.cboSHPfiles)
+        gps.cboSHPfiles.SelectedItem = "pts.shp"
+        Handler(gps, "cboTargetFeature_DropDown", gps.cboTargetFeature)
+        gps.cboTargetFeature.SelectedIndex = 0
+        gps.butConnect.PerformClick()
+        GC.Collect() : GC.WaitForPendingFinalizers()
+        Dim log As List(Of String) = gps.ListBox1.Items.Cast(Of String).ToList()
+        Assert.Contains("Projection Recognized...", log)
+        Assert.Equal({"Layer attributes (.dbf) are read through Jet OLE DB, which only Windows has...", "FAILED"}, log.Skip(log.Count - 2))
+        Assert.False(gps.butRun.Enabled)
+        main.Close()
+    End Sub
+
+    ''' <summary>Geoid input files from an XML export (LinkLabel1) and from a workflow table (LinkLabel2).</summary>
+    <Fact>
+    Public Sub GeoidFilesFromXmlExportAndWorkflowTable()
+        Dim exports As String = NewFolder()
+        Dim main As Form1 = OpenForm1(NewFolder())
+        Dim gps As frmGPS2GIS = Gps2GisOnExport(main, exports, FieldExport(exports, "g-1"))
+        Dim said As New List(Of String)
+        Dim answer As Timer = AnswerMessages(said)
+        Handler(gps, "LinkLabel1_LinkClicked", gps.LinkLabel1, New LinkLabelLinkClickedEventArgs(Nothing))
+        gps.TabControl1.SelectedIndex = 1
+        ' The table list comes from SQL Server's INFORMATION_SCHEMA, which the stand-in lacks; the
+        ' sample workflow's table is put in it as that list would hold it.
+        gps.cboWorkflowTables.Items.Add("Hydrant")
+        gps.cboWorkflowTables.SelectedIndex = 0
+        Handler(gps, "LinkLabel1_LinkClicked", gps.LinkLabel2, New LinkLabelLinkClickedEventArgs(Nothing))
+        answer.Stop()
+        Assert.Equal({"Geoid File Exported.", "Geoid File Exported."}, said)
+        Dim folder As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "/DalneRex GO/Export/GeoidTextFiles/"
+        Assert.Equal("38.2 84.5".PadRight(32) & "g-1", IO.File.ReadAllLines(folder & "XML_points.gse.xml.txt")(0))
+        Assert.Equal({"38.19 84.88".PadRight(32) & "5f0c7a52-1d8e-4c43-9a64-3b7f1e0d2a11", "38.2 84.86".PadRight(32) & "9b2e4d17-63a0-4f5e-8c21-7d4a6e9f0b32"},
+                     IO.File.ReadAllLines(folder & "WF_Hydrant.txt"))
+        main.Close()
+    End Sub
+
+    ''' <summary>A local tile cache published to the account's public container, listed and counted there, then deleted.</summary>
+    <Fact>
+    Public Sub MapTilesPublishListAndDelete()
+        Dim map As String = "Map" & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Dim level As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "/DalneRex Go/Cache/" & map & "/5/10"
+        IO.Directory.CreateDirectory(level)
+        Using tile As New Drawing.Bitmap(4, 4)
+            tile.Save(level & "/12.png", Drawing.Imaging.ImageFormat.Png)
+            tile.Save(level & "/13.png", Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Dim main As Form1 = OpenForm1(NewFolder())
+        Dim said As New List(Of String)
+        Dim answer As Timer = AnswerMessages(said)
+        main.PublishMapTilesToolStripMenuItem.PerformClick()
+        Dim pub As frmAutoPublish = Field(Of frmAutoPublish)(main, "m_PublishTiles")
+        Handler(pub, "cboCachedMaps_DropDown", pub.cboCachedMaps)
+        pub.cboCachedMaps.SelectedItem = map
+        pub.CheckedListBox1.SetItemChecked(0, True)
+        pub.butPublishTiles.PerformClick()
+        WaitFor(Function() pub.txtTileStatus.Text = "Process Complete")
+        Assert.Equal(2, g_Blob.QueryBlobsPub("tile/" & map.ToLower & "/5/10").Count)
+        Assert.True(g_Blob.GoUser.UsedStorage > 0)
+
+        pub.TabControl1.SelectedIndex = 1
+        Handler(pub, "cboCloudMaps_DropDown", pub.cboCloudMaps)
+        pub.cboCloudMaps.SelectedItem = map.ToLower
+        Assert.Equal({"05"}, pub.CheckedListBox2.Items.Cast(Of String))
+        pub.CheckedListBox2.SetItemChecked(0, True)
+        pub.butProperties2.PerformClick()
+        pub.butDeleteTiles.PerformClick()
+        WaitFor(Function() pub.txtDeleteStatus.Text = "Process Complete")
+        answer.Stop()
+        Assert.StartsWith("Count = 2" & vbCrLf, said.Last())
+        Assert.Empty(g_Blob.QueryBlobsPub("tile/" & map.ToLower & "/5/10"))
+        Assert.Equal(0, pub.CheckedListBox2.Items.Count)
+        Assert.Equal(0, g_Blob.GoUser.UsedStorage)
+        pub.Close()
+        main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ProjectCreatedInCloud()
+        Dim main As Form1 = OpenForm1(NewFolder())
+        g_Blob.AddGoProject("p" & Guid.NewGuid().ToString("N").Substring(0, 8))
+        main.GetType().GetMethod("GetProjects", Flags).Invoke(main, Nothing)
+        Dim create As Timer = WhenShown(Of frmCreateProject)(Sub(f)
+                                                                 f.txtPrefix.Text = "ab12"
+                                                                 f.txtDescription.Text = "Water map"
+                                                                 f.txtOrganization.Text = "Utility"
+                                                                 f.Button2.PerformClick()
+                                                             End Sub)
+        main.CreateNewProjectToolStripMenuItem.PerformClick()
+        create.Stop()
+        Dim item As String = main.cboProjects.Items.Cast(Of String).Single(Function(i) i.StartsWith("Water map (ab12-"))
+        Dim project As GoProjectEntity = g_Blob.QueryGoProject(item.Substring(11).TrimEnd(")"c))
+        Assert.Equal({"Water map", "Utility", "Private", g_Acct}, {project.Description, project.Organization, project.ProjectType, project.WebID})
+        main.Close()
+    End Sub
+
+    ''' <summary>A checked SQLite layer backed up to the cloud, listed there, downloaded and deleted.</summary>
+    <Fact>
+    Public Sub SqliteLayerBackedUpAndDownloaded()
+        Dim layers As String = NewFolder()
+        Dim file As String = SqliteLayer(layers, "roads")
+        Dim main As Form1 = OpenForm1(layers)
+        main.ListView1.Items(0).Checked = True
+        Dim listed As New List(Of String)
+        Dim downloaded As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "/DalneRex GO/Backup/SQLite/roads.sqlite"
+        Dim same As Boolean = False
+        Dim backup As Timer = WhenShown(Of frmBackup)(Sub(f)
+                                                          f.Button1.PerformClick()
+                                                          f.TabControl1.SelectedIndex = 1
+                                                          Application.DoEvents()
+                                                          Handler(f, "LinkLabel1_LinkClicked", f.LinkLabel1, New LinkLabelLinkClickedEventArgs(Nothing))
+                                                          listed.AddRange(f.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+                                                          f.Button2.PerformClick()
+                                                          same = IO.File.ReadAllBytes(downloaded).SequenceEqual(IO.File.ReadAllBytes(file))
+                                                          f.Button3.PerformClick()
+                                                          f.Close()
+                                                      End Sub)
+        main.butBackupSQLITE.PerformClick()
+        backup.Stop()
+        Assert.Equal({"roads.sqlite"}, listed)
+        Assert.True(same)
+        Assert.Empty(g_Blob.QueryBlobs("gcbackup/sqlite/"))
+        main.Close()
+    End Sub
+
+    ''' <summary>
+    ''' A duplicate feature of a workflow table, picked in Form1's grid, moved to a searched address
+    ''' point and flagged. (Form1's own workflow load asks for SQL Server's geo columns, so the grid
+    ''' is given the table's rows as that load would.)
+    ''' </summary>
+    <Fact>
+    Public Sub AddressDupsToolMovesAndFlagsFeature()
+        Dim main As Form1 = OpenForm1(NewFolder())
+        Dim demo As String = RepoPath("data", "db", "demoL")
+        Dim table As String = "dups" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Sqlite(demo, "create table " & table & " (GsID integer primary key, MUID_G nvarchar(50), XLong float, YLat float, dupflg nvarchar(50))")
+        Sqlite(demo, "insert into " & table & " (MUID_G, XLong, YLat) values ('dup-1', -84.9, 38.3), ('ok-2', -84.8, 38.25)")
+        Dim search As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "/DalneRex GO/Manager/GSGO/" & g_GoContainer.GoUID & "/GcSearch"
+        IO.Directory.CreateDirectory(search)
+        Dim addresses As New DataSet("addresses")
+        addresses.Tables.Add("gcaddress").Columns.AddRange({New DataColumn("ADDRESS"), New DataColumn("x1"), New DataColumn("y1")})
+        addresses.Tables(0).Rows.Add("12 MAIN ST", "-84.87", "38.19")
+        addresses.Tables(0).Rows.Add("40 ELM ST", "-84.5", "38.1")
+        addresses.WriteXml(search & "/gcaddress.shp.gse.xml")
+        main.cboSource.Text = "Workflows"
+        main.AddressDupsToolToolStripMenuItem.PerformClick()
+        Dim tool As frmAddressDupsTool = Field(Of frmAddressDupsTool)(main, "m_DupsAddressTool")
+        Dim node As TreeNode = main.TreeView2.Nodes.Add(table)
+        node.Name = table
+        main.TreeView2.SelectedNode = node
+        main.DataGridView1.DataSource = Sqlite(demo, "select * from " & table)
+        main.DataGridView1.CurrentCell = main.DataGridView1.Rows(0).Cells("muid_g")
+        tool.cboSearchFields.Text = "ADDRESS"
+        tool.TextBox1.Text = "main"
+        tool.butFind.PerformClick()
+        tool.ListBox1.SelectedIndex = 0
+        tool.ToolStripButton1.PerformClick()
+        Dim rows As DataTable = Sqlite(demo, "select MUID_G, XLong, YLat, dupflg from " & table & " order by GsID")
+        Sqlite(demo, "drop table " & table)
+        Assert.Equal({"dup-1", "-84.87", "38.19", "moved to address"}, rows.Rows(0).ItemArray.Select(Function(v) v.ToString))
+        Assert.Equal({"ok-2", "-84.8", "38.25", ""}, rows.Rows(1).ItemArray.Select(Function(v) v.ToString))
+        Assert.Equal("moved to address", tool.txtDupsFlag.Text)
+        main.Close()
+    End Sub
+
+    ''' <summary>A workflow query saved as a gcvw view, its text uploaded; a view that fails to save is not uploaded.</summary>
+    <Fact>
+    Public Sub ViewSavedAndUploadedButFailedSaveIsNot()
+        Dim main As Form1 = OpenForm1(NewFolder())
+        g_Blob.AddGoProject("p" & Guid.NewGuid().ToString("N").Substring(0, 8))
+        main.GetType().GetMethod("GetProjects", Flags).Invoke(main, Nothing)
+        Dim demo As String = RepoPath("data", "db", "demoL")
+        Dim name As String = "t" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Sqlite(demo, "create table gcvw" & name & "x (a int)")
+        Dim results As New List(Of String)
+        Dim views As Timer = WhenShown(Of frmCreateViews)(Sub(f)
+                                                              f.ToolStripComboBox1.SelectedIndex = 1
+                                                              f.TextBox1.Text = "select 1 as a"
+                                                              f.ToolStripButton1.PerformClick()
+                                                              results.Add(f.TextBox2.Text & " " & f.DataGridView1.Rows(0).Cells(0).Value.ToString)
+                                                              For Each viewName As String In {name, name & "x"}
+                                                                  f.ToolStripTextBox1.Text = viewName
+                                                                  f.ToolStripButton2.PerformClick()
+                                                                  results.Add(f.TextBox2.Text)
+                                                              Next
+                                                              f.Close()
+                                                          End Sub)
+        main.DalneRexCloudReportBuilderToolStripMenuItem.PerformClick()
+        views.Stop()
+        Dim viewRows As DataTable = Sqlite(demo, "select * from gcvw" & name)
+        Sqlite(demo, "drop view gcvw" & name)
+        Sqlite(demo, "drop table gcvw" & name & "x")
+        Assert.Equal("Query successful... 1", results(0))
+        Assert.Equal("Save successful...", results(1))
+        Assert.Contains("already exists", results(2))
+        Assert.Equal(1, viewRows.Rows.Count)
+        Assert.True(g_Blob.BlobExists("gcreport/workflow", "gcvw" & name.ToLower & ".txt"))
+        Assert.False(g_Blob.BlobExists("gcreport/workflow", "gcvw" & name.ToLower & "x.txt"))
+        main.Close()
+    End Sub
+
+    ''' <summary>Exports land in SQLBackup\exp-* folders; the import list offers them.</summary>
+    <Fact>
+    Public Sub BacpacImportListsExports()
+        Dim exported As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "/DalneRex Go/SQLBackup/exp-" & Guid.NewGuid().ToString("N")
+        IO.Directory.CreateDirectory(exported)
+        IO.File.WriteAllText(exported & "/db1.bacpac", "")
+        Dim main As Form1 = OpenForm1(NewFolder())
+        Dim offered As New List(Of String)
+        Dim bacpac As Timer = WhenShown(Of frmBacPac)(Sub(f)
+                                                          offered.AddRange(f.ComboBox1.Items.Cast(Of String))
+                                                          f.Close()
+                                                      End Sub)
+        main.butCreateBacpac.PerformClick()
+        bacpac.Stop()
+        Assert.Contains(offered, Function(f) f.Replace("\", "/").EndsWith(exported.Substring(exported.LastIndexOf("/")) & "/db1.bacpac"))
+        main.Close()
+    End Sub
+
+End Class
