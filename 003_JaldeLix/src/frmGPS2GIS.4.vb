@@ -117,6 +117,7 @@ Partial Public Class frmGPS2GIS
 
                 Else
                     .Items.Add("Unable to connect to Layer Attributes...")
+                    .Items.Add("Layer attributes (.dbf) are read through Jet OLE DB, which only Windows has...")
                     .Items.Add("FAILED")
                     Exit Sub
                 End If
@@ -309,6 +310,7 @@ Partial Public Class frmGPS2GIS
             While drWFX.Read
 
                 sWF_MUIG_G = ""
+                bNewOnly = False
                 Dim sWFMUID_G As String = ""
 
                 ' A source without a geometrytype column treats every row as a point.
