@@ -397,8 +397,8 @@ Friend Class cShpDeed
                 m_NumPoints = m_NumPoints + 1 'add the last point
 
                 'Add the last record
-                m_nPoints.X = m_Deed.POB.BegPnt.X 'already divided by the conversion factor
-                m_nPoints.Y = m_Deed.POB.BegPnt.Y
+                m_nPoints.X = m_Deed.POB.BegPnt.X / m_Conversion
+                m_nPoints.Y = m_Deed.POB.BegPnt.Y / m_Conversion
 
                 FilePut(1, m_nPoints, nBytesPos)
                 nBytesPos = nBytesPos + 16
