@@ -140,12 +140,12 @@ Partial Public Class Form1
 
     ''' <summary>
     ''' Downloads the QGIS 2.18.4 installer for this machine into &lt;g_RootData&gt;\_temp, from the
-    ''' folder URL in the registry setting QGISPackageURL (default the QGIS download site).
+    ''' folder URL in the registry setting QGISPackageURL; nothing is fetched while it is unset.
     ''' </summary>
     Private Sub GetQGISPackage(ByVal argIs64 As Boolean)
         Dim strFile As String = "QGIS-OSGeo4W-2.18.4-1-Setup-x86.exe"
         If argIs64 Then strFile = "QGIS-OSGeo4W-2.18.4-1-Setup-x86_64.exe"
-        DownloadPackage(GetSetting("DalneRex GO", "AM Tools", "QGISPackageURL", "https://qgis.org/downloads/"), strFile)
+        DownloadPackage(GetSetting("DalneRex GO", "AM Tools", "QGISPackageURL", ""), strFile)
     End Sub
 
     ''' <summary>
