@@ -496,9 +496,7 @@ Partial Public Class frmZMap
                 Dim Marker = New GMapMarkerCross(CtrPnt)
                 Marker.Tag = OrigName
                 Marker.ToolTipMode = MarkerTooltipMode.Never
-                ' Multiplies by 39.37 / 12 (inches per metre over inches per foot). For example,
-                ' 100 becomes 328.08.
-                Marker.ToolTipText = "Length (FT): " & Format(MeasureDistance2(GetDistanceinFt.ToArray) * 39.37 / 12, "0.00")
+                Marker.ToolTipText = "Length (FT): " & Format(MeasureDistance2(GetDistanceinFt.ToArray), "0.00")
 
                 Marker.ToolTip.Font = New Font("Arial", 9.0!)
                 Marker.Pen = Pens.SaddleBrown

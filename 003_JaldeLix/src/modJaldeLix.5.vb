@@ -532,13 +532,14 @@ Partial Module modJaldeLix
         Dim I As Integer
 
         Try
-            ' Scans from the end for the last backslash. "C:\a\b.doc" gives name "b.doc" and path
-            ' "C:\a\", with the trailing slash kept. With no backslash, both ByRef outputs are
-            ' left untouched.
+            ' Scans from the end for the last backslash or slash (the separator Mono's folder
+            ' listings use). "C:\a\b.doc" gives name "b.doc" and path "C:\a\", with a trailing
+            ' backslash ("/a/b.doc" gives "/a\"). With no separator, both ByRef outputs are left
+            ' untouched.
             For I = Len(fName) To 1 Step -1
-                If Mid(fName, I, 1) = "\" Then
+                If Mid(fName, I, 1) = "\" Or Mid(fName, I, 1) = "/" Then
                     ReturnName = Mid(fName, I + 1)
-                    ReturnPath = fName.Substring(0, I)
+                    ReturnPath = fName.Substring(0, I - 1) & "\"
                     Exit For
                 End If
             Next I

@@ -1,0 +1,191 @@
+Imports System.Windows.Forms
+Imports System.Reflection
+Imports Xunit
+Imports GMap.NET
+Imports GMap.NET.WindowsForms
+Imports JaldeLix
+Imports JaldeLix.GalveRio
+
+''' <summary>
+''' The map jobs of frmZMap, run from Form1 as the program joins them: signed in, a project picked
+''' in cboProjects, the map button clicked; places checked against Web Mercator worked out here.
+''' </summary>
+Public Class MapTests
+
+    ''' <summary>Calls answer for each modal dialog open while the timer runs (ShowDialog blocks the test thread).</summary>
+    Private Shared Function Answering(answer As Action(Of Form)) As Timer
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList()
+                                   answer(f)
+                               Next
+                           End Sub
+        t.Start()
+        Return t
+    End Function
+
+    Private Shared Function AllControls(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(AllControls(x)))
+    End Function
+
+    ''' <summary>
+    ''' Form1 behind the sign-in with a new project of the account picked in cboProjects. The
+    ''' sign-in dialog that Form1 shows first refuses here, so it is closed and the account is set
+    ''' the way CheckAuthorization leaves it before GetProjects fills the project list; then the
+    ''' map button is clicked (its Z-Tools launcher says "Z-Tools not found").
+    ''' </summary>
+    Private Shared Function OpenMap() As frmZMap
+        Dim projectID As String = "p" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim blob As GsGoBlobService = SignedIn()
+        Dim acct As String = g_Acct
+        Dim closer As Timer = Answering(Sub(f) f.Close())
+        Dim main As New Form1
+        g_Blob = blob
+        g_Acct = acct
+        Assert.True(blob.AddGoProject(projectID))
+        main.Show()
+        GetType(Form1).GetMethod("GetProjects", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main, Nothing)
+        Assert.Equal(projectID, g_GoProject.GoProjectID)
+        main.butMap.PerformClick()
+        Application.DoEvents()
+        closer.Stop()
+        Return CType(g_mapForm, frmZMap)
+    End Function
+
+    ''' <summary>Opens a layer file with the map's "Layer" button, picking it in the file dialog.</summary>
+    Private Shared Sub OpenLayer(map As frmZMap, file As String)
+        Dim opener As Timer = Answering(Sub(f)
+                                            AllControls(f).First(Function(c) TypeOf c Is ComboBox AndAlso c.Text = "OpenFileDialog1").Text = file.Replace("\", "/")
+                                            CType(AllControls(f).First(Function(c) c.Text = "Open"), Button).PerformClick()
+                                        End Sub)
+        map.linkOpenXML.PerformClick()
+        opener.Stop()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>World pixel (Web Mercator, 256-pixel tiles) of a lat/lng at a zoom.</summary>
+    Private Shared Function World(lat As Double, lng As Double, zoom As Double) As Drawing.PointF
+        Dim size As Double = 256 * Math.Pow(2, zoom)
+        Dim s As Double = Math.Sin(lat * Math.PI / 180)
+        Return New Drawing.PointF(CSng(size * (lng + 180) / 360), CSng(size * (0.5 - Math.Log((1 + s) / (1 - s)) / (4 * Math.PI))))
+    End Function
+
+    ''' <summary>Where a lat/lng must be drawn on the map control for its Position and Zoom.</summary>
+    Private Shared Function Screen(map As GMapControl, lat As Double, lng As Double) As Drawing.Point
+        Dim p As Drawing.PointF = World(lat, lng, map.Zoom)
+        Dim c As Drawing.PointF = World(map.Position.Lat, map.Position.Lng, map.Zoom)
+        Return New Drawing.Point(CInt(Math.Round(map.Width / 2 + p.X - c.X)), CInt(Math.Round(map.Height / 2 + p.Y - c.Y)))
+    End Function
+
+    ''' <summary>Whether red is drawn at the pixel or next to it (lines are drawn to whole pixels).</summary>
+    Private Shared Function RedAt(map As GMapControl, p As Drawing.Point) As Boolean
+        Using shot As New Drawing.Bitmap(map.Width, map.Height)
+            map.DrawToBitmap(shot, map.ClientRectangle)
+            For x As Integer = p.X - 1 To p.X + 1
+                For y As Integer = p.Y - 1 To p.Y + 1
+                    If shot.GetPixel(x, y).ToArgb() = Drawing.Color.Red.ToArgb() Then Return True
+                Next
+            Next
+        End Using
+        Return False
+    End Function
+
+    ''' <summary>Passes a mouse event to the map control as the window would.</summary>
+    Private Shared Sub OnMap(map As GMapControl, name As String, e As MouseEventArgs)
+        GetType(Control).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(map, {e})
+    End Sub
+
+    ''' <summary>Right-click on the map at a lat/lng (with Draw on, a point of the drawing).</summary>
+    Private Shared Sub RightClick(map As frmZMap, lat As Double, lng As Double)
+        Dim p As Drawing.Point = Screen(map.MainMap, lat, lng)
+        OnMap(map.MainMap, "OnMouseUp", New MouseEventArgs(MouseButtons.Right, 1, p.X, p.Y, 0))
+    End Sub
+
+    ''' <summary>The number after "name: " in a measurement marker's text.</summary>
+    Private Shared Function Measured(marker As GMapMarker, name As String) As Double
+        Dim line As String = marker.ToolTipText.Split({vbCrLf, vbLf}, StringSplitOptions.None).Single(Function(l) l.StartsWith(name))
+        Return Double.Parse(line.Substring(name.Length + 2), Globalization.CultureInfo.InvariantCulture)
+    End Function
+
+    <Fact>
+    Public Sub MapOpensFromForm1WithLayerAtItsPlaces()
+        Dim map As frmZMap = OpenMap()
+        Assert.True(map.Visible)
+        ' A polyline layer from (38.0, -84.5) to (38.001, -84.498)
+        Dim layer As String = g_ZTMapFolder & "\xml\road.shp.gse.xml"
+        Dim ds As New DataSet
+        ds.Tables.Add("road").Columns.AddRange({New DataColumn("featurename"), New DataColumn("geometry")})
+        ds.Tables.Add("gslayer").Columns.Add("geometrytype")
+        ds.Tables(0).Rows.Add("r1", "<Polyline><X>-84.5</X><Y>38</Y><X>-84.498</X><Y>38.001</Y></Polyline>")
+        ds.Tables(1).Rows.Add("polyline")
+        ds.WriteXml(layer.Replace("\", "/"), XmlWriteMode.WriteSchema)
+        OpenLayer(map, layer)
+
+        ' The map is fitted to the line, drawn red where Web Mercator puts it, with its length marker in the middle
+        Dim mm As GMapControl = map.MainMap
+        Dim gs As GMapOverlay = mm.Overlays.First(Function(o) o.Id = "gsoverlay")
+        Assert.Equal(2, map.ListView1.Items.Count)
+        Dim a As Drawing.Point = Screen(mm, 38.0, -84.5)
+        Dim b As Drawing.Point = Screen(mm, 38.001, -84.498)
+        Assert.True(mm.ClientRectangle.Contains(a) AndAlso mm.ClientRectangle.Contains(b))
+        For Each p As Drawing.Point In {Screen(mm, 38.00025, -84.4995), Screen(mm, 38.0005, -84.499), Screen(mm, 38.00075, -84.4985)}
+            Assert.True(RedAt(mm, p), "red at " & p.ToString)
+        Next
+        Dim marker As GMapMarker = gs.Markers.Single()
+        Assert.Equal(38.0005, marker.Position.Lat, 6)
+        Assert.Equal(Screen(mm, 38.0005, -84.499), marker.LocalPosition)
+
+        ' The cursor over the line's first point: the status bar reads its lat/lng (to a pixel)
+        OnMap(mm, "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, a.X, a.Y, 0))
+        Dim shown() As String = map.statusLatLng.Text.Split(","c)
+        Dim pixelDeg As Double = 360 / (256 * Math.Pow(2, mm.Zoom))
+        Assert.InRange(Val(shown(0)), 38.0 - pixelDeg, 38.0 + pixelDeg)
+        Assert.InRange(Val(shown(1)), -84.5 - pixelDeg, -84.5 + pixelDeg)
+        Assert.Equal(" UTM=16", shown(2))
+
+        ' The wheel over the line's end zooms in one level about it
+        Dim zoom As Double = mm.Zoom
+        OnMap(mm, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, b.X, b.Y, 120))
+        Assert.Equal(zoom + 1, mm.Zoom)
+        Assert.Equal("ZM: " & (zoom + 1).ToString, map.statusZM.Text)
+        Assert.Equal(New Drawing.Point(mm.Width \ 2, mm.Height \ 2), Screen(mm, 38.001, -84.498))
+        Assert.True(RedAt(mm, Screen(mm, 38.00075, -84.4985)))
+        Assert.Equal(Screen(mm, 38.0005, -84.499), marker.LocalPosition)
+        CType(g_Form, Form).Close()
+    End Sub
+
+    <Fact>
+    Public Sub MeasuresALineAndAPolygon()
+        Dim map As frmZMap = OpenMap()
+        Dim gs As GMapOverlay = map.MainMap.Overlays.First(Function(o) o.Id = "gsoverlay")
+        Dim ref As GMapOverlay = map.MainMap.Overlays.First(Function(o) o.Id = "reference")
+        map.MainMap.Position = New PointLatLng(38.0, -84.495)
+        map.MainMap.Zoom = 16
+
+        ' Draw, right-click (38, -84.50) and (38, -84.49): 0.01 degree of longitude at 38 N is 2878 ft
+        map.chkAutoDraw.PerformClick()
+        RightClick(map, 38.0, -84.5)
+        RightClick(map, 38.0, -84.49)
+        Assert.Equal(2, map.ListView1.Items.Count)
+        Assert.InRange(Measured(gs.Markers.Single(), "Length (FT)"), 2864, 2892)
+        ' Draw off: the line is kept on the reference layer in brown with the same length
+        map.chkAutoDraw.PerformClick()
+        Assert.Equal(Measured(gs.Markers.Single(), "Length (FT)"), Measured(ref.Markers.Last(), "Length (FT)"), 0)
+
+        ' Draw, the corners of 0.001 x 0.001 degree, " Poly": 364.2 ft x 287.8 ft
+        map.MainMap.Position = New PointLatLng(38.0005, -84.4995)
+        map.MainMap.Zoom = 18
+        map.chkAutoDraw.PerformClick()
+        For Each corner As PointLatLng In {New PointLatLng(38.0, -84.5), New PointLatLng(38.001, -84.5), New PointLatLng(38.001, -84.499), New PointLatLng(38.0, -84.499)}
+            RightClick(map, corner.Lat, corner.Lng)
+        Next
+        map.Button4.PerformClick()
+        Dim poly As GMapMarker = gs.Markers.Single()
+        Assert.InRange(Measured(poly, "Length (FT)"), 1304 * 0.99, 1304 * 1.01)
+        Assert.InRange(Measured(poly, "Area (SF)"), 104800 * 0.99, 104800 * 1.01)
+        Assert.InRange(poly.Position.Lat, 38.0, 38.001)
+        Assert.InRange(poly.Position.Lng, -84.5, -84.499)
+        CType(g_Form, Form).Close()
+    End Sub
+
+End Class
