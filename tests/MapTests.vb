@@ -142,6 +142,11 @@ Public Class MapTests
         Assert.InRange(Val(shown(0)), 38.0 - pixelDeg, 38.0 + pixelDeg)
         Assert.InRange(Val(shown(1)), -84.5 - pixelDeg, -84.5 + pixelDeg)
         Assert.Equal(" UTM=16", shown(2))
+        ' A right-click there puts the "Location" pin on it
+        RightClick(map, 38.0, -84.5)
+        Assert.Equal("Location", map.m_PickPnt.ToolTipText)
+        Assert.InRange(map.m_PickPnt.Position.Lat, 38.0 - pixelDeg, 38.0 + pixelDeg)
+        Assert.InRange(map.m_PickPnt.Position.Lng, -84.5 - pixelDeg, -84.5 + pixelDeg)
 
         ' The wheel over the line's end zooms in one level about it
         Dim zoom As Double = mm.Zoom
@@ -185,6 +190,69 @@ Public Class MapTests
         Assert.InRange(Measured(poly, "Area (SF)"), 104800 * 0.99, 104800 * 1.01)
         Assert.InRange(poly.Position.Lat, 38.0, 38.001)
         Assert.InRange(poly.Position.Lng, -84.5, -84.499)
+        CType(g_Form, Form).Close()
+    End Sub
+
+    <Fact>
+    Public Sub BuffersALineSavesItAsALayerAndReadsItBack()
+        Dim map As frmZMap = OpenMap()
+        Dim gs As GMapOverlay = map.MainMap.Overlays.First(Function(o) o.Id = "gsoverlay")
+        map.MainMap.Position = New PointLatLng(38.0, -84.495)
+        map.MainMap.Zoom = 16
+        map.chkAutoDraw.PerformClick()
+        RightClick(map, 38.0, -84.5)
+        RightClick(map, 38.0, -84.49)
+
+        ' Buffer 10 ft: 2 x 10 x 2878 + pi x 10^2 = 57,874 sq ft
+        map.txtBuffer.Text = "10"
+        map.Button5.PerformClick()
+        Dim buffer As GMapPolygon = gs.Polygons.Single()
+        Assert.InRange(Measured(gs.Markers.Single(), "Area (SF)"), 57600, 58150)
+
+        ' Save Poly, named "b1": a GSE XML layer of one polygon with its area
+        Dim saver As Timer = Answering(Sub(f)
+                                           CType(f, frmSaveFeature).TextBox1.Text = "b1"
+                                           CType(f, frmSaveFeature).Button2.PerformClick()
+                                       End Sub)
+        map.Button7.PerformClick()
+        saver.Stop()
+        Dim file As String = g_ZTMapFolder & "\xml\b1.shp.gse.xml"
+        Dim ds As New DataSet
+        ds.ReadXml(file.Replace("\", "/"), XmlReadMode.ReadSchema)
+        Assert.Equal("polygon", ds.Tables(1).Rows(0)("geometrytype"))
+        Dim row As DataRow = ds.Tables(0).Rows.Cast(Of DataRow).Single()
+        Assert.Equal(buffer.Points.Count, CInt(row("geocnt")))
+        Assert.InRange(CDbl(row("gsarea")), 57600, 58150)
+
+        ' Opened again with "Layer": the same outline and area
+        OpenLayer(map, file)
+        Dim reread As GMapPolygon = gs.Polygons.Single()
+        Assert.Equal(buffer.Points.Count + 1, reread.Points.Count)
+        For i As Integer = 0 To buffer.Points.Count - 1
+            Assert.Equal(buffer.Points(i).Lat, reread.Points(i).Lat, 6)
+            Assert.Equal(buffer.Points(i).Lng, reread.Points(i).Lng, 6)
+        Next
+        Assert.InRange(Measured(gs.Markers.Single(), "Area (SF)"), 57600, 58150)
+        CType(g_Form, Form).Close()
+    End Sub
+
+    <Fact>
+    Public Sub OtherMapFormsOpenWithTheProjectsMapSettings()
+        ' (frmProfile too, but its Chart1 throws in Mono's System.Windows.Forms.DataVisualization)
+        OpenMap()
+        ' The first one finds no settings in the project's cloud folder and puts the defaults there
+        Dim closer As Timer = Answering(Sub(f) f.Close())
+        Dim forms As New List(Of Form) From {New frmQMAP}
+        Assert.Contains(g_Blob.QueryBlobs(g_GoProject.GoProjectID), Function(b) b.Name = "gosettings.xml")
+        forms.Add(New frmNetMap)
+        closer.Stop()
+        For Each f As Form In forms
+            Dim mm As GMapControl = AllControls(f).OfType(Of GMapControl).Single()
+            Assert.Equal(New PointLatLng(38.0, -84.0), mm.Position)
+            Assert.Equal(10, mm.Zoom)
+            Assert.Equal(18, mm.MaxZoom)
+            f.Dispose()
+        Next
         CType(g_Form, Form).Close()
     End Sub
 
