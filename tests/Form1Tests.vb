@@ -1,0 +1,339 @@
+Imports System.Data.Odbc
+Imports System.IO
+Imports System.Windows.Forms
+Imports JaldeLix
+Imports Xunit
+
+''' <summary>
+''' JaldeLix's main window, Form1: the program started as a process under the test's display, and
+''' Form1 made in the test behind the sign-in, its joined menu items, buttons, timers, workers and
+''' hosted forms run by clicking their controls.
+''' </summary>
+<Collection("JaldeLix globals")>
+Public Class Form1Tests
+    Implements IDisposable
+
+    Private m_Form As Form1
+    Private m_SignIn As String = ""
+    Private ReadOnly m_NoLocalSQL As Boolean = g_NoLocalSQL
+    Private ReadOnly m_Context As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
+
+    ''' <summary>
+    ''' Form1 in standard mode, begun behind the sign-in: an account of the local store is signed in
+    ''' (g_GoContainer set), and the sign-in dialog that New shows is closed with its close box (not
+    ''' Cancel, which clears g_GoContainer), so startup goes on. No licence file is written, so
+    ''' CheckAuthorization leaves the form "Not Activated"; with argActivated the test then sets
+    ''' what CheckAuthorization sets once the file checks out, and enables the tabs.
+    ''' </summary>
+    Private Function StartSignedIn(Optional argActivated As Boolean = True) As Form1
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+        Dim blob As GalveRio.GsGoBlobService = SignedIn()
+        g_GoContainer.Description = "Test account"
+        Dim acct As String = g_Acct
+        Dim goUID As String = g_GoUID
+        g_NoLocalSQL = True
+        WhenShown(Of frmAuthentication)(Sub(f)
+                                            m_SignIn = f.Text
+                                            f.Close()
+                                        End Sub)
+        m_Form = New Form1
+        If argActivated Then
+            g_Blob = blob
+            g_Acct = acct
+            g_GoUID = goUID
+            g_GoPlan = blob.GoUser.GoPlan
+            g_Expires = blob.GoUser.Expires
+            g_MediaLog = New DataSet
+            With g_MediaLog.Tables.Add("medialog").Columns
+                .Add("LogTime", GetType(DateTime))
+                .Add("Success", GetType(Boolean))
+                .Add("Folder", GetType(String))
+                .Add("Name", GetType(String))
+                .Add("Size", GetType(Double))
+            End With
+            m_Form.TabControl1.Enabled = True
+        End If
+        m_Form.Show()
+        Application.DoEvents()
+        Return m_Form
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If m_Form IsNot Nothing Then m_Form.Dispose()
+        g_NoLocalSQL = m_NoLocalSQL
+        Threading.SynchronizationContext.SetSynchronizationContext(m_Context)
+    End Sub
+
+    ''' <summary>Opens the tabs that hold argControl, as the user does before clicking it.</summary>
+    Private Shared Sub ShowTab(argControl As Control)
+        Dim c As Control = argControl
+        Do Until c Is Nothing
+            If TypeOf c Is TabPage Then CType(c.Parent, TabControl).SelectedTab = CType(c, TabPage)
+            c = c.Parent
+        Loop
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Runs the message loop until the condition holds (at most 20 s).</summary>
+    Private Shared Sub Pump(argDone As Func(Of Boolean))
+        Dim sw As Stopwatch = Stopwatch.StartNew()
+        Do Until argDone() OrElse sw.ElapsedMilliseconds > 20000
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
+    End Sub
+
+    ''' <summary>
+    ''' The program, as built beside its project (in the tests' configuration), started as its own
+    ''' process on this display, with a fresh home folder.
+    ''' </summary>
+    Private Shared Function StartProgram(argHome As String, argCommand As String) As Process
+        Dim built As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c, "\"c))
+        Dim exe As String = RepoPath("003_JaldeLix", "src", "bin", built.Parent.Name, built.Name, "JaldeLix.exe")
+        Dim psi As New ProcessStartInfo("mono", """" & exe & """ " & argCommand) With {
+            .UseShellExecute = False, .WorkingDirectory = argHome}
+        psi.EnvironmentVariables("HOME") = argHome
+        psi.EnvironmentVariables("MONO_IOMAP") = "all"
+        Return Process.Start(psi)
+    End Function
+
+    Private Shared Function XDo(argArgs As String) As String
+        Using p As Process = Process.Start(New ProcessStartInfo("xdotool", argArgs) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim out As String = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return out.Trim()
+        End Using
+    End Function
+
+    ''' <summary>The first window whose title matches argTitle, waiting up to argSeconds; "" if none.</summary>
+    Private Shared Function FindWindow(argTitle As String, argSeconds As Integer) As String
+        Dim sw As Stopwatch = Stopwatch.StartNew()
+        Do
+            Dim ids As String = XDo("search --name """ & argTitle & """")
+            If ids <> "" Then Return ids.Split(ControlChars.Lf)(0)
+            If sw.ElapsedMilliseconds > argSeconds * 1000 Then Return ""
+            Threading.Thread.Sleep(250)
+        Loop
+    End Function
+
+    ''' <summary>"JaldeLix.exe 3dtools" starts without the sign-in and shows Form1 as the 3D tools.</summary>
+    <Fact>
+    Public Sub ThreeDToolsModeShowsForm1()
+        Using p As Process = StartProgram(NewFolder(), "3dtools")
+            Try
+                Assert.NotEqual("", FindWindow("^DalneRex GO 3D Tools-", 90))
+                Assert.False(p.HasExited)
+            Finally
+                If Not p.HasExited Then p.Kill()
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' "JaldeLix.exe" in standard mode shows the sign-in first; an unknown account is refused (the
+    ''' sign-in ran, wrote no licence file, and the dialog stays), and Cancel ends the program
+    ''' before Form1 starts (StartUpStandard would make the FieldProjects folder).
+    ''' </summary>
+    <Fact>
+    Public Sub StandardModeSignInRefusesAndCancelEnds()
+        Dim home As String = NewFolder()
+        Using p As Process = StartProgram(home, "")
+            Try
+                Dim w As String = FindWindow("^DalneRex AM Tools Sign In", 90)
+                Assert.NotEqual("", w)
+                ' The UserID and Password boxes, Sign In and Cancel, where Mono lays them out in the window.
+                XDo("mousemove --window " & w & " 272 94 click 1")
+                XDo("type --delay 20 nobody-here")
+                XDo("mousemove --window " & w & " 272 130 click 1")
+                XDo("type --delay 20 wrongpw")
+                XDo("mousemove --window " & w & " 214 189 click 1")
+                Dim manager As String = Path.Combine(home, "DalneRex GO", "Manager")
+                Dim sw As Stopwatch = Stopwatch.StartNew()
+                Do Until Directory.Exists(Path.Combine(manager, "_temp")) OrElse sw.ElapsedMilliseconds > 20000
+                    Threading.Thread.Sleep(100)
+                Loop
+                Threading.Thread.Sleep(1000)
+                Assert.True(Directory.Exists(Path.Combine(manager, "_temp")))
+                Assert.False(File.Exists(Path.Combine(manager, "_GoTools", "GoTools.cfg")))
+                Assert.False(p.HasExited)
+                Assert.Equal(w, FindWindow("^DalneRex AM Tools Sign In", 1))
+
+                XDo("mousemove --window " & w & " 331 189 click 1")
+                Assert.True(p.WaitForExit(20000))
+                Assert.False(Directory.Exists(Path.Combine(home, "DalneRex GO", "FieldProjects")))
+            Finally
+                If Not p.HasExited Then p.Kill()
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Standard startup behind the sign-in: the sign-in is shown first; once it closes with an
+    ''' account, Form1 shows with the GIS Connect tab removed and the DeedRunner tool in its tab, and
+    ''' the licence check stays in force: without its licence file the form is not activated, the
+    ''' tabs stay disabled and the plan counts as Bronze (no dashboard).
+    ''' </summary>
+    <Fact>
+    Public Sub StandardStartShowsForm1BehindTheSignIn()
+        Dim f1 As Form1 = StartSignedIn(False)
+        Assert.Equal("DalneRex AM Tools Sign In...", m_SignIn)
+        Assert.True(f1.Visible)
+        Assert.StartsWith("DalneRex GO Cloud - AM Tools-", f1.Text)
+        Assert.DoesNotContain("GIS Connect", f1.TabControl3.TabPages.Cast(Of TabPage).Select(Function(t) t.Text))
+        Assert.NotEmpty(f1.panDRun.Controls)
+        Assert.Equal("Not Activated", f1.labelActivated.Text)
+        Assert.False(f1.TabControl1.Enabled)
+        Assert.False(f1.tlDashboard.Enabled)
+    End Sub
+
+    ''' <summary>
+    ''' The Query tab's Execute runs the SQL typed on the local database (g_CS, Database=MASTER,
+    ''' here a SQLite file reached through the SQL Server stand-in) and shows the rows.
+    ''' </summary>
+    <Fact>
+    Public Sub QueryTabExecuteShowsTheRows()
+        Dim folder As String = NewFolder()
+        Using cn As New OdbcConnection("Driver={SQLite3};Database=" & Path.Combine(folder, "MASTER") & ";")
+            cn.Open()
+            For Each sql As String In {"create table wells (name text, depth real)", "insert into wells values ('w1', 12.5), ('w2', 30)"}
+                Using cmd As New OdbcCommand(sql, cn)
+                    cmd.ExecuteNonQuery()
+                End Using
+            Next
+        End Using
+        Dim f1 As Form1 = StartSignedIn()
+        Dim cwd As String = Environment.CurrentDirectory
+        Environment.CurrentDirectory = folder
+        Try
+            ShowTab(f1.Button2)
+            f1.txtSQL.Text = "select name from wells where depth > 20"
+            f1.Button2.PerformClick()
+        Finally
+            Environment.CurrentDirectory = cwd
+        End Try
+        Dim rows As DataTable = CType(f1.DataGridView3.DataSource, DataTable)
+        Assert.Equal("w2", rows.Rows.Cast(Of DataRow).Single()("name"))
+        Assert.Equal("Select; Returned Rows = 1", f1.txtSQLMsg.Text)
+    End Sub
+
+    ''' <summary>
+    ''' The media timer's Tick starts the media sync worker: its DoWork downloads the account's
+    ''' cloud media (lm/&lt;muid&gt;) into the media folder and logs it, and RunWorkerCompleted sets
+    ''' the status back to "Waiting..." and restarts the timer.
+    ''' </summary>
+    <Fact>
+    Public Sub MediaTimerSyncsTheCloudMedia()
+        Dim f1 As Form1 = StartSignedIn()
+        Dim photo As String = Path.Combine(NewFolder(), "p1.png")
+        File.WriteAllText(photo, "png")
+        g_Blob.UploadTo("lm/m1", photo)
+        g_RootMediaMapFolder = NewFolder()
+        Dim timer As Timer = Field(Of Timer)(f1, "_m_TimerGetMedia")
+        Dim worker As System.ComponentModel.BackgroundWorker = Field(Of System.ComponentModel.BackgroundWorker)(f1, "_m_WorkerGetMedia")
+        ' What Form1's own Tick and RunWorkerCompleted left, read right after each of them runs.
+        Dim afterTick As String = "", afterRun As String = "", timerRestarted As Boolean, runs As Integer
+        AddHandler timer.Tick, Sub() afterTick = f1.txtSyncRunning.Text
+        AddHandler worker.RunWorkerCompleted, Sub()
+                                                  afterRun = f1.txtSyncRunning.Text
+                                                  timerRestarted = timer.Enabled
+                                                  timer.Enabled = False
+                                                  runs += 1
+                                              End Sub
+        Try
+            timer.Interval = 10
+            timer.Enabled = True
+            Pump(Function() runs > 0)
+        Finally
+            timer.Enabled = False
+        End Try
+        Assert.Equal("Running...", afterTick)
+        Assert.Equal("png", File.ReadAllText(Path.Combine(g_RootMediaMapFolder, "m1", "p1.png")))
+        Assert.Equal("p1.png", g_MediaLog.Tables(0).Rows.Cast(Of DataRow).Single()("Name"))
+        Assert.Equal("Waiting...", afterRun)
+        Assert.True(timerRestarted)
+    End Sub
+
+    ''' <summary>
+    ''' The dashboard's Address Dups Tool menu item opens the tool beside the grid; the tool follows
+    ''' the grid's current row, moves that feature to the address found, and Form1 marks the row's
+    ''' dupflg (FeatureUpdated); once the tool is closed (FormClosed) the menu opens a new one.
+    ''' </summary>
+    <Fact>
+    Public Sub AddressDupsToolFlagsTheGridRow()
+        Dim f1 As Form1 = StartSignedIn()
+        Dim db As String = Path.Combine(NewFolder(), "acctL")
+        Dim cs As String = "Driver={SQL Server};Server=127.0.0.1;Database=" & db & ";Uid=gsgo;Pwd=gsgo;"
+        Using cn As New OdbcConnection(cs)
+            cn.Open()
+            For Each sql As String In {"create table Hydrant (muid_g text, xlong real, ylat real, dupflg text)",
+                                       "insert into Hydrant values ('m1', -84, 38, null), ('m2', -84, 38, 'dup')"}
+                Using cmd As New OdbcCommand(sql, cn)
+                    cmd.ExecuteNonQuery()
+                End Using
+            Next
+        End Using
+        g_GoContainer.ConnectionString = cs
+        Dim search As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "DalneRex GO", "Manager", "GSGO", g_GoContainer.GoUID, "GcSearch")
+        Directory.CreateDirectory(search)
+        Dim addresses As New DataTable("gcaddress")
+        addresses.Columns.Add("address")
+        addresses.Columns.Add("x1", GetType(Double))
+        addresses.Columns.Add("y1", GetType(Double))
+        addresses.Rows.Add("12 Main St", -84.5, 38.25)
+        addresses.Rows.Add("7 Oak Ave", -84.6, 38.3)
+        addresses.WriteXml(Path.Combine(search, "gcaddress.shp.gse.xml"), XmlWriteMode.WriteSchema)
+
+        ShowTab(f1.TreeView2)
+        f1.cboSource.Text = "Cloud Layers"
+        Dim node As TreeNode = f1.TreeView2.Nodes.Add("Hydrant", "Hydrant")
+        node.Tag = cs
+        f1.TreeView2.SelectedNode = node
+        f1.AddressDupsToolToolStripMenuItem.PerformClick()
+        Dim tool As frmAddressDupsTool = Application.OpenForms.OfType(Of frmAddressDupsTool).Single()
+        f1.DataGridView1.CurrentCell = f1.DataGridView1.Rows(1).Cells(0)
+        Assert.Equal({"m2", "Hydrant", "dup"}, {tool.txtMuid_G.Text, tool.txtTable.Text, tool.txtDupsFlag.Text})
+        tool.cboSearchFields.Text = "address"
+        tool.TextBox1.Text = "main"
+        tool.butFind.PerformClick()
+        tool.ListBox1.SelectedIndex = 0
+        tool.ToolStripButton1.PerformClick()
+
+        Assert.Equal("moved to address", f1.DataGridView1.Rows(1).Cells("dupflg").Value)
+        Dim row As DataRow = GapsTestKit.Query(cs, "select xlong, ylat, dupflg from Hydrant where muid_g = 'm2'").Rows(0)
+        Assert.Equal({-84.5, 38.25}, {CDbl(row("xlong")), CDbl(row("ylat"))})
+        tool.Close()
+        f1.AddressDupsToolToolStripMenuItem.PerformClick()
+        Dim reopened As frmAddressDupsTool = Application.OpenForms.OfType(Of frmAddressDupsTool).Single()
+        Assert.NotSame(tool, reopened)
+        reopened.Close()
+    End Sub
+
+    ''' <summary>
+    ''' The Map button toggles (CheckOnClick): checked it opens the internal map beside Z-Tools
+    ''' (which is not installed here, so it says so), unchecked it hides the map.
+    ''' </summary>
+    <Fact>
+    Public Sub MapButtonShowsAndHidesTheInternalMap()
+        Dim f1 As Form1 = StartSignedIn()
+        Dim said As String = ""
+        Dim tm As New Timer With {.Interval = 50}
+        AddHandler tm.Tick, Sub()
+                                Dim box As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible AndAlso x.GetType().Name = "MessageBoxForm")
+                                If box Is Nothing Then Return
+                                said &= Field(Of String)(box, "msgbox_text") & ";"
+                                box.Close()
+                            End Sub
+        tm.Start()
+        f1.butMap.PerformClick()
+        Dim map As frmZMap = Application.OpenForms.OfType(Of frmZMap).Single()
+        Assert.True(f1.butMap.Checked)
+        Assert.True(map.Visible)
+        Assert.Same(map, g_mapForm)
+        f1.butMap.PerformClick()
+        Assert.False(map.Visible)
+        Assert.Equal("Z-Tools not found;Z-Tools not found;", said)
+        tm.Dispose()
+        map.Dispose()
+    End Sub
+
+End Class
