@@ -147,7 +147,7 @@ Class clsAsciiDEM
             GetFileName(argFile, sName, sExt)
 
             'Check if the Proj4 is available
-            sLine = System.IO.File.ReadAllText(argFile.ToLower.Replace(".asc", ".proj4"))
+            sLine = System.IO.File.ReadAllText(System.IO.Path.ChangeExtension(argFile, ".proj4"))
             ' Only the second "|" field is kept as the projection string.
             Dim s() As String = sLine.Split("|")
             m_proj4 = s(1)
