@@ -1,0 +1,71 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+Imports JaldeLix
+Imports JaldeLix.GalveRio
+
+''' <summary>
+''' The terrain profile (frmProfile), hosted in Form1's Profile tab as StartUpStandard puts it there,
+''' run on a line pasted into its grid over an ASCII DEM in the user's DEMs folder.
+''' </summary>
+Public Class ChartTests
+
+    ''' <summary>
+    ''' A line running north, profiled every 200 ft over a DEM whose rows rise 10 ft each 100 ft north:
+    ''' the list gives each station, the elevation of the DEM cell under it and the slope between them.
+    ''' </summary>
+    <Fact>
+    Public Sub ProfileOverAsciiDemListsTheCellElevations()
+        ' Behind the sign-in, with the account's project picked as GetProjects picks it
+        Dim blob As GsGoBlobService = SignedIn()
+        Dim acct As String = g_Acct, uid As String = g_GoUID, con As GoContainer = g_GoContainer
+        g_RootWebIDPath = NewFolder()
+        g_GoProject = New GoProjectEntity(uid, "p1") With {.MapSyncType = "gs", .WebID = acct}
+        WhenShown(Of frmAuthentication)(Sub(f) f.Close())
+        Dim main As New Form1
+        g_Blob = blob : g_Acct = acct : g_GoUID = uid : g_GoContainer = con
+        main.TabControl1.Enabled = True
+        main.Show()
+        Dim profile As frmProfile = main.GetType().GetProperty("m_Profile", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(main)
+        Dim c As Control = profile.Panel1
+        Do Until c Is Nothing
+            If TypeOf c Is TabPage Then CType(c.Parent, TabControl).SelectedTab = CType(c, TabPage)
+            c = c.Parent
+        Loop
+
+        ' The DEM in Kentucky single-zone feet (the elevation source the profile projects to), its
+        ' lower-left corner 200 ft west and 250 ft south of the line's start; row k from the bottom
+        ' holds 800.5 + 10 k.
+        Dim start() As PNT2D = NAD83PointstoKYSingleZone({New PNT2D With {.X = -84.5, .Y = 38.0}})
+        Dim dems As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "DalneRex GO", "DEMs")
+        Dim name As String = "profile-" & Guid.NewGuid().ToString("N")
+        IO.Directory.CreateDirectory(dems)
+        Dim grid As New List(Of String) From {"ncols 4", "nrows 14", "xllcorner " & (start(0).X - 200), "yllcorner " & (start(0).Y - 250), "cellsize 100", "NODATA_value -9999"}
+        For k As Integer = 13 To 0 Step -1
+            grid.Add(String.Join(" ", Enumerable.Repeat((800.5 + 10 * k).ToString, 4)))
+        Next
+        IO.File.WriteAllLines(IO.Path.Combine(dems, name & ".asc"), grid)
+        IO.File.WriteAllText(IO.Path.Combine(dems, name & ".proj4"), "Kentucky Single Zone|+proj=lcc +lat_1=37.08333333333334 +lat_2=38.66666666666666 +lat_0=36.33333333333334 +lon_0=-85.75 +x_0=1500000 +y_0=1000000 +ellps=GRS80 +units=us-ft +no_defs")
+        ' A DEM the profile can't read makes it ask whether to go on; No stops it.
+        Dim refuse As New Timer With {.Interval = 100}
+        AddHandler refuse.Tick, Sub() Application.OpenForms.OfType(Of frmMessage)().FirstOrDefault()?.Button1.PerformClick()
+        refuse.Start()
+        Try
+            Clipboard.SetText("wkt_geometry" & vbTab & "name" & vbNewLine & "LINESTRING(-84.5 38.0,-84.5 38.0027)" & vbTab & "A")
+            profile.butNetPaste.PerformClick()
+            profile.DataGridView10.Rows(0).Selected = True
+            CallPrivate(profile, "cboAsciiDEM_DropDown", profile.cboAsciiDEM, EventArgs.Empty)
+            profile.cboAsciiDEM.SelectedItem = name & ".asc"
+            profile.butProfile.PerformClick()
+
+            Dim rows = profile.ListView1.Items.Cast(Of ListViewItem).Select(Function(r) String.Join(" ", r.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text)))
+            Assert.Equal({"1 0 820.5 ", "2 200 840.5 0.10", "3 400 860.5 0.10", "4 600 880.5 0.10", "5 800 900.5 0.10", "6 983 920.5 0.11"}, rows)
+        Finally
+            refuse.Dispose()
+            IO.File.Delete(IO.Path.Combine(dems, name & ".asc"))
+            IO.File.Delete(IO.Path.Combine(dems, name & ".proj4"))
+            main.Close()
+        End Try
+    End Sub
+
+End Class
