@@ -175,6 +175,7 @@ Public Class Form1Tests
     ''' </summary>
     <Fact>
     Public Sub StandardStartShowsForm1BehindTheSignIn()
+        g_IsBronze = True ' the program's value before any licence check (other tests pass one)
         Dim f1 As Form1 = StartSignedIn(False)
         Assert.Equal("DalneRex AM Tools Sign In...", m_SignIn)
         Assert.True(f1.Visible)
