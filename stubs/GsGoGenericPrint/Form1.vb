@@ -140,9 +140,9 @@ Namespace GsGoGenericPrint
                 measureSheet.SetResolution(100, 100)
                 Using g = Graphics.FromImage(measureSheet)
                     Dim ds As New DataSet
-                    ds.ReadXml(Path.Combine(ReportPath, "PrintFeature.xml"), XmlReadMode.ReadSchema)
+                    ds.ReadXml(Path.Combine(ReportFolder(), "PrintFeature.xml"), XmlReadMode.ReadSchema)
                     Dim table As DataTable = ds.Tables(0)
-                    Dim logo As Image = LoadPicture(Path.Combine(ReportPath, "genericlogo.png"))
+                    Dim logo As Image = LoadPicture(Path.Combine(ReportFolder(), "genericlogo.png"))
                     Dim page As List(Of PageItem) = Nothing
                     Dim y As Single
 
@@ -209,11 +209,22 @@ Namespace GsGoGenericPrint
             Return pages
         End Function
 
+        ''' <summary>
+        ''' ReportPath as Windows finds it, not minding letter case: the callers leave the report in
+        ''' "_Temp\Printing" and name the folder "_Temp\printing".
+        ''' </summary>
+        Private Function ReportFolder() As String
+            Dim folder As String = ReportPath.Replace("\"c, Path.DirectorySeparatorChar)
+            Dim parent As String = Path.GetDirectoryName(folder)
+            If Directory.Exists(folder) OrElse Not Directory.Exists(parent) Then Return folder
+            Return If(Directory.GetDirectories(parent).FirstOrDefault(Function(d) String.Equals(Path.GetFileName(d), Path.GetFileName(folder), StringComparison.OrdinalIgnoreCase)), folder)
+        End Function
+
         ''' <summary>The photos n_img1, n_img2, ... (.jpg or .png) of feature n, in their number order.</summary>
         Private Function FeaturePhotos(feature As Integer) As List(Of Image)
             Dim photoName As New Regex("^" & feature.ToString & "_img(\d+)\.(jpg|png)$", RegexOptions.IgnoreCase)
             Dim photos As New SortedList(Of Integer, String)
-            For Each file In Directory.GetFiles(ReportPath)
+            For Each file In Directory.GetFiles(ReportFolder())
                 Dim m = photoName.Match(Path.GetFileName(file))
                 If m.Success Then photos(CInt(m.Groups(1).Value)) = file
             Next
