@@ -198,28 +198,33 @@ Public Class OutsideLibraryJobsTests
     End Sub
 
     <Fact>
-    Public Sub ShapefileHeaderAndRecordWrittenBigEndianWhereTheFormatSays()
-        JaldeLix.g_RootData = NewFolder()
-        IO.Directory.CreateDirectory(IO.Path.Combine(JaldeLix.g_RootData, "_Temp"))
-        Dim points As New DataTable
-        points.Columns.Add("muid_g")
-        points.Columns.Add("x1", GetType(Double))
-        points.Columns.Add("y1", GetType(Double))
-        points.Rows.Add("m-1", -84.5, 38.2)
-        ' The attribute table goes through Jet's dBase driver, which Mono lacks: its error box is closed.
-        Using dialogs As Timer = OnDialogs(Sub(d) d.Close())
-            Dim shapefile As New JaldeLix.clsExportShapeFile
-            shapefile.WriteShapeFile(points, NewFolder(), "hydrants", "point")
-        End Using
-        Dim shp() As Byte = IO.File.ReadAllBytes(IO.Path.Combine(JaldeLix.g_RootData, "_Temp", "temp9x.shp"))
-        Assert.Equal(9994, BigEndian(shp, 0))       ' file code
-        Assert.Equal(64, BigEndian(shp, 24))        ' length in 16-bit words
-        Assert.Equal(1000, BitConverter.ToInt32(shp, 28))
-        Assert.Equal(1, BitConverter.ToInt32(shp, 32))  ' point
-        Assert.Equal(1, BigEndian(shp, 100))        ' record number
-        Assert.Equal(10, BigEndian(shp, 104))       ' content length
-        Assert.Equal(-84.5, BitConverter.ToDouble(shp, 112))
-        Assert.Equal(38.2, BitConverter.ToDouble(shp, 120))
+    Public Sub DeedShapefileWrittenBigEndianWhereTheFormatSays()
+        ' A deed run from its POB at (1000, 2000): north 100 ft, then east 50 ft.
+        Dim deed As New DeedRunner10.Deed
+        deed.POB.BegPnt = New DeedRunner10.Point2d(1000, 2000)
+        deed.DeedCalls.Add(New DeedRunner10.DeedCall With {.Bearing_Str = "N 0-00-00 E", .Dist = 100})
+        deed.DeedCalls.Add(New DeedRunner10.DeedCall With {.Bearing_Str = "N 90-00-00 E", .Dist = 50})
+        deed.Compute()
+        Dim folder As String = NewFolder()
+        Dim writer As New DeedRunner10.cShpDeed With {.TargetPath = folder & "/", .TargetName = "calls", .ShapeType = 3, .Deed = deed}
+        writer.WriteCallsFromDeedRunner()
+        Dim shp() As Byte = IO.File.ReadAllBytes(IO.Path.Combine(folder, "calls.shp"))
+        Assert.Equal(9994, BigEndian(shp, 0))               ' file code
+        Assert.Equal(shp.Length, 2 * BigEndian(shp, 24))    ' length in 16-bit words: 50 + 2 records of 44
+        Assert.Equal(1000, BitConverter.ToInt32(shp, 28))   ' version and shape type stay little-endian
+        Assert.Equal(3, BitConverter.ToInt32(shp, 32))
+        Assert.Equal(1000, BitConverter.ToDouble(shp, 36))  ' box: Xmin, Ymin, Xmax, Ymax
+        Assert.Equal(2100, BitConverter.ToDouble(shp, 60))
+        ' Each record: its number and content length (big-endian), then its two points from byte 56.
+        For Each record In {Tuple.Create(1, 100, {1000.0, 2000, 1000, 2100}), Tuple.Create(2, 188, {1000.0, 2100, 1050, 2100})}
+            Assert.Equal(record.Item1, BigEndian(shp, record.Item2))
+            Assert.Equal(40, BigEndian(shp, record.Item2 + 4))
+            Assert.Equal(record.Item3, Enumerable.Range(0, 4).Select(Function(k) BitConverter.ToDouble(shp, record.Item2 + 56 + 8 * k)))
+        Next
+        ' The index: each record's offset and length in words, big-endian.
+        Dim shx() As Byte = IO.File.ReadAllBytes(IO.Path.Combine(folder, "calls.shx"))
+        Assert.Equal(2 * (50 + 2 * 4), shx.Length)
+        Assert.Equal({50, 40, 94, 40}, {BigEndian(shx, 100), BigEndian(shx, 104), BigEndian(shx, 108), BigEndian(shx, 112)})
     End Sub
 
     ''' <summary>
