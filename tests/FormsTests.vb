@@ -4,11 +4,14 @@ Imports Xunit
 
 ''' <summary>
 ''' Issue 3: every form of the three parts is built and shown with its resources, and the
-''' My.Resources members the code reads hold content.
+''' My.Resources members (and the embedded zone file) the code reads hold content.
 ''' </summary>
 Public Class FormsTests
 
-    ''' <summary>Forms that cannot open here for a reason other than their resources.</summary>
+    ''' <summary>
+    ''' Forms that cannot open here for a reason other than their resources: Mono's chart control is
+    ''' not implemented (Chart.BeginInit, ChartAreas.Add throw NotImplementedException).
+    ''' </summary>
     Private Shared ReadOnly NotOpening As New Dictionary(Of String, String) From {
         {"JaldeLix.frmChart", "Chart.BeginInit"},
         {"JaldeLix.frmProfile", "Chart.BeginInit"}}
@@ -80,6 +83,10 @@ Public Class FormsTests
             Assert.All(table.Split(ControlChars.Cr).Skip(1), Sub(line) Assert.True(line.Split(ControlChars.Tab).Length >= 4, line))
         Next
         Assert.All(JaldeLix.My.Resources.states.Split(ControlChars.Cr), Sub(line) Assert.Equal(2, line.Split(ControlChars.Tab).Length))
+        ' The Kentucky single zone file that clsEPSG9802 extracts from ZalraDor's own resources.
+        Using zone As New IO.StreamReader(GetType(ZalraDor.frmDashboard).Assembly.GetManifestResourceStream("ZalraDor.KY1Z.txt"))
+            Assert.Contains("PARAMETER[""False_Easting"",4921250.0]", zone.ReadToEnd())
+        End Using
     End Sub
 
     ''' <summary>
