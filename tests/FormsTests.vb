@@ -8,14 +8,6 @@ Imports Xunit
 ''' </summary>
 Public Class FormsTests
 
-    ''' <summary>
-    ''' Forms that cannot open here for a reason other than their resources: Mono's chart control is
-    ''' not implemented (Chart.BeginInit, ChartAreas.Add throw NotImplementedException).
-    ''' </summary>
-    Private Shared ReadOnly NotOpening As New Dictionary(Of String, String) From {
-        {"JaldeLix.frmChart", "Chart.BeginInit"},
-        {"JaldeLix.frmProfile", "Chart.BeginInit"}}
-
     <Fact>
     Public Sub EveryFormOpensWithItsResources()
         SetUpAsForm1()
@@ -46,10 +38,7 @@ Public Class FormsTests
                 Catch ex As Exception
                     errors.Add(ex)
                 End Try
-                Dim reason As String = Nothing
-                If NotOpening.TryGetValue(t.FullName, reason) Then
-                    If Not errors.Any(Function(ex) ex.StackTrace.Contains(reason)) Then failures.Add(t.FullName & " no longer stops in " & reason)
-                ElseIf errors.Count > 0 Then
+                If errors.Count > 0 Then
                     failures.Add(t.FullName & ": " & errors(0).GetType().Name & " " & errors(0).Message & " " & errors(0).StackTrace)
                 End If
             Next

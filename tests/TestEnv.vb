@@ -2,9 +2,6 @@ Imports Microsoft.WindowsAzure
 Imports Microsoft.WindowsAzure.StorageClient
 Imports JaldeLix.GalveRio
 
-' The jobs share the program's globals and Mono's one WinForms driver: the tests run one at a time.
-<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
-
 ''' <summary>
 ''' What the tests share: the repository's folders, and an account in the local cloud store (Azurite).
 ''' The store starts empty; the sign-in (the maker's licence service) always refuses here, so a test puts
