@@ -266,4 +266,28 @@ Public Class DialogsFromForm1Tests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The view tools' "Add to expression" opens the expression builder with the condition; the
+    ''' view filter then keeps the rows the builder's WHERE expression matches.
+    ''' </summary>
+    <Fact>
+    Public Sub AddToExpressionOpensTheBuilderAndFilters()
+        Using main As Form1 = StartForm1()
+            Dim dt As New DataTable("vwHydrant")
+            dt.Columns.Add("gsstreet", GetType(String))
+            dt.Rows.Add("MAIN ST") : dt.Rows.Add("MAPLE AVE") : dt.Rows.Add("OAK ST")
+            main.DataGridView1.DataSource = dt
+            main.cboViewCols.Items.Add("gsstreet") : main.cboViewCols.SelectedIndex = 0 : main.cboViewOper.Text = "StartsWith" : main.cboViewValues.Text = "MA"
+            main.butAddtoExpression.PerformClick()
+            main.cboViewOper.Text = "Contains" : main.cboViewValues.Text = "ST"
+            main.butAddtoExpression.PerformClick()
+            Dim builder As ZalraDor.frmExpressionBuilder = Application.OpenForms.OfType(Of ZalraDor.frmExpressionBuilder)().Single()
+            Assert.Equal("gsstreet like 'MA%' and gsstreet like '%ST%'", builder.GetWhereExpression())
+            main.butViewFilter.PerformClick()
+            Assert.Equal("where gsstreet like 'MA%' and gsstreet like '%ST%'", main.butViewFilter.Tag)
+            Assert.Equal(1, main.DataGridView1.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+            builder.Close()
+        End Using
+    End Sub
+
 End Class

@@ -426,4 +426,27 @@ Partial Public Class Form1
         argDG.DataSource = dt
     End Sub
 
+    ''' <summary>
+    ''' "Add to expression": the column, operator and value become one condition of the expression
+    ''' builder, which opens with the first one, as the dashboard's does; the view filter then
+    ''' filters on all of them.
+    ''' </summary>
+    Private Sub butAddtoExpression_Click(sender As Object, e As EventArgs) Handles butAddtoExpression.Click
+        Dim sCol As String = cboViewCols.Text
+        Dim sVal As String = cboViewValues.Text.Replace("'", "''")
+        Dim newExp As String
+        Select Case cboViewOper.Text.ToLower
+            Case "startswith" : newExp = sCol & " like '" & sVal & "%'"
+            Case "endswith" : newExp = sCol & " like '%" & sVal & "'"
+            Case "contains" : newExp = sCol & " like '%" & sVal & "%'"
+            Case "is empty" : newExp = "(" & sCol & " is null or " & sCol & " = '')"
+            Case Else : newExp = sCol & " " & cboViewOper.Text & " '" & sVal & "'"
+        End Select
+        If m_ExpressionBuilder Is Nothing Then
+            m_ExpressionBuilder = New frmExpressionBuilder
+            m_ExpressionBuilder.Show(Me)
+        End If
+        m_ExpressionBuilder.AddExpression(newExp)
+    End Sub
+
 End Class
