@@ -194,6 +194,9 @@ Partial Public Class WorkflowWizard
         Dim fSelect As New frmSelectWorkflow
         fSelect.LoadWorkFlows()
         fSelect.ShowDialog()
+        ' Under Mono the closed dialog's tree has lost its handle, and SelectedNode reads Nothing
+        ' until the handle is made again.
+        Dim treeHandle As IntPtr = fSelect.TreeView1.Handle
 
         If fSelect.Cancel = False Then
             ' The "blank" node asks for a name and creates an empty workflow. Any other node is a
@@ -247,9 +250,9 @@ Partial Public Class WorkflowWizard
                 End If
             Else
                 Dim tmpName As String = ""
-                ' The template file name is lowercased and ".xml" is removed to form the key for
+                ' ".xml" is removed, in any case, from the template file name to form the key for
                 ' ReadINI. Only a WFVERSION of exactly "2" uses the newer loader.
-                tmpName = fSelect.TreeView1.SelectedNode.Name.ToLower.Replace(".xml", "")
+                tmpName = Replace(fSelect.TreeView1.SelectedNode.Name, ".xml", "", Compare:=CompareMethod.Text)
                 If ReadINI(tmpName, "[WFVERSION]") = "2" Then
                     Dim newname = ReadINI(tmpName, "[NEWNAME]")
                     ' With no NEWNAME set, an empty name is passed on. Otherwise numeric suffixes

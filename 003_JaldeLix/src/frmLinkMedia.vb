@@ -411,7 +411,7 @@ Public Class frmLinkMedia
                 ' The file is renamed to its displayed name in the same folder and deleted only
                 ' after a successful upload. If the upload fails, it stays under the new name.
                 If RenameFile(lcItem.Name, lcExt & lcItem.Text) Then
-                    If g_Blob.UploadTo(lcCloudPath.ToLower, lcname.ToLower, "root", "") Then
+                    If g_Blob.UploadTo(lcCloudPath.ToLower, lcExt & lcItem.Text, "root", "") Then
                         DeleteFile2(lcExt & lcItem.Text)
                     End If
 

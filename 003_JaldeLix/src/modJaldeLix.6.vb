@@ -15,8 +15,7 @@ Partial Module modJaldeLix
 
     ''' <summary>
     ''' Returns the first string value that follows a "value" property in the identify response. On
-    ''' any failure, or when no such string is found, the result is Nothing, not the "NoData" the
-    ''' Ohio and Kentucky versions return.
+    ''' any failure, or when no such string is found, the result is "NoData".
     ''' </summary>
     Friend Function GetIllinoisElevation(argLat As String, argLong As String) As String
         Try
@@ -66,6 +65,7 @@ Partial Module modJaldeLix
 
         End Try
 
+        Return "NoData"
     End Function
 
     Friend Function GetOhioElevation(argLat As String, argLong As String) As String

@@ -716,6 +716,7 @@ Partial Module modJaldeLix
 
         End Try
 
+        Return "NoData"
     End Function
 
 
