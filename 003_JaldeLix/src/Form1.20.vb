@@ -258,7 +258,7 @@ Partial Public Class Form1
                             ElseIf pickForm.ListBox1.SelectedItem = "WF Inspection Template" Then
                                 Dim fRazor As New frmRazorPreview
                                 Dim dsPrintTemplate As New DataSet
-                                dsPrintTemplate.ReadXml(strWFTempPath & "\inspection\" & strFeatureLayerName & "_inspection_0.wfprint.xml", XmlReadMode.ReadSchema)
+                                dsPrintTemplate.ReadXml(strWFTempPath & "\Inspection\" & strFeatureLayerName & "_Inspection_0.wfprint.xml", XmlReadMode.ReadSchema)
                                 dsPrintTemplate = fRazor.GetPrintValues(dsPrintTemplate.Copy)
 
                                 fRazor.RazorPreview(dsPrintTemplate)
@@ -268,7 +268,7 @@ Partial Public Class Form1
                             ElseIf pickForm.ListBox1.SelectedItem = "WF Feature Template" Then
                                 Dim fRazor As New frmRazorPreview
                                 Dim dsPrintTemplate As New DataSet
-                                dsPrintTemplate.ReadXml(strWFTempPath & "\Feature\" & strFeatureLayerName & "_feature_0.wfprint.xml", XmlReadMode.ReadSchema)
+                                dsPrintTemplate.ReadXml(strWFTempPath & "\Feature\" & strFeatureLayerName & "_Feature_0.wfprint.xml", XmlReadMode.ReadSchema)
                                 dsPrintTemplate = fRazor.GetPrintValues(dsPrintTemplate.Copy)
                                 fRazor.RazorPreview(dsPrintTemplate)
                                 fRazor.ShowDialog()

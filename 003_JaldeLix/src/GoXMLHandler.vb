@@ -178,7 +178,7 @@ Public Class GoXMLHandler
 
 
             If argPath = "" Then
-                alldocs = Directory.GetFiles(CheckforSlash(g_RootWebIDPath) & "forms", "*.goform.xml")
+                alldocs = Directory.GetFiles(CheckforSlash(g_RootWebIDPath) & "Forms", "*.goform.xml")
             Else
                 alldocs = Directory.GetFiles(argPath, "*.goform.xml")
             End If

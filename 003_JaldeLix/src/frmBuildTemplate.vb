@@ -432,9 +432,8 @@ Class frmBuildTemplate
                 Next
                 html = html & "</div>"
             Next
-            ' This relative path resolves against the process's current directory, not the
-            ' template folder.
-            Dim Template = System.IO.File.ReadAllText("Templates\\Custom.cshtml")
+            ' The page template ships in the program folder, like the other templates.
+            Dim Template = System.IO.File.ReadAllText(Application.StartupPath & "\Templates\Custom.cshtml")
             Dim razorMachine = New RazorMachine()
             Dim rslt = razorMachine.Execute(Template, New With {.Name = reportdesc, .Content = html, .Logo = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Manager\common\printing\logos\genericlogo.png"}, Nothing, False, True).ToString()
             WebBrowser1.DocumentText = rslt

@@ -152,8 +152,8 @@ Friend Class frmRazorPreview
             body &= "</div>"
         Next
 
-        ' This path is resolved against the current working directory.
-        Dim s As String = File.ReadAllText("Templates\\Custom.cshtml")
+        ' The page template ships in the program folder, like the other templates.
+        Dim s As String = File.ReadAllText(Application.StartupPath & "\Templates\Custom.cshtml")
         Dim razor As New RazorMachine()
         Dim printstring As String
         printstring = razor.Execute(s, New With {.Name = receiver, .Content = body, .Logo = System.Environment.GetFolderPath(System.Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Manager\common\printing\logos\genericlogo.png"}, Nothing, False, True).ToString

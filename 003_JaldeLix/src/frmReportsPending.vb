@@ -1022,9 +1022,9 @@ Public Class frmReportsPending
             ' Inspection-3- followed by the timestamp and .gse.xml. Two exports in the same second
             ' with the same name and count write the same file.
             lay = ToFileName(nm) & "-" & dsex.Tables(0).Rows.Count.ToString & "-" & DateTime.Now.Year.ToString & Format(DateTime.Now.Month, "00") & Format(DateTime.Now.Day, "00") & Format(DateTime.Now.Hour, "00") & Format(DateTime.Now.Minute, "00") & Format(DateTime.Now.Second, "00") & ".gse.xml"
-            ' Only pth is created here. The geosearchlayers subfolder must already exist or
-            ' WriteXml throws.
-            fil = CheckforSlash(pth) & "geosearchlayers\" & lay
+            ' Only pth is created here. The GeoSearchLayers subfolder (made when the project is
+            ' chosen) must already exist or WriteXml throws.
+            fil = CheckforSlash(pth) & "GeoSearchLayers\" & lay
             dsex.WriteXml(fil, System.Data.XmlWriteMode.WriteSchema)
             Dim msg As String = "Export Successful with " & dsex.Tables(0).Rows.Count.ToString & " rows" & vbCrLf
             msg &= "Layer Exported: " & lay

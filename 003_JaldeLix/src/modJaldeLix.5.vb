@@ -532,11 +532,11 @@ Partial Module modJaldeLix
         Dim I As Integer
 
         Try
-            ' Scans from the end for the last backslash. "C:\a\b.doc" gives name "b.doc" and path
-            ' "C:\a\", with the trailing slash kept. With no backslash, both ByRef outputs are
-            ' left untouched.
+            ' Scans from the end for the last backslash, or slash (Mono lists a folder's files as
+            ' "<folder>/<name>"). "C:\a\b.doc" gives name "b.doc" and path "C:\a\", with the
+            ' trailing slash kept. With neither, both ByRef outputs are left untouched.
             For I = Len(fName) To 1 Step -1
-                If Mid(fName, I, 1) = "\" Then
+                If Mid(fName, I, 1) = "\" Or Mid(fName, I, 1) = "/" Then
                     ReturnName = Mid(fName, I + 1)
                     ReturnPath = fName.Substring(0, I)
                     Exit For
