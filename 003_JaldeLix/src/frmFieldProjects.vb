@@ -72,7 +72,7 @@ Public Class frmFieldProjects
             Exit Sub
         End If
 
-        Folder = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex GO\FieldProjects"
+        Folder = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\FieldProjects"
 
         CreateFolder(Folder)
 
@@ -145,7 +145,7 @@ Public Class frmFieldProjects
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
-        Dim Folder As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex GO\FieldProjects"
+        Dim Folder As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\FieldProjects"
         Dim files() As String = IO.Directory.GetFiles(Folder, "*.amd")
         Dim name As String = Nothing
         Dim value As String

@@ -9,7 +9,7 @@ Friend Class frmPIckFieldProject
         ' This call is required by the designer.
         InitializeComponent()
 
-        Dim sPath As String = Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\DalneRex GO\FieldProjects"
+        Dim sPath As String = Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\DalneRex Go\FieldProjects"
         Dim Files() As String
         Files = IO.Directory.GetFiles(sPath, "*.amd")
 
