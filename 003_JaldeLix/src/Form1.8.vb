@@ -157,6 +157,13 @@ Partial Public Class Form1
     End Sub
 
 
+    ' Button1 of the GIS Connect test tab, beside the transform tests, shows the demo chart.
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+        Dim frm As New frmChart
+        frm.ShowDialog()
+        frm.Dispose()
+    End Sub
+
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
         Dim Cos_Lat_Degrees As Double
         Dim Cos_Long_Degrees As Double
