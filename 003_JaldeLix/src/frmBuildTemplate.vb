@@ -433,7 +433,7 @@ Class frmBuildTemplate
                 html = html & "</div>"
             Next
             ' The page template ships in the program folder, like the other templates.
-            Dim Template = System.IO.File.ReadAllText(Application.StartupPath & "\Templates\Custom.cshtml")
+            Dim Template = System.IO.File.ReadAllText(CheckforSlash(AppDomain.CurrentDomain.BaseDirectory) & "Templates\Custom.cshtml")
             Dim razorMachine = New RazorMachine()
             Dim rslt = razorMachine.Execute(Template, New With {.Name = reportdesc, .Content = html, .Logo = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Manager\common\printing\logos\genericlogo.png"}, Nothing, False, True).ToString()
             WebBrowser1.DocumentText = rslt

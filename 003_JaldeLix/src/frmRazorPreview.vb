@@ -153,7 +153,7 @@ Friend Class frmRazorPreview
         Next
 
         ' The page template ships in the program folder, like the other templates.
-        Dim s As String = File.ReadAllText(Application.StartupPath & "\Templates\Custom.cshtml")
+        Dim s As String = File.ReadAllText(CheckforSlash(AppDomain.CurrentDomain.BaseDirectory) & "Templates\Custom.cshtml")
         Dim razor As New RazorMachine()
         Dim printstring As String
         printstring = razor.Execute(s, New With {.Name = receiver, .Content = body, .Logo = System.Environment.GetFolderPath(System.Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Manager\common\printing\logos\genericlogo.png"}, Nothing, False, True).ToString
