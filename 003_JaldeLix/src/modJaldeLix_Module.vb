@@ -720,6 +720,7 @@ Partial Module modJaldeLix
 
         End Try
 
+        Return "NoData"
     End Function
 
 
