@@ -90,7 +90,6 @@ Public Class ModuleGapsTests
         IO.File.WriteAllText(IO.Path.Combine(folder, "Pipe_Inspection_0.wfprint.xml"), "<x/>")
         wiz.txtWFTable.Text = "Pipe"
         wiz.RadioButton5.Checked = True
-        ' GetFileName splits at "\" only, so under Mono the name keeps the "Inspection/" that GetFiles joins with.
         Assert.EndsWith("Pipe_Inspection_0.wfprint.xml", wiz.ListBox1.Items.Cast(Of String).Single)
         Assert.Equal(root & "\wfprinttemplates\Inspection", wiz.ListBox1.Tag)
         wiz.Dispose()

@@ -422,14 +422,14 @@ Public Class WorkflowJobsTests
         Assert.Equal("NoData", GetWestVirginiaElevation("38.4", "-81.6"))
     End Sub
 
-    ''' <summary>File names split off at the last backslash, or at the slash Mono puts in folder listings.</summary>
+    ''' <summary>File names split off at the last backslash, or at the slash Mono puts in folder listings; the path ends in a backslash.</summary>
     <Fact>
     Public Sub GetFileNameSplitsAtEitherSeparator()
         Dim name As String = "", path As String = ""
         GetFileName("C:\a\b.doc", name, path)
         Assert.Equal({"b.doc", "C:\a\"}, {name, path})
         GetFileName("/home/u\DalneRex Go\Forms/f-1.goform.xml", name, path)
-        Assert.Equal({"f-1.goform.xml", "/home/u\DalneRex Go\Forms/"}, {name, path})
+        Assert.Equal({"f-1.goform.xml", "/home/u\DalneRex Go\Forms\"}, {name, path})
     End Sub
 
     ''' <summary>Inbox messages are read and deleted in the inbox table they are added to.</summary>
