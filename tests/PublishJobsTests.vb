@@ -22,7 +22,7 @@ Public Class PublishJobsTests
     Private Shared Function OpenForm1(exportFolder As String) As Form1
         Dim blob As GsGoBlobService = SignedIn()
         Dim acct As String = g_Acct, uid As String = g_GoUID, con As GoContainer = g_GoContainer
-        Dim closer As Timer = WhenShown(Of frmAuthentication)(Sub(f) f.Close())
+        Dim closer As Timer = EachShown(Of frmAuthentication)(Sub(f) f.Close())
         Dim main As New Form1
         closer.Stop()
         g_Blob = blob : g_Acct = acct : g_GoUID = uid : g_GoContainer = con
@@ -37,36 +37,6 @@ Public Class PublishJobsTests
         Application.DoEvents()
         Return main
     End Function
-
-    ''' <summary>Runs the action on each form of type T that opens while the timer runs (modal ones too).</summary>
-    Private Shared Function WhenShown(Of T As Form)(action As Action(Of T)) As Timer
-        Dim timer As New Timer With {.Interval = 100}
-        AddHandler timer.Tick, Sub()
-                                   For Each f As T In Application.OpenForms.OfType(Of T)().ToList()
-                                       If f.Visible Then action(f)
-                                   Next
-                               End Sub
-        timer.Start()
-        Return timer
-    End Function
-
-    ''' <summary>Answers every frmMessage with its go-on button and keeps its text.</summary>
-    Private Shared Function AnswerMessages(texts As List(Of String)) As Timer
-        Return WhenShown(Of frmMessage)(Sub(m)
-                                            texts.Add(m.label1.Text)
-                                            m.Button2.PerformClick()
-                                        End Sub)
-    End Function
-
-    ''' <summary>Brings the tab pages holding the control to the front, as the user would.</summary>
-    Private Shared Sub ShowTabsOf(control As Control)
-        Dim c As Control = control
-        Do Until c Is Nothing
-            If TypeOf c Is TabPage Then CType(c.Parent, TabControl).SelectedTab = CType(c, TabPage)
-            c = c.Parent
-        Loop
-        Application.DoEvents()
-    End Sub
 
     Private Shared Sub WaitFor(done As Func(Of Boolean))
         Dim clock As Stopwatch = Stopwatch.StartNew()
@@ -278,7 +248,7 @@ Public Class PublishJobsTests
         Dim main As Form1 = OpenForm1(NewFolder())
         g_Blob.AddGoProject("p" & Guid.NewGuid().ToString("N").Substring(0, 8))
         main.GetType().GetMethod("GetProjects", Flags).Invoke(main, Nothing)
-        Dim create As Timer = WhenShown(Of frmCreateProject)(Sub(f)
+        Dim create As Timer = EachShown(Of frmCreateProject)(Sub(f)
                                                                  f.txtPrefix.Text = "ab12"
                                                                  f.txtDescription.Text = "Water map"
                                                                  f.txtOrganization.Text = "Utility"
@@ -302,7 +272,7 @@ Public Class PublishJobsTests
         Dim listed As New List(Of String)
         Dim downloaded As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "/DalneRex GO/Backup/SQLite/roads.sqlite"
         Dim same As Boolean = False
-        Dim backup As Timer = WhenShown(Of frmBackup)(Sub(f)
+        Dim backup As Timer = EachShown(Of frmBackup)(Sub(f)
                                                           f.Button1.PerformClick()
                                                           f.TabControl1.SelectedIndex = 1
                                                           Application.DoEvents()
@@ -371,7 +341,7 @@ Public Class PublishJobsTests
         Dim name As String = "t" & Guid.NewGuid().ToString("N").Substring(0, 8)
         Sqlite(demo, "create table gcvw" & name & "x (a int)")
         Dim results As New List(Of String)
-        Dim views As Timer = WhenShown(Of frmCreateViews)(Sub(f)
+        Dim views As Timer = EachShown(Of frmCreateViews)(Sub(f)
                                                               f.ToolStripComboBox1.SelectedIndex = 1
                                                               f.TextBox1.Text = "select 1 as a"
                                                               f.ToolStripButton1.PerformClick()
@@ -405,7 +375,7 @@ Public Class PublishJobsTests
         IO.File.WriteAllText(exported & "/db1.bacpac", "")
         Dim main As Form1 = OpenForm1(NewFolder())
         Dim offered As New List(Of String)
-        Dim bacpac As Timer = WhenShown(Of frmBacPac)(Sub(f)
+        Dim bacpac As Timer = EachShown(Of frmBacPac)(Sub(f)
                                                           offered.AddRange(f.ComboBox1.Items.Cast(Of String))
                                                           f.Close()
                                                       End Sub)

@@ -53,4 +53,34 @@ Friend Module TestEnv
         Return JaldeLix.g_Blob
     End Function
 
+    ''' <summary>Runs the action on each form of type T that opens while the timer runs (modal ones too).</summary>
+    Friend Function EachShown(Of T As Form)(action As Action(Of T)) As Timer
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As T In Application.OpenForms.OfType(Of T)().ToList()
+                                       If f.Visible Then action(f)
+                                   Next
+                               End Sub
+        timer.Start()
+        Return timer
+    End Function
+
+    ''' <summary>Answers every JaldeLix.frmMessage with its go-on button and keeps its text.</summary>
+    Friend Function AnswerMessages(texts As List(Of String)) As Timer
+        Return EachShown(Of JaldeLix.frmMessage)(Sub(m)
+                                            texts.Add(m.label1.Text)
+                                            m.Button2.PerformClick()
+                                        End Sub)
+    End Function
+
+    ''' <summary>Brings the tab pages holding the control to the front, as the user would.</summary>
+    Friend Sub ShowTabsOf(control As Control)
+        Dim c As Control = control
+        Do Until c Is Nothing
+            If TypeOf c Is TabPage Then CType(c.Parent, TabControl).SelectedTab = CType(c, TabPage)
+            c = c.Parent
+        Loop
+        Application.DoEvents()
+    End Sub
+
 End Module

@@ -27,7 +27,7 @@ Public Class WorkflowJobsTests
         For Each table As String In {"goforms", "gopforms", "goreports", "godevices", "godevicelist", "goinbox"}
             tables.CreateTableIfNotExist(table)
         Next
-        Dim closer As Timer = WhenShown(Of frmAuthentication)(Sub(f) f.Close())
+        Dim closer As Timer = EachShown(Of frmAuthentication)(Sub(f) f.Close())
         Dim main As New Form1
         closer.Stop()
         g_Blob = blob : g_Acct = acct : g_GoUID = uid : g_GoContainer = con
@@ -47,36 +47,6 @@ Public Class WorkflowJobsTests
         Application.DoEvents()
         Return main
     End Function
-
-    ''' <summary>Runs the action on each form of type T that opens while the timer runs (modal ones too).</summary>
-    Private Shared Function WhenShown(Of T As Form)(action As Action(Of T)) As Timer
-        Dim timer As New Timer With {.Interval = 100}
-        AddHandler timer.Tick, Sub()
-                                   For Each f As T In Application.OpenForms.OfType(Of T)().ToList()
-                                       If f.Visible Then action(f)
-                                   Next
-                               End Sub
-        timer.Start()
-        Return timer
-    End Function
-
-    ''' <summary>Answers every frmMessage with its go-on button and keeps its text.</summary>
-    Private Shared Function AnswerMessages(texts As List(Of String)) As Timer
-        Return WhenShown(Of frmMessage)(Sub(m)
-                                            texts.Add(m.label1.Text)
-                                            m.Button2.PerformClick()
-                                        End Sub)
-    End Function
-
-    ''' <summary>Brings the tab pages holding the control to the front, as the user would.</summary>
-    Private Shared Sub ShowTabsOf(control As Control)
-        Dim c As Control = control
-        Do Until c Is Nothing
-            If TypeOf c Is TabPage Then CType(c.Parent, TabControl).SelectedTab = CType(c, TabPage)
-            c = c.Parent
-        Loop
-        Application.DoEvents()
-    End Sub
 
     Private Shared Sub Handler(target As Object, name As String, sender As Object, Optional e As EventArgs = Nothing)
         Dim m As MethodInfo = target.GetType().GetMethod(name, Flags)
@@ -107,7 +77,7 @@ Public Class WorkflowJobsTests
     ''' <summary>Adds a Text field through the wizard's field dialog.</summary>
     Private Shared Sub AddFormField(wizard As WorkflowWizard, name As String)
         ShowTabsOf(wizard.DataGridView1)
-        Dim t As Timer = WhenShown(Of frmEditField)(Sub(d)
+        Dim t As Timer = EachShown(Of frmEditField)(Sub(d)
                                                        d.txtName.Text = name
                                                        d.txtPrompt.Text = name & " prompt"
                                                        d.cboType.Text = "Text"
@@ -202,7 +172,7 @@ Public Class WorkflowJobsTests
             IO.File.Copy(f, target)
         Next
         IO.File.AppendAllText(IO.Path.Combine(user, "Hydrant.ini"), "[NEWNAME]" & vbCrLf & newName & vbCrLf)
-        Dim pick As Timer = WhenShown(Of frmSelectWorkflow)(Sub(d)
+        Dim pick As Timer = EachShown(Of frmSelectWorkflow)(Sub(d)
                                                                 d.RadioButton2.Checked = True
                                                                 d.TreeView1.SelectedNode = d.TreeView1.Nodes.Cast(Of TreeNode).First(Function(n) n.Name.EndsWith(newName)).Nodes(0)
                                                                 d.butOK.PerformClick()
@@ -277,12 +247,12 @@ Public Class WorkflowJobsTests
         ShowTabsOf(wizard.RadioButton4)
         wizard.RadioButton5.Checked = True
         wizard.RadioButton4.Checked = True
-        Dim pickColumn As Timer = WhenShown(Of frmPickColumn)(Sub(d)
+        Dim pickColumn As Timer = EachShown(Of frmPickColumn)(Sub(d)
                                                                  d.ListBox1.SelectedItem = "HydrantType|HydrantType"
                                                                  d.Button2.PerformClick()
                                                              End Sub)
         Dim build As Timer = Nothing
-        build = WhenShown(Of frmBuildTemplate)(Sub(b)
+        build = EachShown(Of frmBuildTemplate)(Sub(b)
                                                    build.Stop()
                                                    ShowTabsOf(b.Button2)
                                                    b.Button2.PerformClick()
@@ -315,11 +285,11 @@ Public Class WorkflowJobsTests
         main.TreeView2.SelectedNode = main.TreeView2.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Hydrant")
         Application.DoEvents()
         main.DataGridView1.Rows(0).Selected = True
-        Dim choose As Timer = WhenShown(Of ZalraDor.frmPickTable)(Sub(d)
+        Dim choose As Timer = EachShown(Of ZalraDor.frmPickTable)(Sub(d)
                                                                      d.ListBox1.SelectedItem = "WF Feature Template"
                                                                      d.Button2.PerformClick()
                                                                  End Sub)
-        Dim preview As Timer = WhenShown(Of frmRazorPreview)(Sub(r) r.Close())
+        Dim preview As Timer = EachShown(Of frmRazorPreview)(Sub(r) r.Close())
         IO.File.Delete(IO.Path.Combine(g_RootData, "_temp", "razor.html"))
         main.butPrintSelected.PerformClick()
         choose.Stop() : preview.Stop()
@@ -345,7 +315,7 @@ Public Class WorkflowJobsTests
         Dim shown As New DataSet
         shown.Tables.Add(Workflows("select *, 'Hydrant' as edittable from Hydrant where MUID_G = ?", muid))
         main.DataGridView1.DataSource = shown.Tables(0)
-        Dim edit As Timer = WhenShown(Of frmEditFeature)(Sub(f)
+        Dim edit As Timer = EachShown(Of frmEditFeature)(Sub(f)
                                                             Dim t As TableLayoutPanel = f.TableLayoutPanel1
                                                             For i As Integer = 0 To t.RowCount - 1
                                                                 If t.GetControlFromPosition(0, i)?.Text = "HydrantType" Then t.GetControlFromPosition(1, i).Text = "Pillar"
@@ -391,13 +361,13 @@ Public Class WorkflowJobsTests
         context.AddObject("godevicelist", New GoDeviceEntity(g_Acct, "dev1") With {.DeviceDesc = "Truck 1", .DeviceType = "Android"})
         context.AddObject("godevices", New GoPDeviceEntity("dev1", g_GoProject.GoProjectID) With {.DeviceDesc = "Truck 1", .DeviceType = "Android"})
         context.SaveChangesWithRetries()
-        Dim edit As Timer = WhenShown(Of frmEditDevice)(Sub(d)
+        Dim edit As Timer = EachShown(Of frmEditDevice)(Sub(d)
                                                            d.txtPrompt.Text = "Truck 7"
                                                            d.Button3.PerformClick()
                                                            d.Button2.PerformClick()
                                                        End Sub)
         Dim devices As Timer = Nothing
-        devices = WhenShown(Of frmDevices)(Sub(d)
+        devices = EachShown(Of frmDevices)(Sub(d)
                                                devices.Stop()
                                                d.ListView1.Items(0).Selected = True
                                                d.butEdit.PerformClick()
