@@ -20,22 +20,7 @@ Public Class PublishJobsTests
     ''' check passes (globals set, tabs enabled).
     ''' </summary>
     Private Shared Function OpenForm1(exportFolder As String) As Form1
-        Dim blob As GsGoBlobService = SignedIn()
-        Dim acct As String = g_Acct, uid As String = g_GoUID, con As GoContainer = g_GoContainer
-        Dim closer As Timer = EachShown(Of frmAuthentication)(Sub(f) f.Close())
-        Dim main As New Form1
-        closer.Stop()
-        g_Blob = blob : g_Acct = acct : g_GoUID = uid : g_GoContainer = con
-        g_GoContainer.Description = "Test account"
-        g_GoPlan = blob.GoUser.GoPlan : g_IsBronze = False : g_Expires = blob.GoUser.Expires
-        main.TabControl1.Enabled = True
-        For Each strip As ToolStrip In {main.ToolStrip1, main.ToolStrip2, main.ToolStrip4, main.ToolStrip9}
-            strip.Enabled = True
-        Next
-        main.txtExportFolder.Text = exportFolder
-        main.Show()
-        Application.DoEvents()
-        Return main
+        Return StartForm1(exportFolder)
     End Function
 
     Private Shared Sub WaitFor(done As Func(Of Boolean))

@@ -83,4 +83,29 @@ Friend Module TestEnv
         Application.DoEvents()
     End Sub
 
+    ''' <summary>
+    ''' Form1 begun behind the sign-in: the sign-in dialog refuses here and is closed, and the account is
+    ''' left as CheckAuthorization leaves it when the licence check passes (globals set, tabs and tool
+    ''' strips enabled); the form is shown, with its export folder when one is given.
+    ''' </summary>
+    Friend Function StartForm1(Optional exportFolder As String = Nothing) As JaldeLix.Form1
+        Dim blob As GsGoBlobService = SignedIn()
+        Dim acct As String = JaldeLix.g_Acct, uid As String = JaldeLix.g_GoUID, con As JaldeLix.GoContainer = JaldeLix.g_GoContainer
+        Dim closer As Timer = EachShown(Of JaldeLix.frmAuthentication)(Sub(f) f.Close())
+        Dim main As New JaldeLix.Form1
+        closer.Stop()
+        JaldeLix.g_Blob = blob : JaldeLix.g_Acct = acct : JaldeLix.g_GoUID = uid : JaldeLix.g_GoContainer = con
+        con.Description = "Test account"
+        JaldeLix.g_GoPlan = blob.GoUser.GoPlan : JaldeLix.g_IsBronze = False : JaldeLix.g_Expires = blob.GoUser.Expires
+        main.TabControl1.Enabled = True
+        For Each strip As ToolStrip In {main.ToolStrip1, main.ToolStrip2, main.ToolStrip4, main.ToolStrip9}
+            strip.Enabled = True
+        Next
+        main.Tools.Enabled = True
+        If exportFolder IsNot Nothing Then main.txtExportFolder.Text = exportFolder
+        main.Show()
+        Application.DoEvents()
+        Return main
+    End Function
+
 End Module

@@ -21,27 +21,17 @@ Public Class WorkflowJobsTests
     ''' picks it. The cloud tables the jobs read are made first, as an account in use has them.
     ''' </summary>
     Private Shared Function OpenForm1() As Form1
-        Dim blob As GsGoBlobService = SignedIn()
-        Dim acct As String = g_Acct, uid As String = g_GoUID, con As GoContainer = g_GoContainer
         Dim tables As CloudTableClient = CloudStorageAccount.Parse(Configuration.ConfigurationManager.AppSettings("GoStorageConnectionString")).CreateCloudTableClient()
         For Each table As String In {"goforms", "gopforms", "goreports", "godevices", "godevicelist", "goinbox"}
             tables.CreateTableIfNotExist(table)
         Next
-        Dim closer As Timer = EachShown(Of frmAuthentication)(Sub(f) f.Close())
-        Dim main As New Form1
-        closer.Stop()
-        g_Blob = blob : g_Acct = acct : g_GoUID = uid : g_GoContainer = con
-        g_GoContainer.Description = "Test account"
-        g_GoPlan = blob.GoUser.GoPlan : g_IsBronze = False : g_Expires = blob.GoUser.Expires
-        main.TabControl1.Enabled = True
-        main.Tools.Enabled = True
-        main.ToolStrip2.Enabled = True
+        Dim main As Form1 = StartForm1()
+        Dim blob As GsGoBlobService = g_Blob, acct As String = g_Acct
         Dim project As String = "p" & Guid.NewGuid().ToString("N").Substring(0, 8)
         blob.AddGoProject(project)
         Dim p As GoProjectEntity = blob.QueryGoProject(project)
         p.Description = "Test project" : p.IsActive = 1 : p.WebID = acct : p.OwnerWebID = acct : p.KeyWord = "Private Map" : p.MapSyncType = "ma"
         blob.UpdateGoProject(p)
-        main.Show()
         Handler(main, "GetProjects", Nothing)
         g_GoProject.MapSyncType = "ma"
         Application.DoEvents()
