@@ -26,21 +26,6 @@ Public Class DialogsFromForm1Tests
         Return t
     End Function
 
-    ''' <summary>Form1 behind the sign-in, with the account set the way a passed check leaves it.</summary>
-    Private Shared Function StartForm1() As Form1
-        Dim blob As GsGoBlobService = SignedIn()
-        Dim acct As String = g_Acct
-        Dim closer As Timer = Closing()
-        Dim main As New Form1
-        g_Blob = blob
-        g_Acct = acct
-        main.TabControl1.Enabled = True
-        main.Show()
-        Application.DoEvents()
-        closer.Stop()
-        Return main
-    End Function
-
     ''' <summary>Form1 with a new project picked, and its map opened with the map button.</summary>
     Private Shared Function OpenMap(ByRef argMain As Form1) As frmZMap
         Dim projectID As String = "p" & Guid.NewGuid().ToString("N").Substring(0, 8)

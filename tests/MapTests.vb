@@ -36,14 +36,9 @@ Public Class MapTests
     ''' </summary>
     Private Shared Function OpenMap() As frmZMap
         Dim projectID As String = "p" & Guid.NewGuid().ToString("N").Substring(0, 8)
-        Dim blob As GsGoBlobService = SignedIn()
-        Dim acct As String = g_Acct
+        Dim main As Form1 = StartForm1()
         Dim closer As Timer = Answering(Sub(f) f.Close())
-        Dim main As New Form1
-        g_Blob = blob
-        g_Acct = acct
-        Assert.True(blob.AddGoProject(projectID))
-        main.Show()
+        Assert.True(g_Blob.AddGoProject(projectID))
         GetType(Form1).GetMethod("GetProjects", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main, Nothing)
         Assert.Equal(projectID, g_GoProject.GoProjectID)
         main.butMap.PerformClick()

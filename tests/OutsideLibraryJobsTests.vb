@@ -16,7 +16,7 @@ Public Class OutsideLibraryJobsTests
         Dim layer As String = IO.Path.Combine(folder, "hydrants.sqlite")
         Sql(layer, "create table hydrants (ogc_fid integer primary key, wkt_geometry text, _northing text, _easting text)",
             "insert into hydrants (wkt_geometry) values ('POINT (-84.5 38.2)')")
-        Using f As JaldeLix.Form1 = OpenForm1()
+        Using f As JaldeLix.Form1 = StartForm1()
             ' The Geoid tab's layer list: "source|table|type|count|file".
             f.cboGeoidManageLayer.Items.Add("SQLite|hydrants|point|1|" & layer)
             f.cboGeoidManageLayer.SelectedIndex = 0
@@ -50,7 +50,7 @@ Public Class OutsideLibraryJobsTests
 
     <Fact>
     Public Sub GeoidHeightAt38North84West()
-        Using f As JaldeLix.Form1 = OpenForm1()
+        Using f As JaldeLix.Form1 = StartForm1()
             f.txtGeoidLat.Text = "38"
             f.txtGeoidLng.Text = "-84"
             Click(f, "butGeoidCalc_Click")
@@ -63,7 +63,7 @@ Public Class OutsideLibraryJobsTests
     Public Sub StartUpShowsWhetherTheUserMayRunAsAdministrator()
         Dim groups As String = Run("id", "-Gn")
         Dim expected As Boolean = Environment.UserName = "root" OrElse groups.Split(" "c).Any(Function(g) {"sudo", "wheel", "admin"}.Contains(g.Trim()))
-        Using f As JaldeLix.Form1 = OpenForm1()
+        Using f As JaldeLix.Form1 = StartForm1()
             Assert.Equal(expected, f.chkCanElevate.Checked)
         End Using
     End Sub
@@ -133,7 +133,7 @@ Public Class OutsideLibraryJobsTests
     <Fact>
     Public Sub GenericReportShowsTheSelectedFeature()
         Dim pages As Integer = -1
-        Using f As JaldeLix.Form1 = OpenForm1()
+        Using f As JaldeLix.Form1 = StartForm1()
             JaldeLix.g_RootData = NewFolder()
             JaldeLix.g_RootMediaMapFolder = NewFolder()
             IO.Directory.CreateDirectory(IO.Path.Combine(JaldeLix.g_RootMediaMapFolder, "m-1"))
@@ -167,7 +167,7 @@ Public Class OutsideLibraryJobsTests
     Public Sub GeoJsonWrittenToTheGeojsonColumnOnPublish()
         Dim folder As String = NewFolder()
         Dim gis1 As String = IO.Path.Combine(folder, "gis1")
-        Using f As JaldeLix.Form1 = OpenForm1()
+        Using f As JaldeLix.Form1 = StartForm1()
             ' The gis1 database of the stand-in. The layer list can't be read there (INFORMATION_SCHEMA), so the
             ' publish provisions the database through SqlClient first: a server name that Mono refuses at once
             ' (named pipes) keeps that from waiting for SqlClient's timeout.
@@ -226,23 +226,6 @@ Public Class OutsideLibraryJobsTests
         Assert.Equal(2 * (50 + 2 * 4), shx.Length)
         Assert.Equal({50, 40, 94, 40}, {BigEndian(shx, 100), BigEndian(shx, 104), BigEndian(shx, 108), BigEndian(shx, 112)})
     End Sub
-
-    ''' <summary>
-    ''' Form1 as it starts: the sign-in (the licence service, which refuses here) is closed, the
-    ''' account having been signed in behind it; the globals of the account are set again after its
-    ''' licence check.
-    ''' </summary>
-    Private Shared Function OpenForm1() As JaldeLix.Form1
-        SignedIn()
-        JaldeLix.g_GoContainer.Description = "Test account"
-        Dim f As JaldeLix.Form1
-        Using dialogs As Timer = OnDialogs(Sub(d) d.Close())
-            f = New JaldeLix.Form1
-        End Using
-        SignedIn()
-        JaldeLix.g_GoContainer.Description = "Test account"
-        Return f
-    End Function
 
     ''' <summary>Calls a form's event handler, as a click on its control does.</summary>
     Private Shared Sub Click(f As Form, handler As String)
