@@ -522,6 +522,7 @@ Partial Public Class Form1
         If sOutCSV.ToLower.EndsWith(".shp.gse.xml") = False Then
             sOutCSV &= ".shp.gse.xml"
         End If
+        dsGSE.WriteXml(sOutCSV, XmlWriteMode.WriteSchema)
         File.WriteAllText(sFile, sCSV)
 
     End Sub
@@ -592,7 +593,7 @@ Partial Public Class Form1
 
             For i As Integer = 1 To sLines.Length - 1 'ignore first row
                 Dim dr As DataRow = dsTable.Tables(0).Rows.Add()
-                Dim sData As String() = sLines(i).Split(vbTab)
+                Dim sData As String() = sLines(i).TrimStart(ControlChars.Lf).Split(vbTab)
                 For x As Integer = 0 To sData.Length - 1
                     dr(x) = sData(x)
                 Next
