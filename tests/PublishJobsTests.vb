@@ -370,4 +370,72 @@ Public Class PublishJobsTests
         main.Close()
     End Sub
 
+    ''' <summary>
+    ''' A feature's location field filled from the location picker its button opens: the XY tab gives
+    ''' the feature's own position in degrees and minutes.
+    ''' </summary>
+    <Fact>
+    Public Sub LocationFieldTakesTheFeaturePositionFromThePicker()
+        Dim main As Form1 = OpenForm1(NewFolder())
+        Dim demo As String = RepoPath("data", "db", "demoL")
+        Dim id As String = Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim table As String = "pick" & id, location As String = "Loc" & id
+        Sqlite(demo, "create table " & table & " (GsID integer primary key, MUID_G nvarchar(50), XLong float, YLat float, " & location & " nvarchar(50))")
+        Sqlite(demo, "insert into " & table & " (MUID_G, XLong, YLat) values ('p-1', -84.25, 38.5)")
+        Sqlite(demo, "insert into GsGoFieldOptions (GsFieldName, GsFieldOption) values ('" & location & "', '<getlocation>')")
+        g_Blob.GoUser.MapSyncType = "gs"
+        main.cboSource.Text = "Workflows"
+        main.DataGridView1.DataSource = Sqlite(demo, "select *, '" & table & "' as edittable from " & table)
+        Dim picked As String = Nothing
+        Dim pick As Timer = EachShown(Of frmPickAddress)(Sub(p)
+                                                             p.TabControl1.SelectedIndex = 4
+                                                             p.radDM.Checked = True
+                                                             p.Button2.PerformClick()
+                                                         End Sub)
+        Dim edit As Timer = EachShown(Of frmEditFeature)(Sub(f)
+                                                            If picked IsNot Nothing Then Exit Sub
+                                                            picked = ""
+                                                            For Each field As Control In f.TableLayoutPanel1.Controls
+                                                                For Each b As Button In field.Controls.OfType(Of Button)().Where(Function(c) "<getlocation>".Equals(c.Tag))
+                                                                    b.PerformClick()
+                                                                    picked = field.Text
+                                                                Next
+                                                            Next
+                                                            f.Close()
+                                                        End Sub)
+        Handler(main, "DataGridView1_CellDoubleClick", main.DataGridView1, New DataGridViewCellEventArgs(1, 0))
+        edit.Stop() : pick.Stop()
+        Sqlite(demo, "drop table " & table)
+        Sqlite(demo, "delete from GsGoFieldOptions where GsFieldName = '" & location & "'")
+        Assert.Equal("38°30.000', -84°15.000'", picked)
+        main.Close()
+    End Sub
+
+    ''' <summary>The field map of a connected layer, matched by name, saved and read back over a changed grid.</summary>
+    <Fact>
+    Public Sub FieldMapSavedAndReadBack()
+        Dim layers As String = NewFolder(), exports As String = NewFolder()
+        SqliteLayer(layers, "valves")
+        Dim main As Form1 = OpenForm1(layers)
+        Dim gps As frmGPS2GIS = Gps2GisOnExport(main, exports, FieldExport(exports, "m-1"))
+        gps.butConnect.PerformClick()
+        gps.butAutoMatch.PerformClick()
+        Dim mapName As String = "map" & Guid.NewGuid().ToString("N") & ".txt"
+        Dim pick As Timer = EachShown(Of frmPickFile)(Sub(f)
+                                                          If f.Type = "save" Then f.TextBox1.Text = mapName Else f.ListBox1.SelectedItem = mapName
+                                                          f.Button2.PerformClick()
+                                                      End Sub)
+        Dim matched As Func(Of String()) = Function() gps.DataGridView3.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) String.Concat(r.Cells(0).Value, "=", r.Cells(1).Value)).ToArray()
+        Dim saved As String() = matched()
+        gps.butSaveLookup.PerformClick()
+        For Each row As DataGridViewRow In gps.DataGridView3.Rows
+            If Not row.IsNewRow Then row.Cells(1).Value = "None"
+        Next
+        gps.butOpenLookup.PerformClick()
+        pick.Stop()
+        Assert.Contains("name=name", saved)
+        Assert.Equal(saved, matched())
+        main.Close()
+    End Sub
+
 End Class

@@ -672,6 +672,11 @@ Public Class frmEditFeature
         End If
 
         drNew = m_Ds.Tables(0).Rows(0)
+        ' The feature's position, for the location picker's XY tab.
+        Try
+            m_Latitude = drNew("ylat") : m_Longitude = drNew("xlong")
+        Catch ex As Exception
+        End Try
 
         'get sub table values for addtoform with mod tag
 
@@ -738,6 +743,11 @@ Public Class frmEditFeature
         End If
 
         drNew = m_Ds.Tables(0).Rows(0)
+        ' The feature's position, for the location picker's XY tab.
+        Try
+            m_Latitude = drNew("ylat") : m_Longitude = drNew("xlong")
+        Catch ex As Exception
+        End Try
 
         'get sub table values for addtoform with mod tag
 
