@@ -135,7 +135,6 @@ Public Class clsExportShapeFile
             DeleteFile2(outPth & "\" & outNm & ".sbn")
             DeleteFile2(outPth & "\" & outNm & ".sbx")
             File.Copy(m_TargetPath & m_TargetName & ".shp", outPth & "\" & outNm & ".shp", True)
-            File.Copy(m_TargetPath & m_TargetName & ".dbf", outPth & "\" & outNm & ".dbf", True)
             File.Copy(m_TargetPath & m_TargetName & ".shx", outPth & "\" & outNm & ".shx", True)
 
             ' Add Project File
@@ -146,6 +145,8 @@ Public Class clsExportShapeFile
             Else
                 File.WriteAllText(outPth & "\" & outNm & ".prj", "GEOGCS[""GCS_North_American_1983"",DATUM[""D_North_American_1983"",SPHEROID[""GRS_1980"",6378137,298.257222101]],PRIMEM[""Greenwich"",0],UNIT[""Degree"",0.017453292519943295]]")
             End If
+            ' Last, so a .dbf that Jet could not write (Mono) leaves the other files in place.
+            File.Copy(m_TargetPath & m_TargetName & ".dbf", outPth & "\" & outNm & ".dbf", True)
 
 
 
@@ -379,7 +380,9 @@ Public Class clsExportShapeFile
                 For Each p2 As PNT2D In plist
                     m_nPoints.X = p2.X
                     m_nPoints.Y = p2.Y
-                    FilePut(1, m_nPoints, fPos)
+                    ' X and Y only: PNT2D also holds a Z, which would put 24 bytes where the record counts 16.
+                    FilePut(1, m_nPoints.X, fPos)
+                    FilePut(1, m_nPoints.Y, fPos + 8)
                     fPos += 16 'FSR1: NO CASTING LOSS
                 Next
             Else
@@ -449,6 +452,8 @@ Public Class clsExportShapeFile
             Dim da As OleDbDataAdapter
 
             da = New OleDbDataAdapter
+            ' Mono has no OLE DB: its command throws when built and again when collected.
+            If Type.GetType("Mono.Runtime") IsNot Nothing Then MsgBox("Layer attributes (.dbf) are written through Jet OLE DB, which only Windows has: the .dbf was not written.") : Exit Sub
 
             ' Jet's dBase driver treats the folder as the database and each .dbf in it as a table,
             ' so the folder is passed without its trailing backslash.
@@ -712,7 +717,9 @@ Public Class clsExportShapeFile
             m_BytePosition += 4
             FilePut(1, m_ShapeType, m_BytePosition)
             m_BytePosition += 4
-            FilePut(1, ptx, m_BytePosition)
+            ' X and Y only: PNT2D also holds a Z, which would put 24 bytes where the record counts 16.
+            FilePut(1, ptx.X, m_BytePosition)
+            FilePut(1, ptx.Y, m_BytePosition + 8)
             ' The next record starts 28 bytes after this one: an 8-byte header plus 20 bytes of
             ' content.
             m_BytePosition += 16

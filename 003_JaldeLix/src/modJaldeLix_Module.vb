@@ -169,6 +169,9 @@ Partial Module modJaldeLix
             l_dbf = CheckforSlash(g_RootData) & "_temp\" & "temp9x.dbf"
 
             DeleteFile2(l_dbf)
+            ' Mono has no OLE DB (its connection throws when built and again when collected): the
+            ' shapes are still written, and WriteDBF says the .dbf can't be.
+            If Type.GetType("Mono.Runtime") IsNot Nothing Then Return True
 
             Dim l_connStr As String = "Provider=Microsoft.Jet.OLEDB.4.0; Data Source=" & CheckforSlash(g_RootData) & "_temp" & ";Extended Properties=dBase III"
             Dim l_conn As OleDbConnection = New OleDbConnection(l_connStr)
@@ -285,6 +288,9 @@ Partial Module modJaldeLix
             l_dbf = CheckforSlash(g_RootData) & "_temp\" & "temp9x.dbf"
 
             DeleteFile2(l_dbf)
+            ' Mono has no OLE DB (its connection throws when built and again when collected): the
+            ' shapes are still written, and WriteDBF says the .dbf can't be.
+            If Type.GetType("Mono.Runtime") IsNot Nothing Then Return True
 
             Dim l_connStr As String = "Provider=Microsoft.Jet.OLEDB.4.0; Data Source=" & CheckforSlash(g_RootData) & "_temp" & ";Extended Properties=dBase III"
             Dim l_conn As OleDbConnection = New OleDbConnection(l_connStr)
