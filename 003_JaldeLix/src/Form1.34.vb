@@ -73,6 +73,27 @@ Partial Public Class Form1
                 Exit Sub
             End If
             If MsgBox("Your are about to update the current records. Proceed?", MsgBoxStyle.YesNo, "DalneRex GO") = MsgBoxResult.No Then Exit Sub
+            ' As the dashboard's Update Flow GPM: rows with a flow pressure above 0, a missing or 0
+            ' coefficient taken as 0.9 and diameter as 2.5; each row updated in its edittable by gsid.
+            Dim clsHydrant As New clsHydrantCalc
+            Using cn As New Odbc.OdbcConnection(GsGO_CS(False, "60"))
+                cn.Open()
+                For Each dr As DataRow In dt.Rows
+                    If Val(dr("fhflowpressure").ToString) > 0 Then
+                        clsHydrant.Hydrant_Coef = If(Val(dr("fhcoeficient").ToString) = 0, 0.9, Val(dr("fhcoeficient").ToString))
+                        clsHydrant.Hydrant_Diameter = If(Val(dr("fhdiameter").ToString) = 0, 2.5, Val(dr("fhdiameter").ToString))
+                        dr("fhflowgpm") = clsHydrant.CalculateHydrantFlow_GPM(Val(dr("fhflowpressure").ToString))
+                        Using cmd As New Odbc.OdbcCommand("update [" & dr("edittable").ToString & "] set fhflowgpm = ?, lastupdated = ? where gsid = ?", cn)
+                            cmd.Parameters.AddWithValue("fhflowgpm", dr("fhflowgpm"))
+                            cmd.Parameters.AddWithValue("lastupdated", DateTime.Now.ToString)
+                            cmd.Parameters.AddWithValue("gsid", dr("gsid"))
+                            cmd.ExecuteNonQuery()
+                        End Using
+                    End If
+                Next
+            End Using
+            ' Rebinding shows the new fhflowgpm values.
+            DataGridView1.DataSource = dt
         Catch ex As Exception
 
         End Try
