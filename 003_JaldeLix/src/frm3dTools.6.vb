@@ -232,9 +232,9 @@ Partial Public Class frm3dTools
 
     Private Sub RadioButton1_CheckedChanged(sender As Object, e As EventArgs) Handles RadioButton1.CheckedChanged
         ' Folders are reloaded only once m_Started is set. The local-server checkbox always
-        ' follows this radio button.
-        If m_Started Then Call butRefreshFolders_Click(butRefreshFolders, New EventArgs())
+        ' follows this radio button, set first so the reload lists the source just picked.
         chkUseLocalWebServer.Checked = RadioButton1.Checked
+        If m_Started Then Call butRefreshFolders_Click(butRefreshFolders, New EventArgs())
     End Sub
 #End Region
 
