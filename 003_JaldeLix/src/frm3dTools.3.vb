@@ -329,6 +329,8 @@ Partial Public Class frm3dTools
             dt.Columns.Add("createdby")
             m_Data = ds
         End If
+        ' Nothing only makes the (empty) project list.
+        If argDS Is Nothing Then Exit Sub
 
         ' One row is appended per call, copying each column by caption from the first row of
         ' argDS. argDS must contain every one of these columns, and any extra columns are ignored.

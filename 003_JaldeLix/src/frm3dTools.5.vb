@@ -559,6 +559,9 @@ Partial Public Class frm3dTools
         ' Only the count commands refresh the tree and enable the controls.
         If pckmd = "countpoints" OrElse pckmd = "countpointslocal" Then
             Call RefreshLocal()
+            ' With no project anywhere yet (a new account) the list is empty, so a first project
+            ' folder can still be added.
+            If m_Data Is Nothing Then Addto3dData(Nothing)
             Call FillTreeGroup()
 
             Me.butRefreshFolders.Enabled = True
