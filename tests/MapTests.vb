@@ -251,4 +251,133 @@ Public Class MapTests
         CType(g_Form, Form).Close()
     End Sub
 
+    ''' <summary>
+    ''' The dashboard view's Export Shapefile (Form1.32) on a layer of two points: the .shp (156 bytes)
+    ''' and .shx (116 bytes) hold them as the format counts them; the .dbf goes through Jet OLE DB,
+    ''' which Mono lacks, and the export says so.
+    ''' </summary>
+    <Fact>
+    Public Sub ShapefileExportWritesThePointsAndSaysTheDbfNeedsJet()
+        Using main As Form1 = StartForm1()
+            ViewLayer(main, NewDb("create table pts (muid_g text, x1 real, y1 real)", "insert into pts values ('a', -84.5, 38.25), ('b', -84.25, 38.5)"), "pts")
+            Dim said As String = "", folder As String = ""
+            Dim answer As Timer = Answering(Sub(f)
+                                                If TypeOf f Is frmExportComplete Then folder = CType(f, frmExportComplete).m_Folder.Replace("\", "/")
+                                                If f.GetType().Name = "MessageBoxForm" Then said = Field(Of String)(f, "msgbox_text")
+                                                f.Close()
+                                            End Sub)
+            main.butDashExportShp.PerformClick()
+            answer.Stop()
+
+            Assert.Contains("Jet OLE DB", said)
+            Assert.Empty(IO.Directory.GetFiles(folder, "pts-*.dbf"))
+            Dim shp() As Byte = IO.File.ReadAllBytes(IO.Directory.GetFiles(folder, "pts-*.shp").Single())
+            Dim shx() As Byte = IO.File.ReadAllBytes(IO.Directory.GetFiles(folder, "pts-*.shx").Single())
+            Assert.Equal({156, 116}, {shp.Length, shx.Length})
+            ' Lengths and offsets in big-endian 16-bit words: files 78 and 58, records at 50 and 64, 10 long
+            Dim word As Func(Of Byte(), Integer, Integer) = Function(b, i) CInt(b(i)) << 24 Or CInt(b(i + 1)) << 16 Or CInt(b(i + 2)) << 8 Or b(i + 3)
+            Assert.Equal({78, 58, 50, 10, 64, 10}, {word(shp, 24), word(shx, 24), word(shx, 100), word(shx, 104), word(shx, 108), word(shx, 112)})
+            ' Box, then each record's number, length, type 1 (point), X and Y
+            Dim at As Func(Of Integer, Double) = Function(i) BitConverter.ToDouble(shp, i)
+            Assert.Equal({-84.5, 38.25, -84.25, 38.5}, {at(36), at(44), at(52), at(60)})
+            Assert.Equal({1, 10, 1, 2, 10, 1}, {word(shp, 100), word(shp, 104), BitConverter.ToInt32(shp, 108), word(shp, 128), word(shp, 132), BitConverter.ToInt32(shp, 136)})
+            Assert.Equal({-84.5, 38.25, -84.25, 38.5}, {at(112), at(120), at(140), at(148)})
+        End Using
+    End Sub
+
+    ''' <summary>Shows a SQLite table in Form1's dashboard view as its Cloud Layers tree lists it.</summary>
+    Private Shared Sub ViewLayer(main As Form1, cs As String, table As String)
+        g_GoContainer.ConnectionString = cs
+        ShowTabsOf(main.TreeView2)
+        main.cboSource.Text = "Cloud Layers"
+        Dim node As TreeNode = main.TreeView2.Nodes.Add(table, table)
+        node.Tag = cs
+        main.TreeView2.SelectedNode = node
+    End Sub
+
+    ''' <summary>
+    ''' Hydrant Calcs, Flow GPM (Form1.34) on the dashboard view: once confirmed, each row with a flow
+    ''' pressure gets 29.83 D^2 C P^0.5 (a missing coefficient and diameter are 0.9 and 2.5) in the
+    ''' grid and in its edit table; a row without a pressure keeps its value.
+    ''' </summary>
+    <Fact>
+    Public Sub HydrantFlowGpmUpdatesTheViewAndItsTable()
+        Using main As Form1 = StartForm1()
+            Dim cs As String = NewDb("create table hydrant (gsid integer, fhcoeficient real, fhdiameter real, fhflowpressure real, fhflowgpm real, edittable text, lastupdated text)",
+                                     "insert into hydrant values (1, 0.9, 2.5, 16, null, 'hydrant', null), (2, null, null, 25, null, 'hydrant', null), (3, 0.8, 4.5, 0, 7, 'hydrant', null)")
+            ViewLayer(main, cs, "hydrant")
+            Dim answer As Timer = Answering(Sub(f) f.DialogResult = DialogResult.Yes)
+            main.FlowGPMToolStripMenuItem.PerformClick()
+            answer.Stop()
+            Dim expected() As Double = {671.2, 839.0, 7}
+            Assert.Equal(expected, Query(cs, "select fhflowgpm from hydrant order by gsid").Rows.Cast(Of DataRow).Select(Function(r) CDbl(r(0))))
+            Assert.Equal(expected, main.DataGridView1.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) CDbl(r.Cells("fhflowgpm").Value)))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The 3D tools as Form1 hosts them for a -3d plan: "Start 3D Tools..." lists the projects (none
+    ''' yet), "Local Web" those of the local web folder with their point counts, making their local
+    ''' folders; "Folder" adds a project folder named after its name, whose viewer settings start at
+    ''' their defaults and are saved with "Save Settings".
+    ''' </summary>
+    <Fact>
+    Public Sub ThreeDToolsListProjectsAddAFolderAndSaveItsSettings()
+        Using main As Form1 = StartForm1()
+            ' The plan as the licence check leaves it for a 3D account; Form1 then hosts the tools in a tab
+            g_Blob.GoUser.GoPlan = "Gold-3d" : g_GoPlan = g_Blob.GoUser.GoPlan
+            Dim tools As New frm3dTools
+            main.TabControl1.TabPages.Add("3D Tools")
+            tools.Panel1.Parent = main.TabControl1.TabPages(main.TabControl1.TabPages.Count - 1)
+            ShowTabsOf(tools.butRefreshFolders)
+            ' Project site1 in the local web folder with 2.5 million points; nothing local or in the cloud
+            tools.txtLocalPath.Text = NewFolder()
+            tools.txtLocalWebPath.Text = NewFolder()
+            Dim web As String = IO.Path.Combine(tools.txtLocalWebPath.Text, g_Blob.GoUser.GoUID & "-3d", "3dviewer", "pointclouds", "site1")
+            IO.Directory.CreateDirectory(web)
+            IO.File.WriteAllText(IO.Path.Combine(web, "cloud.js"), "{""version"": ""1.7"", ""points"": 2500000, ""spacing"": 1}")
+            ToolsRun(tools, Sub() tools.butRefreshFolders.PerformClick())
+            Assert.Equal({"Total Points: 0.00 M", "True"}, {tools.StatusPoints.Text, tools.butAddFolder.Enabled.ToString})
+            ToolsRun(tools, Sub() tools.RadioButton1.Checked = True)
+            Assert.Equal("Total Points: 2.50 M", tools.StatusPoints.Text)
+            Dim reference As TreeNode = tools.treeGroup.Nodes("default").Nodes("default|default")
+            Assert.Equal({"site1"}, reference.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
+            Assert.Equal("2.50 M", CType(reference.Nodes(0).Tag, DataRow)("count"))
+            Assert.True(IO.Directory.Exists(IO.Path.Combine(tools.txtLocalPath.Text, "site1", "3dviewer", "pointclouds")))
+
+            Dim adder As Timer = Answering(Sub(f)
+                                               CType(f, frmAdd3dFolder).txtName.Text = "Red Box"
+                                               CType(f, frmAdd3dFolder).Button1.PerformClick()
+                                           End Sub)
+            tools.butAddFolder.PerformClick()
+            adder.Stop()
+            Dim added As TreeNode = reference.Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = "Red Box")
+            Dim folder As String = CStr(CType(added.Tag, DataRow)("folder"))
+            Assert.Matches("^red_box_[0-9]+$", folder)
+            Assert.True(IO.Directory.Exists(IO.Path.Combine(tools.txtLocalPath.Text, folder, "3dviewer", "pointclouds")))
+
+            tools.treeGroup.SelectedNode = added
+            Assert.Equal({folder & ".html", "60", "10000"}, {tools.txtDocName.Text, tools.NumericUpDown1.Value.ToString, tools.txtHtMax.Text})
+            tools.NumericUpDown1.Value = 45
+            tools.txtHtMax.Text = "500"
+            ShowTabsOf(tools.butSaveXML)
+            tools.butSaveXML.PerformClick()
+            Dim saved As New DataSet
+            saved.ReadXml(IO.Path.Combine(tools.txtLocalPath.Text, folder, "3dviewer", "xml", folder, "3d_settings.xml"), XmlReadMode.ReadSchema)
+            Assert.Equal({folder & ".html", "45", "500"}, {saved.Tables(0).Rows(0)("doc_name"), saved.Tables(0).Rows(0)("fov"), saved.Tables(0).Rows(0)("htmax")})
+            tools.Dispose()
+        End Using
+    End Sub
+
+    ''' <summary>Runs an action that starts the 3D tools' listing worker and waits until it is done.</summary>
+    Private Shared Sub ToolsRun(tools As frm3dTools, start As Action)
+        start()
+        Dim until As Date = Now.AddSeconds(10)
+        Do Until tools.butRefreshFolders.Enabled OrElse Now > until
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        Application.DoEvents()
+    End Sub
+
 End Class
