@@ -66,6 +66,10 @@ Public Class DialogsFromForm1Tests
                                                 completed = c
                                                 folder = c.m_Folder
                                             End Sub)
+            ' Its .dbf needs Jet OLE DB, which Mono lacks: the export says so in a message box
+            Dim told As New Timer With {.Interval = 50}
+            AddHandler told.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso x.GetType().Name = "MessageBoxForm").ToList().ForEach(Sub(x) x.Close())
+            told.Start()
             For Each ok As Boolean In {False, True}
                 WhenShown(Of frmExportSettings)(Sub(f)
                                                     f.CheckBox1.Checked = True
@@ -82,6 +86,7 @@ Public Class DialogsFromForm1Tests
                     Assert.Null(completed)
                 End If
             Next
+            told.Dispose()
         End Using
     End Sub
 
