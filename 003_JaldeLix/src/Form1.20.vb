@@ -193,7 +193,7 @@ Partial Public Class Form1
                         End If
 
                     Next
-                    Dim strTemplateFolder As String = CheckforSlash(g_RootWebIDPath) & "Geosearchlayers\printtemplates"
+                    Dim strTemplateFolder As String = CheckforSlash(g_RootWebIDPath) & "GeoSearchLayers\printtemplates"
                     ' If no tree node is selected, this throws and the outer handler logs it. No
                     ' pick list is shown.
                     Dim selectedFeatureLayerName As String = TreeView2.SelectedNode.Text

@@ -398,7 +398,7 @@ Public Class frmReportsPending
                 dr("muid_g") = itm.MessageID
                 ' There is one blob listing per snap, so refresh time grows with the number of
                 ' snaps.
-                Dim lstMedia As List(Of String) = g_Blob.QueryBlobsList(itm.MessageID)
+                Dim lstMedia As List(Of String) = g_Blob.QueryBlobsList("lm/" & itm.MessageID)
                 If lstMedia.Count > 0 Then dr("hasmedia") = True Else dr("hasmedia") = False
                 dr("snaptype") = "point"
                 dr("sender") = itm.SenderName
@@ -419,7 +419,7 @@ Public Class frmReportsPending
                 Dim dr As DataRow = dt.Rows.Add
                 dr("snapdate") = itm.MessageDate
                 dr("muid_g") = itm.MessageID
-                Dim lstMedia As List(Of String) = g_Blob.QueryBlobsList(itm.MessageID)
+                Dim lstMedia As List(Of String) = g_Blob.QueryBlobsList("lm/" & itm.MessageID)
                 If lstMedia.Count > 0 Then dr("hasmedia") = True Else dr("hasmedia") = False
                 dr("snaptype") = "polyline"
                 dr("sender") = itm.SenderName
