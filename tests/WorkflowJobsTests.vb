@@ -22,7 +22,7 @@ Public Class WorkflowJobsTests
     ''' </summary>
     Private Shared Function OpenForm1() As Form1
         Dim tables As CloudTableClient = CloudStorageAccount.Parse(Configuration.ConfigurationManager.AppSettings("GoStorageConnectionString")).CreateCloudTableClient()
-        For Each table As String In {"goforms", "gopforms", "goreports", "godevices", "godevicelist", "goinbox"}
+        For Each table As String In {"goforms", "gopforms", "goreports", "godevices", "godevicelist", "goinbox", "goposts"}
             tables.CreateTableIfNotExist(table)
         Next
         Dim main As Form1 = StartForm1()
@@ -402,6 +402,270 @@ Public Class WorkflowJobsTests
         Assert.NotNull(message)
         Assert.True(blob.DeleteGoMessage(message))
         Assert.Null(blob.QueryGoMessage(g_Acct, "m1"))
+    End Sub
+
+    ''' <summary>A workflow of its own (tables, views, gsworkflows row), made with the SQLite stand-in's SQL.</summary>
+    Private Shared Function NewWorkflow() As String
+        Dim t As String = "W" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        For Each table As String In {t, t & "Inspection"}
+            Workflows("create table " & table & " (GsID integer primary key, MUID_G nvarchar(50), LINKID nvarchar(50), PROJECTID nvarchar(50), Height nvarchar(50))")
+            Workflows("create view vw" & table & " as select * from " & table)
+        Next
+        Workflows("insert into gsworkflows (wfname, wftable, wfdescription, wffeature) values (?, ?, '', 'lyrPoint')", t, t)
+        Return t
+    End Function
+
+    Private Shared Sub DropWorkflow(t As String)
+        Workflows("delete from gsworkflows where wftable = ?", t)
+        For Each sql As String In {"drop view vw#", "drop view vw#Inspection", "drop table #", "drop table #Inspection"}
+            Workflows(sql.Replace("#", t))
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The Workflows tab: Update saves the edited description (the workflow stays selected), and
+    ''' Clear Data empties the workflow's table and its inspection table.
+    ''' </summary>
+    <Fact>
+    Public Sub WorkflowSettingsAreSavedAndItsDataCleared()
+        Dim main As Form1 = OpenForm1()
+        Dim t As String = NewWorkflow()
+        Workflows("insert into " & t & " (MUID_G) values ('a')")
+        Workflows("insert into " & t & "Inspection (MUID_G) values ('a')")
+        Dim answers As Timer = AnswerMessages(New List(Of String))
+        Dim wizard As WorkflowWizard = OpenWizard(t)
+        ShowTabsOf(wizard.butUpdateWF)
+        wizard.txtWFDesc.Text = "Poles of the north"
+        wizard.butUpdateWF.PerformClick()
+        Assert.Equal(t, wizard.ListView1.SelectedItems(0).Text)
+        wizard.butClearData.PerformClick()
+        answers.Stop()
+        wizard.Close()
+        main.Close()
+        Assert.Equal("Poles of the north", Workflows("select wfdescription from gsworkflows where wftable = ?", t).Rows(0)(0).ToString)
+        Assert.Equal({0, 0}, {CInt(Workflows("select count(*) from " & t).Rows(0)(0)), CInt(Workflows("select count(*) from " & t & "Inspection").Rows(0)(0))})
+        DropWorkflow(t)
+    End Sub
+
+    ''' <summary>
+    ''' A workflow's form exported as .goform.xml comes back by Import Forms once it is gone from
+    ''' the cloud (an ID still there is refused), and Delete takes the workflow's forms out of the
+    ''' cloud. (Delete's own SQL, "delete gsworkflows where ...", is SQL Server's: the stand-in keeps the row.)
+    ''' </summary>
+    <Fact>
+    Public Sub FormIsExchangedAsGoformXmlAndDeletedWithItsWorkflow()
+        Dim main As Form1 = OpenForm1()
+        Dim t As String = NewWorkflow()
+        Dim id As String = Guid.NewGuid().ToString()
+        g_Blob.AddGoForm(g_Acct, id)
+        Dim form As GoFormEntity = g_Blob.QueryGoForm(g_Acct, id)
+        form.FormName = t & " Check" : form.WorkflowID = g_Acct & "." & t
+        form.FormDefinition = "<NewDataSet><formdef><field>Height</field><prompt>Height</prompt><type>Text</type><list /><key>col1</key></formdef></NewDataSet>"
+        g_Blob.UpdateGoForm(form)
+        Dim texts As New List(Of String)
+        Dim answers As Timer = AnswerMessages(texts)
+        Dim pick As Timer = EachShown(Of ZalraDor.frmPickTable)(Sub(d)
+                                                                   d.ListBox1.SelectedItem = form.FormName
+                                                                   d.Button2.PerformClick()
+                                                               End Sub)
+        Dim wizard As WorkflowWizard = OpenWizard(t)
+        ShowTabsOf(wizard.lsvForms)
+        wizard.lsvForms.Items(0).Selected = True
+        wizard.ExportFormsToolStripMenuItem.PerformClick()
+        wizard.ImportFormsToolStripMenuItem.PerformClick()
+        g_Blob.DeleteGoForm(g_Blob.QueryGoForm(g_Acct, id))
+        wizard.ImportFormsToolStripMenuItem.PerformClick()
+        Dim imported As GoFormEntity = g_Blob.QueryGoForm(g_Acct, id)
+        ShowTabsOf(wizard.butDeleteWF)
+        wizard.butDeleteWF.PerformClick()
+        pick.Stop() : answers.Stop()
+        wizard.Close()
+        main.Close()
+        IO.File.Delete(IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "DalneRex Go", "Forms", form.FormName & "-" & id & ".goform.xml"))
+        DropWorkflow(t)
+
+        Assert.Equal({"Form is already in use. Purge the form or create a copy", "Are you sure you want to delete this workflow?  All data will be lost."}, texts)
+        Assert.Equal(g_Acct & "." & t, imported.WorkflowID)
+        Assert.Contains("<field>Height</field>", imported.FormDefinition)
+        Assert.Null(g_Blob.QueryGoForm(g_Acct, id))
+    End Sub
+
+    ''' <summary>
+    ''' GeoSnaps of Pending Reports: a snap is listed with its cloud media (lm/&lt;snap&gt;), edited
+    ''' through the post dialog, its local media viewed, and deleted.
+    ''' </summary>
+    <Fact>
+    Public Sub GeoSnapIsListedEditedViewedAndDeleted()
+        Dim main As Form1 = OpenForm1()
+        Dim pid As String = g_GoProject.GoProjectID
+        Dim project As GoProjectEntity = g_Blob.QueryGoProject(pid)
+        project.ProjectType = "Private" ' as frmCreateProject makes one; the post dialog reads it
+        g_Blob.UpdateGoProject(project)
+        CloudStorageAccount.Parse(Configuration.ConfigurationManager.AppSettings("GoStorageConnectionString")).CreateCloudTableClient().CreateTableIfNotExist("golines")
+        g_Blob.AddGoPost(pid, "snap1")
+        Dim post As GoPostEntity = g_Blob.QueryGoPost(pid, "snap1")
+        post.Subject = "Leak" : post.SenderID = "dev1"
+        g_Blob.UpdateGoPost(post)
+        Dim photo As String = IO.Path.Combine(NewFolder(), "a.jpg")
+        IO.File.WriteAllText(photo, "jpeg")
+        g_Blob.UploadTo("lm/snap1", photo)
+        IO.Directory.CreateDirectory(IO.Path.Combine(g_RootMediaMapFolder, "snap1"))
+        IO.File.WriteAllBytes(IO.Path.Combine(g_RootMediaMapFolder, "snap1", "b.PDF"), New Byte(2499) {})
+
+        Dim reports As New frmReportsPending
+        reports.SetProjects(Field(Of List(Of GoProjectEntity))(main, "m_Projects"))
+        reports.GetSummary()
+        reports.Show()
+        ShowTabsOf(reports.DataGridView2)
+        reports.butRefreshList.PerformClick()
+        Assert.Equal({"Leak|True"}, CType(reports.DataGridView2.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) r("subject") & "|" & r("hasmedia")))
+        reports.DataGridView2.CurrentCell = reports.DataGridView2.Rows(0).Cells(0)
+        Dim shown As String = ""
+        Dim edit As Timer = EachShown(Of frmPostMessage)(Sub(f)
+                                                            f.TextBox8.Text = "Big leak"
+                                                            f.Button2.PerformClick()
+                                                        End Sub)
+        Dim view As Timer = EachShown(Of frmShowMedia)(Sub(f)
+                                                          shown = String.Join(";", f.ListView2.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & "|" & i.SubItems(1).Text & "|" & i.SubItems(2).Text))
+                                                          f.Close()
+                                                      End Sub)
+        reports.butEdit.PerformClick()
+        reports.butViewMedia.PerformClick()
+        edit.Stop() : view.Stop()
+        Assert.Equal("Big leak", g_Blob.QueryGoPost(pid, "snap1").Subject)
+        Assert.Equal("b.PDF|pdf|2.5 KB", shown)
+        reports.butDeleteMedia.PerformClick()
+        Assert.Null(g_Blob.QueryGoPost(pid, "snap1"))
+        Assert.Equal(0, reports.DataGridView2.Rows.Count)
+        reports.Close()
+        main.Close()
+    End Sub
+
+    ''' <summary>
+    ''' The Cloud Media tab of Pending Reports (frmMediaMonitor): the account's lm/ media are
+    ''' listed with their count and size, and the one picked is deleted from the cloud on Yes.
+    ''' </summary>
+    <Fact>
+    Public Sub CloudMediaAreListedAndDeletedInTheMonitor()
+        Dim main As Form1 = OpenForm1()
+        Dim folder As String = NewFolder()
+        For Each f As String() In {({"a.jpg", "500000"}), ({"b.jpg", "750000"})}
+            IO.File.WriteAllBytes(IO.Path.Combine(folder, f(0)), New Byte(CInt(f(1)) - 1) {})
+            g_Blob.UploadTo("lm/rec1", IO.Path.Combine(folder, f(0)))
+        Next
+        Dim reports As New frmReportsPending
+        Dim monitor As frmMediaMonitor = Field(Of frmMediaMonitor)(reports, "_m_frmMonitor")
+        reports.Show()
+        ShowTabsOf(monitor.DataGridView2)
+        monitor.butRefreshList.PerformClick()
+        Assert.Equal({"2", "1.25 MB"}, {monitor.statusCount.Text, monitor.statusSize.Text})
+        monitor.DataGridView2.CurrentCell = monitor.DataGridView2.Rows(0).Cells(0)
+        Dim answers As Timer = AnswerMessages(New List(Of String))
+        monitor.butDeleteMedia.PerformClick()
+        answers.Stop()
+        Assert.Equal("1", monitor.statusCount.Text)
+        Assert.Single(g_Blob.QueryBlobs("lm/rec1"))
+        reports.Close()
+        main.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Form1's QGIS XML refresh turns a .qgis.xml export into a GeoSearch layer, and the GeoJSON
+    ''' snapshot refresh turns a cloud snapshot into one (CSV snapshots go through Jet: Windows only).
+    ''' </summary>
+    <Fact>
+    Public Sub QgisExportAndGeoJsonSnapshotBecomeLayers()
+        Dim main As Form1 = OpenForm1()
+        Dim name As String = "q" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        IO.Directory.CreateDirectory(g_QGISExportFolder.Replace("\", "/"))
+        IO.File.WriteAllLines(IO.Path.Combine(g_QGISExportFolder.Replace("\", "/"), name & ".qgis.xml"), {"<element name: Name>", "<type: String>", "<length: 50>",
+            "<gslayer>", "<geometrytype>point</geometrytype><name>Hydrant 1</name><x1>-84.5</x1><y1>38.1</y1>", "</gslayer>",
+            "<gslayer>", "<geometrytype>point</geometrytype><name>Hydrant 2</name><x1>-84.4</x1><y1>38.2</y1>", "</gslayer>"})
+        main.butRefreshXML.PerformClick()
+        Dim layer As New DataSet
+        layer.ReadXml(IO.Path.Combine(main.txtFolder.Text.Replace("\", "/"), name & ".shp.gse.xml"), XmlReadMode.ReadSchema)
+        Assert.Equal({"Hydrant 1|-84.5|38.1", "Hydrant 2|-84.4|38.2"}, layer.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) r("name") & "|" & r("x1") & "|" & r("y1")))
+        Assert.Equal("point|2", main.ListView4.Items.Cast(Of ListViewItem).Where(Function(i) i.Text = name).Select(Function(i) i.SubItems(1).Text & "|" & i.SubItems(2).Text).Single())
+
+        Dim snapshot As String = IO.Path.Combine(NewFolder(), name & ".json")
+        IO.File.WriteAllText(snapshot, "{""type"":""FeatureCollection"",""features"":[{""type"":""Feature"",""geometry"":{""type"":""Point"",""coordinates"":[-84.5,38.1]},""properties"":{""name"":""a""}}]}")
+        g_Blob.UploadTo("snapshots", snapshot)
+        main.cboSSType.Text = "geojson"
+        main.butRefreshSS.PerformClick()
+        main.Close()
+        Assert.Equal("point|1|-84.5|-84.5|38.1|38.1", main.ListView6.Items.Cast(Of ListViewItem).Where(Function(i) i.Text = name).Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Skip(1).Take(6).Select(Function(x) x.Text))).Single())
+    End Sub
+
+    ''' <summary>Form1's Reporter groups a copy of the grid by a field (letter case ignored) and sums another in miles, with counts.</summary>
+    <Fact>
+    Public Sub ReporterGroupsTheGridAndSumsInMiles()
+        Dim main As Form1 = OpenForm1()
+        Dim lines As New DataTable("lines")
+        lines.Columns.Add("Type") : lines.Columns.Add("Len", GetType(Double))
+        lines.Rows.Add("A", 5280) : lines.Rows.Add("a", 10560) : lines.Rows.Add("B", 5280)
+        main.DataGridView1.DataSource = lines
+        Dim report As String = ""
+        Dim reporter As Timer = EachShown(Of frmReporter)(Sub(r)
+                                                             r.cboGroup1.Text = "Type"
+                                                             r.cboSum.Text = "Len"
+                                                             r.cboUnits.Text = "To Miles"
+                                                             r.Button1.PerformClick()
+                                                             report = String.Join(";", r.DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(x) String.Join("|", x.Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value))))
+                                                             r.Close()
+                                                         End Sub)
+        main.butReporter.PerformClick()
+        reporter.Stop()
+        main.Close()
+        Assert.Equal("A|3.00|2;B|1.00|1", report)
+    End Sub
+
+    ''' <summary>
+    ''' A layer's Go print template (GeoSearchLayers\printtemplates\&lt;layer&gt;.wfprint.xml, in the
+    ''' case the program makes the project folder) is offered when printing a feature, and prints it.
+    ''' </summary>
+    <Fact>
+    Public Sub FeatureIsPrintedThroughTheLayersGoPrintTemplate()
+        Dim main As Form1 = OpenForm1()
+        Dim template As New DataSet("Grid")
+        For Each columns As String() In {({"Rows", "RowID", "Header"}), ({"Columns", "ColumnID", "RowID", "Width"}), ({"Fields", "ColumnID", "Type", "Label", "Value", "Field"}), ({"Settings", "TemplateName", "PhotoHeader", "MapHeader"})}
+            Dim table As DataTable = template.Tables.Add(columns(0))
+            For Each c As String In columns.Skip(1)
+                table.Columns.Add(c)
+            Next
+        Next
+        template.Tables("Rows").Rows.Add("r1", "Hydrant")
+        template.Tables("Columns").Rows.Add("1-r1", "r1", "6")
+        template.Tables("Fields").Rows.Add("1-r1", "text", "Type", "[Value]", "HydrantType")
+        template.Tables("Settings").Rows.Add("Hydrant Go", "False", "False")
+        Dim templates As String = IO.Path.Combine(g_RootWebIDPath.Replace("\", "/"), "GeoSearchLayers", "printtemplates")
+        IO.Directory.CreateDirectory(templates)
+        template.WriteXml(IO.Path.Combine(templates, "Hydrant.wfprint.xml"), XmlWriteMode.WriteSchema)
+        Dim ds As DataSet = BuildGseXMLDataset({"HydrantType^(string)"})
+        Dim row As DataRow = ds.Tables(0).Rows.Add()
+        row("HydrantType") = "Pillar" : row("muid_g") = "m1" : row("x1") = -84.5 : row("y1") = 38.1 : row("geometrytype") = "point"
+        ds.Tables(1).Rows.Add()("geometrytype") = "point"
+        ds.WriteXml(IO.Path.Combine(main.txtFolder.Text.Replace("\", "/"), "Hydrant.shp.gse.xml"), XmlWriteMode.WriteSchema)
+        main.cboSource.Text = "XML Export"
+        ShowTabsOf(main.TreeView2)
+        main.butRefreshDashboardTree.PerformClick()
+        main.TreeView2.SelectedNode = main.TreeView2.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Hydrant")
+        Application.DoEvents()
+        main.DataGridView1.Rows(0).Selected = True
+        Dim offered As Boolean = False
+        Dim choose As Timer = EachShown(Of ZalraDor.frmPickTable)(Sub(d)
+                                                                     offered = d.ListBox1.Items.Contains("Go Print Template")
+                                                                     d.ListBox1.SelectedItem = "Go Print Template"
+                                                                     If offered Then d.Button2.PerformClick() Else d.Button1.PerformClick()
+                                                                 End Sub)
+        Dim preview As Timer = EachShown(Of frmRazorPreview)(Sub(r) r.Close())
+        IO.File.Delete(IO.Path.Combine(g_RootData, "_temp", "razor.html"))
+        main.butPrintSelected.PerformClick()
+        choose.Stop() : preview.Stop()
+        main.Close()
+        Assert.True(offered)
+        Dim page As String = IO.File.ReadAllText(IO.Path.Combine(g_RootData, "_temp", "razor.html"))
+        Assert.Contains("<h1>Hydrant Go</h1>", page)
+        Assert.Contains("<dt>Type</dt><dd>Pillar</dd>", page)
     End Sub
 
 End Class
