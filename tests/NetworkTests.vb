@@ -19,14 +19,6 @@ Public Class NetworkTests
     Private Shared ReadOnly Mains() As String = {"LINESTRING (-84 38,-84 38.001)", "LINESTRING (-84 38.001,-84 38.002)",
                                                  "LINESTRING (-84 38.001,-83.999 38.001)", "LINESTRING (-84 38.002,-84 38.003)"}
 
-    Private Shared Function Sqlite(file As String, sql As String) As DataTable
-        Dim table As New DataTable
-        Using adapter As New SQLiteDataAdapter(sql, "Data Source=" & file & ";Version=3;")
-            adapter.Fill(table)
-        End Using
-        Return table
-    End Function
-
     Private Shared Sub Layer(folder As String, name As String, wkts() As String)
         Dim file As String = IO.Path.Combine(folder, name & ".sqlite")
         Sqlite(file, "create table " & name & " (ogc_fid integer primary key, muid_g text, name text, _nfnd integer, wkt_geometry text)")

@@ -40,14 +40,6 @@ Public Class PublishJobsTests
         Return CType(If(p IsNot Nothing, p.GetValue(target), target.GetType().GetField(name, Flags).GetValue(target)), T)
     End Function
 
-    Private Shared Function Sqlite(file As String, sql As String) As DataTable
-        Dim table As New DataTable
-        Using adapter As New SQLiteDataAdapter(sql, "Data Source=" & file & ";Version=3;")
-            adapter.Fill(table)
-        End Using
-        Return table
-    End Function
-
     ''' <summary>A SQLite layer as the "SQLite Layers" source lists it: one file a table, wkt_geometry, one row.</summary>
     Private Shared Function SqliteLayer(folder As String, name As String) As String
         Dim file As String = IO.Path.Combine(folder, name & ".sqlite")

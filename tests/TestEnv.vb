@@ -83,6 +83,15 @@ Friend Module TestEnv
         Application.DoEvents()
     End Sub
 
+    ''' <summary>Runs sql on the SQLite layer file (a SQLite layer as the program reads it) and returns the rows.</summary>
+    Friend Function Sqlite(file As String, sql As String) As DataTable
+        Dim table As New DataTable
+        Using adapter As New System.Data.SQLite.SQLiteDataAdapter(sql, "Data Source=" & file & ";Version=3;")
+            adapter.Fill(table)
+        End Using
+        Return table
+    End Function
+
     ''' <summary>
     ''' Form1 begun behind the sign-in: the sign-in dialog refuses here and is closed, and the account is
     ''' left as CheckAuthorization leaves it when the licence check passes (globals set, tabs and tool

@@ -180,6 +180,21 @@ Public Class WorkflowJobsTests
         Workflows("delete from gsworkflows where wftable = ?", newName)
     End Sub
 
+    ''' <summary>A Hydrant layer (one feature, HydrantType "Pillar") in the XML export folder, shown and selected in the dashboard.</summary>
+    Private Shared Sub ShowHydrantLayer(main As Form1)
+        Dim ds As DataSet = BuildGseXMLDataset({"HydrantType^(string)"})
+        Dim row As DataRow = ds.Tables(0).Rows.Add()
+        row("HydrantType") = "Pillar" : row("muid_g") = "m1" : row("x1") = -84.5 : row("y1") = 38.1 : row("geometrytype") = "point"
+        ds.Tables(1).Rows.Add()("geometrytype") = "point"
+        ds.WriteXml(IO.Path.Combine(main.txtFolder.Text.Replace("\", "/"), "Hydrant.shp.gse.xml"), XmlWriteMode.WriteSchema)
+        main.cboSource.Text = "XML Export"
+        ShowTabsOf(main.TreeView2)
+        main.butRefreshDashboardTree.PerformClick()
+        main.TreeView2.SelectedNode = main.TreeView2.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Hydrant")
+        Application.DoEvents()
+        main.DataGridView1.Rows(0).Selected = True
+    End Sub
+
     ''' <summary>
     ''' Two pending reports of a form, listed under the project and form in Pending Reports, are
     ''' exported as a GeoSearch layer of the project with one point a report.
@@ -263,18 +278,7 @@ Public Class WorkflowJobsTests
         pickColumn.Stop()
         wizard.Close()
 
-        ' The layer in the XML export folder, shown in the dashboard
-        Dim ds As DataSet = BuildGseXMLDataset({"HydrantType^(string)"})
-        Dim row As DataRow = ds.Tables(0).Rows.Add()
-        row("HydrantType") = "Pillar" : row("muid_g") = "m1" : row("x1") = -84.5 : row("y1") = 38.1 : row("geometrytype") = "point"
-        ds.Tables(1).Rows.Add()("geometrytype") = "point"
-        ds.WriteXml(IO.Path.Combine(main.txtFolder.Text.Replace("\", "/"), "Hydrant.shp.gse.xml"), XmlWriteMode.WriteSchema)
-        main.cboSource.Text = "XML Export"
-        ShowTabsOf(main.TreeView2)
-        main.butRefreshDashboardTree.PerformClick()
-        main.TreeView2.SelectedNode = main.TreeView2.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Hydrant")
-        Application.DoEvents()
-        main.DataGridView1.Rows(0).Selected = True
+        ShowHydrantLayer(main)
         Dim choose As Timer = EachShown(Of ZalraDor.frmPickTable)(Sub(d)
                                                                      d.ListBox1.SelectedItem = "WF Feature Template"
                                                                      d.Button2.PerformClick()
@@ -640,17 +644,7 @@ Public Class WorkflowJobsTests
         Dim templates As String = IO.Path.Combine(g_RootWebIDPath.Replace("\", "/"), "GeoSearchLayers", "printtemplates")
         IO.Directory.CreateDirectory(templates)
         template.WriteXml(IO.Path.Combine(templates, "Hydrant.wfprint.xml"), XmlWriteMode.WriteSchema)
-        Dim ds As DataSet = BuildGseXMLDataset({"HydrantType^(string)"})
-        Dim row As DataRow = ds.Tables(0).Rows.Add()
-        row("HydrantType") = "Pillar" : row("muid_g") = "m1" : row("x1") = -84.5 : row("y1") = 38.1 : row("geometrytype") = "point"
-        ds.Tables(1).Rows.Add()("geometrytype") = "point"
-        ds.WriteXml(IO.Path.Combine(main.txtFolder.Text.Replace("\", "/"), "Hydrant.shp.gse.xml"), XmlWriteMode.WriteSchema)
-        main.cboSource.Text = "XML Export"
-        ShowTabsOf(main.TreeView2)
-        main.butRefreshDashboardTree.PerformClick()
-        main.TreeView2.SelectedNode = main.TreeView2.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Hydrant")
-        Application.DoEvents()
-        main.DataGridView1.Rows(0).Selected = True
+        ShowHydrantLayer(main)
         Dim offered As Boolean = False
         Dim choose As Timer = EachShown(Of ZalraDor.frmPickTable)(Sub(d)
                                                                      offered = d.ListBox1.Items.Contains("Go Print Template")
