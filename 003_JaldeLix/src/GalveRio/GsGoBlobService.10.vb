@@ -21,6 +21,80 @@ Namespace GalveRio
             GoProjectEntity.DevicePermissionsLookup = Function(argProjectID As String) g_Blob.QueryGoDevicePermissions(g_DeviceID, argProjectID)
         End Sub
 
+#Region "Tables"
+
+        Private Function NewContext() As TableServiceContext
+            Return cloudaccount.CreateCloudTableClient().GetDataServiceContext()
+        End Function
+
+        ''' <summary>
+        ''' The rows of partition argPartition of table argTable; an empty list when it has none, Nothing on error.
+        ''' </summary>
+        Private Function QueryRows(Of T As {TableServiceEntity, New})(ByVal argTable As String, ByVal argPartition As String) As List(Of T)
+            Try
+                Return (From r In NewContext().CreateQuery(Of T)(argTable) Where r.PartitionKey = argPartition Select r).ToList()
+            Catch ex As Exception
+                m_LastErrorEx = ex
+                Return Nothing
+            End Try
+        End Function
+
+        Private Function FindRow(Of T As {TableServiceEntity, New})(ByVal argContext As TableServiceContext, ByVal argTable As String, ByVal argPartition As String, ByVal argRow As String) As T
+            Return (From r In argContext.CreateQuery(Of T)(argTable) Where r.PartitionKey = argPartition AndAlso r.RowKey = argRow Select r).FirstOrDefault()
+        End Function
+
+        ''' <summary>
+        ''' One row of table argTable; Nothing when there is none or on error.
+        ''' </summary>
+        Private Function QueryRow(Of T As {TableServiceEntity, New})(ByVal argTable As String, ByVal argPartition As String, ByVal argRow As String) As T
+            Try
+                Return FindRow(Of T)(NewContext(), argTable, argPartition, argRow)
+            Catch ex As Exception
+                m_LastErrorEx = ex
+                Return Nothing
+            End Try
+        End Function
+
+        ''' <summary>
+        ''' Adds an empty row, which the caller then fills through the table's Query and Update members;
+        ''' False if its key is taken.
+        ''' </summary>
+        Private Function AddRow(ByVal argTable As String, ByVal argEntity As TableServiceEntity) As Boolean
+            Try
+                Dim context As TableServiceContext = NewContext()
+                context.AddObject(argTable, argEntity)
+                context.SaveChangesWithRetries()
+                Return True
+            Catch ex As Exception
+                m_LastErrorEx = ex
+                Return False
+            End Try
+        End Function
+
+        ''' <summary>
+        ''' Reads the stored row with argEntity's keys, lets argCopy write argEntity's columns into it
+        ''' and saves it; with argCopy Nothing the row is deleted instead.
+        ''' </summary>
+        Private Function SaveRow(Of T As {TableServiceEntity, New})(ByVal argTable As String, ByVal argEntity As T, ByVal argCopy As Action(Of T)) As Boolean
+            Try
+                Dim context As TableServiceContext = NewContext()
+                Dim stored As T = FindRow(Of T)(context, argTable, argEntity.PartitionKey, argEntity.RowKey)
+                If argCopy Is Nothing Then
+                    context.DeleteObject(stored)
+                Else
+                    argCopy(stored)
+                    context.UpdateObject(stored)
+                End If
+                context.SaveChangesWithRetries()
+                Return True
+            Catch ex As Exception
+                m_LastErrorEx = ex
+                Return False
+            End Try
+        End Function
+
+#End Region
+
 #Region "Account"
 
         ''' <summary>
@@ -29,27 +103,16 @@ Namespace GalveRio
         ''' are not written from here.
         ''' </summary>
         Friend Function UpdateGoContainer(ByVal argGoContainer As GoContainerEntity) As Boolean
-            Try
-                Dim cloudTableClient As CloudTableClient = cloudaccount.CreateCloudTableClient()
-                Dim context As TableServiceContext = cloudTableClient.GetDataServiceContext()
-                Dim account As GoContainerEntity = (From t In context.CreateQuery(Of GoContainerEntity)("gocontainers")
-                                                    Where t.PartitionKey = argGoContainer.PartitionKey AndAlso t.RowKey = argGoContainer.RowKey
-                                                    Select t).FirstOrDefault()
-                With account
-                    .Settings = argGoContainer.Settings
-                    .ActiveConnections = argGoContainer.ActiveConnections
-                    .ActiveConnectionsDate = argGoContainer.ActiveConnectionsDate
-                    .UsedStorage = argGoContainer.UsedStorage
-                    .UsedStorageDate = argGoContainer.UsedStorageDate
-                    .FullStorageDate = argGoContainer.FullStorageDate
-                End With
-                context.UpdateObject(account)
-                context.SaveChangesWithRetries()
-                Return True
-            Catch ex As Exception
-                m_LastErrorEx = ex
-                Return False
-            End Try
+            Return SaveRow("gocontainers", argGoContainer, Sub(account)
+                                                                With account
+                                                                    .Settings = argGoContainer.Settings
+                                                                    .ActiveConnections = argGoContainer.ActiveConnections
+                                                                    .ActiveConnectionsDate = argGoContainer.ActiveConnectionsDate
+                                                                    .UsedStorage = argGoContainer.UsedStorage
+                                                                    .UsedStorageDate = argGoContainer.UsedStorageDate
+                                                                    .FullStorageDate = argGoContainer.FullStorageDate
+                                                                End With
+                                                            End Sub)
         End Function
 
         ''' <summary>
@@ -74,91 +137,46 @@ Namespace GalveRio
         ''' Stamps the project's BlobUpdate with the time (UTC), so that devices fetch its files again.
         ''' </summary>
         Friend Function UpdateProjectBlobFlag(ByVal argProjectID As String) As Boolean
-            Try
-                Dim cloudTableClient As CloudTableClient = cloudaccount.CreateCloudTableClient()
-                Dim context As TableServiceContext = cloudTableClient.GetDataServiceContext()
-                Dim project As GoProjectEntity = (From t In context.CreateQuery(Of GoProjectEntity)("goprojects")
-                                                  Where t.PartitionKey = m_GoUID AndAlso t.RowKey = argProjectID.ToLower
-                                                  Select t).FirstOrDefault()
-                project.BlobUpdate = DateTime.UtcNow.ToString("o")
-                context.UpdateObject(project)
-                context.SaveChangesWithRetries()
-                Return True
-            Catch ex As Exception
-                m_LastErrorEx = ex
-                Return False
-            End Try
+            Return SaveRow("goprojects", New GoProjectEntity(m_GoUID, argProjectID.ToLower), Sub(project) project.BlobUpdate = DateTime.UtcNow.ToString("o"))
         End Function
 
         ''' <summary>
         ''' A project of the current account; Nothing when there is none or on error.
         ''' </summary>
         Friend Function QueryGoProject(ByVal argProjectID As String) As GoProjectEntity
-            Try
-                Dim cloudTableClient As CloudTableClient = cloudaccount.CreateCloudTableClient()
-                Dim context As TableServiceContext = cloudTableClient.GetDataServiceContext()
-                Return (From t In context.CreateQuery(Of GoProjectEntity)("goprojects")
-                        Where t.PartitionKey = m_GoUID AndAlso t.RowKey = argProjectID.ToLower
-                        Select t).FirstOrDefault()
-            Catch ex As Exception
-                m_LastErrorEx = ex
-                Return Nothing
-            End Try
+            Return QueryRow(Of GoProjectEntity)("goprojects", m_GoUID, argProjectID.ToLower)
         End Function
 
-        ''' <summary>
-        ''' Adds an empty project row for the current account; False if the ID is taken.
-        ''' </summary>
         Friend Function AddGoProject(ByVal argProjectID As String) As Boolean
-            Try
-                Dim cloudTableClient As CloudTableClient = cloudaccount.CreateCloudTableClient()
-                Dim context As TableServiceContext = cloudTableClient.GetDataServiceContext()
-                context.AddObject("goprojects", New GoProjectEntity(m_GoUID, argProjectID.ToLower))
-                context.SaveChangesWithRetries()
-                Return True
-            Catch ex As Exception
-                m_LastErrorEx = ex
-                Return False
-            End Try
+            Return AddRow("goprojects", New GoProjectEntity(m_GoUID, argProjectID.ToLower))
         End Function
 
         Friend Function UpdateGoProject(ByVal argGoProject As GoProjectEntity) As Boolean
-            Try
-                Dim cloudTableClient As CloudTableClient = cloudaccount.CreateCloudTableClient()
-                Dim context As TableServiceContext = cloudTableClient.GetDataServiceContext()
-                Dim project As GoProjectEntity = (From t In context.CreateQuery(Of GoProjectEntity)("goprojects")
-                                                  Where t.PartitionKey = argGoProject.PartitionKey AndAlso t.RowKey = argGoProject.RowKey
-                                                  Select t).FirstOrDefault()
-                With project
-                    .Description = argGoProject.Description
-                    .Organization = argGoProject.Organization
-                    .County = argGoProject.County
-                    .KeyWord = argGoProject.KeyWord
-                    .LinkedProject = argGoProject.LinkedProject
-                    .LinkedGOUID = argGoProject.LinkedGOUID
-                    .ShareID = argGoProject.ShareID
-                    .LinkedWebID = argGoProject.LinkedWebID
-                    .IsActive = argGoProject.IsActive
-                    .BlobUpdate = argGoProject.BlobUpdate
-                    .ProjectType = argGoProject.ProjectType
-                    .Country = argGoProject.Country
-                    .State = argGoProject.State
-                    .MapSyncType = argGoProject.MapSyncType
-                    .WebID = argGoProject.WebID
-                    .OwnerWebID = argGoProject.OwnerWebID
-                    .StartupLatLng = argGoProject.StartupLatLng
-                    .StartupLevel = argGoProject.StartupLevel
-                    .MaxZoomLevel = argGoProject.MaxZoomLevel
-                    .WebEnabled = argGoProject.WebEnabled
-                    .WebMap = argGoProject.WebMap
-                End With
-                context.UpdateObject(project)
-                context.SaveChangesWithRetries()
-                Return True
-            Catch ex As Exception
-                m_LastErrorEx = ex
-                Return False
-            End Try
+            Return SaveRow("goprojects", argGoProject, Sub(project)
+                                                           With project
+                                                               .Description = argGoProject.Description
+                                                               .Organization = argGoProject.Organization
+                                                               .County = argGoProject.County
+                                                               .KeyWord = argGoProject.KeyWord
+                                                               .LinkedProject = argGoProject.LinkedProject
+                                                               .LinkedGOUID = argGoProject.LinkedGOUID
+                                                               .ShareID = argGoProject.ShareID
+                                                               .LinkedWebID = argGoProject.LinkedWebID
+                                                               .IsActive = argGoProject.IsActive
+                                                               .BlobUpdate = argGoProject.BlobUpdate
+                                                               .ProjectType = argGoProject.ProjectType
+                                                               .Country = argGoProject.Country
+                                                               .State = argGoProject.State
+                                                               .MapSyncType = argGoProject.MapSyncType
+                                                               .WebID = argGoProject.WebID
+                                                               .OwnerWebID = argGoProject.OwnerWebID
+                                                               .StartupLatLng = argGoProject.StartupLatLng
+                                                               .StartupLevel = argGoProject.StartupLevel
+                                                               .MaxZoomLevel = argGoProject.MaxZoomLevel
+                                                               .WebEnabled = argGoProject.WebEnabled
+                                                               .WebMap = argGoProject.WebMap
+                                                           End With
+                                                       End Sub)
         End Function
 
 #End Region
@@ -169,86 +187,32 @@ Namespace GalveRio
         ''' The forms of an account (WebID); an empty list when it has none, Nothing on error.
         ''' </summary>
         Friend Function QueryGoForms(ByVal argWebID As String) As List(Of GoFormEntity)
-            Try
-                Dim cloudTableClient As CloudTableClient = cloudaccount.CreateCloudTableClient()
-                Dim context As TableServiceContext = cloudTableClient.GetDataServiceContext()
-                Dim query = From t In context.CreateQuery(Of GoFormEntity)("goforms")
-                            Where t.PartitionKey = argWebID.ToLower
-                            Select t
-                Return query.ToList()
-            Catch ex As Exception
-                m_LastErrorEx = ex
-                Return Nothing
-            End Try
+            Return QueryRows(Of GoFormEntity)("goforms", argWebID.ToLower)
         End Function
 
         Friend Function QueryGoForm(ByVal argWebID As String, ByVal argFormID As String) As GoFormEntity
-            Try
-                Dim cloudTableClient As CloudTableClient = cloudaccount.CreateCloudTableClient()
-                Dim context As TableServiceContext = cloudTableClient.GetDataServiceContext()
-                Return (From t In context.CreateQuery(Of GoFormEntity)("goforms")
-                        Where t.PartitionKey = argWebID.ToLower AndAlso t.RowKey = argFormID.ToLower
-                        Select t).FirstOrDefault()
-            Catch ex As Exception
-                m_LastErrorEx = ex
-                Return Nothing
-            End Try
+            Return QueryRow(Of GoFormEntity)("goforms", argWebID.ToLower, argFormID.ToLower)
         End Function
 
-        ''' <summary>
-        ''' Adds an empty form row; the caller then fills it through QueryGoForm and UpdateGoForm.
-        ''' </summary>
         Friend Function AddGoForm(ByVal argWebID As String, ByVal argFormID As String) As Boolean
-            Try
-                Dim cloudTableClient As CloudTableClient = cloudaccount.CreateCloudTableClient()
-                Dim context As TableServiceContext = cloudTableClient.GetDataServiceContext()
-                context.AddObject("goforms", New GoFormEntity(argWebID.ToLower, argFormID.ToLower))
-                context.SaveChangesWithRetries()
-                Return True
-            Catch ex As Exception
-                m_LastErrorEx = ex
-                Return False
-            End Try
+            Return AddRow("goforms", New GoFormEntity(argWebID.ToLower, argFormID.ToLower))
         End Function
 
         Friend Function UpdateGoForm(ByVal argGoForm As GoFormEntity) As Boolean
-            Try
-                Dim cloudTableClient As CloudTableClient = cloudaccount.CreateCloudTableClient()
-                Dim context As TableServiceContext = cloudTableClient.GetDataServiceContext()
-                Dim form As GoFormEntity = (From t In context.CreateQuery(Of GoFormEntity)("goforms")
-                                            Where t.PartitionKey = argGoForm.PartitionKey AndAlso t.RowKey = argGoForm.RowKey
-                                            Select t).FirstOrDefault()
-                With form
-                    .FormName = argGoForm.FormName
-                    .FormDescription = argGoForm.FormDescription
-                    .FormDefinition = argGoForm.FormDefinition
-                    .InUse = argGoForm.InUse
-                    .WorkflowID = argGoForm.WorkflowID
-                    .OfficeProcess = argGoForm.OfficeProcess
-                End With
-                context.UpdateObject(form)
-                context.SaveChangesWithRetries()
-                Return True
-            Catch ex As Exception
-                m_LastErrorEx = ex
-                Return False
-            End Try
+            Return SaveRow("goforms", argGoForm, Sub(form)
+                                                     With form
+                                                         .FormName = argGoForm.FormName
+                                                         .FormDescription = argGoForm.FormDescription
+                                                         .FormDefinition = argGoForm.FormDefinition
+                                                         .InUse = argGoForm.InUse
+                                                         .WorkflowID = argGoForm.WorkflowID
+                                                         .OfficeProcess = argGoForm.OfficeProcess
+                                                     End With
+                                                 End Sub)
         End Function
 
         Friend Function DeleteGoForm(ByVal argGoForm As GoFormEntity) As Boolean
-            Try
-                Dim cloudTableClient As CloudTableClient = cloudaccount.CreateCloudTableClient()
-                Dim context As TableServiceContext = cloudTableClient.GetDataServiceContext()
-                Dim form As GoFormEntity = (From t In context.CreateQuery(Of GoFormEntity)("goforms")
-                                            Where t.PartitionKey = argGoForm.PartitionKey AndAlso t.RowKey = argGoForm.RowKey
-                                            Select t).FirstOrDefault()
-                context.DeleteObject(form)
-                context.SaveChangesWithRetries()
-                Return True
-            Catch ex As Exception
-                m_LastErrorEx = ex
-                Return False
-            End Try
+            Return SaveRow("goforms", argGoForm, Nothing)
         End Function
 
 #End Region
@@ -259,82 +223,31 @@ Namespace GalveRio
         ''' The forms given to a project; an empty list when it has none, Nothing on error.
         ''' </summary>
         Friend Function QueryGoPForms(ByVal argProjectID As String) As List(Of GoPFormEntity)
-            Try
-                Dim cloudTableClient As CloudTableClient = cloudaccount.CreateCloudTableClient()
-                Dim context As TableServiceContext = cloudTableClient.GetDataServiceContext()
-                Dim query = From t In context.CreateQuery(Of GoPFormEntity)("gopforms")
-                            Where t.PartitionKey = argProjectID.ToLower
-                            Select t
-                Return query.ToList()
-            Catch ex As Exception
-                m_LastErrorEx = ex
-                Return Nothing
-            End Try
+            Return QueryRows(Of GoPFormEntity)("gopforms", argProjectID.ToLower)
         End Function
 
         Friend Function QueryGoPForm(ByVal argProjectID As String, ByVal argFormID As String) As GoPFormEntity
-            Try
-                Dim cloudTableClient As CloudTableClient = cloudaccount.CreateCloudTableClient()
-                Dim context As TableServiceContext = cloudTableClient.GetDataServiceContext()
-                Return (From t In context.CreateQuery(Of GoPFormEntity)("gopforms")
-                        Where t.PartitionKey = argProjectID.ToLower AndAlso t.RowKey = argFormID.ToLower
-                        Select t).FirstOrDefault()
-            Catch ex As Exception
-                m_LastErrorEx = ex
-                Return Nothing
-            End Try
+            Return QueryRow(Of GoPFormEntity)("gopforms", argProjectID.ToLower, argFormID.ToLower)
         End Function
 
         Friend Function AddGoPForm(ByVal argProjectID As String, ByVal argFormID As String) As Boolean
-            Try
-                Dim cloudTableClient As CloudTableClient = cloudaccount.CreateCloudTableClient()
-                Dim context As TableServiceContext = cloudTableClient.GetDataServiceContext()
-                context.AddObject("gopforms", New GoPFormEntity(argProjectID.ToLower, argFormID.ToLower))
-                context.SaveChangesWithRetries()
-                Return True
-            Catch ex As Exception
-                m_LastErrorEx = ex
-                Return False
-            End Try
+            Return AddRow("gopforms", New GoPFormEntity(argProjectID.ToLower, argFormID.ToLower))
         End Function
 
         Friend Function UpdateGoPForm(ByVal argGoPForm As GoPFormEntity) As Boolean
-            Try
-                Dim cloudTableClient As CloudTableClient = cloudaccount.CreateCloudTableClient()
-                Dim context As TableServiceContext = cloudTableClient.GetDataServiceContext()
-                Dim form As GoPFormEntity = (From t In context.CreateQuery(Of GoPFormEntity)("gopforms")
-                                             Where t.PartitionKey = argGoPForm.PartitionKey AndAlso t.RowKey = argGoPForm.RowKey
-                                             Select t).FirstOrDefault()
-                With form
-                    .FormName = argGoPForm.FormName
-                    .FormDescription = argGoPForm.FormDescription
-                    .FormDefinition = argGoPForm.FormDefinition
-                    .WorkflowID = argGoPForm.WorkflowID
-                    .OfficeProcess = argGoPForm.OfficeProcess
-                End With
-                context.UpdateObject(form)
-                context.SaveChangesWithRetries()
-                Return True
-            Catch ex As Exception
-                m_LastErrorEx = ex
-                Return False
-            End Try
+            Return SaveRow("gopforms", argGoPForm, Sub(form)
+                                                       With form
+                                                           .FormName = argGoPForm.FormName
+                                                           .FormDescription = argGoPForm.FormDescription
+                                                           .FormDefinition = argGoPForm.FormDefinition
+                                                           .WorkflowID = argGoPForm.WorkflowID
+                                                           .OfficeProcess = argGoPForm.OfficeProcess
+                                                       End With
+                                                   End Sub)
         End Function
 
         Friend Function DeleteGoPForm(ByVal argGoPForm As GoPFormEntity) As Boolean
-            Try
-                Dim cloudTableClient As CloudTableClient = cloudaccount.CreateCloudTableClient()
-                Dim context As TableServiceContext = cloudTableClient.GetDataServiceContext()
-                Dim form As GoPFormEntity = (From t In context.CreateQuery(Of GoPFormEntity)("gopforms")
-                                             Where t.PartitionKey = argGoPForm.PartitionKey AndAlso t.RowKey = argGoPForm.RowKey
-                                             Select t).FirstOrDefault()
-                context.DeleteObject(form)
-                context.SaveChangesWithRetries()
-                Return True
-            Catch ex As Exception
-                m_LastErrorEx = ex
-                Return False
-            End Try
+            Return SaveRow("gopforms", argGoPForm, Nothing)
         End Function
 
 #End Region
@@ -345,98 +258,37 @@ Namespace GalveRio
         ''' The reports of a project, XML included; an empty list when it has none, Nothing on error.
         ''' </summary>
         Friend Function QueryGoReports(ByVal argProjectID As String) As List(Of GoReportEntity)
-            Try
-                Dim cloudTableClient As CloudTableClient = cloudaccount.CreateCloudTableClient()
-                Dim context As TableServiceContext = cloudTableClient.GetDataServiceContext()
-                Dim query = From t In context.CreateQuery(Of GoReportEntity)("goreports")
-                            Where t.PartitionKey = argProjectID.ToLower
-                            Select t
-                Return query.ToList()
-            Catch ex As Exception
-                m_LastErrorEx = ex
-                Return Nothing
-            End Try
+            Return QueryRows(Of GoReportEntity)("goreports", argProjectID.ToLower)
         End Function
 
         ''' <summary>
         ''' The same rows as QueryGoReports read as headers: position, link and device, without the XML.
         ''' </summary>
         Friend Function QueryGoReportHeaders(ByVal argProjectID As String) As List(Of GoReportHeaderEntity)
-            Try
-                Dim cloudTableClient As CloudTableClient = cloudaccount.CreateCloudTableClient()
-                Dim context As TableServiceContext = cloudTableClient.GetDataServiceContext()
-                Dim query = From t In context.CreateQuery(Of GoReportHeaderEntity)("goreports")
-                            Where t.PartitionKey = argProjectID.ToLower
-                            Select t
-                Return query.ToList()
-            Catch ex As Exception
-                m_LastErrorEx = ex
-                Return Nothing
-            End Try
+            Return QueryRows(Of GoReportHeaderEntity)("goreports", argProjectID.ToLower)
         End Function
 
         Friend Function QueryGoReport(ByVal argProjectID As String, ByVal argReportID As String) As GoReportEntity
-            Try
-                Dim cloudTableClient As CloudTableClient = cloudaccount.CreateCloudTableClient()
-                Dim context As TableServiceContext = cloudTableClient.GetDataServiceContext()
-                Return (From t In context.CreateQuery(Of GoReportEntity)("goreports")
-                        Where t.PartitionKey = argProjectID.ToLower AndAlso t.RowKey = argReportID.ToLower
-                        Select t).FirstOrDefault()
-            Catch ex As Exception
-                m_LastErrorEx = ex
-                Return Nothing
-            End Try
+            Return QueryRow(Of GoReportEntity)("goreports", argProjectID.ToLower, argReportID.ToLower)
         End Function
 
         Friend Function AddGoReport(ByVal argProjectID As String, ByVal argReportID As String) As Boolean
-            Try
-                Dim cloudTableClient As CloudTableClient = cloudaccount.CreateCloudTableClient()
-                Dim context As TableServiceContext = cloudTableClient.GetDataServiceContext()
-                context.AddObject("goreports", New GoReportEntity(argProjectID.ToLower, argReportID.ToLower))
-                context.SaveChangesWithRetries()
-                Return True
-            Catch ex As Exception
-                m_LastErrorEx = ex
-                Return False
-            End Try
+            Return AddRow("goreports", New GoReportEntity(argProjectID.ToLower, argReportID.ToLower))
         End Function
 
         Friend Function UpdateGoReport(ByVal argGoReport As GoReportEntity) As Boolean
-            Try
-                Dim cloudTableClient As CloudTableClient = cloudaccount.CreateCloudTableClient()
-                Dim context As TableServiceContext = cloudTableClient.GetDataServiceContext()
-                Dim report As GoReportEntity = (From t In context.CreateQuery(Of GoReportEntity)("goreports")
-                                                Where t.PartitionKey = argGoReport.PartitionKey AndAlso t.RowKey = argGoReport.RowKey
-                                                Select t).FirstOrDefault()
-                With report
-                    .LinkID = argGoReport.LinkID
-                    .DeviceID = argGoReport.DeviceID
-                    .FormID = argGoReport.FormID
-                    .ReportXML = argGoReport.ReportXML
-                End With
-                context.UpdateObject(report)
-                context.SaveChangesWithRetries()
-                Return True
-            Catch ex As Exception
-                m_LastErrorEx = ex
-                Return False
-            End Try
+            Return SaveRow("goreports", argGoReport, Sub(report)
+                                                         With report
+                                                             .LinkID = argGoReport.LinkID
+                                                             .DeviceID = argGoReport.DeviceID
+                                                             .FormID = argGoReport.FormID
+                                                             .ReportXML = argGoReport.ReportXML
+                                                         End With
+                                                     End Sub)
         End Function
 
         Friend Function DeleteGoReport(ByVal argGoReport As GoReportEntity) As Boolean
-            Try
-                Dim cloudTableClient As CloudTableClient = cloudaccount.CreateCloudTableClient()
-                Dim context As TableServiceContext = cloudTableClient.GetDataServiceContext()
-                Dim report As GoReportEntity = (From t In context.CreateQuery(Of GoReportEntity)("goreports")
-                                                Where t.PartitionKey = argGoReport.PartitionKey AndAlso t.RowKey = argGoReport.RowKey
-                                                Select t).FirstOrDefault()
-                context.DeleteObject(report)
-                context.SaveChangesWithRetries()
-                Return True
-            Catch ex As Exception
-                m_LastErrorEx = ex
-                Return False
-            End Try
+            Return SaveRow("goreports", argGoReport, Nothing)
         End Function
 
 #End Region
@@ -447,17 +299,7 @@ Namespace GalveRio
         ''' The devices of an account (godevicelist); Nothing on error.
         ''' </summary>
         Friend Function QueryGoDevices2(ByVal argWebID As String) As List(Of GoDeviceEntity)
-            Try
-                Dim cloudTableClient As CloudTableClient = cloudaccount.CreateCloudTableClient()
-                Dim context As TableServiceContext = cloudTableClient.GetDataServiceContext()
-                Dim query = From t In context.CreateQuery(Of GoDeviceEntity)("godevicelist")
-                            Where t.PartitionKey = argWebID
-                            Select t
-                Return query.ToList()
-            Catch ex As Exception
-                m_LastErrorEx = ex
-                Return Nothing
-            End Try
+            Return QueryRows(Of GoDeviceEntity)("godevicelist", argWebID)
         End Function
 
         ''' <summary>
@@ -594,15 +436,24 @@ Namespace GalveRio
         ''' </summary>
         Friend Function CreatePubContainer() As Boolean
             Try
-                cloudContainerPub = cloudClient.GetContainerReference(m_GoUID & "-pub")
-                If cloudContainerPub.CreateIfNotExist() Then
-                    cloudContainerPub.SetPermissions(New BlobContainerPermissions() With {.PublicAccess = BlobContainerPublicAccessType.Blob})
-                End If
+                cloudContainerPub = PublicContainer("-pub")
                 Return True
             Catch ex As Exception
                 m_LastErrorEx = ex
                 Return False
             End Try
+        End Function
+
+        ''' <summary>
+        ''' The account's container "&lt;GoUID&gt;&lt;argSuffix&gt;", created with its blobs readable by
+        ''' anyone when missing.
+        ''' </summary>
+        Private Function PublicContainer(ByVal argSuffix As String) As CloudBlobContainer
+            Dim container As CloudBlobContainer = cloudClient.GetContainerReference(m_GoUID & argSuffix)
+            If container.CreateIfNotExist() Then
+                container.SetPermissions(New BlobContainerPermissions() With {.PublicAccess = BlobContainerPublicAccessType.Blob})
+            End If
+            Return container
         End Function
 
         Friend Function QueryBlobsPub(ByVal argFolder As String) As List(Of GoCloudBlob)
@@ -660,10 +511,7 @@ Namespace GalveRio
         ''' </summary>
         Friend Function Create3dContainer() As Boolean
             Try
-                cloudContainer3d = cloudClient.GetContainerReference(m_GoUID & "-3d")
-                If cloudContainer3d.CreateIfNotExist() Then
-                    cloudContainer3d.SetPermissions(New BlobContainerPermissions() With {.PublicAccess = BlobContainerPublicAccessType.Blob})
-                End If
+                cloudContainer3d = PublicContainer("-3d")
                 Return True
             Catch ex As Exception
                 m_LastErrorEx = ex
