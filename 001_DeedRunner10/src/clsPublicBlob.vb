@@ -98,37 +98,30 @@ Public Class clsPublicBlob
     ''' Sign-in with the account's password; on success m_LastSPassword holds its SecurePassword.
     ''' </summary>
     Friend Function QueryGoUserbyWebID2(ByVal argWebID As String, ByVal argPassword As String) As GoContainerEntity
-        Try
-            m_LastSPassword = ""
-            Dim user As GoContainerEntity = Nothing
-            If argPassword <> "" Then
-                Dim cloudTableClient As CloudTableClient = cloudaccount.CreateCloudTableClient()
-                Dim context As TableServiceContext = cloudTableClient.GetDataServiceContext()
-                user = (From t In context.CreateQuery(Of GoContainerEntity)("gocontainers")
-                        Where t.PartitionKey = argWebID AndAlso t.Password = argPassword
-                        Select t).FirstOrDefault()
-            End If
-            If user IsNot Nothing Then m_LastSPassword = user.SecurePassword
-            Return SetGoUser(user)
-        Catch ex As Exception
-            m_LastErrorEx = ex
-            Return SetGoUser(Nothing)
-        End Try
+        Return SignInWith(argWebID, argPassword, Function(user) user.Password = argPassword)
     End Function
 
     ''' <summary>
     ''' Sign-in with the SecurePassword that an earlier sign-in kept (m_LastSPassword).
     ''' </summary>
     Friend Function QueryGoUserbyWebID4(ByVal argWebID As String, ByVal argSecurePassword As String) As GoContainerEntity
+        Return SignInWith(argWebID, argSecurePassword, Function(user) user.SecurePassword = argSecurePassword)
+    End Function
+
+    ''' <summary>
+    ''' The account of argWebID that argMatches accepts, for a secret that is not empty; on success
+    ''' m_LastSPassword holds its SecurePassword.
+    ''' </summary>
+    Private Function SignInWith(ByVal argWebID As String, ByVal argSecret As String, ByVal argMatches As Func(Of GoContainerEntity, Boolean)) As GoContainerEntity
         Try
             m_LastSPassword = ""
             Dim user As GoContainerEntity = Nothing
-            If argSecurePassword <> "" Then
+            If argSecret <> "" Then
                 Dim cloudTableClient As CloudTableClient = cloudaccount.CreateCloudTableClient()
                 Dim context As TableServiceContext = cloudTableClient.GetDataServiceContext()
                 user = (From t In context.CreateQuery(Of GoContainerEntity)("gocontainers")
-                        Where t.PartitionKey = argWebID AndAlso t.SecurePassword = argSecurePassword
-                        Select t).FirstOrDefault()
+                        Where t.PartitionKey = argWebID
+                        Select t).AsEnumerable().FirstOrDefault(argMatches)
             End If
             If user IsNot Nothing Then m_LastSPassword = user.SecurePassword
             Return SetGoUser(user)
