@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 Imports JaldeLix
@@ -16,22 +15,12 @@ Public Class ChartTests
     ''' </summary>
     <Fact>
     Public Sub ProfileOverAsciiDemListsTheCellElevations()
-        ' Behind the sign-in, with the account's project picked as GetProjects picks it
-        Dim blob As GsGoBlobService = SignedIn()
-        Dim acct As String = g_Acct, uid As String = g_GoUID, con As GoContainer = g_GoContainer
+        ' Behind the sign-in, with a project picked as GetProjects picks it (the profile reads its map settings when Form1 makes it)
         g_RootWebIDPath = NewFolder()
-        g_GoProject = New GoProjectEntity(uid, "p1") With {.MapSyncType = "gs", .WebID = acct}
-        WhenShown(Of frmAuthentication)(Sub(f) f.Close())
-        Dim main As New Form1
-        g_Blob = blob : g_Acct = acct : g_GoUID = uid : g_GoContainer = con
-        main.TabControl1.Enabled = True
-        main.Show()
-        Dim profile As frmProfile = main.GetType().GetProperty("m_Profile", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(main)
-        Dim c As Control = profile.Panel1
-        Do Until c Is Nothing
-            If TypeOf c Is TabPage Then CType(c.Parent, TabControl).SelectedTab = CType(c, TabPage)
-            c = c.Parent
-        Loop
+        g_GoProject = New GoProjectEntity("uid", "p1") With {.MapSyncType = "gs"}
+        Dim main As Form1 = StartForm1()
+        Dim profile As frmProfile = Field(Of frmProfile)(main, "m_Profile")
+        ShowTabsOf(profile.Panel1)
 
         ' The DEM in Kentucky single-zone feet (the elevation source the profile projects to), its
         ' lower-left corner 200 ft west and 250 ft south of the line's start; row k from the bottom
@@ -47,9 +36,7 @@ Public Class ChartTests
         IO.File.WriteAllLines(IO.Path.Combine(dems, name & ".asc"), grid)
         IO.File.WriteAllText(IO.Path.Combine(dems, name & ".proj4"), "Kentucky Single Zone|+proj=lcc +lat_1=37.08333333333334 +lat_2=38.66666666666666 +lat_0=36.33333333333334 +lon_0=-85.75 +x_0=1500000 +y_0=1000000 +ellps=GRS80 +units=us-ft +no_defs")
         ' A DEM the profile can't read makes it ask whether to go on; No stops it.
-        Dim refuse As New Timer With {.Interval = 100}
-        AddHandler refuse.Tick, Sub() Application.OpenForms.OfType(Of frmMessage)().FirstOrDefault()?.Button1.PerformClick()
-        refuse.Start()
+        Dim refuse As Timer = EachShown(Of frmMessage)(Sub(m) m.Button1.PerformClick())
         Try
             Clipboard.SetText("wkt_geometry" & vbTab & "name" & vbNewLine & "LINESTRING(-84.5 38.0,-84.5 38.0027)" & vbTab & "A")
             profile.butNetPaste.PerformClick()

@@ -8,65 +8,6 @@ Imports Xunit
 Public Class CloudTests
 
     <Fact>
-    Public Sub CreateProjectDialog_PutsTheProjectInTheAccount()
-        Dim blob As GsGoBlobService = TestEnv.SignedIn()
-        Dim prefix As String = "t" & Guid.NewGuid().ToString("N").Substring(0, 3)
-        Using dlg As New JaldeLix.frmCreateProject
-            dlg.Show()
-            dlg.txtPrefix.Text = prefix
-            dlg.txtDescription.Text = "Test map " & prefix
-            dlg.Button2.PerformClick()
-            Assert.NotNull(dlg.NewProject)
-        End Using
-
-        Dim project As GoProjectEntity = blob.QueryGoProjects(True).Single()
-        Assert.StartsWith(prefix & "-", project.GoProjectID)
-        Assert.Equal("Test map " & prefix, project.Description)
-        Assert.Equal("Private", project.ProjectType)
-        Assert.Equal(blob.GoUser.WebID, project.OwnerWebID)
-    End Sub
-
-    <Fact>
-    Public Sub UploadedFile_IsListedAndDownloadsTheSame()
-        Dim blob As GsGoBlobService = TestEnv.SignedIn()
-        Dim local As String = IO.Path.Combine(TestEnv.NewFolder(), "photo 1.jpg")
-        Dim bytes() As Byte = Enumerable.Range(0, 70000).Select(Function(i) CByte(i Mod 251)).ToArray()
-        IO.File.WriteAllBytes(local, bytes)
-
-        Assert.True(blob.UploadTo("lm/abc", local))
-        Dim listed As List(Of GoCloudBlob) = blob.QueryBlobs("lm/abc")
-        Assert.Equal("photo 1.jpg", listed.Single().Name)
-        Dim target As String = TestEnv.NewFolder()
-        Assert.True(blob.DownloadTo("lm/abc", "photo 1.jpg", target))
-        Assert.Equal(bytes, IO.File.ReadAllBytes(IO.Path.Combine(target, "photo 1.jpg")))
-    End Sub
-
-    <Fact>
-    Public Sub FormAndReport_RoundTrip()
-        Dim blob As GsGoBlobService = TestEnv.SignedIn()
-        Dim webID As String = blob.GoUser.WebID
-        Assert.True(blob.AddGoForm(webID, "Hydrant"))
-        Dim form As GoFormEntity = blob.QueryGoForm(webID, "Hydrant")
-        form.FormName = "Hydrant inspection"
-        form.FormDefinition = "<form><field name=""flow""/></form>"
-        Assert.True(blob.UpdateGoForm(form))
-        Dim formBack As GoFormEntity = blob.QueryGoForms(webID).Single()
-        Assert.Equal("Hydrant inspection", formBack.FormName)
-        Assert.Equal(form.FormDefinition, formBack.FormDefinition)
-
-        Dim projectID As String = "p" & Guid.NewGuid().ToString("N").Substring(0, 8)
-        Assert.True(blob.AddGoReport(projectID, "R1"))
-        Dim report As GoReportEntity = blob.QueryGoReport(projectID, "R1")
-        report.FormID = "hydrant"
-        report.ReportXML = "<report><flow>839</flow></report>"
-        Assert.True(blob.UpdateGoReport(report))
-        Dim reportBack As GoReportEntity = blob.QueryGoReports(projectID).Single()
-        Assert.Equal("r1", reportBack.ReportID)
-        Assert.Equal("hydrant", reportBack.FormID)
-        Assert.Equal(report.ReportXML, reportBack.ReportXML)
-    End Sub
-
-    <Fact>
     Public Sub UnknownAccountOrWrongPassword_GivesNothing()
         Dim blob As GsGoBlobService = TestEnv.SignedIn()
         Dim webID As String = blob.GoUser.WebID

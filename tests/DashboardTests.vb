@@ -18,9 +18,7 @@ Public Class DashboardTests
     ''' <summary>Fixture T: database t1L, web folder t1, report and activity lists, media folder.</summary>
     Private Sub MakeFixture()
         m_Folder = NewFolder()
-        Using cn As New OdbcConnection(ConnectionFor("t1"))
-            cn.Open()
-            For Each sql As String In {
+        For Each sql As String In {
                 "create table gsworkflows (gsid integer primary key, wfname nvarchar(250), wftable nvarchar(250))",
                 "insert into gsworkflows (wfname, wftable) values ('Hydrant', 'Hydrant')",
                 "create table gslayers (gsid integer primary key, layername nvarchar(250), layerid nvarchar(250))",
@@ -37,11 +35,8 @@ Public Class DashboardTests
                 "create table HydrantInspection (gsid integer primary key, muid_g nvarchar(50), linkid nvarchar(50), created datetime, result nvarchar(50))",
                 "insert into HydrantInspection (muid_g, linkid, result) values ('i1', 'abc', 'pass'), ('i2', 'abc', 'fail'), ('i3', 'def', 'pass')",
                 "create view repnewHydrantInspection as select * from HydrantInspection"}
-                Using cmd As New OdbcCommand(sql, cn)
-                    cmd.ExecuteNonQuery()
-                End Using
-            Next
-        End Using
+            Query(ConnectionFor("t1"), sql)
+        Next
         File.WriteAllText(Path.Combine(m_Folder, "DashboardReportList.go.txt"), "|My Hydrants^vwHydrant^Hydrants")
         File.WriteAllText(Path.Combine(m_Folder, "DashboardActivity.go.txt"), "Hydrant^Hydrant edits^gsstreet^true")
         Directory.CreateDirectory(Path.Combine(m_Folder, "t1"))
@@ -83,15 +78,6 @@ Public Class DashboardTests
     Public Sub Dispose() Implements IDisposable.Dispose
         If m_Dashboard IsNot Nothing Then m_Dashboard.Close()
         Threading.SynchronizationContext.SetSynchronizationContext(m_Context)
-    End Sub
-
-    ''' <summary>Runs the message loop until the condition holds (at most 10 s).</summary>
-    Private Shared Sub Pump(done As Func(Of Boolean))
-        Dim sw As Stopwatch = Stopwatch.StartNew()
-        Do Until done() OrElse sw.ElapsedMilliseconds > 10000
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        Loop
     End Sub
 
     ''' <summary>

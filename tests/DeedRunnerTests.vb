@@ -72,10 +72,6 @@ Public Class DeedRunnerTests
         End Using
     End Sub
 
-    Private Shared Function BigInt(b() As Byte, at As Integer) As Integer
-        Return (CInt(b(at)) << 24) Or (CInt(b(at + 1)) << 16) Or (CInt(b(at + 2)) << 8) Or b(at + 3)
-    End Function
-
     ''' <summary>
     ''' D3: a triangle's 3 calls (type 3), a square's 4 corners (type 1) and the triangle's boundary
     ''' (type 5: its 4 deed points and the POB again, closing the ring), from a POB at (100, 100);
@@ -107,17 +103,17 @@ Public Class DeedRunnerTests
         Assert.Equal(shpSize, b.Length)
         Assert.Equal(shxSize, x.Length)
         For Each f() As Byte In {b, x}
-            Assert.Equal(9994, BigInt(f, 0))
+            Assert.Equal(9994, BigEndian(f, 0))
             Assert.Equal(1000, BitConverter.ToInt32(f, 28))
             Assert.Equal(shapeType, BitConverter.ToInt32(f, 32))
             Assert.Equal(200.0 / conversion, BitConverter.ToDouble(f, 52), 9)
         Next
-        Assert.Equal(shpSize \ 2, BigInt(b, 24))
-        Assert.Equal(shxSize \ 2, BigInt(x, 24))
+        Assert.Equal(shpSize \ 2, BigEndian(b, 24))
+        Assert.Equal(shxSize \ 2, BigEndian(x, 24))
         ' The first record: number 1, its content length in words, at offset 50 words in the index.
-        Assert.Equal(1, BigInt(b, 100))
-        Assert.Equal(50, BigInt(x, 100))
-        Assert.Equal(BigInt(b, 104), BigInt(x, 104))
+        Assert.Equal(1, BigEndian(b, 100))
+        Assert.Equal(50, BigEndian(x, 100))
+        Assert.Equal(BigEndian(b, 104), BigEndian(x, 104))
         Assert.Equal(shapeType, BitConverter.ToInt32(b, 108))
         If kind = "boundary" Then
             ' The ring's first point (after type, box, part and point counts, part index) is its last.

@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports System.Windows.Forms
 Imports GMap.NET
 Imports GMap.NET.WindowsForms
@@ -13,31 +12,6 @@ Imports Xunit
 ''' </summary>
 <Collection("JaldeLix globals")>
 Public Class DialogsFromForm1Tests
-
-    ''' <summary>Closes every modal dialog while the timer runs (as the sign-in's close box does).</summary>
-    Private Shared Function Closing() As Timer
-        Dim t As New Timer With {.Interval = 100}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList()
-                                   f.Close()
-                               Next
-                           End Sub
-        t.Start()
-        Return t
-    End Function
-
-    ''' <summary>Form1 with a new project picked, and its map opened with the map button.</summary>
-    Private Shared Function OpenMap(ByRef argMain As Form1) As frmZMap
-        Dim projectID As String = "p" & Guid.NewGuid().ToString("N").Substring(0, 8)
-        argMain = StartForm1()
-        Assert.True(g_Blob.AddGoProject(projectID))
-        GetType(Form1).GetMethod("GetProjects", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(argMain, Nothing)
-        Dim closer As Timer = Closing()
-        argMain.butMap.PerformClick()
-        Application.DoEvents()
-        closer.Stop()
-        Return CType(g_mapForm, frmZMap)
-    End Function
 
     ''' <summary>
     ''' Export Shapefiles of the snapshots (Form1.21): frmExportSettings' Cancel exports nothing; OK
@@ -67,9 +41,7 @@ Public Class DialogsFromForm1Tests
                                                 folder = c.m_Folder
                                             End Sub)
             ' Its .dbf needs Jet OLE DB, which Mono lacks: the export says so in a message box
-            Dim told As New Timer With {.Interval = 50}
-            AddHandler told.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso x.GetType().Name = "MessageBoxForm").ToList().ForEach(Sub(x) x.Close())
-            told.Start()
+            Dim told As Timer = Answering(Sub(x) If x.GetType().Name = "MessageBoxForm" Then x.Close())
             For Each ok As Boolean In {False, True}
                 WhenShown(Of frmExportSettings)(Sub(f)
                                                     f.CheckBox1.Checked = True
@@ -204,7 +176,7 @@ Public Class DialogsFromForm1Tests
                                            f.Button2.PerformClick()
                                        End Sub)
             map.butFind.PerformClick()
-            Dim pick As GMapMarker = Field(Of GMapMarker)(map, "m_PickPnt")
+            Dim pick As GMapMarker = map.m_PickPnt
             Assert.True(pick.IsVisible)
             Assert.Equal(New PointLatLng(38, -84.5), pick.Position)
             Assert.StartsWith("Location", pick.ToolTipText)

@@ -1,67 +1,11 @@
-Imports System.Data.Odbc
 Imports System.Reflection
 Imports System.Windows.Forms
-Imports Microsoft.WindowsAzure
-Imports Microsoft.WindowsAzure.StorageClient
 Imports JaldeLix
 Imports JaldeLix.GalveRio
 Imports Xunit
 
-''' <summary>
-''' What the tests of the dialogs and module gaps share: a modal dialog driven from a timer, a
-''' SQLite database reached through the ODBC stand-in, and a private member of a form called the
-''' way its event calls it.
-''' </summary>
+''' <summary>What the tests of the dialogs and module gaps share: the workflow wizard behind the sign-in.</summary>
 Friend Module GapsTestKit
-
-    ''' <summary>
-    ''' Runs argAct on the first shown form of type T once the caller's ShowDialog runs its loop;
-    ''' the form is closed afterwards if argAct left it open.
-    ''' </summary>
-    Friend Sub WhenShown(Of T As Form)(argAct As Action(Of T))
-        Dim tm As New Timer With {.Interval = 50}
-        AddHandler tm.Tick, Sub()
-                                Dim f As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible)
-                                If f Is Nothing Then Return
-                                tm.Stop()
-                                tm.Dispose()
-                                argAct(f)
-                                If f.Visible Then f.Close()
-                            End Sub
-        tm.Start()
-    End Sub
-
-    ''' <summary>A new SQLite database file run through argSQL; returns its ODBC connection string.</summary>
-    Friend Function NewDb(ParamArray argSQL() As String) As String
-        Dim cs As String = "Driver={SQLite3};Database=" & IO.Path.Combine(NewFolder(), "t.db") & ";"
-        Using cn As New OdbcConnection(cs)
-            cn.Open()
-            For Each s As String In argSQL
-                Using cmd As New OdbcCommand(s, cn)
-                    cmd.ExecuteNonQuery()
-                End Using
-            Next
-        End Using
-        Return cs
-    End Function
-
-    Friend Function Query(argCS As String, argSQL As String) As DataTable
-        Dim dt As New DataTable
-        Using da As New OdbcDataAdapter(argSQL, argCS)
-            da.Fill(dt)
-        End Using
-        Return dt
-    End Function
-
-    ''' <summary>Calls a private member of a form (an event handler or helper) by name.</summary>
-    Friend Function CallPrivate(argObj As Object, argName As String, ParamArray argArgs() As Object) As Object
-        Dim m As MethodInfo = argObj.GetType().GetMethod(argName, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
-        Try
-            Return m.Invoke(argObj, argArgs)
-        Catch ex As TargetInvocationException
-            Throw ex.InnerException
-        End Try
-    End Function
 
     ''' <summary>A wizard behind the sign-in, as Form1's Workflow Wizard button opens it.</summary>
     Friend Function NewWizard() As WorkflowWizard
@@ -76,10 +20,6 @@ Friend Module GapsTestKit
     Friend Sub SetODBC(argWizard As WorkflowWizard, argCS As String)
         argWizard.GetType().GetField("m_ODBC", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(argWizard, New ODBCConnectionInfo With {.CS = argCS})
     End Sub
-
-    Friend Function Field(Of T)(argObj As Object, argName As String) As T
-        Return CType(argObj.GetType().GetField(argName, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(argObj), T)
-    End Function
 
 End Module
 
@@ -181,14 +121,8 @@ Public Class DialogsTests
         Dim wiz As WorkflowWizard = NewWizard()
         wiz.GetForms()
         Dim db As String = IO.Path.Combine(NewFolder(), "options.db")
-        NewDb("create table x (a)")
         Dim cs As String = "Driver={SQLite3};Database=" & db & ";"
-        Using cn As New OdbcConnection(cs)
-            cn.Open()
-            Using cmd As New OdbcCommand("create table gsgofieldoptions (gsid integer primary key, gsfieldname text, gsfieldoption text, webid text)", cn)
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
+        Query(cs, "create table gsgofieldoptions (gsid integer primary key, gsfieldname text, gsfieldoption text, webid text)")
         g_Blob.GoUser.MapSyncType = "gs"
         g_ODBCList.Clear()
         g_ODBCList.Add(New ODBCConnectionInfo With {.Name = "Options", .DSN = "GsGoCMCloud;Database=" & db, .UID = "u1", .PWD = "p1"})
@@ -264,35 +198,6 @@ Public Class DialogsTests
                 Assert.Equal("1/1/2030", field.Text)
             End If
         End Using
-    End Sub
-
-    ''' <summary>
-    ''' frmDevices as Manage Devices opens it: the account's devices are listed, and a device edited
-    ''' in frmEditDevice is saved to the cloud store and shown changed.
-    ''' </summary>
-    <Fact>
-    Public Sub DevicesListedAndEdited()
-        SignedIn()
-        Dim account As CloudStorageAccount = CloudStorageAccount.Parse(Configuration.ConfigurationManager.AppSettings("GoStorageConnectionString"))
-        Dim context As TableServiceContext = account.CreateCloudTableClient().GetDataServiceContext()
-        context.AddObject("godevicelist", New GoDeviceEntity(g_Blob.GoUser.WebID, "dev1") With {.DeviceDesc = "Truck", .DeviceType = "Android", .IsActive = 1})
-        context.SaveChangesWithRetries()
-        Using frm As New frmDevices
-            frm.FillDeviceList()
-            Dim itm As ListViewItem = frm.ListView1.Items.Cast(Of ListViewItem).Single
-            Assert.Equal({"dev1", "Truck", "Android", "Yes"}, itm.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text).ToArray)
-            WhenShown(Of frmDevices)(Sub(f)
-                                         f.ListView1.Items(0).Selected = True
-                                         WhenShown(Of frmEditDevice)(Sub(d)
-                                                                         d.txtPrompt.Text = "Truck 2"
-                                                                         d.Button2.PerformClick()
-                                                                     End Sub)
-                                         f.butEdit.PerformClick()
-                                     End Sub)
-            frm.ShowDialog()
-            Assert.Equal("Truck 2", frm.ListView1.Items(0).SubItems(1).Text)
-        End Using
-        Assert.Equal("Truck 2", g_Blob.QueryGoDevices2(g_Blob.GoUser.WebID).Single.DeviceDesc)
     End Sub
 
     ''' <summary>

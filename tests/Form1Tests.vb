@@ -1,4 +1,3 @@
-Imports System.Data.Odbc
 Imports System.IO
 Imports System.Windows.Forms
 Imports JaldeLix
@@ -64,25 +63,6 @@ Public Class Form1Tests
         Threading.SynchronizationContext.SetSynchronizationContext(m_Context)
     End Sub
 
-    ''' <summary>Opens the tabs that hold argControl, as the user does before clicking it.</summary>
-    Private Shared Sub ShowTab(argControl As Control)
-        Dim c As Control = argControl
-        Do Until c Is Nothing
-            If TypeOf c Is TabPage Then CType(c.Parent, TabControl).SelectedTab = CType(c, TabPage)
-            c = c.Parent
-        Loop
-        Application.DoEvents()
-    End Sub
-
-    ''' <summary>Runs the message loop until the condition holds (at most 20 s).</summary>
-    Private Shared Sub Pump(argDone As Func(Of Boolean))
-        Dim sw As Stopwatch = Stopwatch.StartNew()
-        Do Until argDone() OrElse sw.ElapsedMilliseconds > 20000
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        Loop
-    End Sub
-
     ''' <summary>
     ''' The program, as built beside its project (in the tests' configuration), started as its own
     ''' process on this display, with a fresh home folder.
@@ -98,11 +78,7 @@ Public Class Form1Tests
     End Function
 
     Private Shared Function XDo(argArgs As String) As String
-        Using p As Process = Process.Start(New ProcessStartInfo("xdotool", argArgs) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-            Dim out As String = p.StandardOutput.ReadToEnd()
-            p.WaitForExit()
-            Return out.Trim()
-        End Using
+        Return Run("xdotool", argArgs).Trim()
     End Function
 
     ''' <summary>The first window whose title matches argTitle, waiting up to argSeconds; "" if none.</summary>
@@ -194,19 +170,14 @@ Public Class Form1Tests
     <Fact>
     Public Sub QueryTabExecuteShowsTheRows()
         Dim folder As String = NewFolder()
-        Using cn As New OdbcConnection("Driver={SQLite3};Database=" & Path.Combine(folder, "MASTER") & ";")
-            cn.Open()
-            For Each sql As String In {"create table wells (name text, depth real)", "insert into wells values ('w1', 12.5), ('w2', 30)"}
-                Using cmd As New OdbcCommand(sql, cn)
-                    cmd.ExecuteNonQuery()
-                End Using
-            Next
-        End Using
+        For Each sql As String In {"create table wells (name text, depth real)", "insert into wells values ('w1', 12.5), ('w2', 30)"}
+            Query("Driver={SQLite3};Database=" & Path.Combine(folder, "MASTER") & ";", sql)
+        Next
         Dim f1 As Form1 = StartSignedIn()
         Dim cwd As String = Environment.CurrentDirectory
         Environment.CurrentDirectory = folder
         Try
-            ShowTab(f1.Button2)
+            ShowTabsOf(f1.Button2)
             f1.txtSQL.Text = "select name from wells where depth > 20"
             f1.Button2.PerformClick()
         Finally
@@ -264,15 +235,10 @@ Public Class Form1Tests
         Dim f1 As Form1 = StartSignedIn()
         Dim db As String = Path.Combine(NewFolder(), "acctL")
         Dim cs As String = "Driver={SQL Server};Server=127.0.0.1;Database=" & db & ";Uid=gsgo;Pwd=gsgo;"
-        Using cn As New OdbcConnection(cs)
-            cn.Open()
-            For Each sql As String In {"create table Hydrant (muid_g text, xlong real, ylat real, dupflg text)",
-                                       "insert into Hydrant values ('m1', -84, 38, null), ('m2', -84, 38, 'dup')"}
-                Using cmd As New OdbcCommand(sql, cn)
-                    cmd.ExecuteNonQuery()
-                End Using
-            Next
-        End Using
+        For Each sql As String In {"create table Hydrant (muid_g text, xlong real, ylat real, dupflg text)",
+                                   "insert into Hydrant values ('m1', -84, 38, null), ('m2', -84, 38, 'dup')"}
+            Query(cs, sql)
+        Next
         g_GoContainer.ConnectionString = cs
         Dim search As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "DalneRex GO", "Manager", "GSGO", g_GoContainer.GoUID, "GcSearch")
         Directory.CreateDirectory(search)
@@ -284,7 +250,7 @@ Public Class Form1Tests
         addresses.Rows.Add("7 Oak Ave", -84.6, 38.3)
         addresses.WriteXml(Path.Combine(search, "gcaddress.shp.gse.xml"), XmlWriteMode.WriteSchema)
 
-        ShowTab(f1.TreeView2)
+        ShowTabsOf(f1.TreeView2)
         f1.cboSource.Text = "Cloud Layers"
         Dim node As TreeNode = f1.TreeView2.Nodes.Add("Hydrant", "Hydrant")
         node.Tag = cs
@@ -299,8 +265,9 @@ Public Class Form1Tests
         tool.ListBox1.SelectedIndex = 0
         tool.ToolStripButton1.PerformClick()
 
+        Assert.Equal("moved to address", tool.txtDupsFlag.Text)
         Assert.Equal("moved to address", f1.DataGridView1.Rows(1).Cells("dupflg").Value)
-        Dim row As DataRow = GapsTestKit.Query(cs, "select xlong, ylat, dupflg from Hydrant where muid_g = 'm2'").Rows(0)
+        Dim row As DataRow = Query(cs, "select xlong, ylat, dupflg from Hydrant where muid_g = 'm2'").Rows(0)
         Assert.Equal({-84.5, 38.25}, {CDbl(row("xlong")), CDbl(row("ylat"))})
         tool.Close()
         f1.AddressDupsToolToolStripMenuItem.PerformClick()
@@ -317,14 +284,10 @@ Public Class Form1Tests
     Public Sub MapButtonShowsAndHidesTheInternalMap()
         Dim f1 As Form1 = StartSignedIn()
         Dim said As String = ""
-        Dim tm As New Timer With {.Interval = 50}
-        AddHandler tm.Tick, Sub()
-                                Dim box As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible AndAlso x.GetType().Name = "MessageBoxForm")
-                                If box Is Nothing Then Return
-                                said &= Field(Of String)(box, "msgbox_text") & ";"
-                                box.Close()
-                            End Sub
-        tm.Start()
+        Dim tm As Timer = Answering(Sub(box)
+                                        said &= Field(Of String)(box, "msgbox_text") & ";"
+                                        box.Close()
+                                    End Sub)
         f1.butMap.PerformClick()
         Dim map As frmZMap = Application.OpenForms.OfType(Of frmZMap).Single()
         Assert.True(f1.butMap.Checked)

@@ -16,7 +16,7 @@ Public Class FormsTests
         Dim errors As New List(Of Exception)
         Dim onThreadException As Threading.ThreadExceptionEventHandler = Sub(s, e) errors.Add(e.Exception)
         AddHandler Application.ThreadException, onThreadException
-        Using closer As Timer = CloseDialogs()
+        Using closer As Timer = Answering(Sub(f) f.Close())
             ' Form1 last: its sign-in check starts the account globals again.
             Dim types = {GetType(JaldeLix.Form1).Assembly, GetType(ZalraDor.frmDashboard).Assembly, GetType(DeedRunner10.frmWorking).Assembly} _
                 .SelectMany(Function(a) a.GetTypes()).Where(Function(t) GetType(Form).IsAssignableFrom(t) AndAlso Not t.IsAbstract) _
@@ -119,17 +119,5 @@ Public Class FormsTests
         ' the same folder on Windows only.
         IO.Directory.CreateDirectory(IO.Path.Combine(documents, "DalneRex GO", "FieldProjects"))
     End Sub
-
-    ''' <summary>A timer that closes every modal dialog a form opens while it is built or shown.</summary>
-    Private Shared Function CloseDialogs() As Timer
-        Dim closer As New Timer With {.Interval = 200}
-        AddHandler closer.Tick, Sub()
-                                    For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList()
-                                        f.Close()
-                                    Next
-                                End Sub
-        closer.Start()
-        Return closer
-    End Function
 
 End Class

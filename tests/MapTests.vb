@@ -12,41 +12,6 @@ Imports JaldeLix.GalveRio
 ''' </summary>
 Public Class MapTests
 
-    ''' <summary>Calls answer for each modal dialog open while the timer runs (ShowDialog blocks the test thread).</summary>
-    Private Shared Function Answering(answer As Action(Of Form)) As Timer
-        Dim t As New Timer With {.Interval = 100}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList()
-                                   answer(f)
-                               Next
-                           End Sub
-        t.Start()
-        Return t
-    End Function
-
-    Private Shared Function AllControls(c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(AllControls(x)))
-    End Function
-
-    ''' <summary>
-    ''' Form1 behind the sign-in with a new project of the account picked in cboProjects. The
-    ''' sign-in dialog that Form1 shows first refuses here, so it is closed and the account is set
-    ''' the way CheckAuthorization leaves it before GetProjects fills the project list; then the
-    ''' map button is clicked (its Z-Tools launcher says "Z-Tools not found").
-    ''' </summary>
-    Private Shared Function OpenMap() As frmZMap
-        Dim projectID As String = "p" & Guid.NewGuid().ToString("N").Substring(0, 8)
-        Dim main As Form1 = StartForm1()
-        Dim closer As Timer = Answering(Sub(f) f.Close())
-        Assert.True(g_Blob.AddGoProject(projectID))
-        GetType(Form1).GetMethod("GetProjects", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main, Nothing)
-        Assert.Equal(projectID, g_GoProject.GoProjectID)
-        main.butMap.PerformClick()
-        Application.DoEvents()
-        closer.Stop()
-        Return CType(g_mapForm, frmZMap)
-    End Function
-
     ''' <summary>Opens a layer file with the map's "Layer" button, picking it in the file dialog.</summary>
     Private Shared Sub OpenLayer(map As frmZMap, file As String)
         Dim opener As Timer = Answering(Sub(f)
@@ -275,12 +240,11 @@ Public Class MapTests
             Dim shx() As Byte = IO.File.ReadAllBytes(IO.Directory.GetFiles(folder, "pts-*.shx").Single())
             Assert.Equal({156, 116}, {shp.Length, shx.Length})
             ' Lengths and offsets in big-endian 16-bit words: files 78 and 58, records at 50 and 64, 10 long
-            Dim word As Func(Of Byte(), Integer, Integer) = Function(b, i) CInt(b(i)) << 24 Or CInt(b(i + 1)) << 16 Or CInt(b(i + 2)) << 8 Or b(i + 3)
-            Assert.Equal({78, 58, 50, 10, 64, 10}, {word(shp, 24), word(shx, 24), word(shx, 100), word(shx, 104), word(shx, 108), word(shx, 112)})
+            Assert.Equal({78, 58, 50, 10, 64, 10}, {BigEndian(shp, 24), BigEndian(shx, 24), BigEndian(shx, 100), BigEndian(shx, 104), BigEndian(shx, 108), BigEndian(shx, 112)})
             ' Box, then each record's number, length, type 1 (point), X and Y
             Dim at As Func(Of Integer, Double) = Function(i) BitConverter.ToDouble(shp, i)
             Assert.Equal({-84.5, 38.25, -84.25, 38.5}, {at(36), at(44), at(52), at(60)})
-            Assert.Equal({1, 10, 1, 2, 10, 1}, {word(shp, 100), word(shp, 104), BitConverter.ToInt32(shp, 108), word(shp, 128), word(shp, 132), BitConverter.ToInt32(shp, 136)})
+            Assert.Equal({1, 10, 1, 2, 10, 1}, {BigEndian(shp, 100), BigEndian(shp, 104), BitConverter.ToInt32(shp, 108), BigEndian(shp, 128), BigEndian(shp, 132), BitConverter.ToInt32(shp, 136)})
             Assert.Equal({-84.5, 38.25, -84.25, 38.5}, {at(112), at(120), at(140), at(148)})
         End Using
     End Sub
@@ -372,11 +336,7 @@ Public Class MapTests
     ''' <summary>Runs an action that starts the 3D tools' listing worker and waits until it is done.</summary>
     Private Shared Sub ToolsRun(tools As frm3dTools, start As Action)
         start()
-        Dim until As Date = Now.AddSeconds(10)
-        Do Until tools.butRefreshFolders.Enabled OrElse Now > until
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
+        Pump(Function() tools.butRefreshFolders.Enabled)
         Application.DoEvents()
     End Sub
 

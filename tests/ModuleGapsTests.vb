@@ -1,7 +1,6 @@
 Imports System.Reflection
 Imports JaldeLix
 Imports JaldeLix.GalveRio
-Imports Microsoft.WindowsAzure
 Imports Microsoft.WindowsAzure.StorageClient
 Imports NetTopologySuite.Features
 Imports NetTopologySuite.Geometries
@@ -169,8 +168,7 @@ Public Class ModuleGapsTests
 
     ''' <summary>A project of the signed-in account in the cloud store's goprojects table.</summary>
     Private Sub AddProject(argID As String, argDescription As String)
-        Dim account As CloudStorageAccount = CloudStorageAccount.Parse(Configuration.ConfigurationManager.AppSettings("GoStorageConnectionString"))
-        Dim context As TableServiceContext = account.CreateCloudTableClient().GetDataServiceContext()
+        Dim context As TableServiceContext = CloudTables().GetDataServiceContext()
         context.AddObject("goprojects", New GoProjectEntity(g_Blob.GoUser.GoUID, argID.ToLower) With {.Description = argDescription})
         context.SaveChangesWithRetries()
     End Sub

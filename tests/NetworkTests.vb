@@ -1,5 +1,3 @@
-Imports System.Data.SQLite
-Imports System.Reflection
 Imports System.Windows.Forms
 Imports GMap.NET
 Imports GMap.NET.WindowsForms
@@ -12,8 +10,6 @@ Imports JaldeLix
 ''' and valve isolation that flag the layers' _nfnd fields.
 ''' </summary>
 Public Class NetworkTests
-
-    Private Const Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
 
     ''' <summary>Water mains A-B, B-C, B-D, C-E (0.001 degree each: 365 ft north, 287 ft east): node ids 1..5 in that order.</summary>
     Private Shared ReadOnly Mains() As String = {"LINESTRING (-84 38,-84 38.001)", "LINESTRING (-84 38.001,-84 38.002)",
@@ -29,7 +25,7 @@ Public Class NetworkTests
 
     ''' <summary>The frmNetMap whose Panel1 Form1 shows in panNetMap.</summary>
     Private Shared Function NetMap(main As Form1) As frmNetMap
-        Return CType(GetType(Form1).GetProperty("m_NetMap", Flags).GetValue(main), frmNetMap)
+        Return Field(Of frmNetMap)(main, "m_NetMap")
     End Function
 
     Private Shared Function Flagged(folder As String, name As String) As Long()
@@ -42,13 +38,12 @@ Public Class NetworkTests
         Layer(folder, "mains", Mains)
         If withValves Then Layer(folder, "valves", {"POINT (-84 38.002)", "POINT (-83.999 38.001)"})
         Dim main As Form1 = StartForm1(folder)
-        Assert.True(JaldeLix.g_Blob.AddGoProject("p" & Guid.NewGuid().ToString("N").Substring(0, 8)))
-        GetType(Form1).GetMethod("GetProjects", Flags).Invoke(main, Nothing)
+        PickNewProject(main)
         main.cboConnection.Text = "SQLite Layers"
         ShowTabsOf(main.butBuildNetwork)
         main.cboTargetNetwork.Text = "water"
         For Each source As ComboBox In {main.cboSourcePolyline, main.cboSourceNode}
-            GetType(Form1).GetMethod(source.Name & "_DropDown", Flags).Invoke(main, {source, EventArgs.Empty})
+            CallPrivate(main, source.Name & "_DropDown", source, EventArgs.Empty)
             If source.Items.Count > 0 Then source.SelectedIndex = 0
         Next
         main.txtNetTolerance.Text = "1"

@@ -1,44 +1,14 @@
-Imports System.Data.SQLite
-Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 Imports JaldeLix
 Imports JaldeLix.GalveRio
 
 ''' <summary>
-''' The GPS-to-GIS, publishing, backup, project, duplicates and view jobs (issue 15), run from Form1
+''' The GPS-to-GIS, publishing, backup, project and view jobs (issue 15), run from Form1
 ''' as the program joins them: signed in, the form opened by its menu item or button, its controls
 ''' used as the user would, and the layer rows, files and cloud blobs they leave checked.
 ''' </summary>
 Public Class PublishJobsTests
-
-    Private Const Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
-
-    ''' <summary>
-    ''' Form1 behind the sign-in, with its SQLite layers folder set: the sign-in dialog refuses here,
-    ''' so it is closed and the account is left as CheckAuthorization leaves it when the licence
-    ''' check passes (globals set, tabs enabled).
-    ''' </summary>
-    Private Shared Function OpenForm1(exportFolder As String) As Form1
-        Return StartForm1(exportFolder)
-    End Function
-
-    Private Shared Sub WaitFor(done As Func(Of Boolean))
-        Dim clock As Stopwatch = Stopwatch.StartNew()
-        Do Until done() OrElse clock.ElapsedMilliseconds > 30000
-            Application.DoEvents()
-            Threading.Thread.Sleep(50)
-        Loop
-    End Sub
-
-    Private Shared Sub Handler(target As Object, name As String, sender As Object, Optional e As EventArgs = Nothing)
-        target.GetType().GetMethod(name, Flags).Invoke(target, {sender, If(e, EventArgs.Empty)})
-    End Sub
-
-    Private Shared Function Field(Of T)(target As Object, name As String) As T
-        Dim p As PropertyInfo = target.GetType().GetProperty(name, Flags)
-        Return CType(If(p IsNot Nothing, p.GetValue(target), target.GetType().GetField(name, Flags).GetValue(target)), T)
-    End Function
 
     ''' <summary>A SQLite layer as the "SQLite Layers" source lists it: one file a table, wkt_geometry, one row.</summary>
     Private Shared Function SqliteLayer(folder As String, name As String) As String
@@ -67,9 +37,9 @@ Public Class PublishJobsTests
         gps.TabControl1.SelectedIndex = 0
         gps.radUser.Checked = True
         gps.txtExportFolder.Text = exportFolder
-        Handler(gps, "cboExportFiles_DropDown", gps.cboExportFiles)
+        CallPrivate(gps, "cboExportFiles_DropDown", gps.cboExportFiles, EventArgs.Empty)
         gps.cboExportFiles.SelectedItem = exportFile
-        Handler(gps, "cboTargetFeature_DropDown", gps.cboTargetFeature)
+        CallPrivate(gps, "cboTargetFeature_DropDown", gps.cboTargetFeature, EventArgs.Empty)
         If gps.cboTargetFeature.Items.Count > 0 Then gps.cboTargetFeature.SelectedIndex = 0
         Return gps
     End Function
@@ -84,7 +54,7 @@ Public Class PublishJobsTests
     Public Sub FieldXmlExportAppendsToSqliteLayerOnce()
         Dim layers As String = NewFolder(), exports As String = NewFolder()
         Dim file As String = SqliteLayer(layers, "valves")
-        Dim main As Form1 = OpenForm1(layers)
+        Dim main As Form1 = StartForm1(layers)
         Dim gps As frmGPS2GIS = Gps2GisOnExport(main, exports, FieldExport(exports, "new-1"))
         ConnectMatchRun(gps)
         Assert.Contains("Connection successful...", gps.ListBox1.Items.Cast(Of String))
@@ -103,10 +73,9 @@ Public Class PublishJobsTests
     <Fact>
     Public Sub FieldXmlExportAppendsToPostgisLayerWithItsAttributes()
         Dim layers As String = NewFolder(), exports As String = NewFolder()
-        Dim start As Process = Process.Start(New ProcessStartInfo("bash", RepoPath("data", "postgis", "start.sh") & " " & layers) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        start.StandardOutput.ReadToEnd() : start.WaitForExit()
+        Run("bash", RepoPath("data", "postgis", "start.sh") & " " & layers)
         Dim id As String = Guid.NewGuid().ToString("N")
-        Dim main As Form1 = OpenForm1(layers)
+        Dim main As Form1 = StartForm1(layers)
         main.cboConnection.SelectedItem = "POSTGIS"
         Application.DoEvents()
         Dim gps As frmGPS2GIS = Gps2GisOnExport(main, exports, FieldExport(exports, id, "hydranttype", False))
@@ -138,14 +107,14 @@ Public Class PublishJobsTests
         IO.File.WriteAllBytes(IO.Path.Combine(shapes, "pts.shp"), New Byte(99) {})
         IO.File.WriteAllBytes(IO.Path.Combine(shapes, "pts.dbf"), New Byte(32) {})
         IO.File.WriteAllText(IO.Path.Combine(shapes, "pts.prj"), "GEOGCS[""GCS_WGS_1984"",DATUM[""D_WGS_1984"",SPHEROID[""WGS_1984"",6378137,298.257223563]]]")
-        Dim main As Form1 = OpenForm1(layers)
+        Dim main As Form1 = StartForm1(layers)
         Dim gps As frmGPS2GIS = Field(Of frmGPS2GIS)(main, "m_GPS2GIS")
         ShowTabsOf(gps.Panel1)
         gps.TabControl1.SelectedIndex = 2
         gps.txtSHPFolder.Text = shapes
-        Handler(gps, "cboSHPfiles_DropDown", gps.cboSHPfiles)
+        CallPrivate(gps, "cboSHPfiles_DropDown", gps.cboSHPfiles, EventArgs.Empty)
         gps.cboSHPfiles.SelectedItem = "pts.shp"
-        Handler(gps, "cboTargetFeature_DropDown", gps.cboTargetFeature)
+        CallPrivate(gps, "cboTargetFeature_DropDown", gps.cboTargetFeature, EventArgs.Empty)
         gps.cboTargetFeature.SelectedIndex = 0
         gps.butConnect.PerformClick()
         GC.Collect() : GC.WaitForPendingFinalizers()
@@ -160,17 +129,17 @@ Public Class PublishJobsTests
     <Fact>
     Public Sub GeoidFilesFromXmlExportAndWorkflowTable()
         Dim exports As String = NewFolder()
-        Dim main As Form1 = OpenForm1(NewFolder())
+        Dim main As Form1 = StartForm1(NewFolder())
         Dim gps As frmGPS2GIS = Gps2GisOnExport(main, exports, FieldExport(exports, "g-1"))
         Dim said As New List(Of String)
         Dim answer As Timer = AnswerMessages(said)
-        Handler(gps, "LinkLabel1_LinkClicked", gps.LinkLabel1, New LinkLabelLinkClickedEventArgs(Nothing))
+        CallPrivate(gps, "LinkLabel1_LinkClicked", gps.LinkLabel1, New LinkLabelLinkClickedEventArgs(Nothing))
         gps.TabControl1.SelectedIndex = 1
         ' The table list comes from SQL Server's INFORMATION_SCHEMA, which the stand-in lacks; the
         ' sample workflow's table is put in it as that list would hold it.
         gps.cboWorkflowTables.Items.Add("Hydrant")
         gps.cboWorkflowTables.SelectedIndex = 0
-        Handler(gps, "LinkLabel1_LinkClicked", gps.LinkLabel2, New LinkLabelLinkClickedEventArgs(Nothing))
+        CallPrivate(gps, "LinkLabel1_LinkClicked", gps.LinkLabel2, New LinkLabelLinkClickedEventArgs(Nothing))
         answer.Stop()
         Assert.Equal({"Geoid File Exported.", "Geoid File Exported."}, said)
         Dim folder As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "/DalneRex GO/Export/GeoidTextFiles/"
@@ -190,27 +159,27 @@ Public Class PublishJobsTests
             tile.Save(level & "/12.png", Drawing.Imaging.ImageFormat.Png)
             tile.Save(level & "/13.png", Drawing.Imaging.ImageFormat.Png)
         End Using
-        Dim main As Form1 = OpenForm1(NewFolder())
+        Dim main As Form1 = StartForm1(NewFolder())
         Dim said As New List(Of String)
         Dim answer As Timer = AnswerMessages(said)
         main.PublishMapTilesToolStripMenuItem.PerformClick()
         Dim pub As frmAutoPublish = Field(Of frmAutoPublish)(main, "m_PublishTiles")
-        Handler(pub, "cboCachedMaps_DropDown", pub.cboCachedMaps)
+        CallPrivate(pub, "cboCachedMaps_DropDown", pub.cboCachedMaps, EventArgs.Empty)
         pub.cboCachedMaps.SelectedItem = map
         pub.CheckedListBox1.SetItemChecked(0, True)
         pub.butPublishTiles.PerformClick()
-        WaitFor(Function() pub.txtTileStatus.Text = "Process Complete")
+        Pump(Function() pub.txtTileStatus.Text = "Process Complete")
         Assert.Equal(2, g_Blob.QueryBlobsPub("tile/" & map.ToLower & "/5/10").Count)
         Assert.True(g_Blob.GoUser.UsedStorage > 0)
 
         pub.TabControl1.SelectedIndex = 1
-        Handler(pub, "cboCloudMaps_DropDown", pub.cboCloudMaps)
+        CallPrivate(pub, "cboCloudMaps_DropDown", pub.cboCloudMaps, EventArgs.Empty)
         pub.cboCloudMaps.SelectedItem = map.ToLower
         Assert.Equal({"05"}, pub.CheckedListBox2.Items.Cast(Of String))
         pub.CheckedListBox2.SetItemChecked(0, True)
         pub.butProperties2.PerformClick()
         pub.butDeleteTiles.PerformClick()
-        WaitFor(Function() pub.txtDeleteStatus.Text = "Process Complete")
+        Pump(Function() pub.txtDeleteStatus.Text = "Process Complete")
         answer.Stop()
         Assert.StartsWith("Count = 2" & vbCrLf, said.Last())
         Assert.Empty(g_Blob.QueryBlobsPub("tile/" & map.ToLower & "/5/10"))
@@ -222,9 +191,8 @@ Public Class PublishJobsTests
 
     <Fact>
     Public Sub ProjectCreatedInCloud()
-        Dim main As Form1 = OpenForm1(NewFolder())
-        g_Blob.AddGoProject("p" & Guid.NewGuid().ToString("N").Substring(0, 8))
-        main.GetType().GetMethod("GetProjects", Flags).Invoke(main, Nothing)
+        Dim main As Form1 = StartForm1(NewFolder())
+        PickNewProject(main)
         Dim create As Timer = EachShown(Of frmCreateProject)(Sub(f)
                                                                  f.txtPrefix.Text = "ab12"
                                                                  f.txtDescription.Text = "Water map"
@@ -235,7 +203,7 @@ Public Class PublishJobsTests
         create.Stop()
         Dim item As String = main.cboProjects.Items.Cast(Of String).Single(Function(i) i.StartsWith("Water map (ab12-"))
         Dim project As GoProjectEntity = g_Blob.QueryGoProject(item.Substring(11).TrimEnd(")"c))
-        Assert.Equal({"Water map", "Utility", "Private", g_Acct}, {project.Description, project.Organization, project.ProjectType, project.WebID})
+        Assert.Equal({"Water map", "Utility", "Private", g_Acct, g_Acct}, {project.Description, project.Organization, project.ProjectType, project.WebID, project.OwnerWebID})
         main.Close()
     End Sub
 
@@ -244,7 +212,7 @@ Public Class PublishJobsTests
     Public Sub SqliteLayerBackedUpAndDownloaded()
         Dim layers As String = NewFolder()
         Dim file As String = SqliteLayer(layers, "roads")
-        Dim main As Form1 = OpenForm1(layers)
+        Dim main As Form1 = StartForm1(layers)
         main.ListView1.Items(0).Checked = True
         Dim listed As New List(Of String)
         Dim downloaded As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "/DalneRex GO/Backup/SQLite/roads.sqlite"
@@ -253,7 +221,7 @@ Public Class PublishJobsTests
                                                           f.Button1.PerformClick()
                                                           f.TabControl1.SelectedIndex = 1
                                                           Application.DoEvents()
-                                                          Handler(f, "LinkLabel1_LinkClicked", f.LinkLabel1, New LinkLabelLinkClickedEventArgs(Nothing))
+                                                          CallPrivate(f, "LinkLabel1_LinkClicked", f.LinkLabel1, New LinkLabelLinkClickedEventArgs(Nothing))
                                                           listed.AddRange(f.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
                                                           f.Button2.PerformClick()
                                                           same = IO.File.ReadAllBytes(downloaded).SequenceEqual(IO.File.ReadAllBytes(file))
@@ -268,52 +236,11 @@ Public Class PublishJobsTests
         main.Close()
     End Sub
 
-    ''' <summary>
-    ''' A duplicate feature of a workflow table, picked in Form1's grid, moved to a searched address
-    ''' point and flagged. (Form1's own workflow load asks for SQL Server's geo columns, so the grid
-    ''' is given the table's rows as that load would.)
-    ''' </summary>
-    <Fact>
-    Public Sub AddressDupsToolMovesAndFlagsFeature()
-        Dim main As Form1 = OpenForm1(NewFolder())
-        Dim demo As String = RepoPath("data", "db", "demoL")
-        Dim table As String = "dups" & Guid.NewGuid().ToString("N").Substring(0, 8)
-        Sqlite(demo, "create table " & table & " (GsID integer primary key, MUID_G nvarchar(50), XLong float, YLat float, dupflg nvarchar(50))")
-        Sqlite(demo, "insert into " & table & " (MUID_G, XLong, YLat) values ('dup-1', -84.9, 38.3), ('ok-2', -84.8, 38.25)")
-        Dim search As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "/DalneRex GO/Manager/GSGO/" & g_GoContainer.GoUID & "/GcSearch"
-        IO.Directory.CreateDirectory(search)
-        Dim addresses As New DataSet("addresses")
-        addresses.Tables.Add("gcaddress").Columns.AddRange({New DataColumn("ADDRESS"), New DataColumn("x1"), New DataColumn("y1")})
-        addresses.Tables(0).Rows.Add("12 MAIN ST", "-84.87", "38.19")
-        addresses.Tables(0).Rows.Add("40 ELM ST", "-84.5", "38.1")
-        addresses.WriteXml(search & "/gcaddress.shp.gse.xml")
-        main.cboSource.Text = "Workflows"
-        main.AddressDupsToolToolStripMenuItem.PerformClick()
-        Dim tool As frmAddressDupsTool = Field(Of frmAddressDupsTool)(main, "m_DupsAddressTool")
-        Dim node As TreeNode = main.TreeView2.Nodes.Add(table)
-        node.Name = table
-        main.TreeView2.SelectedNode = node
-        main.DataGridView1.DataSource = Sqlite(demo, "select * from " & table)
-        main.DataGridView1.CurrentCell = main.DataGridView1.Rows(0).Cells("muid_g")
-        tool.cboSearchFields.Text = "ADDRESS"
-        tool.TextBox1.Text = "main"
-        tool.butFind.PerformClick()
-        tool.ListBox1.SelectedIndex = 0
-        tool.ToolStripButton1.PerformClick()
-        Dim rows As DataTable = Sqlite(demo, "select MUID_G, XLong, YLat, dupflg from " & table & " order by GsID")
-        Sqlite(demo, "drop table " & table)
-        Assert.Equal({"dup-1", "-84.87", "38.19", "moved to address"}, rows.Rows(0).ItemArray.Select(Function(v) v.ToString))
-        Assert.Equal({"ok-2", "-84.8", "38.25", ""}, rows.Rows(1).ItemArray.Select(Function(v) v.ToString))
-        Assert.Equal("moved to address", tool.txtDupsFlag.Text)
-        main.Close()
-    End Sub
-
     ''' <summary>A workflow query saved as a gcvw view, its text uploaded; a view that fails to save is not uploaded.</summary>
     <Fact>
     Public Sub ViewSavedAndUploadedButFailedSaveIsNot()
-        Dim main As Form1 = OpenForm1(NewFolder())
-        g_Blob.AddGoProject("p" & Guid.NewGuid().ToString("N").Substring(0, 8))
-        main.GetType().GetMethod("GetProjects", Flags).Invoke(main, Nothing)
+        Dim main As Form1 = StartForm1(NewFolder())
+        PickNewProject(main)
         Dim demo As String = RepoPath("data", "db", "demoL")
         Dim name As String = "t" & Guid.NewGuid().ToString("N").Substring(0, 8)
         Sqlite(demo, "create table gcvw" & name & "x (a int)")
@@ -350,7 +277,7 @@ Public Class PublishJobsTests
         Dim exported As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "/DalneRex Go/SQLBackup/exp-" & Guid.NewGuid().ToString("N")
         IO.Directory.CreateDirectory(exported)
         IO.File.WriteAllText(exported & "/db1.bacpac", "")
-        Dim main As Form1 = OpenForm1(NewFolder())
+        Dim main As Form1 = StartForm1(NewFolder())
         Dim offered As New List(Of String)
         Dim bacpac As Timer = EachShown(Of frmBacPac)(Sub(f)
                                                           offered.AddRange(f.ComboBox1.Items.Cast(Of String))
@@ -368,7 +295,7 @@ Public Class PublishJobsTests
     ''' </summary>
     <Fact>
     Public Sub LocationFieldTakesTheFeaturePositionFromThePicker()
-        Dim main As Form1 = OpenForm1(NewFolder())
+        Dim main As Form1 = StartForm1(NewFolder())
         Dim demo As String = RepoPath("data", "db", "demoL")
         Dim id As String = Guid.NewGuid().ToString("N").Substring(0, 8)
         Dim table As String = "pick" & id, location As String = "Loc" & id
@@ -395,7 +322,7 @@ Public Class PublishJobsTests
                                                             Next
                                                             f.Close()
                                                         End Sub)
-        Handler(main, "DataGridView1_CellDoubleClick", main.DataGridView1, New DataGridViewCellEventArgs(1, 0))
+        CallPrivate(main, "DataGridView1_CellDoubleClick", main.DataGridView1, New DataGridViewCellEventArgs(1, 0))
         edit.Stop() : pick.Stop()
         Sqlite(demo, "drop table " & table)
         Sqlite(demo, "delete from GsGoFieldOptions where GsFieldName = '" & location & "'")
@@ -408,7 +335,7 @@ Public Class PublishJobsTests
     Public Sub FieldMapSavedAndReadBack()
         Dim layers As String = NewFolder(), exports As String = NewFolder()
         SqliteLayer(layers, "valves")
-        Dim main As Form1 = OpenForm1(layers)
+        Dim main As Form1 = StartForm1(layers)
         Dim gps As frmGPS2GIS = Gps2GisOnExport(main, exports, FieldExport(exports, "m-1"))
         gps.butConnect.PerformClick()
         gps.butAutoMatch.PerformClick()

@@ -1,6 +1,4 @@
-Imports System.Reflection
 Imports System.Windows.Forms
-Imports Microsoft.WindowsAzure
 Imports Microsoft.WindowsAzure.StorageClient
 Imports Xunit
 Imports JaldeLix
@@ -13,15 +11,13 @@ Imports JaldeLix.GalveRio
 ''' </summary>
 Public Class WorkflowJobsTests
 
-    Private Const Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
-
     ''' <summary>
     ''' Form1 behind the sign-in (the sign-in dialog refuses here and is closed; the account is left
     ''' as CheckAuthorization leaves it), with a new project of the account picked as GetProjects
     ''' picks it. The cloud tables the jobs read are made first, as an account in use has them.
     ''' </summary>
     Private Shared Function OpenForm1() As Form1
-        Dim tables As CloudTableClient = CloudStorageAccount.Parse(Configuration.ConfigurationManager.AppSettings("GoStorageConnectionString")).CreateCloudTableClient()
+        Dim tables As CloudTableClient = CloudTables()
         For Each table As String In {"goforms", "gopforms", "goreports", "godevices", "godevicelist", "goinbox", "goposts"}
             tables.CreateTableIfNotExist(table)
         Next
@@ -32,19 +28,10 @@ Public Class WorkflowJobsTests
         Dim p As GoProjectEntity = blob.QueryGoProject(project)
         p.Description = "Test project" : p.IsActive = 1 : p.WebID = acct : p.OwnerWebID = acct : p.KeyWord = "Private Map" : p.MapSyncType = "ma"
         blob.UpdateGoProject(p)
-        Handler(main, "GetProjects", Nothing)
+        CallPrivate(main, "GetProjects")
         g_GoProject.MapSyncType = "ma"
         Application.DoEvents()
         Return main
-    End Function
-
-    Private Shared Sub Handler(target As Object, name As String, sender As Object, Optional e As EventArgs = Nothing)
-        Dim m As MethodInfo = target.GetType().GetMethod(name, Flags)
-        If m.GetParameters().Length = 0 Then m.Invoke(target, Nothing) Else m.Invoke(target, {sender, If(e, EventArgs.Empty)})
-    End Sub
-
-    Private Shared Function Field(Of T)(target As Object, name As String) As T
-        Return CType(target.GetType().GetField(name, Flags).GetValue(target), T)
     End Function
 
     ''' <summary>
@@ -106,7 +93,7 @@ Public Class WorkflowJobsTests
         For Each item As ListViewItem In wizard.ListView2.Items
             item.Checked = True
         Next
-        Handler(wizard, "butUpdate_Click", wizard.butUpdate)
+        CallPrivate(wizard, "butUpdate_Click", wizard.butUpdate, EventArgs.Empty)
         wizard.Close()
 
         Dim stored As GoFormEntity = g_Blob.QueryGoForms(g_Acct).Single()
@@ -152,7 +139,7 @@ Public Class WorkflowJobsTests
         Dim answers As Timer = AnswerMessages(texts)
         Dim wizard As WorkflowWizard = OpenWizard("Hydrant")
         ShowTabsOf(wizard.llExportTemplate)
-        wizard.llExportTemplate.GetType().GetMethod("OnLinkClicked", Flags).Invoke(wizard.llExportTemplate, {New LinkLabelLinkClickedEventArgs(wizard.llExportTemplate.Links(0))})
+        CallPrivate(wizard.llExportTemplate, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(wizard.llExportTemplate.Links(0)))
 
         Dim newName As String = "Poles" & Guid.NewGuid().ToString("N").Substring(0, 6)
         Dim user As String = IO.Path.Combine(docs, "UserWorkflows", newName)
@@ -180,11 +167,11 @@ Public Class WorkflowJobsTests
         Workflows("delete from gsworkflows where wftable = ?", newName)
     End Sub
 
-    ''' <summary>A Hydrant layer (one feature, HydrantType "Pillar") in the XML export folder, shown and selected in the dashboard.</summary>
+    ''' <summary>A Hydrant layer (one feature, HydrantType "Pillar &amp; cap") in the XML export folder, shown and selected in the dashboard.</summary>
     Private Shared Sub ShowHydrantLayer(main As Form1)
         Dim ds As DataSet = BuildGseXMLDataset({"HydrantType^(string)"})
         Dim row As DataRow = ds.Tables(0).Rows.Add()
-        row("HydrantType") = "Pillar" : row("muid_g") = "m1" : row("x1") = -84.5 : row("y1") = 38.1 : row("geometrytype") = "point"
+        row("HydrantType") = "Pillar & cap" : row("muid_g") = "m1" : row("x1") = -84.5 : row("y1") = 38.1 : row("geometrytype") = "point"
         ds.Tables(1).Rows.Add()("geometrytype") = "point"
         ds.WriteXml(IO.Path.Combine(main.txtFolder.Text.Replace("\", "/"), "Hydrant.shp.gse.xml"), XmlWriteMode.WriteSchema)
         main.cboSource.Text = "XML Export"
@@ -268,7 +255,7 @@ Public Class WorkflowJobsTests
                                                    b.txtPrintReportName.Text = "Hydrant Report"
                                                    b.butUpdateName.PerformClick()
                                                    ShowTabsOf(b.butAdd1)
-                                                   Handler(b, "cboHeaders_DropDown", b.cboHeaders)
+                                                   CallPrivate(b, "cboHeaders_DropDown", b.cboHeaders, EventArgs.Empty)
                                                    b.cboHeaders.SelectedIndex = 0
                                                    b.butAdd1.PerformClick()
                                                    b.Close()
@@ -291,7 +278,7 @@ Public Class WorkflowJobsTests
 
         Dim page As String = IO.File.ReadAllText(IO.Path.Combine(g_RootData, "_temp", "razor.html"))
         Assert.Contains("<h1>Hydrant Report</h1>", page)
-        Assert.Contains("<h2>Hydrant</h2><div class=""grid_6""><dl><dt>HydrantType</dt><dd>Pillar</dd>", page)
+        Assert.Contains("<h2>Hydrant</h2><div class=""grid_6""><dl><dt>HydrantType</dt><dd>Pillar &amp; cap</dd>", page)
     End Sub
 
     ''' <summary>
@@ -316,7 +303,7 @@ Public Class WorkflowJobsTests
                                                             Next
                                                             f.tlClose.PerformClick()
                                                         End Sub)
-        Handler(main, "DataGridView1_CellDoubleClick", main.DataGridView1, New DataGridViewCellEventArgs(1, 0))
+        CallPrivate(main, "DataGridView1_CellDoubleClick", main.DataGridView1, New DataGridViewCellEventArgs(1, 0))
         edit.Stop()
         Dim saved As DataTable = Workflows("select HydrantType, LastUpdated from Hydrant where MUID_G = ?", muid)
         Workflows("delete from Hydrant where MUID_G = ?", muid)
@@ -342,16 +329,19 @@ Public Class WorkflowJobsTests
         Dim media As New frmLinkMedia
         media.GetMediaFiles2("all")
         Assert.Equal({"photo.jpg|" & record}, media.ListView2.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & "|" & i.SubItems(3).Text))
-        Handler(media, "butSend_Click", media.butSend)
+        CallPrivate(media, "butSend_Click", media.butSend, EventArgs.Empty)
         Assert.Equal({"photo.jpg"}, g_Blob.QueryBlobs("lm/map/" & record).Select(Function(b) b.Name))
         Assert.Empty(IO.Directory.GetFiles(queue))
     End Sub
 
-    ''' <summary>A device picked in Manage Devices is edited: its description and project activity are saved.</summary>
+    ''' <summary>
+    ''' A device picked in Manage Devices is edited: its description and project activity are saved,
+    ''' and the list shows it changed.
+    ''' </summary>
     <Fact>
     Public Sub DeviceIsEditedFromManageDevices()
         Dim main As Form1 = OpenForm1()
-        Dim context As TableServiceContext = CloudStorageAccount.Parse(Configuration.ConfigurationManager.AppSettings("GoStorageConnectionString")).CreateCloudTableClient().GetDataServiceContext()
+        Dim context As TableServiceContext = CloudTables().GetDataServiceContext()
         context.AddObject("godevicelist", New GoDeviceEntity(g_Acct, "dev1") With {.DeviceDesc = "Truck 1", .DeviceType = "Android"})
         context.AddObject("godevices", New GoPDeviceEntity("dev1", g_GoProject.GoProjectID) With {.DeviceDesc = "Truck 1", .DeviceType = "Android"})
         context.SaveChangesWithRetries()
@@ -360,17 +350,20 @@ Public Class WorkflowJobsTests
                                                            d.Button3.PerformClick()
                                                            d.Button2.PerformClick()
                                                        End Sub)
+        Dim listed As String() = Nothing
         Dim devices As Timer = Nothing
         devices = EachShown(Of frmDevices)(Sub(d)
                                                devices.Stop()
                                                d.ListView1.Items(0).Selected = True
                                                d.butEdit.PerformClick()
+                                               listed = d.ListView1.Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(i) i.Text).ToArray()
                                                d.Close()
                                            End Sub)
         main.ManageDevicesToolStripMenuItem.PerformClick()
         edit.Stop()
         main.Close()
         Dim device As GoDeviceEntity = g_Blob.QueryGoDevices2(g_Acct).Single()
+        Assert.Equal({"dev1", "Truck 7", "Android", "Yes"}, listed)
         Assert.Equal("Truck 7", device.DeviceDesc)
         Assert.Equal(1, device.IsActive)
         Assert.Equal(1, g_Blob.QueryGoDevice("dev1", g_GoProject.GoProjectID).IsActive)
@@ -400,7 +393,7 @@ Public Class WorkflowJobsTests
     <Fact>
     Public Sub InboxMessageIsQueriedAndDeletedWhereItWasAdded()
         Dim blob As GsGoBlobService = SignedIn()
-        CloudStorageAccount.Parse(Configuration.ConfigurationManager.AppSettings("GoStorageConnectionString")).CreateCloudTableClient().CreateTableIfNotExist("goinbox")
+        CloudTables().CreateTableIfNotExist("goinbox")
         Assert.True(blob.AddGoMessage(g_Acct, "m1"))
         Dim message As GoMessageEntity = blob.QueryGoMessage(g_Acct, "m1")
         Assert.NotNull(message)
@@ -505,7 +498,7 @@ Public Class WorkflowJobsTests
         Dim project As GoProjectEntity = g_Blob.QueryGoProject(pid)
         project.ProjectType = "Private" ' as frmCreateProject makes one; the post dialog reads it
         g_Blob.UpdateGoProject(project)
-        CloudStorageAccount.Parse(Configuration.ConfigurationManager.AppSettings("GoStorageConnectionString")).CreateCloudTableClient().CreateTableIfNotExist("golines")
+        CloudTables().CreateTableIfNotExist("golines")
         g_Blob.AddGoPost(pid, "snap1")
         Dim post As GoPostEntity = g_Blob.QueryGoPost(pid, "snap1")
         post.Subject = "Leak" : post.SenderID = "dev1"
@@ -659,7 +652,8 @@ Public Class WorkflowJobsTests
         Assert.True(offered)
         Dim page As String = IO.File.ReadAllText(IO.Path.Combine(g_RootData, "_temp", "razor.html"))
         Assert.Contains("<h1>Hydrant Go</h1>", page)
-        Assert.Contains("<dt>Type</dt><dd>Pillar</dd>", page)
+        Assert.Contains("<dt>Type</dt><dd>Pillar &amp; cap</dd>", page)
+        Assert.DoesNotContain("@", page)
     End Sub
 
 End Class
