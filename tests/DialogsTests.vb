@@ -4,25 +4,6 @@ Imports JaldeLix
 Imports JaldeLix.GalveRio
 Imports Xunit
 
-''' <summary>What the tests of the dialogs and module gaps share: the workflow wizard behind the sign-in.</summary>
-Friend Module GapsTestKit
-
-    ''' <summary>A wizard behind the sign-in, as Form1's Workflow Wizard button opens it.</summary>
-    Friend Function NewWizard() As WorkflowWizard
-        SignedIn()
-        SetKey()
-        g_RootData = NewFolder()
-        g_GoPlan = "Gold"
-        g_GoProject = New GoProjectEntity(g_GoUID, "p1") With {.MapSyncType = "gs", .WebID = g_Acct}
-        Return New WorkflowWizard
-    End Function
-
-    Friend Sub SetODBC(argWizard As WorkflowWizard, argCS As String)
-        argWizard.GetType().GetField("m_ODBC", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(argWizard, New ODBCConnectionInfo With {.CS = argCS})
-    End Sub
-
-End Module
-
 ''' <summary>
 ''' The dialogs that the code opens, each driven through the form or job that opens it, checking
 ''' what that caller reads back.

@@ -127,7 +127,7 @@ Public Class ModuleGapsTests
         Dim cs As String = NewDb("create table Poles (gsid integer primary key, muid_g text, NAME text, created datetime, lastupdated datetime, flagdelete integer, flagactive integer, xlong real, ylat real, minx real, maxx real, miny real, maxy real)",
                                  "insert into Poles (muid_g, NAME, xlong, ylat) values ('k1', 'old', 1, 1)")
         Using imp As New frmSQLShapeImport
-            imp.GetType().GetField("m_ODBC", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(imp, New ODBCConnectionInfo With {.CS = cs})
+            SetODBC(imp, cs)
             imp.txtShpPath.Text = shpFolder
             imp.cboShp.Text = "poles.shp"
             imp.cboSQL.Text = "Poles"

@@ -99,6 +99,21 @@ Friend Module TestEnv
         Return table
     End Function
 
+    ''' <summary>A wizard behind the sign-in, as Form1's Workflow Wizard button opens it.</summary>
+    Friend Function NewWizard() As JaldeLix.WorkflowWizard
+        SignedIn()
+        JaldeLix.SetKey()
+        JaldeLix.g_RootData = NewFolder()
+        JaldeLix.g_GoPlan = "Gold"
+        JaldeLix.g_GoProject = New GoProjectEntity(JaldeLix.g_GoUID, "p1") With {.MapSyncType = "gs", .WebID = JaldeLix.g_Acct}
+        Return New JaldeLix.WorkflowWizard
+    End Function
+
+    ''' <summary>Sets the form's workflow database connection (m_ODBC) without the schema reads its SetODBC makes.</summary>
+    Friend Sub SetODBC(argForm As Form, argCS As String)
+        argForm.GetType().GetField("m_ODBC", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(argForm, New JaldeLix.ODBCConnectionInfo With {.CS = argCS})
+    End Sub
+
     ''' <summary>
     ''' Form1 begun behind the sign-in: the sign-in dialog refuses here and is closed, and the account is
     ''' left as CheckAuthorization leaves it when the licence check passes (globals set, tabs and tool
