@@ -1,7 +1,6 @@
 Imports System.Reflection
 Imports JaldeLix
 Imports JaldeLix.GalveRio
-Imports Microsoft.WindowsAzure
 Imports Microsoft.WindowsAzure.StorageClient
 Imports NetTopologySuite.Features
 Imports NetTopologySuite.Geometries
@@ -128,7 +127,7 @@ Public Class ModuleGapsTests
         Dim cs As String = NewDb("create table Poles (gsid integer primary key, muid_g text, NAME text, created datetime, lastupdated datetime, flagdelete integer, flagactive integer, xlong real, ylat real, minx real, maxx real, miny real, maxy real)",
                                  "insert into Poles (muid_g, NAME, xlong, ylat) values ('k1', 'old', 1, 1)")
         Using imp As New frmSQLShapeImport
-            imp.GetType().GetField("m_ODBC", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(imp, New ODBCConnectionInfo With {.CS = cs})
+            SetODBC(imp, cs)
             imp.txtShpPath.Text = shpFolder
             imp.cboShp.Text = "poles.shp"
             imp.cboSQL.Text = "Poles"
@@ -169,8 +168,7 @@ Public Class ModuleGapsTests
 
     ''' <summary>A project of the signed-in account in the cloud store's goprojects table.</summary>
     Private Sub AddProject(argID As String, argDescription As String)
-        Dim account As CloudStorageAccount = CloudStorageAccount.Parse(Configuration.ConfigurationManager.AppSettings("GoStorageConnectionString"))
-        Dim context As TableServiceContext = account.CreateCloudTableClient().GetDataServiceContext()
+        Dim context As TableServiceContext = CloudTables().GetDataServiceContext()
         context.AddObject("goprojects", New GoProjectEntity(g_Blob.GoUser.GoUID, argID.ToLower) With {.Description = argDescription})
         context.SaveChangesWithRetries()
     End Sub
