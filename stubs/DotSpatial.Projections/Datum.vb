@@ -4,18 +4,11 @@
 Namespace DotSpatial.Projections
 
     Public Enum DatumType
-        Unknown
-        Param3
         Param7
-        GridShift
-        WGS84
     End Enum
 
     Public Enum Proj4Ellipsoid
-        Custom
         GRS_1980
-        WGS_1984
-        Clarke_1866
     End Enum
 
     Public Class Spheroid

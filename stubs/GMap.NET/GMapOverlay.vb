@@ -315,7 +315,7 @@ Namespace GMap.NET.WindowsForms.ToolTips
         Public Property Fill As Brush = New SolidBrush(Color.FromArgb(222, Color.AliceBlue))
         Public Property Font As New Font(FontFamily.GenericSansSerif, 12, FontStyle.Regular, GraphicsUnit.Pixel)
 
-        Public Sub New(marker As GMapMarker)
+        Friend Sub New(marker As GMapMarker)
             m_Marker = marker
         End Sub
 

@@ -7,7 +7,7 @@ Namespace Microsoft.SqlServer.Dac
 
         Public ReadOnly Property Message As String
 
-        Public Sub New(message As String)
+        Friend Sub New(message As String)
             Me.Message = message
         End Sub
     End Class
@@ -17,7 +17,7 @@ Namespace Microsoft.SqlServer.Dac
 
         Public ReadOnly Property Message As DacMessage
 
-        Public Sub New(message As DacMessage)
+        Friend Sub New(message As DacMessage)
             Me.Message = message
         End Sub
     End Class
@@ -26,7 +26,7 @@ Namespace Microsoft.SqlServer.Dac
 
         Public ReadOnly Property Message As String
 
-        Public Sub New(message As String)
+        Friend Sub New(message As String)
             Me.Message = message
         End Sub
     End Class

@@ -53,7 +53,7 @@ Namespace Microsoft.SqlServer.Dac
     Public Class DacServicesException
         Inherits Exception
 
-        Public Sub New(message As String, innerException As Exception)
+        Friend Sub New(message As String, innerException As Exception)
             MyBase.New(message, innerException)
         End Sub
     End Class

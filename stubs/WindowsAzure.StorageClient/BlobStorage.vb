@@ -26,7 +26,6 @@ Namespace Microsoft.WindowsAzure.StorageClient
 
     Public Enum BlobContainerPublicAccessType
         Off = 0
-        Container = 1
         Blob = 2
     End Enum
 
@@ -62,12 +61,6 @@ Namespace Microsoft.WindowsAzure.StorageClient
         Friend Sub New(argContainer As Global.Microsoft.WindowsAzure.Storage.Blob.CloudBlobContainer)
             m_Container = argContainer
         End Sub
-
-        Public ReadOnly Property Name As String
-            Get
-                Return m_Container.Name
-            End Get
-        End Property
 
         Public Function CreateIfNotExist() As Boolean
             Return m_Container.CreateIfNotExists()
@@ -259,10 +252,6 @@ Namespace Microsoft.WindowsAzure.StorageClient
             m_Blob.SetProperties()
         End Sub
 
-        Public Sub UploadFile(fileName As String)
-            UploadFile(fileName, Nothing)
-        End Sub
-
         ''' <summary>
         ''' Writes the file as this blob, replacing any blob of the same name; a ContentType set on
         ''' Properties before is stored with it.
@@ -271,19 +260,11 @@ Namespace Microsoft.WindowsAzure.StorageClient
             DirectCast(m_Blob, Global.Microsoft.WindowsAzure.Storage.Blob.CloudBlockBlob).UploadFromFile(fileName, Nothing, BlobRequestOptions.HandOn(options), Nothing)
         End Sub
 
-        Public Sub DownloadToFile(fileName As String)
-            DownloadToFile(fileName, Nothing)
-        End Sub
-
         ''' <summary>
         ''' Writes the blob to the file, replacing it.
         ''' </summary>
-        Public Sub DownloadToFile(fileName As String, options As BlobRequestOptions)
-            m_Blob.DownloadToFile(fileName, FileMode.Create, Nothing, BlobRequestOptions.HandOn(options), Nothing)
-        End Sub
-
-        Public Sub DownloadToStream(target As Stream)
-            DownloadToStream(target, Nothing)
+        Public Sub DownloadToFile(fileName As String)
+            m_Blob.DownloadToFile(fileName, FileMode.Create)
         End Sub
 
         Public Sub DownloadToStream(target As Stream, options As BlobRequestOptions)

@@ -20,16 +20,8 @@ Namespace Microsoft.WindowsAzure.StorageClient
     Public MustInherit Class TableServiceEntity
         Implements ITableEntity
 
-        Protected Sub New(partitionKey As String, rowKey As String)
-            Me.PartitionKey = partitionKey
-            Me.RowKey = rowKey
-        End Sub
-
-        Protected Sub New()
-        End Sub
-
-        Public Overridable Property PartitionKey As String Implements ITableEntity.PartitionKey
-        Public Overridable Property RowKey As String Implements ITableEntity.RowKey
+        Public Property PartitionKey As String Implements ITableEntity.PartitionKey
+        Public Property RowKey As String Implements ITableEntity.RowKey
         Public Property Timestamp As DateTime
 
         Private Property TableTimestamp As DateTimeOffset Implements ITableEntity.Timestamp
