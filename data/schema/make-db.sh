@@ -8,7 +8,7 @@ set -euo pipefail
 here=$(cd "$(dirname "$0")" && pwd)
 dir=${1:-$here/../db} webid=${2:-demo} gouid=${3:-demo}
 mkdir -p "$dir"
-cat "$here/workflow.sql" "$here/sample.sql" | sqlite3 "$dir/${webid}L"
+cat "$here/workflow.sql" "$here/gis1.sql" "$here/sample.sql" | sqlite3 "$dir/${webid}L"
 sqlite3 "$dir/${gouid}-gis1" < "$here/gis1.sql"
 sqlite3 "$dir/GsGOSettings" < "$here/GsGOSettings.sql"
 sqlite3 "$dir/GsGOUsage" < "$here/GsGOUsage.sql"

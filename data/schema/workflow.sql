@@ -1,10 +1,10 @@
 -- Workflow database of an account ("<WebID>L"; the DSN GsGoCMCloud names the same file), in
 -- SQLite for the SQL Server stand-in. The tables are those clsWorkFlows creates on SQL Server
 -- (CreateWorkFlowTable, CreateWorkFlowRelatesTable, CreateGSNotificationsTable,
--- CreateGsGOFieldOptionsTable, CreateGsGOUpdateProcessesTable, CreateGSPMaintenance,
--- CreateGSLayersTable) with the same columns; GsID INT IDENTITY becomes INTEGER PRIMARY KEY and
--- nvarchar(MAX) becomes text. WorkflowWizard adds the other gsworkflows columns itself.
--- The dashboard reads gslayers here too, and gsdashboard, which nothing in the code creates.
+-- CreateGsGOFieldOptionsTable, CreateGsGOUpdateProcessesTable, CreateGSPMaintenance) with the
+-- same columns; GsID INT IDENTITY becomes INTEGER PRIMARY KEY and nvarchar(MAX) becomes text.
+-- WorkflowWizard adds the other gsworkflows columns itself. The dashboard reads gslayers here
+-- too (make-db.sh adds gis1.sql's) and gsdashboard, which nothing in the code creates.
 
 CREATE TABLE IF NOT EXISTS GsWorkflows (
   GsID integer PRIMARY KEY,
@@ -82,25 +82,6 @@ CREATE TABLE IF NOT EXISTS GsPMaintenance (
   Location nvarchar(150),
   MUIDGSent nvarchar(50),
   POptions nvarchar(250)
-);
-
-CREATE TABLE IF NOT EXISTS GsLayers (
-  GsID integer PRIMARY KEY,
-  WebID nvarchar(250),
-  GOUID nvarchar(250),
-  LayerID nvarchar(250),
-  LayerName nvarchar(250),
-  LayerType nvarchar(250),
-  LayerDescription nvarchar(250),
-  LayerWhere nvarchar(250),
-  FeatureCnt int,
-  minx float,
-  miny float,
-  maxx float,
-  maxy float,
-  ZoomMin int,
-  ZoomMax int,
-  LayerStyle nvarchar(50)
 );
 
 -- Dashboard tree when the dashboard is not local (GsDashboardClass): one row per view,
