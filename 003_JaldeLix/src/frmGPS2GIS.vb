@@ -84,7 +84,7 @@ Partial Public Class frmGPS2GIS
     Private m_DsGPS As DataSet
     Private m_DsGIS As DataSet
     ''' <summary>
-    ''' This event is Private, so it can only be raised and handled inside this form.
+    ''' Form1 handles this event (m_GPS2GIS_ProcessRunning) to show the wait cursor.
     ''' </summary>
     Friend Event ProcessRunning As ProcessRunningEventHandler
     ''' <summary>

@@ -23,7 +23,6 @@ Public Class frmODBC
     ''' </summary>
     Private Sub ComboBox2_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox2.SelectedIndexChanged
         If ComboBox2.SelectedIndex <= 0 Then Exit Sub
-        If g_ODBCList Is Nothing Then Exit Sub
         If ComboBox2.SelectedIndex > g_ODBCList.Count Then Exit Sub
         Dim X As ODBCConnectionInfo = g_ODBCList(ComboBox2.SelectedIndex - 1)
         txtDSN.Text = X.DSN

@@ -83,9 +83,8 @@ Partial Public Class frmRoadsTool
     Private m_SegmentOrderPass As Boolean = False
 
     ''' <summary>
-    ''' This event is Private, so only this class can raise it or attach handlers to it. RaiseEvent
-    ''' does nothing when no handler is attached, so raising it before any AddHandler call is
-    ''' harmless.
+    ''' Form1 handles this event (m_RoadTool_ProcessRunning) to show the wait cursor. RaiseEvent
+    ''' does nothing when no handler is attached, so raising it before one is attached is harmless.
     ''' </summary>
     Friend Event ProcessRunning As ProcessRunningEventHandler
 

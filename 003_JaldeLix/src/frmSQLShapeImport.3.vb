@@ -291,7 +291,6 @@ Partial Public Class frmSQLShapeImport
                     CreateLookupGrid()
                 Else
                     .Items.Add("Unable to connect to Layer Attributes...")
-                    .Items.Add("Layer attributes (.dbf) are read through Jet OLE DB, which only Windows has...")
                     .Items.Add("FAILED")
                     Exit Sub
                 End If
