@@ -430,6 +430,16 @@ Partial Public Class Form1
         End If
 
     End Sub
+    ''' <summary>
+    ''' The 3D tools get a tab of their own, inserted at argIndex; Close3dTools takes their panel
+    ''' back.
+    ''' </summary>
+    Private Sub Open3dTools(ByVal argIndex As Integer)
+        m_3dTools = New frm3dTools
+        TabControl1.TabPages.Insert(argIndex, "3D Tools")
+        m_3dTools.Panel1.Parent = TabControl1.TabPages(argIndex)
+        m_3dTools.Hide()
+    End Sub
     Private Sub Close3dTools()
 
         If m_3dTools IsNot Nothing Then

@@ -215,10 +215,7 @@ Partial Public Class Form1
         Try
             ' As in standard mode, plans with "-3d" get the 3D tools, here as the first tab.
             If g_Blob.GoUser.GoPlan.ToLower.Contains("-3d") Then
-                m_3dTools = New frm3dTools
-                TabControl1.TabPages.Insert(0, "3D Tools")
-                m_3dTools.Panel1.Parent = TabControl1.TabPages(0)
-                m_3dTools.Hide()
+                Open3dTools(0)
                 TabControl1.SelectedIndex = 0
             End If
         Catch ex As Exception
@@ -529,11 +526,7 @@ Partial Public Class Form1
 
         Try
             If g_Blob.GoUser.GoPlan.ToLower.Contains("-3d") Then
-                ' The 3D tools get a tab of their own; Close3dTools takes their panel back.
-                m_3dTools = New frm3dTools
-                TabControl1.TabPages.Add("3D Tools")
-                m_3dTools.Panel1.Parent = TabControl1.TabPages(TabControl1.TabPages.Count - 1)
-                m_3dTools.Hide()
+                Open3dTools(TabControl1.TabPages.Count)
             End If
         Catch ex As Exception
 
