@@ -290,9 +290,8 @@ Public Class MapTests
         Using main As Form1 = StartForm1()
             ' The plan as the licence check leaves it for a 3D account; Form1 then hosts the tools in a tab
             g_Blob.GoUser.GoPlan = "Gold-3d" : g_GoPlan = g_Blob.GoUser.GoPlan
-            Dim tools As New frm3dTools
-            main.TabControl1.TabPages.Add("3D Tools")
-            tools.Panel1.Parent = main.TabControl1.TabPages(main.TabControl1.TabPages.Count - 1)
+            CallPrivate(main, "Open3dTools", main.TabControl1.TabPages.Count)
+            Dim tools As frm3dTools = Field(Of frm3dTools)(main, "m_3dTools")
             ShowTabsOf(tools.butRefreshFolders)
             ' Project site1 in the local web folder with 2.5 million points; nothing local or in the cloud
             tools.txtLocalPath.Text = NewFolder()
