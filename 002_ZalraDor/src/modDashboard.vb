@@ -52,7 +52,7 @@ Module modDashboard
     End Function
     Friend Function GetMapSettingDS() As DataSet
         Dim ds As New DataSet
-        Dim tmpFile As String = CheckforSlash(g_RootWebIDPath) & "GoSettings.xml"
+        Dim tmpFile As String = CheckforSlash(g_RootWebIDPath) & "gosettings.xml"
         Try
             If File.Exists(tmpFile) Then ds.ReadXml(tmpFile)
 

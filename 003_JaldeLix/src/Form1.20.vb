@@ -236,8 +236,8 @@ Partial Public Class Form1
                             If pickForm.ListBox1.SelectedItem = "Generic Report" Then
                                 Dim f2 As New GsGoGenericPrint.Form1
                                 ' This is the same folder that received PrintFeature.xml, the
-                                ' photos and the logo above. Windows paths ignore case.
-                                f2.ReportPath = CheckforSlash(g_RootData) & "_Temp\printing"
+                                ' photos and the logo above.
+                                f2.ReportPath = CheckforSlash(g_RootData) & "_Temp\Printing"
                                 f2.ShowDialog()
                                 f2.Dispose()
                                 f2 = Nothing
@@ -503,7 +503,7 @@ Partial Public Class Form1
                                     ' Only .rtf.summary names reach this branch. The template file
                                     ' is started through the shell, with the temp printing folder
                                     ' as its argument.
-                                    Dim printFeatures As System.Diagnostics.Process = Diagnostics.Process.Start(strReportPath & "\" & pickForm.ListBox1.SelectedItem, CheckforSlash(g_RootData) & "_Temp\printing")
+                                    Dim printFeatures As System.Diagnostics.Process = Diagnostics.Process.Start(strReportPath & "\" & pickForm.ListBox1.SelectedItem, CheckforSlash(g_RootData) & "_Temp\Printing")
                                     ' Process.Start can return Nothing when the shell hands the
                                     ' file to an already running program. In that case there is
                                     ' nothing to wait on.

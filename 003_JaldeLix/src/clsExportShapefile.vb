@@ -9,7 +9,7 @@ Public Class clsExportShapeFile
     ''' <summary>
     ''' Working files are built here and copied to the chosen folder at the end.
     ''' </summary>
-    Dim m_TargetPath As String = CheckforSlash(g_RootData) & "_Temp\"
+    Dim m_TargetPath As String = CheckforSlash(g_RootData) & "_temp\"
     Dim m_TargetName As String = "temp9x"
     Dim m_IsWGS84 As Boolean = False
     Dim m_DT As DataTable = Nothing

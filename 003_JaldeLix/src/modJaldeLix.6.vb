@@ -242,7 +242,7 @@ Partial Module modJaldeLix
     ''' </summary>
     Friend Function GetMapSettingDS() As DataSet
         Dim ds As New DataSet
-        Dim sPath As String = CheckforSlash(g_RootWebIDPath) & "GoSettings.xml"
+        Dim sPath As String = CheckforSlash(g_RootWebIDPath) & "gosettings.xml"
         Try
             If g_IsManager = False Then
 
