@@ -14,13 +14,9 @@ Public Class WorkflowJobsTests
     ''' <summary>
     ''' Form1 behind the sign-in (the sign-in dialog refuses here and is closed; the account is left
     ''' as CheckAuthorization leaves it), with a new project of the account picked as GetProjects
-    ''' picks it. The cloud tables the jobs read are made first, as an account in use has them.
+    ''' picks it.
     ''' </summary>
     Private Shared Function OpenForm1() As Form1
-        Dim tables As CloudTableClient = CloudTables()
-        For Each table As String In {"goforms", "gopforms", "goreports", "godevices", "godevicelist", "goinbox", "goposts"}
-            tables.CreateTableIfNotExist(table)
-        Next
         Dim main As Form1 = StartForm1()
         Dim blob As GsGoBlobService = g_Blob, acct As String = g_Acct
         Dim project As String = "p" & Guid.NewGuid().ToString("N").Substring(0, 8)
@@ -393,7 +389,6 @@ Public Class WorkflowJobsTests
     <Fact>
     Public Sub InboxMessageIsQueriedAndDeletedWhereItWasAdded()
         Dim blob As GsGoBlobService = SignedIn()
-        CloudTables().CreateTableIfNotExist("goinbox")
         Assert.True(blob.AddGoMessage(g_Acct, "m1"))
         Dim message As GoMessageEntity = blob.QueryGoMessage(g_Acct, "m1")
         Assert.NotNull(message)
@@ -488,6 +483,32 @@ Public Class WorkflowJobsTests
     End Sub
 
     ''' <summary>
+    ''' A new account's Pending Reports, from Form1's menu, on the cloud tables that
+    ''' data/schema/make-tables.py makes: the reports, GeoSnaps and cloud media open empty, and a
+    ''' report added afterwards is listed.
+    ''' </summary>
+    <Fact>
+    Public Sub NewAccountsPendingReportsOpenEmptyAndListAReportAddedLater()
+        Dim main As Form1 = OpenForm1()
+        Dim pid As String = g_GoProject.GoProjectID
+        Dim seen As New List(Of String)
+        For Each added As Boolean In {False, True}
+            If added Then g_Blob.AddGoReport(pid, "r1")
+            WhenShown(Of frmReportsPending)(Sub(f)
+                                               Dim monitor As frmMediaMonitor = Field(Of frmMediaMonitor)(f, "_m_frmMonitor")
+                                               ShowTabsOf(f.DataGridView2)
+                                               f.butRefreshList.PerformClick()
+                                               ShowTabsOf(monitor.DataGridView2)
+                                               monitor.butRefreshList.PerformClick()
+                                               seen.Add(f.TreeView1.Nodes(pid).Nodes.Count & "|" & f.DataGridView2.Rows.Count & "|" & monitor.statusCount.Text)
+                                           End Sub)
+            main.PendingReportsToolStripMenuItem.PerformClick()
+        Next
+        main.Close()
+        Assert.Equal({"0|0|0", "1|0|0"}, seen)
+    End Sub
+
+    ''' <summary>
     ''' GeoSnaps of Pending Reports: a snap is listed with its cloud media (lm/&lt;snap&gt;), edited
     ''' through the post dialog, its local media viewed, and deleted.
     ''' </summary>
@@ -498,7 +519,6 @@ Public Class WorkflowJobsTests
         Dim project As GoProjectEntity = g_Blob.QueryGoProject(pid)
         project.ProjectType = "Private" ' as frmCreateProject makes one; the post dialog reads it
         g_Blob.UpdateGoProject(project)
-        CloudTables().CreateTableIfNotExist("golines")
         g_Blob.AddGoPost(pid, "snap1")
         Dim post As GoPostEntity = g_Blob.QueryGoPost(pid, "snap1")
         post.Subject = "Leak" : post.SenderID = "dev1"

@@ -2,8 +2,7 @@
 ' served): the table classes under their old names, handing each call on to the served NuGet package
 ' WindowsAzure.Storage 9.3.3. An entity keeps its own public properties as the columns of its row;
 ' a context tracks the entities its queries return, queues AddObject/UpdateObject/DeleteObject and
-' sends them on SaveChangesWithRetries. A new local store has no tables, so an insert that finds its
-' table missing creates it and is sent again.
+' sends them on SaveChangesWithRetries. The tables are made beforehand, by data/schema/make-tables.py.
 
 Imports System.Linq.Expressions
 Imports System.Reflection
@@ -63,10 +62,6 @@ Namespace Microsoft.WindowsAzure.StorageClient
             Return New TableServiceContext(m_Client)
         End Function
 
-        Public Function CreateTableIfNotExist(tableName As String) As Boolean
-            Return m_Client.GetTableReference(tableName).CreateIfNotExists()
-        End Function
-
     End Class
 
     ''' <summary>
@@ -117,15 +112,7 @@ Namespace Microsoft.WindowsAzure.StorageClient
         Public Sub SaveChangesWithRetries()
             While m_Pending.Count > 0
                 Dim change As KeyValuePair(Of String, TableOperation) = m_Pending(0)
-                Dim table As CloudTable = m_Client.GetTableReference(change.Key)
-                Try
-                    table.Execute(change.Value)
-                Catch ex As StorageException When change.Value.OperationType = TableOperationType.Insert AndAlso
-                                                  ex.RequestInformation IsNot Nothing AndAlso
-                                                  ex.RequestInformation.HttpStatusCode = 404
-                    table.CreateIfNotExists()
-                    table.Execute(change.Value)
-                End Try
+                m_Client.GetTableReference(change.Key).Execute(change.Value)
                 If change.Value.OperationType = TableOperationType.Delete Then m_Tracked.Remove(change.Value.Entity)
                 m_Pending.RemoveAt(0)
             End While
