@@ -426,4 +426,19 @@ Public Class DashboardTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Z24_RouteDescriptionCountsEachStreet()
+        Dim d As frmDashboard = Host()
+        For Each sql As String In {"alter table Hydrant add column route nvarchar(50)", "alter table Hydrant add column description nvarchar(500)",
+                "update Hydrant set route = 'R1'", "create table cismeters (route nvarchar(50), stop int, gsmatch nvarchar(250), gsstreet nvarchar(250))",
+                "insert into cismeters values ('R1', 1, '1 Main St', 'Main St'), ('R1', 2, '3 Main St', 'Main St'), ('R1', 3, '2 Oak Ave', 'Oak Ave')"}
+            Query(ConnectionFor("t1"), sql)
+        Next
+        Using New Dialogs()
+            Open(d, "User Reports\Hydrants\My Hydrants")
+            Run(d, Sub() d.RouteDescriptionToolStripMenuItem.PerformClick())
+            Assert.Equal("Start Route: R1 at 1 Main St" & vbCrLf & "Main St Cnt = 2" & vbCrLf & "Oak Ave Cnt = 1" & vbCrLf & "End Route", Scalar("select description from Hydrant where gsid = 1"))
+        End Using
+    End Sub
+
 End Class

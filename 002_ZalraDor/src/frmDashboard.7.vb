@@ -305,8 +305,8 @@ Partial Public Class frmDashboard
                     If Mid(thisStreet.ToLower, 1, 5) <> Mid(lastStreet.ToLower, 1, 5) Then
                         lastStreet = thisStreet
                         If cnt <> 0 Then
-                            Description += " Cnt = " & rtStreetCnt.ToString & vbCrLf
-                            rtStreetCnt = 0
+                            Description += " Cnt = " & (rtStreetCnt - 1).ToString & vbCrLf
+                            rtStreetCnt = 1
                             Description = Description & rsOdbc("gsstreet")
                         Else
                             Description = Description & rsOdbc("gsstreet")
