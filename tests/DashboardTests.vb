@@ -441,4 +441,17 @@ Public Class DashboardTests
         End Using
     End Sub
 
+    ''' <summary>Its SQL Server SQL is refused here; the driver's trace of the dashboard's connection shows it came.</summary>
+    <Fact>
+    Public Sub Z29_RoadSearchModelOnTheDashboardConnection()
+        Dim d As frmDashboard = Host()
+        Dim trace As String = Path.Combine(m_Folder, "trace.txt")
+        d.SetServerName("GalveRioSQL", ConnectionFor("[WEBID]") & "Tracefile=" & trace & ";")
+        Using New Dialogs()
+            Open(d, "User Reports\Hydrants\My Hydrants")
+            d.RoadSearchMoelToolStripMenuItem.PerformClick()
+            Assert.Contains("SET ANSI_NULLS ON", File.ReadAllText(trace))
+        End Using
+    End Sub
+
 End Class

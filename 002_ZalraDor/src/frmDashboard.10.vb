@@ -479,6 +479,7 @@ Partial Public Class frmDashboard
         ToolStrip1.Focus()
     End Sub
     Private Sub RoadSearchMoelToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles RoadSearchMoelToolStripMenuItem.Click
+        CreateRoadSearchTable(New clsCN().GetConnectionString(nObj.CN), nObj.View)
     End Sub
 
 End Class
