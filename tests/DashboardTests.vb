@@ -426,8 +426,9 @@ Public Class DashboardTests
         End Using
     End Sub
 
+    ''' <summary>Route Description counts each street's meters: Main, Main, Oak give 2 and 1.</summary>
     <Fact>
-    Public Sub Z24_RouteDescriptionCountsEachStreet()
+    Public Sub RouteDescriptionCountsEachStreetsMeters()
         Dim d As frmDashboard = Host()
         For Each sql As String In {"alter table Hydrant add column route nvarchar(50)", "alter table Hydrant add column description nvarchar(500)",
                 "update Hydrant set route = 'R1'", "create table cismeters (route nvarchar(50), stop int, gsmatch nvarchar(250), gsstreet nvarchar(250))",
@@ -441,9 +442,12 @@ Public Class DashboardTests
         End Using
     End Sub
 
-    ''' <summary>Its SQL Server SQL is refused here; the driver's trace of the dashboard's connection shows it came.</summary>
+    ''' <summary>
+    ''' Road Search Model makes the RS- table on the dashboard's connection: its SQL Server SQL is refused
+    ''' here, and the driver's trace of that connection shows it came.
+    ''' </summary>
     <Fact>
-    Public Sub Z29_RoadSearchModelOnTheDashboardConnection()
+    Public Sub RoadSearchModelRunsOnTheDashboardConnection()
         Dim d As frmDashboard = Host()
         Dim trace As String = Path.Combine(m_Folder, "trace.txt")
         d.SetServerName("GalveRioSQL", ConnectionFor("[WEBID]") & "Tracefile=" & trace & ";")
