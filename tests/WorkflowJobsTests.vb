@@ -593,27 +593,30 @@ Public Class WorkflowJobsTests
         Assert.Equal("point|1|-84.5|-84.5|38.1|38.1", main.ListView6.Items.Cast(Of ListViewItem).Where(Function(i) i.Text = name).Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Skip(1).Take(6).Select(Function(x) x.Text))).Single())
     End Sub
 
-    ''' <summary>Form1's Reporter groups a copy of the grid by a field (letter case ignored) and sums another in miles, with counts.</summary>
+    ''' <summary>Form1's Reporter groups a copy of the grid by a field (letter case ignored) and gives each group's sum, least and greatest of another in miles, with counts.</summary>
     <Fact>
-    Public Sub ReporterGroupsTheGridAndSumsInMiles()
+    Public Sub ReporterGroupsTheGridWithSumMinMaxInMiles()
         Dim main As Form1 = OpenForm1()
         Dim lines As New DataTable("lines")
         lines.Columns.Add("Type") : lines.Columns.Add("Len", GetType(Double))
         lines.Rows.Add("A", 5280) : lines.Rows.Add("a", 10560) : lines.Rows.Add("B", 5280)
         main.DataGridView1.DataSource = lines
-        Dim report As String = ""
+        Dim reports As New List(Of String)
         Dim reporter As Timer = EachShown(Of frmReporter)(Sub(r)
                                                              r.cboGroup1.Text = "Type"
                                                              r.cboSum.Text = "Len"
                                                              r.cboUnits.Text = "To Miles"
-                                                             r.Button1.PerformClick()
-                                                             report = String.Join(";", r.DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(x) String.Join("|", x.Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value))))
+                                                             For Each kind As String In {"Sum", "Min", "Max"}
+                                                                 r.cboSumType.Text = kind
+                                                                 r.Button1.PerformClick()
+                                                                 reports.Add(String.Join(";", r.DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(x) String.Join("|", x.Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value)))))
+                                                             Next
                                                              r.Close()
                                                          End Sub)
         main.butReporter.PerformClick()
         reporter.Stop()
         main.Close()
-        Assert.Equal("A|3.00|2;B|1.00|1", report)
+        Assert.Equal({"A|3.00|2;B|1.00|1", "A|1.00|2;B|1.00|1", "A|2.00|2;B|1.00|1"}, reports)
     End Sub
 
     ''' <summary>

@@ -350,7 +350,9 @@ Public Class frmReporter
                             ' of its rows is counted.
                             catSum = catSum / catTot
                         Case "min"
+                            catSum = sumArray.DefaultIfEmpty.Min
                         Case "max"
+                            catSum = sumArray.DefaultIfEmpty.Max
                     End Select
                     Select Case cboUnits.Text.ToLower
                         Case "to miles"
@@ -401,7 +403,9 @@ Public Class frmReporter
                     Case "ave"
                         catSum = catSum / catTot
                     Case "min"
+                        catSum = sumArray.DefaultIfEmpty.Min
                     Case "max"
+                        catSum = sumArray.DefaultIfEmpty.Max
                 End Select
                 Select Case cboUnits.Text.ToLower
                     Case "to miles"
