@@ -585,12 +585,17 @@ Public Class WorkflowJobsTests
         Assert.Equal("point|2", main.ListView4.Items.Cast(Of ListViewItem).Where(Function(i) i.Text = name).Select(Function(i) i.SubItems(1).Text & "|" & i.SubItems(2).Text).Single())
 
         Dim snapshot As String = IO.Path.Combine(NewFolder(), name & ".json")
-        IO.File.WriteAllText(snapshot, "{""type"":""FeatureCollection"",""features"":[{""type"":""Feature"",""geometry"":{""type"":""Point"",""coordinates"":[-84.5,38.1]},""properties"":{""name"":""a""}}]}")
+        IO.File.WriteAllText(snapshot, "{""type"":""FeatureCollection"",""features"":[{""type"":""Feature"",""geometry"":{""type"":""Point"",""coordinates"":[-84.5,38.1]},""properties"":{""name"":""a"",""size"":6}}," &
+                             "{""type"":""Feature"",""geometry"":{""type"":""Point"",""coordinates"":[-84.4,38.2]},""properties"":{""name"":""b"",""size"":7}}]}")
         g_Blob.UploadTo("snapshots", snapshot)
         main.cboSSType.Text = "geojson"
         main.butRefreshSS.PerformClick()
         main.Close()
-        Assert.Equal("point|1|-84.5|-84.5|38.1|38.1", main.ListView6.Items.Cast(Of ListViewItem).Where(Function(i) i.Text = name).Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Skip(1).Take(6).Select(Function(x) x.Text))).Single())
+        Dim item As ListViewItem = main.ListView6.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = name)
+        Assert.Equal("point|2|-84.5|-84.4|38.1|38.2", String.Join("|", item.SubItems.Cast(Of ListViewItem.ListViewSubItem).Skip(1).Take(6).Select(Function(x) x.Text)))
+        Dim snap As New DataSet
+        snap.ReadXml(item.Name.Replace("\", "/"), XmlReadMode.ReadSchema)
+        Assert.Equal({"a|6", "b|7"}, snap.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) r("name") & "|" & r("size")))
     End Sub
 
     ''' <summary>Form1's Reporter groups a copy of the grid by a field (letter case ignored) and gives each group's sum, least and greatest of another in miles, with counts.</summary>

@@ -202,7 +202,7 @@ Class clsQGISXML
             properties = properties.Replace(vbCrLf, "")
             ' Scans the raw property text for a colon followed, one or two characters later, by a
             ' quote, which marks a text value. It records the positions of commas met while
-            ' reading on from there, for the underscore swap below.
+            ' reading on from there to the quote ending the value, for the underscore swap below.
             Dim x1 As Char() = properties.ToArray
             Dim CommaCheck As New List(Of Integer)
             Dim goodCommas As New List(Of Integer)
@@ -221,7 +221,7 @@ Class clsQGISXML
                                     quoteCnt = quoteCnt + 1
                                 End If
                             End If
-                            If quoteCnt < 2 Then
+                            If quoteCnt < 1 Then
                                 If x1(xxx) = "," Then
                                     CommaCheck.Add(xxx)
                                 End If
