@@ -189,10 +189,11 @@ Public Class PublishJobsTests
         main.Close()
     End Sub
 
+    ''' <summary>A new account's first project (none listed at sign-in): its cloud record and its local folders.</summary>
     <Fact>
     Public Sub ProjectCreatedInCloud()
         Dim main As Form1 = StartForm1(NewFolder())
-        PickNewProject(main)
+        CallPrivate(main, "GetProjects")
         Dim create As Timer = EachShown(Of frmCreateProject)(Sub(f)
                                                                  f.txtPrefix.Text = "ab12"
                                                                  f.txtDescription.Text = "Water map"
@@ -204,6 +205,8 @@ Public Class PublishJobsTests
         Dim item As String = main.cboProjects.Items.Cast(Of String).Single(Function(i) i.StartsWith("Water map (ab12-"))
         Dim project As GoProjectEntity = g_Blob.QueryGoProject(item.Substring(11).TrimEnd(")"c))
         Assert.Equal({"Water map", "Utility", "Private", g_Acct, g_Acct}, {project.Description, project.Organization, project.ProjectType, project.WebID, project.OwnerWebID})
+        Dim folder As String = (g_RootData & "\GsGo\" & g_GoUID & "\" & item.Substring(11).TrimEnd(")"c)).Replace("\", "/")
+        Assert.All({"GeoSearchLayers", "INSP", "INSP_sent", "MediaSend", "SQLLayers"}, Sub(f) Assert.True(IO.Directory.Exists(folder & "/" & f), f))
         main.Close()
     End Sub
 

@@ -443,9 +443,8 @@ Partial Public Class Form1
             cboProjects.Items.Add(myForm.NewProject.Description & " (" & myForm.NewProject.GoProjectID & ")")
 
             Dim pn As String = myForm.NewProject.GoProjectID
-            ' This reads g_GoProject.GoUID, so a project must already be selected.
-            CreateFolder(g_RootData & "\GsGo\" & g_GoProject.GoUID & "\" & pn)
-            Dim tmppath As String = g_RootData & "\GsGo\" & g_GoProject.GoUID & "\" & pn
+            CreateFolder(g_RootData & "\GsGo\" & g_GoUID & "\" & pn)
+            Dim tmppath As String = g_RootData & "\GsGo\" & g_GoUID & "\" & pn
             CreateFolder(tmppath & "\GeoSearchLayers")
             CreateFolder(tmppath & "\INSP")
             CreateFolder(tmppath & "\INSP_sent")
