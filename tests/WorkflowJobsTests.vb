@@ -605,35 +605,43 @@ Public Class WorkflowJobsTests
         Assert.Equal("point|2", main.ListView4.Items.Cast(Of ListViewItem).Where(Function(i) i.Text = name).Select(Function(i) i.SubItems(1).Text & "|" & i.SubItems(2).Text).Single())
 
         Dim snapshot As String = IO.Path.Combine(NewFolder(), name & ".json")
-        IO.File.WriteAllText(snapshot, "{""type"":""FeatureCollection"",""features"":[{""type"":""Feature"",""geometry"":{""type"":""Point"",""coordinates"":[-84.5,38.1]},""properties"":{""name"":""a""}}]}")
+        IO.File.WriteAllText(snapshot, "{""type"":""FeatureCollection"",""features"":[{""type"":""Feature"",""geometry"":{""type"":""Point"",""coordinates"":[-84.5,38.1]},""properties"":{""name"":""a"",""size"":6}}," &
+                             "{""type"":""Feature"",""geometry"":{""type"":""Point"",""coordinates"":[-84.4,38.2]},""properties"":{""name"":""b"",""size"":7}}]}")
         g_Blob.UploadTo("snapshots", snapshot)
         main.cboSSType.Text = "geojson"
         main.butRefreshSS.PerformClick()
         main.Close()
-        Assert.Equal("point|1|-84.5|-84.5|38.1|38.1", main.ListView6.Items.Cast(Of ListViewItem).Where(Function(i) i.Text = name).Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Skip(1).Take(6).Select(Function(x) x.Text))).Single())
+        Dim item As ListViewItem = main.ListView6.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = name)
+        Assert.Equal("point|2|-84.5|-84.4|38.1|38.2", String.Join("|", item.SubItems.Cast(Of ListViewItem.ListViewSubItem).Skip(1).Take(6).Select(Function(x) x.Text)))
+        Dim snap As New DataSet
+        snap.ReadXml(item.Name.Replace("\", "/"), XmlReadMode.ReadSchema)
+        Assert.Equal({"a|6", "b|7"}, snap.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) r("name") & "|" & r("size")))
     End Sub
 
-    ''' <summary>Form1's Reporter groups a copy of the grid by a field (letter case ignored) and sums another in miles, with counts.</summary>
+    ''' <summary>Form1's Reporter groups a copy of the grid by a field (letter case ignored) and gives each group's sum, least and greatest of another in miles, with counts.</summary>
     <Fact>
-    Public Sub ReporterGroupsTheGridAndSumsInMiles()
+    Public Sub ReporterGroupsTheGridWithSumMinMaxInMiles()
         Dim main As Form1 = OpenForm1()
         Dim lines As New DataTable("lines")
         lines.Columns.Add("Type") : lines.Columns.Add("Len", GetType(Double))
         lines.Rows.Add("A", 5280) : lines.Rows.Add("a", 10560) : lines.Rows.Add("B", 5280)
         main.DataGridView1.DataSource = lines
-        Dim report As String = ""
+        Dim reports As New List(Of String)
         Dim reporter As Timer = EachShown(Of frmReporter)(Sub(r)
                                                              r.cboGroup1.Text = "Type"
                                                              r.cboSum.Text = "Len"
                                                              r.cboUnits.Text = "To Miles"
-                                                             r.Button1.PerformClick()
-                                                             report = String.Join(";", r.DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(x) String.Join("|", x.Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value))))
+                                                             For Each kind As String In {"Sum", "Min", "Max"}
+                                                                 r.cboSumType.Text = kind
+                                                                 r.Button1.PerformClick()
+                                                                 reports.Add(String.Join(";", r.DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(x) String.Join("|", x.Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value)))))
+                                                             Next
                                                              r.Close()
                                                          End Sub)
         main.butReporter.PerformClick()
         reporter.Stop()
         main.Close()
-        Assert.Equal("A|3.00|2;B|1.00|1", report)
+        Assert.Equal({"A|3.00|2;B|1.00|1", "A|1.00|2;B|1.00|1", "A|2.00|2;B|1.00|1"}, reports)
     End Sub
 
     ''' <summary>
