@@ -34,7 +34,6 @@ Public Class NetworkTests
 
     ''' <summary>Form1 on the layers folder with a project picked (as MapTests), the network built from the line layer (and node layer) picked in the Build tab.</summary>
     Private Shared Function Build(folder As String, withValves As Boolean) As Form1
-        IO.Directory.CreateDirectory(IO.Path.Combine(folder, "_network"))
         Layer(folder, "mains", Mains)
         If withValves Then Layer(folder, "valves", {"POINT (-84 38.002)", "POINT (-83.999 38.001)"})
         Dim main As Form1 = StartForm1(folder)
@@ -53,7 +52,8 @@ Public Class NetworkTests
     End Function
 
     ''' <summary>
-    ''' L1 + N1 + N3: four lines give five nodes and eight directed edges of the lines' lengths; the map
+    ''' L1 + N1 + N3: four lines give five nodes and eight directed edges of the lines' lengths, saved in
+    ''' the _network folder the build makes and listed in Target Network; the map
     ''' draws each line once (brown, named by ogc_fid), lists the nodes, and Shortest from node 1 to
     ''' node 5 draws the path back through 3 and 2.
     ''' </summary>
@@ -63,6 +63,8 @@ Public Class NetworkTests
         Using main As Form1 = Build(folder, False)
             Assert.Contains("Network File Saved OK", main.txtNetBuildLog.Text)
             Assert.Equal("water.xml", main.cboTargetNetwork.Text)
+            CallPrivate(main, "cboTargetNetwork_DropDown", main.cboTargetNetwork, EventArgs.Empty)
+            Assert.Equal({"water.xml"}, main.cboTargetNetwork.Items.Cast(Of String))
             Dim net As New DataSet
             net.ReadXml(IO.Path.Combine(folder, "_network", "water.xml"), XmlReadMode.ReadSchema)
             Assert.Equal(5, net.Tables("nodes").Rows.Count)

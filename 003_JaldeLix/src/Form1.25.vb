@@ -197,8 +197,7 @@ Partial Public Class Form1
     Private Sub cboTargetNetwork_DropDown(sender As Object, e As EventArgs) Handles cboTargetNetwork.DropDown
         cboTargetNetwork.Items.Clear()
         Dim NetworkFolder As String = txtExportFolder.Text & "\_network"
-        ' Directory.GetFiles throws if the _network folder does not exist, and nothing here
-        ' catches it.
+        CreateFolder(NetworkFolder)
         Dim Files As String() = Directory.GetFiles(NetworkFolder, "*.xml")
         For Each sFile As String In Files
             Dim sFileName As String
@@ -352,6 +351,7 @@ Partial Public Class Form1
 
             Dim sNetFileName = cboTargetNetwork.Text.ToLower
             Dim sFile As String = ""
+            CreateFolder(txtExportFolder.Text & "\_network")
             If sNetFileName.EndsWith(".xml") Then
                 dn.SaveDsNetwork(txtExportFolder.Text & "\_network\" & cboTargetNetwork.Text)
                 sFile = txtExportFolder.Text & "\_network\" & cboTargetNetwork.Text
