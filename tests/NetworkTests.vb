@@ -143,6 +143,18 @@ Public Class NetworkTests
         End Using
     End Sub
 
+    ''' <summary>Refresh Zones lists the filter zones of FilterZones.sqlite placed in the network folder.</summary>
+    <Fact>
+    Public Sub RefreshZonesListsTheFilterZones()
+        Dim folder As String = NewFolder()
+        Layer(IO.Directory.CreateDirectory(IO.Path.Combine(folder, "_network")).FullName, "FilterZones", {"POLYGON ((-84 38,-84 38.002,-83.999 38.002,-84 38))"})
+        Using main As Form1 = StartForm1(folder)
+            ShowTabsOf(main.butNetRefreshZones)
+            main.butNetRefreshZones.PerformClick()
+            Assert.Equal({"FilterZones1"}, main.DataGridView11.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells("name").Value)))
+        End Using
+    End Sub
+
     ''' <summary>
     ''' N6 "From QGIS": features copied in QGIS (tab-separated, CRLF lines, wkt_geom first) pasted in
     ''' the Analyze tab are drawn on the map from first to last vertex, a MultiLineString too.

@@ -349,9 +349,8 @@ Partial Public Class Form1
     End Sub
 
     Private Sub butNetRefreshZones_Click(sender As System.Object, e As System.EventArgs) Handles butNetRefreshZones.Click
-        ' Windows paths ignore case, so "_Network" is the same folder as "_network". The
-        ' filterzones table needs a wkt_geometry column for isolation.
-        Dim sqliteName As String = txtExportFolder.Text & "\_Network\" & "FilterZones.sqlite"
+        ' The filterzones table needs a wkt_geometry column for isolation.
+        Dim sqliteName As String = txtExportFolder.Text & "\_network\" & "FilterZones.sqlite"
         DataGridView11.DataSource = Nothing
         If File.Exists(sqliteName) Then
             Dim ds As DataSet = GetSQLite(sqliteName, "select * from [filterzones]", "filterzones")
