@@ -280,6 +280,27 @@ Public Class MapTests
     End Sub
 
     ''' <summary>
+    ''' F6: the project's GeoSearchLayers link (LinkLabel2) and, in the split view, the media link of the
+    ''' row's media folder (linkDashOpenMedia) hand their folder to Process.Start. Mono 6.8 starts only
+    ''' executable files that way (it finds xdg-open but does not run it), so each click ends in the
+    ''' handler's logged error.
+    ''' </summary>
+    <Fact>
+    Public Sub LinksOpenTheLayersAndMediaFolders()
+        Using main As Form1 = StartForm1()
+            PickNewProject(main)
+            main.butSplitView.Checked = True
+            ViewLayer(main, NewDb("create table hydrant (muid_g text, linkid text)", "insert into hydrant values ('m1', 'l1')"), "hydrant")
+            Assert.True(IO.Directory.Exists(CStr(main.lsvImage.Tag)))
+            g_GsGoErrList.Clear()
+            For Each link As LinkLabel In {main.LinkLabel2, main.linkDashOpenMedia}
+                CallPrivate(link, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(link.Links(0)))
+            Next
+            Assert.Equal(2, g_GsGoErrList.Where(Function(e) e.errFunction = "OpenProjectFolderToolSTripMenuItem_Click").Count())
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' The 3D tools as Form1 hosts them for a -3d plan: "Start 3D Tools..." lists the projects (none
     ''' yet), "Local Web" those of the local web folder with their point counts, making their local
     ''' folders; "Folder" adds a project folder named after its name, whose viewer settings start at

@@ -252,7 +252,7 @@ Partial Public Class Form1
     ''' The link's name picks the target. The media link does nothing until lsvImage.Tag holds a
     ''' path. An unknown link leaves the file name empty, so Start throws and the error is logged.
     ''' </summary>
-    Private Sub LinkLabel1_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
+    Private Sub LinkLabel1_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked, LinkLabel2.LinkClicked, linkDashOpenMedia.LinkClicked
         Dim l As LinkLabel = CType(sender, LinkLabel)
         Dim f As String = ""
         Select Case l.Name.ToLower
