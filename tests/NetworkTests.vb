@@ -34,7 +34,6 @@ Public Class NetworkTests
 
     ''' <summary>Form1 on the layers folder with a project picked (as MapTests), the network built from the line layer (and node layer) picked in the Build tab.</summary>
     Private Shared Function Build(folder As String, withValves As Boolean) As Form1
-        IO.Directory.CreateDirectory(IO.Path.Combine(folder, "_network"))
         Layer(folder, "mains", Mains)
         If withValves Then Layer(folder, "valves", {"POINT (-84 38.002)", "POINT (-83.999 38.001)"})
         Dim main As Form1 = StartForm1(folder)
@@ -53,7 +52,8 @@ Public Class NetworkTests
     End Function
 
     ''' <summary>
-    ''' L1 + N1 + N3: four lines give five nodes and eight directed edges of the lines' lengths; the map
+    ''' L1 + N1 + N3: four lines give five nodes and eight directed edges of the lines' lengths, saved in
+    ''' the _network folder the build makes and listed in Target Network; the map
     ''' draws each line once (brown, named by ogc_fid), lists the nodes, and Shortest from node 1 to
     ''' node 5 draws the path back through 3 and 2.
     ''' </summary>
@@ -63,6 +63,8 @@ Public Class NetworkTests
         Using main As Form1 = Build(folder, False)
             Assert.Contains("Network File Saved OK", main.txtNetBuildLog.Text)
             Assert.Equal("water.xml", main.cboTargetNetwork.Text)
+            CallPrivate(main, "cboTargetNetwork_DropDown", main.cboTargetNetwork, EventArgs.Empty)
+            Assert.Equal({"water.xml"}, main.cboTargetNetwork.Items.Cast(Of String))
             Dim net As New DataSet
             net.ReadXml(IO.Path.Combine(folder, "_network", "water.xml"), XmlReadMode.ReadSchema)
             Assert.Equal(5, net.Tables("nodes").Rows.Count)
@@ -138,6 +140,18 @@ Public Class NetworkTests
             Assert.Equal({0.0, 365, 730, 652}, layer.Tables("gslayer").Rows.Cast(Of DataRow).Take(4).Select(Function(r) CDbl(r("distfeet"))))
             Assert.Equal({-84.0, -83.999}, {CDbl(layer.Tables("gslayer").Rows(2)("x1")), CDbl(layer.Tables("gslayer").Rows(3)("x1"))})
             Assert.StartsWith("NODEID,X,Y,DIST", IO.File.ReadAllText(IO.Path.Combine(folder, "_network", "water.xml_Distance_Map1_2.csv")))
+        End Using
+    End Sub
+
+    ''' <summary>Refresh Zones lists the filter zones of FilterZones.sqlite placed in the network folder.</summary>
+    <Fact>
+    Public Sub RefreshZonesListsTheFilterZones()
+        Dim folder As String = NewFolder()
+        Layer(IO.Directory.CreateDirectory(IO.Path.Combine(folder, "_network")).FullName, "FilterZones", {"POLYGON ((-84 38,-84 38.002,-83.999 38.002,-84 38))"})
+        Using main As Form1 = StartForm1(folder)
+            ShowTabsOf(main.butNetRefreshZones)
+            main.butNetRefreshZones.PerformClick()
+            Assert.Equal({"FilterZones1"}, main.DataGridView11.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells("name").Value)))
         End Using
     End Sub
 
