@@ -116,6 +116,16 @@ Public Class MapTests
         Assert.Equal(New Drawing.Point(mm.Width \ 2, mm.Height \ 2), Screen(mm, 38.001, -84.498))
         Assert.True(RedAt(mm, Screen(mm, 38.00075, -84.4985)))
         Assert.Equal(Screen(mm, 38.0005, -84.499), marker.LocalPosition)
+
+        ' Picked in the reference layer list: drawn once, a magenta line on the reference overlay
+        Dim ref As GMapOverlay = mm.Overlays.First(Function(o) o.Id = "reference")
+        Dim drawn As Integer = 0
+        AddHandler ref.Routes.CollectionChanged, Sub(s, e) drawn += If(e.NewItems Is Nothing, 0, e.NewItems.Count)
+        CallPrivate(map.cboReferenceLayer, "OnDropDown", EventArgs.Empty)
+        map.cboReferenceLayer.SelectedIndex = map.cboReferenceLayer.Items.IndexOf("road.shp.gse.xml")
+        Assert.Equal(1, drawn)
+        Assert.Equal(Drawing.Color.Magenta, ref.Routes.Single().Stroke.Color)
+        Assert.Equal({New PointLatLng(38.0, -84.5), New PointLatLng(38.001, -84.498)}, ref.Routes.Single().Points)
         CType(g_Form, Form).Close()
     End Sub
 

@@ -208,9 +208,9 @@ Partial Public Class frmZMap
 
     End Sub
 
-    Private Sub cboReferenceLayer_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboReferenceLayer.TextChanged
-        ' TextChanged fires on typing as well as on selection, so each change tries to load the
-        ' named file.
+    Private Sub cboReferenceLayer_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboReferenceLayer.SelectedIndexChanged
+        ' The list is a DropDownList: each pick raises SelectedIndexChanged once (Mono raises no
+        ' TextChanged for it, .NET raises both), so each pick loads the named file once.
         Dim RefLayer = modJaldeLix.g_ZTMapFolder & "\xml\" & Me.cboReferenceLayer.Text
         AddBackgroundLayer(RefLayer)
     End Sub
