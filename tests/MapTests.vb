@@ -293,10 +293,11 @@ Public Class MapTests
     ''' The 3D tools as Form1 hosts them for a -3d plan: "Start 3D Tools..." lists the projects (none
     ''' yet), "Local Web" those of the local web folder with their point counts, making their local
     ''' folders; "Folder" adds a project folder named after its name, whose viewer settings start at
-    ''' their defaults and are saved with "Save Settings".
+    ''' their defaults and are saved with "Save Settings"; "Publish" with Make and Publish HTML puts its
+    ''' page, the program's templates with the document's values, in the local web folder.
     ''' </summary>
     <Fact>
-    Public Sub ThreeDToolsListProjectsAddAFolderAndSaveItsSettings()
+    Public Sub ThreeDToolsListProjectsAddAFolderSaveItsSettingsAndPublishItsPage()
         Using main As Form1 = StartForm1()
             ' The plan as the licence check leaves it for a 3D account; Form1 then hosts the tools in a tab
             g_Blob.GoUser.GoPlan = "Gold-3d" : g_GoPlan = g_Blob.GoUser.GoPlan
@@ -304,7 +305,7 @@ Public Class MapTests
             Dim tools As frm3dTools = Field(Of frm3dTools)(main, "m_3dTools")
             ShowTabsOf(tools.butRefreshFolders)
             ' Project site1 in the local web folder with 2.5 million points; nothing local or in the cloud
-            tools.txtLocalPath.Text = NewFolder()
+            tools.txtLocalPath.Text = IO.Directory.CreateDirectory(IO.Path.Combine(NewFolder(), "Clouds")).FullName
             tools.txtLocalWebPath.Text = NewFolder()
             Dim web As String = IO.Path.Combine(tools.txtLocalWebPath.Text, g_Blob.GoUser.GoUID & "-3d", "3dviewer", "pointclouds", "site1")
             IO.Directory.CreateDirectory(web)
@@ -338,6 +339,20 @@ Public Class MapTests
             Dim saved As New DataSet
             saved.ReadXml(IO.Path.Combine(tools.txtLocalPath.Text, folder, "3dviewer", "xml", folder, "3d_settings.xml"), XmlReadMode.ReadSchema)
             Assert.Equal({folder & ".html", "45", "500"}, {saved.Tables(0).Rows(0)("doc_name"), saved.Tables(0).Rows(0)("fov"), saved.Tables(0).Rows(0)("htmax")})
+
+            ' With the folder's own saved cloud listed to add as well, the page loads it twice, each at height 500
+            tools.txtDocDesc.Text = "Red Box scan"
+            tools.txtPointCloudList.Text = folder
+            For Each box As CheckBox In {tools.chkUseLocalWebServer, tools.chkMakeHTML, tools.chkPublishHTML}
+                box.Checked = True
+            Next
+            ShowTabsOf(tools.Button2)
+            tools.Button2.PerformClick()
+            Dim page As String = IO.File.ReadAllText(IO.Path.Combine(tools.txtLocalWebPath.Text, g_Blob.GoUser.GoUID & "-3d", "3dviewer", folder & ".html"))
+            Assert.Contains("viewer.setFOV(45);", page)
+            Assert.Contains("viewer.setDescription(""Red Box scan"");", page)
+            Assert.Equal(2, Text.RegularExpressions.Regex.Matches(page, "loadPointCloud\(""pointclouds/" & folder & "/cloud.js""[^}]*heightMax = 500;").Count)
+            Assert.DoesNotMatch("<[A-Z]+>", page)
             tools.Dispose()
         End Using
     End Sub

@@ -485,7 +485,7 @@ Partial Public Class frm3dTools
     Private Sub MakeHTML()
         Dim lHTML As String = ""
 
-        Dim lSource As String = Application.StartupPath & "\potree\html\" & "cdp_base.html.txt"
+        Dim lSource As String = CheckforSlash(AppDomain.CurrentDomain.BaseDirectory) & "potree\html\" & "cdp_base.html.txt"
         lHTML = IO.File.ReadAllText(lSource)
 
         lSource = m_3dFolder & "\" & m_FolderName & ".html"
@@ -555,7 +555,7 @@ Partial Public Class frm3dTools
         Dim lAddPC As String = ""
         Try
 
-            Dim sPotreeAddSource As String = Application.StartupPath & "\potree\html\" & "cdp_addpc.html.txt"
+            Dim sPotreeAddSource As String = CheckforSlash(AppDomain.CurrentDomain.BaseDirectory) & "potree\html\" & "cdp_addpc.html.txt"
             Dim sAddPC As String = ""
 
             Dim sXMLFolder As String = txtLocalPath.Text

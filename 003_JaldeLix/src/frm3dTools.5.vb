@@ -23,9 +23,8 @@ Partial Public Class frm3dTools
         End If
         If Me.chkPublishHTML.Checked Then
             Dim pFile As String = Me.m_3dFolder & "\" & Me.m_FolderName & ".html"
-            ' The whole path is lowercased, so the published page name is lowercase whatever the
-            ' case of m_FolderName.
-            pFile = pFile.ToLower
+            ' The page is read where MakeHTML wrote it; UploadFiletoLocal3dContainer lowercases the
+            ' published name whatever the case of m_FolderName.
             Me.CreateLocal3dContainer()
             Me.UploadFiletoLocal3dContainer("3dviewer", pFile)
             ' The old .json is removed before the optional upload, so a project that no longer has
