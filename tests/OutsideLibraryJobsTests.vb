@@ -32,11 +32,15 @@ Public Class OutsideLibraryJobsTests
 
     <Fact>
     Public Sub UtmConversionInTheFirstPointsZoneAndBack()
-        Dim feet As List(Of JaldeLix.PNT2D)
+        Dim feet, south As List(Of JaldeLix.PNT2D)
         Using map As New JaldeLix.frmZMap
             ' -84.5 is in zone 16; -84 starts zone 17 but is kept in the first point's zone.
             feet = map.ConvertPointLLtoPNTUTM(New List(Of GMap.NET.PointLatLng) From {New GMap.NET.PointLatLng(38, -84.5), New GMap.NET.PointLatLng(38, -84)})
+            south = map.ConvertPointLLtoPNTUTM(New List(Of GMap.NET.PointLatLng) From {New GMap.NET.PointLatLng(-33.8688, 151.2093)})
         End Using
+        ' Sydney, zone 56: south of the equator the northing is negative, as "+proj=utm +zone=56" gives it.
+        Assert.Equal(-3749051.6546 * 39.37 / 12, south(0).Y, 2)
+        Assert.Equal(-33.8688, JaldeLix.UTMPointstoNAD83(south.ToArray(), 56)(0).Y, 7)
         Assert.Equal(719510.3357 * 39.37 / 12, feet(0).X, 2)
         Assert.Equal(4208764.4636 * 39.37 / 12, feet(0).Y, 2)
         Assert.Equal(763421.376 * 39.37 / 12, feet(1).X, 2)

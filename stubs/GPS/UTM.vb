@@ -1,7 +1,8 @@
 ' Stand-in for the GPS library's UTM class (it can't be had here). It does the real WGS84 Universal
 ' Transverse Mercator maths itself (Krueger series, good to well under a millimetre within a zone):
-' scale 0.9996 on the central meridian, false easting 500000 m, false northing 10000000 m south of
-' the equator. Hands nothing on.
+' scale 0.9996 on the central meridian, false easting 500000 m; no false northing, so northings are
+' negative south of the equator (as the program's "+proj=utm +zone=N" strings read them) and the
+' inverse, given only a zone, keeps the hemisphere. Hands nothing on.
 Namespace GPS
 
     Public Class UTM
@@ -43,10 +44,9 @@ Namespace GPS
             Next
             Easting = FalseEasting + K0 * RectifyingRadius(n) * e
             Northing = K0 * RectifyingRadius(n) * nn
-            If lat < 0 Then Northing += 10000000.0
         End Sub
 
-        ''' <summary>Back from a northern-hemisphere northing and easting (metres) in the zone.</summary>
+        ''' <summary>Back from a northing (negative south of the equator) and easting (metres) in the zone.</summary>
         Public Sub New(ByVal northing As Double, ByVal easting As Double, ByVal zone As Integer)
             Me.Northing = northing
             Me.Easting = easting
