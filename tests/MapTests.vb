@@ -116,6 +116,16 @@ Public Class MapTests
         Assert.Equal(New Drawing.Point(mm.Width \ 2, mm.Height \ 2), Screen(mm, 38.001, -84.498))
         Assert.True(RedAt(mm, Screen(mm, 38.00075, -84.4985)))
         Assert.Equal(Screen(mm, 38.0005, -84.499), marker.LocalPosition)
+
+        ' Picked in the reference layer list: drawn once, a magenta line on the reference overlay
+        Dim ref As GMapOverlay = mm.Overlays.First(Function(o) o.Id = "reference")
+        Dim drawn As Integer = 0
+        AddHandler ref.Routes.CollectionChanged, Sub(s, e) drawn += If(e.NewItems Is Nothing, 0, e.NewItems.Count)
+        CallPrivate(map.cboReferenceLayer, "OnDropDown", EventArgs.Empty)
+        map.cboReferenceLayer.SelectedIndex = map.cboReferenceLayer.Items.IndexOf("road.shp.gse.xml")
+        Assert.Equal(1, drawn)
+        Assert.Equal(Drawing.Color.Magenta, ref.Routes.Single().Stroke.Color)
+        Assert.Equal({New PointLatLng(38.0, -84.5), New PointLatLng(38.001, -84.498)}, ref.Routes.Single().Points)
         CType(g_Form, Form).Close()
     End Sub
 
@@ -303,10 +313,11 @@ Public Class MapTests
     ''' The 3D tools as Form1 hosts them for a -3d plan: "Start 3D Tools..." lists the projects (none
     ''' yet), "Local Web" those of the local web folder with their point counts, making their local
     ''' folders; "Folder" adds a project folder named after its name, whose viewer settings start at
-    ''' their defaults and are saved with "Save Settings".
+    ''' their defaults and are saved with "Save Settings"; "Publish" with Make and Publish HTML puts its
+    ''' page, the program's templates with the document's values, in the local web folder.
     ''' </summary>
     <Fact>
-    Public Sub ThreeDToolsListProjectsAddAFolderAndSaveItsSettings()
+    Public Sub ThreeDToolsListProjectsAddAFolderSaveItsSettingsAndPublishItsPage()
         Using main As Form1 = StartForm1()
             ' The plan as the licence check leaves it for a 3D account; Form1 then hosts the tools in a tab
             g_Blob.GoUser.GoPlan = "Gold-3d" : g_GoPlan = g_Blob.GoUser.GoPlan
@@ -314,7 +325,7 @@ Public Class MapTests
             Dim tools As frm3dTools = Field(Of frm3dTools)(main, "m_3dTools")
             ShowTabsOf(tools.butRefreshFolders)
             ' Project site1 in the local web folder with 2.5 million points; nothing local or in the cloud
-            tools.txtLocalPath.Text = NewFolder()
+            tools.txtLocalPath.Text = IO.Directory.CreateDirectory(IO.Path.Combine(NewFolder(), "Clouds")).FullName
             tools.txtLocalWebPath.Text = NewFolder()
             Dim web As String = IO.Path.Combine(tools.txtLocalWebPath.Text, g_Blob.GoUser.GoUID & "-3d", "3dviewer", "pointclouds", "site1")
             IO.Directory.CreateDirectory(web)
@@ -348,6 +359,20 @@ Public Class MapTests
             Dim saved As New DataSet
             saved.ReadXml(IO.Path.Combine(tools.txtLocalPath.Text, folder, "3dviewer", "xml", folder, "3d_settings.xml"), XmlReadMode.ReadSchema)
             Assert.Equal({folder & ".html", "45", "500"}, {saved.Tables(0).Rows(0)("doc_name"), saved.Tables(0).Rows(0)("fov"), saved.Tables(0).Rows(0)("htmax")})
+
+            ' With the folder's own saved cloud listed to add as well, the page loads it twice, each at height 500
+            tools.txtDocDesc.Text = "Red Box scan"
+            tools.txtPointCloudList.Text = folder
+            For Each box As CheckBox In {tools.chkUseLocalWebServer, tools.chkMakeHTML, tools.chkPublishHTML}
+                box.Checked = True
+            Next
+            ShowTabsOf(tools.Button2)
+            tools.Button2.PerformClick()
+            Dim page As String = IO.File.ReadAllText(IO.Path.Combine(tools.txtLocalWebPath.Text, g_Blob.GoUser.GoUID & "-3d", "3dviewer", folder & ".html"))
+            Assert.Contains("viewer.setFOV(45);", page)
+            Assert.Contains("viewer.setDescription(""Red Box scan"");", page)
+            Assert.Equal(2, Text.RegularExpressions.Regex.Matches(page, "loadPointCloud\(""pointclouds/" & folder & "/cloud.js""[^}]*heightMax = 500;").Count)
+            Assert.DoesNotMatch("<[A-Z]+>", page)
             tools.Dispose()
         End Using
     End Sub
