@@ -21,10 +21,6 @@ Namespace Microsoft.WindowsAzure
         ''' "DefaultEndpointsProtocol=...;AccountName=...;AccountKey=...". Throws on a string that is not one.
         ''' </summary>
         Public Shared Function Parse(connectionString As String) As CloudStorageAccount
-            ' Mono keeps an idle connection for 100 s, the local store (Node) drops it after 5 s; a
-            ' request sent on a dropped one fails after the store has taken it, and its retry then
-            ' conflicts with itself. Idle connections are let go first.
-            Net.ServicePointManager.MaxServicePointIdleTime = 4000
             Return New CloudStorageAccount(Global.Microsoft.WindowsAzure.Storage.CloudStorageAccount.Parse(connectionString))
         End Function
 
