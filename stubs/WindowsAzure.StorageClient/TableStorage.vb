@@ -109,7 +109,7 @@ Namespace Microsoft.WindowsAzure.StorageClient
         ''' Sends the queued changes in order, each with the client's retry policy; the first failure
         ''' throws and the changes after it stay queued. Mono at times loses the answer to a request
         ''' that the store has done, so a retry that finds the change made (the row inserted: 409, the
-        ''' row changed: 412) counts as done.
+        ''' row changed: 412, the row deleted: 404) counts as done.
         ''' </summary>
         Public Sub SaveChangesWithRetries()
             While m_Pending.Count > 0
@@ -118,7 +118,8 @@ Namespace Microsoft.WindowsAzure.StorageClient
                 Try
                     m_Client.GetTableReference(change.Key).Execute(change.Value, Nothing, context)
                 Catch ex As StorageException When context.RequestResults.Count > 1 AndAlso
-                                                  (ex.RequestInformation.HttpStatusCode = 409 OrElse ex.RequestInformation.HttpStatusCode = 412)
+                                                  (ex.RequestInformation.HttpStatusCode = 409 OrElse ex.RequestInformation.HttpStatusCode = 412 OrElse
+                                                   (ex.RequestInformation.HttpStatusCode = 404 AndAlso change.Value.OperationType = TableOperationType.Delete))
                 End Try
                 If change.Value.OperationType = TableOperationType.Delete Then m_Tracked.Remove(change.Value.Entity)
                 m_Pending.RemoveAt(0)
