@@ -15,5 +15,9 @@ Namespace My
         Protected Overrides Sub OnCreateMainForm()
             Me.MainForm = My.Forms.frmDashboard
         End Sub
+
+        Private Sub MyApplication_Startup(sender As Object, e As Global.Microsoft.VisualBasic.ApplicationServices.StartupEventArgs) Handles Me.Startup
+            OdbcMetaData.Install()
+        End Sub
     End Class
 End Namespace
