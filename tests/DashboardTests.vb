@@ -49,9 +49,8 @@ Public Class DashboardTests
     End Function
 
     ''' <summary>
-    ''' What tlDashboard_Click does for a manager, on fixture T; waits for the first load. Its message box
-    ''' (the Schema tree: Mono's OdbcConnection.GetSchema throws) is closed. The grids' workers report back
-    ''' through the Windows Forms context of the test thread.
+    ''' What tlDashboard_Click does for a manager, on fixture T; waits for the first load. The grids' workers
+    ''' report back through the Windows Forms context of the test thread.
     ''' </summary>
     Private Function Host() As frmDashboard
         Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
@@ -163,6 +162,27 @@ Public Class DashboardTests
                    f.DialogResult = DialogResult.OK
                End Sub
     End Function
+
+    ''' <summary>
+    ''' Form1's Dashboard button behind the sign-in, on the account's workflow database (DSN GsGoCMCloud,
+    ''' the stand-in's demoL): the Schema tree lists its views, and a view picked shows its fields.
+    ''' </summary>
+    <Fact>
+    Public Sub Z2_Form1DashboardListsTheViewsInTheSchemaTree()
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+        Dim main As JaldeLix.Form1 = StartForm1()
+        PickNewProject(main)
+        Using New Dialogs()
+            main.tlDashboard.PerformClick()
+            m_Dashboard = Field(Of frmDashboard)(main, "m_Dashboard")
+            Assert.Contains("vwHydrantInspection", Node(m_Dashboard.TreeView1, "Schema\Schema").Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
+            m_Dashboard.TreeView1.SelectedNode = Node(m_Dashboard.TreeView1, "Schema\Schema\vwHydrant")
+            Pump(Function() m_Dashboard.DataGridView1.RowCount > 0)
+            Dim view As DataTable = Query(JaldeLix.g_GoContainer.ConnectionString, "select * from vwHydrant")
+            Assert.Equal(view.Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName), m_Dashboard.DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("FieldName").Value)))
+        End Using
+        main.Close()
+    End Sub
 
     <Fact>
     Public Sub Z2_TreeFills()
@@ -286,7 +306,9 @@ Public Class DashboardTests
     <Fact>
     Public Sub Z12_AddUserReport()
         Dim d As frmDashboard = Host()
+        Dim offered As New List(Of String)
         Using New Dialogs(Sub(f)
+                              offered.AddRange(DirectCast(f, frmAddReport).ComboBox1.Items.Cast(Of String))
                               DirectCast(f, frmAddReport).TextBox1.Text = "Flushing"
                               DirectCast(f, frmAddReport).ComboBox1.Text = "vwHydrant"
                               DirectCast(f, frmAddReport).ComboBox2.Text = "Hydrants"
@@ -294,6 +316,7 @@ Public Class DashboardTests
                           End Sub)
             d.TreeView1.SelectedNode = Node(d.TreeView1, "User Reports\Hydrants")
             d.AddReportMenuItem1.PerformClick()
+            Assert.Equal({"vwHydrant", "repnewHydrantInspection"}, offered)
             Assert.Equal("|My Hydrants^vwHydrant^Hydrants|Flushing^vwHydrant^Hydrants", File.ReadAllText(Path.Combine(m_Folder, "DashboardReportList.go.txt")))
             Open(d, "User Reports\Hydrants\Flushing")
             Assert.Equal(3, d.DataGridView1.RowCount)

@@ -126,8 +126,8 @@ Public Class DialogsTests
     End Sub
 
     ''' <summary>
-    ''' frmSetRelate from the relates list's Add: the layer's fields are offered, picking a related
-    ''' table lists its fields, and the chosen fields make the new relate row.
+    ''' frmSetRelate from the relates list's Add: the layer's fields and the database's tables are
+    ''' offered, picking a related table lists its fields, and the chosen fields make the new relate row.
     ''' </summary>
     <Fact>
     Public Sub SetRelateGivesTheRelateChosen()
@@ -135,10 +135,10 @@ Public Class DialogsTests
         Using rel As New frmRelates
             rel.m_ODBC = New ODBCConnectionInfo With {.CS = cs}
             rel.m_WFTable = "Poles"
-            Dim offered As String = "", related As String = ""
+            Dim offered As String = "", tables As String = "", related As String = ""
             WhenShown(Of frmSetRelate)(Sub(f)
                                            offered = String.Join(",", f.cboLayerFields.Items.Cast(Of String))
-                                           f.cboTables.Items.Add("PoleRepairs")
+                                           tables = String.Join(",", f.cboTables.Items.Cast(Of String))
                                            f.cboTables.SelectedItem = "PoleRepairs"
                                            related = String.Join(",", f.cboRelateField.Items.Cast(Of String))
                                            f.cboLayerFields.Text = "MUID_G"
@@ -147,6 +147,7 @@ Public Class DialogsTests
                                        End Sub)
             CallPrivate(rel, "butAdd_Click", Nothing, EventArgs.Empty)
             Assert.Equal("MUID_G,LINKID,Height", offered)
+            Assert.Equal("Poles,PoleRepairs", tables)
             Assert.Equal("PoleID,Note", related)
             Dim li As ListViewItem = rel.ListView1.Items(0)
             Assert.Equal({"PoleRepairs", "MUID_G", "PoleID"}, {li.Text, li.SubItems(1).Text, li.SubItems(2).Text})

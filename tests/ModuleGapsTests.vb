@@ -39,10 +39,11 @@ Public Class ModuleGapsTests
     <Fact>
     Public Sub InspectionLayerWrittenFromTheWorkflowTable()
         Dim wiz As WorkflowWizard = NewWizard()
-        Dim cs As String = NewDb("create table lyrPolesInspection (MUID_G text, Height real, xlong real, ylat real, lastupdated datetime)",
+        Dim cs As String = NewDb("create table gsworkflows (gsid integer primary key, wfname text, wftable text)",
+                                 "create table lyrPolesInspection (MUID_G text, Height real, xlong real, ylat real, lastupdated datetime)",
                                  "insert into lyrPolesInspection values ('m1', 7.5, -84.5, 38.1, '2024-01-02 10:00:00')",
                                  "insert into lyrPolesInspection values ('m2', 3, null, null, null)")
-        SetODBC(wiz, cs)
+        wiz.SetODBC(New ODBCConnectionInfo With {.CS = cs})
         AddProject("P1", "Main")
         AddProject("P2", "Other")
         Dim stale As String = IO.Path.Combine(g_RootData, "GsGo", g_Blob.GoUser.GoUID, "p2", "GeoSearchLayers", "PolesInspection.gse.xml")
@@ -113,6 +114,32 @@ Public Class ModuleGapsTests
     End Sub
 
     ''' <summary>
+    ''' The wizard's Import Columns from a GsGO view: the database's "vw" views are offered, and the
+    ''' column picked from one is added to the workflow table and to its inspection table.
+    ''' </summary>
+    <Fact>
+    Public Sub ColumnsImportedFromAGsgoView()
+        Dim wiz As WorkflowWizard = NewWizard()
+        Dim cs As String = NewDb("create table gsworkflows (gsid integer primary key, wfname text, wftable text)",
+                                 "create table Poles (gsid integer primary key)", "create table PolesInspection (gsid integer primary key)",
+                                 "create table Other (gsid integer primary key, Height real)", "create view vwOther as select * from Other")
+        wiz.SetODBC(New ODBCConnectionInfo With {.CS = cs})
+        wiz.txtWFTable.Text = "Poles"
+        wiz.ComboBox1.Text = "GsGO"
+        Dim offered As New List(Of String)
+        Dim picker As Windows.Forms.Timer = EachShown(Of ZalraDor.frmPickTable)(Sub(f)
+                                                                                 offered.AddRange(f.ListBox1.Items.Cast(Of String))
+                                                                                 f.ListBox1.SelectedIndex = f.ListBox1.Items.Count - 1
+                                                                                 f.Button2.PerformClick()
+                                                                             End Sub)
+        wiz.butImportColumns.PerformClick()
+        picker.Stop()
+        Assert.Equal({"vwOther", "gsid,integer,-1", "Height,double,-1"}, offered)
+        Assert.Contains("Height", Query(cs, "select * from PolesInspection").Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName))
+        wiz.Dispose()
+    End Sub
+
+    ''' <summary>
     ''' The shapefile import: Test Connection reads the .shp and its .dbf, the field grid maps NAME,
     ''' and Import writes the points into the workflow table (new keys added, known keys updated).
     ''' </summary>
@@ -126,8 +153,9 @@ Public Class ModuleGapsTests
         NetTopologySuite.IO.Esri.Shapefile.WriteAllFeatures(features, IO.Path.Combine(shpFolder, "poles.shp"))
         Dim cs As String = NewDb("create table Poles (gsid integer primary key, muid_g text, NAME text, created datetime, lastupdated datetime, flagdelete integer, flagactive integer, xlong real, ylat real, minx real, maxx real, miny real, maxy real)",
                                  "insert into Poles (muid_g, NAME, xlong, ylat) values ('k1', 'old', 1, 1)")
+        SignedIn()
         Using imp As New frmSQLShapeImport
-            SetODBC(imp, cs)
+            imp.SetODBC(New ODBCConnectionInfo With {.CS = cs})
             imp.txtShpPath.Text = shpFolder
             imp.cboShp.Text = "poles.shp"
             imp.cboSQL.Text = "Poles"

@@ -12,6 +12,11 @@ Imports Xunit
 ''' </summary>
 Friend Module TestEnv
 
+    ''' <summary>The test host installs the ODBC schema metadata once, as the programs' Startup does (stubs/OdbcMetaData).</summary>
+    Sub New()
+        OdbcMetaData.Install()
+    End Sub
+
     Friend Function RepoPath(ParamArray parts() As String) As String
         Dim d As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
         Do Until IO.File.Exists(IO.Path.Combine(d.FullName, "JaldeLix.slnx"))
@@ -35,7 +40,7 @@ Friend Module TestEnv
     ''' <summary>Adds an account record (WebID, GoUID, password) to the store's gocontainers table.</summary>
     Friend Function AddAccount(webID As String, goUID As String, Optional password As String = "pw") As GoContainerEntity
         Dim context As TableServiceContext = CloudTables().GetDataServiceContext()
-        Dim user As New GoContainerEntity(webID, goUID) With {.GoPlan = "Gold", .Expires = Now.AddYears(1), .Storage = 1000,
+        Dim user As New GoContainerEntity(webID, goUID) With {.GoPlan = "Gold", .Expires = Now.AddYears(1), .Storage = 1000, .IxtaVikType = "gs",
                                                               .Password = password, .SecurePassword = "s-" & password}
         context.AddObject("gocontainers", user)
         context.SaveChangesWithRetries()
@@ -109,15 +114,10 @@ Friend Module TestEnv
         Return New JaldeLix.WorkflowWizard
     End Function
 
-    ''' <summary>Sets the form's workflow database connection (m_ODBC) without the schema reads its SetODBC makes.</summary>
-    Friend Sub SetODBC(argForm As Form, argCS As String)
-        argForm.GetType().GetField("m_ODBC", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(argForm, New JaldeLix.ODBCConnectionInfo With {.CS = argCS})
-    End Sub
-
     ''' <summary>
     ''' Form1 begun behind the sign-in: the sign-in dialog refuses here and is closed, and the account is
     ''' left as CheckAuthorization leaves it when the licence check passes (globals set, tabs and tool
-    ''' strips enabled); the form is shown, with its export folder when one is given.
+    ''' strips and the Dashboard button enabled); the form is shown, with its export folder when one is given.
     ''' </summary>
     Friend Function StartForm1(Optional exportFolder As String = Nothing) As JaldeLix.Form1
         Dim blob As GsGoBlobService = SignedIn()
@@ -133,6 +133,7 @@ Friend Module TestEnv
             strip.Enabled = True
         Next
         main.Tools.Enabled = True
+        main.tlDashboard.Enabled = True
         If exportFolder IsNot Nothing Then main.txtExportFolder.Text = exportFolder
         main.Show()
         Application.DoEvents()

@@ -167,6 +167,21 @@ Public Class WorkflowJobsTests
         Workflows("delete from gsworkflows where wftable = ?", newName)
     End Sub
 
+    ''' <summary>The wizard's Workflow Import opens the SQL layer import, which lists the workflow database's tables.</summary>
+    <Fact>
+    Public Sub WorkflowImportListsTheTables()
+        Dim main As Form1 = OpenForm1()
+        Dim wizard As WorkflowWizard = OpenWizard("Hydrant")
+        Dim listed As New List(Of String)
+        WhenShown(Of frmSQLShapeImport)(Sub(f) listed.AddRange(f.cboSQL.Items.Cast(Of String)))
+        ShowTabsOf(wizard.butSQLImport)
+        wizard.butSQLImport.PerformClick()
+        wizard.Close()
+        main.Close()
+        Assert.Contains("Hydrant", listed)
+        Assert.Contains("HydrantInspection", listed)
+    End Sub
+
     ''' <summary>A Hydrant layer (one feature, HydrantType "Pillar &amp; cap") in the XML export folder, shown and selected in the dashboard.</summary>
     Private Shared Sub ShowHydrantLayer(main As Form1)
         Dim ds As DataSet = BuildGseXMLDataset({"HydrantType^(string)"})
