@@ -240,7 +240,7 @@ Public Class Form1Tests
             Query(cs, sql)
         Next
         g_GoContainer.ConnectionString = cs
-        Dim search As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "DalneRex GO", "Manager", "GSGO", g_GoContainer.GoUID, "GcSearch")
+        Dim search As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "DalneRex GO", "Manager", "GsGo", g_GoContainer.GoUID, "GcSearch")
         Directory.CreateDirectory(search)
         Dim addresses As New DataTable("gcaddress")
         addresses.Columns.Add("address")

@@ -197,7 +197,7 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Builds Documents\DalneRex GO\Manager\GSGO\&lt;GoUID&gt;\GcSearch, creating one folder level
+    ''' Builds Documents\DalneRex GO\Manager\GsGo\&lt;GoUID&gt;\GcSearch, creating one folder level
     ''' at a time.
     ''' </summary>
     Private Sub butSendtoProject_Click(sender As Object, e As EventArgs) Handles butSendtoProject.Click
@@ -205,7 +205,7 @@ Partial Public Class Form1
         root += "\DalneRex GO"
         root += "\Manager"
         modJaldeLix.CreateFolder(root)
-        root += "\GSGO"
+        root += "\GsGo"
         modJaldeLix.CreateFolder(root)
         root += "\" + g_GoContainer.GoUID
         modJaldeLix.CreateFolder(root)

@@ -365,7 +365,7 @@ Partial Public Class Form1
             SaveSetting("DalneRex GO", "AM Tools", "Alternate", "")
 
         Else
-            SaveSetting("DalneRex GO", "AM Tools", "Alternate", modJaldeLix.Encrypt(Me.txtAltPwd.Text, "YOUR_ENCRYPTION_KEY"))
+            SaveSetting("DalneRex GO", "AM Tools", "Alternate", modJaldeLix.Encrypt(Me.txtAltPwd.Text, "ENCRYPTION_KEY_PLACEHOLDER"))
 
 
         End If

@@ -10,7 +10,7 @@ Partial Public Class Form1
         strProjFolder += "\DalneRex GO"
         strProjFolder += "\Manager"
         CreateFolder(strProjFolder)
-        strProjFolder += "\GSGO"
+        strProjFolder += "\GsGo"
         CreateFolder(strProjFolder)
         strProjFolder += "\" & g_GoContainer.GoUID
         CreateFolder(strProjFolder)
@@ -50,13 +50,13 @@ Partial Public Class Form1
         End Try
     End Sub
     Private Sub butSavePaths_Click(sender As Object, e As EventArgs) Handles butSavePaths.Click
-        ' Settings are kept per container under Documents\DalneRex GO\Manager\GSGO\<GoUID>. Each
+        ' Settings are kept per container under Documents\DalneRex GO\Manager\GsGo\<GoUID>. Each
         ' level is created before the next is appended.
         Dim strProjFolder As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.MyDocuments)
         strProjFolder += "\DalneRex GO"
         strProjFolder += "\Manager"
         CreateFolder(strProjFolder)
-        strProjFolder += "\GSGO"
+        strProjFolder += "\GsGo"
         CreateFolder(strProjFolder)
         strProjFolder += "\" & g_GoContainer.GoUID
         CreateFolder(strProjFolder)
@@ -138,7 +138,7 @@ Partial Public Class Form1
         strProjFolder += "\DalneRex GO"
         strProjFolder += "\Manager"
         CreateFolder(strProjFolder)
-        strProjFolder += "\GSGO"
+        strProjFolder += "\GsGo"
         CreateFolder(strProjFolder)
         strProjFolder += "\" & g_GoContainer.GoUID
         CreateFolder(strProjFolder)

@@ -21,7 +21,7 @@ Public Class frmAddressDupsTool
         sMgrFldr = sMgrFldr & "\" & "Manager"
         CreateFolder(sMgrFldr)
 
-        Dim sDataFolder As String = sMgrFldr & "\" & "GSGO"
+        Dim sDataFolder As String = sMgrFldr & "\" & "GsGo"
         CreateFolder(sDataFolder)
 
         sDataFolder = sDataFolder & "\" & g_GoContainer.GoUID
