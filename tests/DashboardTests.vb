@@ -184,6 +184,33 @@ Public Class DashboardTests
         main.Close()
     End Sub
 
+    ''' <summary>
+    ''' Form1's Dashboard button on a new home folder: a report added under User Reports is written where
+    ''' the tree reads it (Manager\GsGo\&lt;GoUID&gt;, the folder Form1's cloud settings make too), is
+    ''' listed, and opens with its view's rows.
+    ''' </summary>
+    <Fact>
+    Public Sub Z12_Form1DashboardAddedReportIsListedAndOpens()
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+        Dim main As JaldeLix.Form1 = StartForm1()
+        PickNewProject(main)
+        Using New Dialogs(Sub(f)
+                              DirectCast(f, frmAddReport).TextBox1.Text = "Flushing"
+                              DirectCast(f, frmAddReport).ComboBox1.Text = "vwHydrant"
+                              DirectCast(f, frmAddReport).ComboBox2.Text = "<Default>"
+                              DirectCast(f, frmAddReport).butOK.PerformClick()
+                          End Sub)
+            main.tlDashboard.PerformClick()
+            m_Dashboard = Field(Of frmDashboard)(main, "m_Dashboard")
+            m_Dashboard.TreeView1.SelectedNode = Node(m_Dashboard.TreeView1, "User Reports\<Default>")
+            m_Dashboard.AddReportMenuItem1.PerformClick()
+            Assert.NotNull(Node(m_Dashboard.TreeView1, "User Reports\<Default>\Flushing"))
+            Open(m_Dashboard, "User Reports\<Default>\Flushing")
+            Assert.Equal(Query(JaldeLix.g_GoContainer.ConnectionString, "select * from vwHydrant").Rows.Count, m_Dashboard.DataGridView1.RowCount)
+        End Using
+        main.Close()
+    End Sub
+
     <Fact>
     Public Sub Z2_TreeFills()
         Dim d As frmDashboard = Host()

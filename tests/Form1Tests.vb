@@ -163,6 +163,21 @@ Public Class Form1Tests
         Assert.False(f1.tlDashboard.Enabled)
     End Sub
 
+    ''' <summary>The alternate password saved (encrypted in the settings) shows again at the next start.</summary>
+    <Fact>
+    Public Sub AlternatePasswordSavedShowsAtTheNextStart()
+        Dim f1 As Form1 = StartSignedIn()
+        f1.txtAltPwd.Text = "Secret1"
+        ShowTabsOf(f1.butSaveAltPwd)
+        f1.butSaveAltPwd.PerformClick()
+        f1.Dispose()
+        Try
+            Assert.Equal("Secret1", StartSignedIn().txtAltPwd.Text)
+        Finally
+            SaveSetting("DalneRex GO", "AM Tools", "Alternate", "")
+        End Try
+    End Sub
+
     ''' <summary>
     ''' The Query tab's Execute runs the SQL typed on the local database (g_CS, Database=MASTER,
     ''' here a SQLite file reached through the SQL Server stand-in) and shows the rows.
