@@ -30,6 +30,26 @@ Public Class OutsideLibraryJobsTests
         Assert.Equal(38.2, back.Y, 7)
     End Sub
 
+    ''' <summary>
+    ''' The Geoid tab's Update Geoid Values writes each point's geoid height, from the grid that
+    ''' data/geoid/make-geoid.py made from EGM96 into the documents folder, to the layer's _geoid.
+    ''' </summary>
+    <Fact>
+    Public Sub GeoidValuesWrittenToEachPointOfALayer()
+        Dim layer As String = IO.Path.Combine(NewFolder(), "hydrants.sqlite")
+        Sqlite(layer, "create table hydrants (ogc_fid integer primary key, wkt_geometry text, _geoid text)")
+        Sqlite(layer, "insert into hydrants (wkt_geometry) values ('POINT (-84.5 38.2)'), ('POINT (-76.02 37.93)')")
+        Using f As JaldeLix.Form1 = StartForm1()
+            f.cboGeoidManageLayer.Items.Add("SQLite|hydrants|point|2|" & layer)
+            f.cboGeoidManageLayer.SelectedIndex = 0
+            CallPrivate(f, "butGeoidUpdate_Click", f, EventArgs.Empty)
+        End Using
+        Dim rows As DataRowCollection = JaldeLix.GetSQLite(layer, "select * from hydrants order by ogc_fid", "hydrants").Tables(0).Rows
+        ' EGM96 there (vgridshift): -34.81 and -37.27
+        Assert.InRange(Val(rows(0)("_geoid").ToString()), -34.91, -34.71)
+        Assert.InRange(Val(rows(1)("_geoid").ToString()), -37.37, -37.17)
+    End Sub
+
     <Fact>
     Public Sub UtmConversionInTheFirstPointsZoneAndBack()
         Dim feet, south As List(Of JaldeLix.PNT2D)
@@ -58,6 +78,14 @@ Public Class OutsideLibraryJobsTests
             CallPrivate(f, "butGeoidCalc_Click", f, EventArgs.Empty)
             ' The state elevation services can't be reached here; their lines say so and the rest stands.
             Assert.Contains("-33.92 meters EGM_96", f.txtGeoidResults.Text)
+            ' The first line reads the grid data/geoid/make-geoid.py made from EGM96 into the
+            ' documents folder; at the code's test point it agrees with the EGM_96 line.
+            f.txtGeoidLat.Text = "37.93"
+            f.txtGeoidLng.Text = "-76.02"
+            CallPrivate(f, "butGeoidCalc_Click", f, EventArgs.Empty)
+            Dim lines() As String = f.txtGeoidResults.Text.Split({vbNewLine}, StringSplitOptions.None)
+            Assert.Equal("-37.27 meters EGM_96", lines(3))
+            Assert.InRange(Val(lines(2)), -37.37, -37.17)
         End Using
     End Sub
 
