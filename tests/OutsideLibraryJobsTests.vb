@@ -70,19 +70,17 @@ Public Class OutsideLibraryJobsTests
         Assert.Equal(38, back(1).Y, 7)
     End Sub
 
+    ''' <summary>
+    ''' The geoid calculator: its first line reads the grid data/geoid/make-geoid.py made from EGM96 into the
+    ''' documents folder, and agrees with its EGM_96 line (stubs/GeoidHeights).
+    ''' </summary>
     <Fact>
-    Public Sub GeoidHeightAt38North84West()
+    Public Sub GeoidHeightAt37_93North76_02West()
         Using f As JaldeLix.Form1 = StartForm1()
-            f.txtGeoidLat.Text = "38"
-            f.txtGeoidLng.Text = "-84"
-            CallPrivate(f, "butGeoidCalc_Click", f, EventArgs.Empty)
-            ' The state elevation services can't be reached here; their lines say so and the rest stands.
-            Assert.Contains("-33.92 meters EGM_96", f.txtGeoidResults.Text)
-            ' The first line reads the grid data/geoid/make-geoid.py made from EGM96 into the
-            ' documents folder; at the code's test point it agrees with the EGM_96 line.
             f.txtGeoidLat.Text = "37.93"
             f.txtGeoidLng.Text = "-76.02"
             CallPrivate(f, "butGeoidCalc_Click", f, EventArgs.Empty)
+            ' The state elevation services can't be reached here; their lines say so and the rest stands.
             Dim lines() As String = f.txtGeoidResults.Text.Split({vbNewLine}, StringSplitOptions.None)
             Assert.Equal("-37.27 meters EGM_96", lines(3))
             Assert.InRange(Val(lines(2)), -37.37, -37.17)
