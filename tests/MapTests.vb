@@ -377,6 +377,44 @@ Public Class MapTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Form1's Grid Builder tab on a new home (no Cache folder yet): a layer picked from the ArcMap
+    ''' export folder gives the area, levels 8 to 22 are listed with their tile counts, and Build with
+    ''' level 15 checked, grid only (no tiles fetched), writes Cache\&lt;map&gt;\15.grid.csv, a row a tile.
+    ''' </summary>
+    <Fact>
+    Public Sub GridBuilderListsTheLevelsOfALayerAndBuildsAGridFile()
+        ' The project the sign-in picks (GetProjects) before Form1 makes its Grid Builder; StartForm1's leaves none
+        g_GoProject = New GoProjectEntity("grids", "p1")
+        Using main As Form1 = StartForm1()
+            Dim grids As frmBuildGrids = Field(Of frmBuildGrids)(main, "m_GridBuilder")
+            ShowTabsOf(grids.cboxml)
+            ' A layer as ArcMap exports it, its extent -84.5 to -84.49, 38 to 38.01 in its settings table
+            Dim ds As New DataSet
+            ds.Tables.Add("parcels").Columns.Add("muid_g")
+            ds.Tables.Add("gslayer").Columns.AddRange({New DataColumn("minx"), New DataColumn("miny"), New DataColumn("maxx"), New DataColumn("maxy"), New DataColumn("geometrytype")})
+            ds.Tables(1).Rows.Add("-84.5", "38", "-84.49", "38.01", "polygon")
+            ds.WriteXml(g_ArcGISExportFolder.Replace("\", "/") & "/parcels.shp.gse.xml", XmlWriteMode.WriteSchema)
+            CallPrivate(grids, "cboXML_DropDown", grids.cboxml, EventArgs.Empty)
+            grids.cboxml.SelectedItem = "parcels.shp.gse.xml"
+            Assert.Equal(Enumerable.Range(8, 15).Select(Function(i) i.ToString), grids.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+            Dim level As ListViewItem = grids.ListView1.Items(7)
+            Assert.Equal({"15", "4", "15.grid.csv"}, {level.Text, level.SubItems(2).Text, level.SubItems(3).Text})
+
+            Dim said As New List(Of String)
+            Dim answer As Timer = AnswerMessages(said)
+            level.Checked = True
+            grids.CheckBox4.Checked = True
+            grids.Button1.PerformClick()
+            Pump(Function() said.Contains("Build process complete"))
+            answer.Stop()
+            ' Tiles x 8692-8693, y 12638-12639 at level 15, column by column, with each tile's west edge
+            Dim grid() As String = IO.File.ReadAllLines(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "/DalneRex Go/Cache/" & grids.cboFolders.Text & "/15.grid.csv")
+            Assert.Equal({"zoom,tilex,tiley,minx", "15,8692,12638,-84.5068359375", "15,8692,12639,-84.5068359375", "15,8693,12638,-84.495849609375", "15,8693,12639,-84.495849609375"},
+                         grid.Select(Function(l) String.Join(",", l.Split(","c).Take(4))))
+        End Using
+    End Sub
+
     ''' <summary>Runs an action that starts the 3D tools' listing worker and waits until it is done.</summary>
     Private Shared Sub ToolsRun(tools As frm3dTools, start As Action)
         start()

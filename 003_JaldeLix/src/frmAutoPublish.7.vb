@@ -200,6 +200,7 @@ Partial Public Class frmAutoPublish
 
         _path = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
         _path = _path & "\DalneRex Go\Cache"
+        CreateFolder(_path)
 
         'get directories in path
         _dirs = System.IO.Directory.GetDirectories(_path)

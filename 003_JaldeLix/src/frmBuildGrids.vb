@@ -95,7 +95,7 @@ Public Class frmBuildGrids
         Dim areaSelect As GMap.NET.RectLatLng
 
         Dim aryD As String()
-        ' GetDirectories throws if the cache folder does not exist yet.
+        CreateFolder(m_Pth)
         aryD = System.IO.Directory.GetDirectories(m_Pth)
         Dim lstItem As ListViewItem
 
