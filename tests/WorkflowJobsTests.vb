@@ -293,6 +293,25 @@ Public Class WorkflowJobsTests
     End Sub
 
     ''' <summary>
+    ''' Print Templates Add on the shipped sample workflow Hydrant opens the template builder with
+    ''' the fields of its lyr view to pick from.
+    ''' </summary>
+    <Fact>
+    Public Sub PrintTemplateAddListsTheSampleWorkflowsFields()
+        Dim main As Form1 = OpenForm1()
+        Dim wizard As WorkflowWizard = OpenWizard("Hydrant")
+        Dim listed As New List(Of String)
+        WhenShown(Of frmBuildTemplate)(Sub(b) listed.AddRange(Field(Of List(Of String))(b, "m_FList")))
+        ShowTabsOf(wizard.TabControl1) ' its tab first, then Print Templates (whose tab change reads the template folder)
+        ShowTabsOf(wizard.Button3)
+        wizard.Button3.PerformClick()
+        wizard.Close()
+        main.Close()
+        Assert.Equal({"GsID", "HydrantType", "MUID_G", "LINKID", "XLong", "YLat", "FlagDelete", "FlagActive", "Created", "LastUpdated", "GPSINFO", "FORMID", "DEVICEID", "ReportDate", "EditTable"},
+                     listed.Select(Function(f) f.Split("|"c)(0)))
+    End Sub
+
+    ''' <summary>
     ''' A workflow record double-clicked in the dashboard grid is edited and saved: the row in the
     ''' workflow table and the grid cell get the new value, and the row is stamped.
     ''' </summary>
