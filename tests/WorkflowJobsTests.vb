@@ -241,11 +241,8 @@ Public Class WorkflowJobsTests
     <Fact>
     Public Sub FeatureIsPrintedThroughTheWorkflowTemplate()
         Dim main As Form1 = OpenForm1()
-        Using cn As New Odbc.OdbcConnection(GsGO_CS(False, "60"))
-            cn.Open()
-            Call New Odbc.OdbcCommand("create view if not exists lyrHydrant as select * from Hydrant", cn).ExecuteNonQuery()
-        End Using
-        ' The template, laid out in the template builder the Print Templates tab opens
+        ' The template, laid out in the template builder that the Print Templates tab's Add opens on the
+        ' shipped sample's lyrHydrant
         Dim wizard As WorkflowWizard = OpenWizard("Hydrant")
         ShowTabsOf(wizard.RadioButton4)
         wizard.RadioButton5.Checked = True
@@ -290,25 +287,6 @@ Public Class WorkflowJobsTests
         Dim page As String = IO.File.ReadAllText(IO.Path.Combine(g_RootData, "_temp", "razor.html"))
         Assert.Contains("<h1>Hydrant Report</h1>", page)
         Assert.Contains("<h2>Hydrant</h2><div class=""grid_6""><dl><dt>HydrantType</dt><dd>Pillar &amp; cap</dd>", page)
-    End Sub
-
-    ''' <summary>
-    ''' Print Templates Add on the shipped sample workflow Hydrant opens the template builder with
-    ''' the fields of its lyr view to pick from.
-    ''' </summary>
-    <Fact>
-    Public Sub PrintTemplateAddListsTheSampleWorkflowsFields()
-        Dim main As Form1 = OpenForm1()
-        Dim wizard As WorkflowWizard = OpenWizard("Hydrant")
-        Dim listed As New List(Of String)
-        WhenShown(Of frmBuildTemplate)(Sub(b) listed.AddRange(Field(Of List(Of String))(b, "m_FList")))
-        ShowTabsOf(wizard.TabControl1) ' its tab first, then Print Templates (whose tab change reads the template folder)
-        ShowTabsOf(wizard.Button3)
-        wizard.Button3.PerformClick()
-        wizard.Close()
-        main.Close()
-        Assert.Equal({"GsID", "HydrantType", "MUID_G", "LINKID", "XLong", "YLat", "FlagDelete", "FlagActive", "Created", "LastUpdated", "GPSINFO", "FORMID", "DEVICEID", "ReportDate", "EditTable"},
-                     listed.Select(Function(f) f.Split("|"c)(0)))
     End Sub
 
     ''' <summary>
