@@ -241,11 +241,8 @@ Public Class WorkflowJobsTests
     <Fact>
     Public Sub FeatureIsPrintedThroughTheWorkflowTemplate()
         Dim main As Form1 = OpenForm1()
-        Using cn As New Odbc.OdbcConnection(GsGO_CS(False, "60"))
-            cn.Open()
-            Call New Odbc.OdbcCommand("create view if not exists lyrHydrant as select * from Hydrant", cn).ExecuteNonQuery()
-        End Using
-        ' The template, laid out in the template builder the Print Templates tab opens
+        ' The template, laid out in the template builder that the Print Templates tab's Add opens on the
+        ' shipped sample's lyrHydrant
         Dim wizard As WorkflowWizard = OpenWizard("Hydrant")
         ShowTabsOf(wizard.RadioButton4)
         wizard.RadioButton5.Checked = True
