@@ -300,4 +300,24 @@ Public Class Form1Tests
         map.Dispose()
     End Sub
 
+    ''' <summary>
+    ''' Picking a project in cboProjects shows its auto-process flag (the "|AUTOPROCESS" in its KeyWord)
+    ''' in cboAutoProcess and writes nothing: picking between two flagged projects leaves both flags
+    ''' stored and the combo on ON; the user's own pick of OFF writes the flag away.
+    ''' </summary>
+    <Fact>
+    Public Sub ProjectPickShowsTheAutoProcessFlagAndKeepsIt()
+        Dim f1 As Form1 = StartSignedIn()
+        For Each id As String In {"p1", "p2"}
+            Assert.True(g_Blob.AddGoProject(id))
+            Assert.True(g_Blob.UpdateGoProject(New GalveRio.GoProjectEntity(g_GoUID, id) With {.KeyWord = "Private Map|AUTOPROCESS"}))
+        Next
+        CallPrivate(f1, "GetProjects")
+        f1.cboProjects.SelectedIndex = 1
+        Assert.Equal({"Private Map|AUTOPROCESS", "Private Map|AUTOPROCESS"}, g_Blob.QueryGoProjects(True).OrderBy(Function(p) p.RowKey).Select(Function(p) p.KeyWord))
+        Assert.Equal("ON", f1.cboAutoProcess.Text)
+        f1.cboAutoProcess.SelectedIndex = 1
+        Assert.Equal({"Private Map|AUTOPROCESS", "Private Map"}, g_Blob.QueryGoProjects(True).OrderBy(Function(p) p.RowKey).Select(Function(p) p.KeyWord))
+    End Sub
+
 End Class

@@ -306,6 +306,8 @@ Partial Public Class Form1
         CloseMap()
 
         StatusLabelProject.Text = "P: " & g_GoProject.GoProjectID
+        ' Shown, not saved: under Mono TextChanged fires while Text still reads the old pick.
+        RemoveHandler cboAutoProcess.TextChanged, AddressOf cboAutoProcess_TextChanged
         cboAutoProcess.Text = "OFF"
         Try
             ' The flag is the "|AUTOPROCESS" suffix in KeyWord, checked ignoring case. If
@@ -318,6 +320,7 @@ Partial Public Class Form1
         Catch ex As Exception
 
         End Try
+        AddHandler cboAutoProcess.TextChanged, AddressOf cboAutoProcess_TextChanged
         TreeView1.Focus()
 
         Dim pn As String = g_GoProject.GoProjectID
@@ -411,8 +414,8 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Every change is written back through g_Blob.UpdateGoProject, including text set from
-    ''' code. Text other than ON or OFF saves KeyWord unchanged.
+    ''' The user's pick is written back through g_Blob.UpdateGoProject; a project pick sets the
+    ''' text without it. Text other than ON or OFF saves KeyWord unchanged.
     ''' </summary>
     Private Sub cboAutoProcess_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboAutoProcess.TextChanged
         If g_GoProject Is Nothing Then Exit Sub
