@@ -163,18 +163,26 @@ Public Class DashboardTests
                End Sub
     End Function
 
+    ''' <summary>Form1 behind the sign-in with a new project picked, its Dashboard button clicked (the dashboard in m_Dashboard).</summary>
+    Private Function Form1Dashboard() As JaldeLix.Form1
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+        Dim main As JaldeLix.Form1 = StartForm1()
+        PickNewProject(main)
+        Using New Dialogs()
+            main.tlDashboard.PerformClick()
+        End Using
+        m_Dashboard = Field(Of frmDashboard)(main, "m_Dashboard")
+        Return main
+    End Function
+
     ''' <summary>
     ''' Form1's Dashboard button behind the sign-in, on the account's workflow database (DSN GsGoCMCloud,
     ''' the stand-in's demoL): the Schema tree lists its views, and a view picked shows its fields.
     ''' </summary>
     <Fact>
     Public Sub Z2_Form1DashboardListsTheViewsInTheSchemaTree()
-        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
-        Dim main As JaldeLix.Form1 = StartForm1()
-        PickNewProject(main)
+        Dim main As JaldeLix.Form1 = Form1Dashboard()
         Using New Dialogs()
-            main.tlDashboard.PerformClick()
-            m_Dashboard = Field(Of frmDashboard)(main, "m_Dashboard")
             Assert.Contains("vwHydrantInspection", Node(m_Dashboard.TreeView1, "Schema\Schema").Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
             m_Dashboard.TreeView1.SelectedNode = Node(m_Dashboard.TreeView1, "Schema\Schema\vwHydrant")
             Pump(Function() m_Dashboard.DataGridView1.RowCount > 0)
@@ -191,17 +199,13 @@ Public Class DashboardTests
     ''' </summary>
     <Fact>
     Public Sub Z12_Form1DashboardAddedReportIsListedAndOpens()
-        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
-        Dim main As JaldeLix.Form1 = StartForm1()
-        PickNewProject(main)
+        Dim main As JaldeLix.Form1 = Form1Dashboard()
         Using New Dialogs(Sub(f)
                               DirectCast(f, frmAddReport).TextBox1.Text = "Flushing"
                               DirectCast(f, frmAddReport).ComboBox1.Text = "vwHydrant"
                               DirectCast(f, frmAddReport).ComboBox2.Text = "<Default>"
                               DirectCast(f, frmAddReport).butOK.PerformClick()
                           End Sub)
-            main.tlDashboard.PerformClick()
-            m_Dashboard = Field(Of frmDashboard)(main, "m_Dashboard")
             m_Dashboard.TreeView1.SelectedNode = Node(m_Dashboard.TreeView1, "User Reports\<Default>")
             m_Dashboard.AddReportMenuItem1.PerformClick()
             Assert.NotNull(Node(m_Dashboard.TreeView1, "User Reports\<Default>\Flushing"))
