@@ -417,7 +417,7 @@ Partial Public Class frmDashboard
 
     End Sub
 
-    Private Sub cboOption_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboOption.TextChanged
+    Private Sub cboOption_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboOption.SelectedIndexChanged
         Button6.Enabled = False
     End Sub
 

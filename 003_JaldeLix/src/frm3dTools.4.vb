@@ -318,13 +318,12 @@ Partial Public Class frm3dTools
 
     End Sub
 
-    Private Sub cboLasFiles_TextChanged(sender As Object, e As EventArgs) Handles cboLasFiles.TextChanged
+    Private Sub cboLasFiles_TextChanged(sender As Object, e As EventArgs) Handles cboLasFiles.SelectedIndexChanged
 
 
         g_Form.Cursor = Cursors.WaitCursor
         If chkFolder.Checked = False Then
-            ' TextChanged fires on every edit. lasinfo runs whenever the text names an existing
-            ' file.
+            ' It runs on every pick. lasinfo runs whenever the text names an existing file.
             Dim lFileName As String = txtLocalLASPath.Text & "\" & cboLasFiles.Text
             If File.Exists(lFileName) = True Then
                 Dim lHeader As String = ReadLASHeader(lFileName)

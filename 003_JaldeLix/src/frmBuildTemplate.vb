@@ -334,7 +334,7 @@ Class frmBuildTemplate
         SaveXML()
     End Sub
 
-    Private Sub cboHeaders_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboHeaders.TextChanged
+    Private Sub cboHeaders_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboHeaders.SelectedIndexChanged
         ' Both lists are refilled from the Fields table for the chosen header, ListView2 from its
         ' "1-" column and ListView3 from its "2-" column.
         ListView2.Items.Clear()

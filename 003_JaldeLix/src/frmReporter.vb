@@ -32,7 +32,7 @@ Public Class frmReporter
     ''' Any layer change clears every grouping and aggregate choice and refills the field lists, so
     ''' fields from an earlier layer can't stay selected.
     ''' </summary>
-    Private Sub cboLayers_TextChanged(sender As Object, e As EventArgs) Handles cboLayers.TextChanged
+    Private Sub cboLayers_TextChanged(sender As Object, e As EventArgs) Handles cboLayers.SelectedIndexChanged
         chkSelection.Checked = False
         chkSelection.Enabled = False
         cboGroup1.Items.Clear()

@@ -1,9 +1,9 @@
 -- A sample workflow "Hydrant" for the demo account's workflow database, laid out as
 -- clsWorkFlows.CreateWorkFlow and CreateViews make one (point type, one user field HydrantType),
--- listed in gsworkflows, gslayers and gsdashboard. lyrHydrant is made without its geometry::Point
--- column (Geo), which SQLite can't make; the qgis view is left out. Times are written as the
--- SQLite3 ODBC driver binds them (yyyy-mm-dd hh:mm:ss.fff), so OdbcCommandBuilder's row matches
--- hold. Rows use fixed GsIDs, so running this again adds nothing.
+-- listed in gsworkflows, gslayers and gsdashboard. lyrHydrant and lyrHydrantInspection are made
+-- without their geometry::Point column (Geo), which SQLite can't make; the qgis views are left
+-- out. Times are written as the SQLite3 ODBC driver binds them (yyyy-mm-dd hh:mm:ss.fff), so
+-- OdbcCommandBuilder's row matches hold. Rows use fixed GsIDs, so running this again adds nothing.
 
 CREATE TABLE IF NOT EXISTS Hydrant (
   GsID integer PRIMARY KEY,
@@ -62,6 +62,10 @@ CREATE VIEW IF NOT EXISTS vwHydrantInspection AS SELECT GsID, MUID_G, LINKID, XL
 CREATE VIEW IF NOT EXISTS lyrHydrant AS SELECT GsID, HydrantType, MUID_G, LINKID, XLong, YLat,
   FlagDelete, FlagActive, Created, LastUpdated, GPSInfo, FormID, DeviceID, ReportDate, 'vwHydrant' as EditTable
   FROM Hydrant WHERE flagdelete = 0;
+
+CREATE VIEW IF NOT EXISTS lyrHydrantInspection AS SELECT GsID, MUID_G, LINKID, XLong, YLat,
+  FlagDelete, FlagActive, Created, LastUpdated, GPSInfo, FormID, DeviceID, ReportDate, 'vwHydrantInspection' as EditTable
+  FROM HydrantInspection WHERE flagdelete = 0;
 
 INSERT OR IGNORE INTO GsWorkflows (GsID, WFName, WFTable, WFDescription, WFSettings, WFFeature)
   VALUES (1, 'Hydrant', 'Hydrant', 'Hydrant inspections', '2,19,500,,True,True,,1', 'lyrPoint');
