@@ -401,6 +401,10 @@ Public Class DashboardTests
             d.Button6.PerformClick()
             Assert.Equal("OPEN", Scalar("select status from Hydrant where gsid = 1"))
             Assert.Contains("No errors", dlg.Seen.Last())
+            ' A new option needs a new preview before Update
+            Assert.True(d.Button6.Enabled)
+            Pick(d.cboOption, "Make Lower Case")
+            Assert.False(d.Button6.Enabled)
         End Using
     End Sub
 
