@@ -215,6 +215,39 @@ Public Class DashboardTests
         main.Close()
     End Sub
 
+    ''' <summary>
+    ''' The dashboard's Reporter menu on a User Report of vwHydrant (listed in the report list, Refresh All):
+    ''' Form1's reporter lists the view's fields in Group 1 and Sum, and a group field and a Sum field
+    ''' picked from them give each group's sum (the default Sum type, no units) and count.
+    ''' </summary>
+    <Fact>
+    Public Sub Z13_Form1DashboardReporterSumsTheViewByAPickedField()
+        Dim main As JaldeLix.Form1 = Form1Dashboard()
+        IO.File.WriteAllText(Path.Combine(Path.GetDirectoryName(JaldeLix.g_RootWebIDPath.Replace("\", "/")), "DashboardReportList.go.txt"), "Hydrant totals^vwHydrant^Hydrants")
+        Dim lists As New List(Of String), report As String = Nothing
+        Dim reporter As Timer = EachShown(Of JaldeLix.frmReporter)(Sub(r)
+                                                                      lists.Add(String.Join(",", r.cboGroup1.Items.Cast(Of String)))
+                                                                      lists.Add(String.Join(",", r.cboSum.Items.Cast(Of String)))
+                                                                      Pick(r.cboGroup1, "HydrantType")
+                                                                      Pick(r.cboSum, "XLong")
+                                                                      r.Button1.PerformClick()
+                                                                      report = String.Join(";", r.DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(x) String.Join("|", x.Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value))).OrderBy(Function(s) s.ToLower()))
+                                                                      r.Close()
+                                                                  End Sub)
+        Using New Dialogs()
+            m_Dashboard.RefreshAllToolStripMenuItem.PerformClick()
+            Open(m_Dashboard, "User Reports\Hydrants\Hydrant totals")
+        End Using
+        m_Dashboard.ReporterToolStripMenuItem.PerformClick()
+        reporter.Stop()
+        main.Close()
+        Dim fields As String = String.Join(",", Query(JaldeLix.g_GoContainer.ConnectionString, "select * from vwHydrant").Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName))
+        Assert.Equal({fields, fields}, lists)
+        Dim totals As DataTable = Query(JaldeLix.g_GoContainer.ConnectionString, "select lower(ifnull(HydrantType, '')), total(XLong), count(*) from vwHydrant group by 1")
+        Assert.Equal(String.Join(";", totals.Rows.Cast(Of DataRow).Select(Function(x) x(0) & "|" & Format(CDbl(x(1)), "0.00") & "|" & x(2)).OrderBy(Function(s) s)),
+                     report.ToLower())
+    End Sub
+
     <Fact>
     Public Sub Z2_TreeFills()
         Dim d As frmDashboard = Host()
