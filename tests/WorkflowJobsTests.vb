@@ -234,43 +234,81 @@ Public Class WorkflowJobsTests
     End Sub
 
     ''' <summary>
+    ''' Runs build in the template builder that a button of the wizard's Print Templates tab (Add,
+    ''' Edit) opens, and closes the builder.
+    ''' </summary>
+    Private Shared Sub InTemplateBuilder(button As Button, build As Action(Of frmBuildTemplate))
+        Dim t As Timer = Nothing
+        t = EachShown(Of frmBuildTemplate)(Sub(b)
+                                              t.Stop()
+                                              build(b)
+                                              b.Close()
+                                          End Sub)
+        ShowTabsOf(button)
+        Try
+            button.PerformClick()
+        Finally
+            t.Stop()
+        End Try
+    End Sub
+
+    ''' <summary>Picks a header in the builder's Definition tab as the user picks it from the drop-down list.</summary>
+    Private Shared Sub PickHeader(b As frmBuildTemplate, index As Integer)
+        ShowTabsOf(b.cboHeaders)
+        CallPrivate(b, "cboHeaders_DropDown", b.cboHeaders, EventArgs.Empty)
+        b.cboHeaders.SelectedIndex = index
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Adds field to column 1 of the picked header (Add, frmPickColumn); returns the fields the picker offered.</summary>
+    Private Shared Function AddField(b As frmBuildTemplate, field As String) As String()
+        Dim offered As String() = Nothing
+        Dim pick As Timer = EachShown(Of frmPickColumn)(Sub(d)
+                                                           offered = d.ListBox1.Items.Cast(Of String).ToArray()
+                                                           d.ListBox1.SelectedItem = field & "|" & field
+                                                           d.Button2.PerformClick()
+                                                       End Sub)
+        b.butAdd1.PerformClick()
+        pick.Stop()
+        Return offered
+    End Function
+
+    ''' <summary>Adds a header in the builder's Headers tab and field to its column 1; returns the fields the picker offered.</summary>
+    Private Shared Function AddHeader(b As frmBuildTemplate, header As String, field As String) As String()
+        ShowTabsOf(b.Button2)
+        b.Button2.PerformClick()
+        b.ListView1.SelectedItems.Clear()
+        b.ListView1.Items(b.ListView1.Items.Count - 1).Selected = True
+        b.txtHeader.Text = header
+        b.Button1.PerformClick()
+        PickHeader(b, b.ListView1.Items.Count - 1)
+        Return AddField(b, field)
+    End Function
+
+    ''' <summary>
     ''' A feature of an XML export layer is printed through the workflow's feature print template
     ''' (made in the wizard's Print Templates tab): the page written holds the template's header and
-    ''' the feature's value under the field's label.
+    ''' the feature's value under the field's label. An Inspection template is laid out on the
+    ''' fields of the workflow's inspection view.
     ''' </summary>
     <Fact>
     Public Sub FeatureIsPrintedThroughTheWorkflowTemplate()
         Dim main As Form1 = OpenForm1()
         ' The template, laid out in the template builder that the Print Templates tab's Add opens on the
-        ' shipped sample's lyrHydrant
+        ' shipped sample's lyrHydrant (RadioButton4 Feature; RadioButton5 Inspection, on lyrHydrantInspection)
         Dim wizard As WorkflowWizard = OpenWizard("Hydrant")
         ShowTabsOf(wizard.RadioButton4)
         wizard.RadioButton5.Checked = True
         wizard.RadioButton4.Checked = True
-        Dim pickColumn As Timer = EachShown(Of frmPickColumn)(Sub(d)
-                                                                 d.ListBox1.SelectedItem = "HydrantType|HydrantType"
-                                                                 d.Button2.PerformClick()
-                                                             End Sub)
-        Dim build As Timer = Nothing
-        build = EachShown(Of frmBuildTemplate)(Sub(b)
-                                                   build.Stop()
-                                                   ShowTabsOf(b.Button2)
-                                                   b.Button2.PerformClick()
-                                                   b.ListView1.Items(0).Selected = True
-                                                   b.txtHeader.Text = "Hydrant"
-                                                   b.Button1.PerformClick()
-                                                   ShowTabsOf(b.butUpdateName)
-                                                   b.txtPrintReportName.Text = "Hydrant Report"
-                                                   b.butUpdateName.PerformClick()
-                                                   ShowTabsOf(b.butAdd1)
-                                                   CallPrivate(b, "cboHeaders_DropDown", b.cboHeaders, EventArgs.Empty)
-                                                   b.cboHeaders.SelectedIndex = 0
-                                                   b.butAdd1.PerformClick()
-                                                   b.Close()
-                                               End Sub)
-        ShowTabsOf(wizard.Button3)
-        wizard.Button3.PerformClick()
-        pickColumn.Stop()
+        InTemplateBuilder(wizard.Button3, Sub(b)
+                                             AddHeader(b, "Hydrant", "HydrantType")
+                                             ShowTabsOf(b.butUpdateName)
+                                             b.txtPrintReportName.Text = "Hydrant Report"
+                                             b.butUpdateName.PerformClick()
+                                         End Sub)
+        wizard.RadioButton5.Checked = True
+        Dim inspectionFields As String() = Nothing
+        InTemplateBuilder(wizard.Button3, Sub(b) inspectionFields = AddHeader(b, "Inspection", "LINKID"))
         wizard.Close()
 
         ShowHydrantLayer(main)
@@ -287,6 +325,43 @@ Public Class WorkflowJobsTests
         Dim page As String = IO.File.ReadAllText(IO.Path.Combine(g_RootData, "_temp", "razor.html"))
         Assert.Contains("<h1>Hydrant Report</h1>", page)
         Assert.Contains("<h2>Hydrant</h2><div class=""grid_6""><dl><dt>HydrantType</dt><dd>Pillar &amp; cap</dd>", page)
+        Assert.Equal(Workflows("select * from lyrHydrantInspection").Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName & "|" & c.ColumnName), inspectionFields)
+    End Sub
+
+    ''' <summary>
+    ''' A saved print template of two headers, opened with the Print Templates tab's Edit, shows each
+    ''' header's saved fields when the header is picked; a field added to one keeps the fields saved
+    ''' before in the template file.
+    ''' </summary>
+    <Fact>
+    Public Sub SavedTemplateEditShowsEachHeadersFields()
+        Dim main As Form1 = OpenForm1()
+        Dim wizard As WorkflowWizard = OpenWizard("Hydrant")
+        ShowTabsOf(wizard.RadioButton4)
+        wizard.RadioButton5.Checked = True
+        wizard.RadioButton4.Checked = True
+        InTemplateBuilder(wizard.Button3, Sub(b)
+                                             AddHeader(b, "Hydrant", "HydrantType")
+                                             AddHeader(b, "Location", "XLong")
+                                         End Sub)
+        wizard.ListBox1.SelectedIndex = 0
+        Dim shown As New List(Of String)
+        InTemplateBuilder(wizard.Button5, Sub(b)
+                                             For i As Integer = 0 To 1
+                                                 PickHeader(b, i)
+                                                 shown.Add(String.Join(",", b.ListView2.Items.Cast(Of ListViewItem).Select(Function(x) x.Text)))
+                                             Next
+                                             AddField(b, "YLat")
+                                         End Sub)
+        Dim file As String = IO.Path.Combine(CStr(wizard.ListBox1.Tag).Replace("\", "/"), CStr(wizard.ListBox1.SelectedItem))
+        wizard.Close()
+        main.Close()
+
+        Assert.Equal({"HydrantType", "XLong"}, shown)
+        Dim saved As New DataSet
+        saved.ReadXml(file, XmlReadMode.ReadSchema)
+        Dim header As Dictionary(Of String, String) = saved.Tables("Rows").Rows.Cast(Of DataRow).ToDictionary(Function(r) "1-" & CStr(r("RowID")), Function(r) CStr(r("Header")))
+        Assert.Equal({"Hydrant|HydrantType", "Location|XLong", "Location|YLat"}, saved.Tables("Fields").Rows.Cast(Of DataRow).Select(Function(r) header(r("ColumnID")) & "|" & r("Field")))
     End Sub
 
     ''' <summary>
