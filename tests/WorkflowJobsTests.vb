@@ -234,6 +234,18 @@ Public Class WorkflowJobsTests
     End Sub
 
     ''' <summary>
+    ''' Opens workflow Hydrant's wizard on its Print Templates tab with Feature picked (the tab reads
+    ''' its template folder when the pick changes).
+    ''' </summary>
+    Private Shared Function FeatureTemplates() As WorkflowWizard
+        Dim wizard As WorkflowWizard = OpenWizard("Hydrant")
+        ShowTabsOf(wizard.RadioButton4)
+        wizard.RadioButton5.Checked = True
+        wizard.RadioButton4.Checked = True
+        Return wizard
+    End Function
+
+    ''' <summary>
     ''' Runs build in the template builder that a button of the wizard's Print Templates tab (Add,
     ''' Edit) opens, and closes the builder.
     ''' </summary>
@@ -296,10 +308,7 @@ Public Class WorkflowJobsTests
         Dim main As Form1 = OpenForm1()
         ' The template, laid out in the template builder that the Print Templates tab's Add opens on the
         ' shipped sample's lyrHydrant (RadioButton4 Feature; RadioButton5 Inspection, on lyrHydrantInspection)
-        Dim wizard As WorkflowWizard = OpenWizard("Hydrant")
-        ShowTabsOf(wizard.RadioButton4)
-        wizard.RadioButton5.Checked = True
-        wizard.RadioButton4.Checked = True
+        Dim wizard As WorkflowWizard = FeatureTemplates()
         InTemplateBuilder(wizard.Button3, Sub(b)
                                              AddHeader(b, "Hydrant", "HydrantType")
                                              ShowTabsOf(b.butUpdateName)
@@ -336,10 +345,7 @@ Public Class WorkflowJobsTests
     <Fact>
     Public Sub SavedTemplateEditShowsEachHeadersFields()
         Dim main As Form1 = OpenForm1()
-        Dim wizard As WorkflowWizard = OpenWizard("Hydrant")
-        ShowTabsOf(wizard.RadioButton4)
-        wizard.RadioButton5.Checked = True
-        wizard.RadioButton4.Checked = True
+        Dim wizard As WorkflowWizard = FeatureTemplates()
         InTemplateBuilder(wizard.Button3, Sub(b)
                                              AddHeader(b, "Hydrant", "HydrantType")
                                              AddHeader(b, "Location", "XLong")
