@@ -36,7 +36,7 @@ Friend Class clsCN
                 db = New System.Data.OleDb.OleDbDataAdapter
                 db.SelectCommand = New System.Data.OleDb.OleDbCommand(argSQL, New System.Data.OleDb.OleDbConnection(ConnectionString))
                 db.Fill(ds, argTablename)
-            ElseIf Database.ToUpper.EndsWith(".CSV") Then
+            ElseIf Database.ToUpper.EndsWith(".CSV") Or Database.ToUpper.EndsWith(".XGD") Then
                 db = New System.Data.OleDb.OleDbDataAdapter
                 db.SelectCommand = New System.Data.OleDb.OleDbCommand(argSQL, New System.Data.OleDb.OleDbConnection(ConnectionString))
                 db.Fill(ds, argTablename)
@@ -72,10 +72,10 @@ Friend Class clsCN
     End Function
 
     Public Function modGetOdbcCNSchema(Database As String, argPWD As String, Optional getViews As Boolean = False) As Data.DataTable
+        Dim dbConnection As OleDbConnection = Nothing
+        Dim odbcConnection As OdbcConnection = Nothing
         Try
             Dim ConnectionString As String = ""
-            Dim dbConnection As OleDbConnection
-            Dim odbcConnection As OdbcConnection
 
             mvarPassword = argPWD
             ConnectionString = GetConnectionString(Database)
@@ -90,7 +90,7 @@ Friend Class clsCN
                 Else
                     dbt = dbConnection.GetSchema("Tables")
                 End If
-            ElseIf Database.ToUpper.EndsWith(".AVA") Then
+            ElseIf Database.ToUpper.EndsWith(".AVA") Or Database.ToUpper.EndsWith(".CSV") Then
                 dbConnection = New System.Data.OleDb.OleDbConnection(ConnectionString)
                 dbConnection.Open()
                 If getViews Then
@@ -129,6 +129,13 @@ Friend Class clsCN
                 g_LastErrorMsg = g_LastErrorMsg & "--->" & ex.InnerException.Message
             End If
             Return Nothing
+        Finally
+            If Not dbConnection Is Nothing Then
+                dbConnection.Dispose()
+            End If
+            If Not odbcConnection Is Nothing Then
+                odbcConnection.Dispose()
+            End If
         End Try
 
     End Function
@@ -144,7 +151,7 @@ Friend Class clsCN
                 db.SelectCommand = New System.Data.OleDb.OleDbCommand(argSQL, New System.Data.OleDb.OleDbConnection(ConnectionString))
 
                 db.FillSchema(ds, SchemaType.Source, "Schema")
-            ElseIf Database.ToUpper.EndsWith(".AVA") Then
+            ElseIf Database.ToUpper.EndsWith(".AVA") Or Database.ToUpper.EndsWith(".CSV") Then
                 ' Need to use OleDB
                 db = New System.Data.OleDb.OleDbDataAdapter
                 db.SelectCommand = New System.Data.OleDb.OleDbCommand(argSQL, New System.Data.OleDb.OleDbConnection(ConnectionString))
@@ -355,7 +362,7 @@ Friend Class clsCN
                     db = New System.Data.OleDb.OleDbDataAdapter
                     db.SelectCommand = New System.Data.OleDb.OleDbCommand(argSQL, New System.Data.OleDb.OleDbConnection(ConnectionString))
                     db.Fill(ds, argTablename)
-                ElseIf Database.ToUpper.EndsWith(".AVA") Then
+                ElseIf Database.ToUpper.EndsWith(".AVA") Or Database.ToUpper.EndsWith(".CSV") Then
                     ' Need to use OleDB
                     db = New System.Data.OleDb.OleDbDataAdapter
                     db.SelectCommand = New System.Data.OleDb.OleDbCommand(argSQL, New System.Data.OleDb.OleDbConnection(ConnectionString))
