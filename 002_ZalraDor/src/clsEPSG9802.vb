@@ -356,26 +356,30 @@ Public Class clsEPSG9802
         ' there.
         If System.IO.File.Exists(_Path) Then Exit Sub
 
-        Dim _fs As System.IO.FileStream
+        Dim _fs As System.IO.FileStream = Nothing
         Dim _asm As System.Reflection.Assembly
         _asm = System.Reflection.Assembly.GetExecutingAssembly()
         Dim _Stream As System.IO.Stream = _asm.GetManifestResourceStream("ZalraDor.KY1Z.txt")
-        Dim _Info() As Byte
-        ReDim _Info(_Stream.Length)
-        Dim _Base As Integer = 0
-        Dim _Sz As Integer = _Stream.Length
-        Dim _Read As Integer
-        Do While (_Sz + 1) > 0
-            _Read = _Stream.Read(_Info, _Base, _Sz)
-            If _Read = 0 Then Exit Do
-            _Base = _Base + 1
-            _Sz = _Sz - 1
-        Loop
+        Try
+            Dim _Info() As Byte
+            ReDim _Info(_Stream.Length - 1)
+            Dim _Base As Integer = 0
+            Dim _Sz As Integer = _Stream.Length
+            Dim _Read As Integer
+            Do While _Sz > 0
+                _Read = _Stream.Read(_Info, _Base, _Sz)
+                If _Read = 0 Then Exit Do
+                _Base = _Base + _Read
+                _Sz = _Sz - _Read
+            Loop
 
-        _fs = New System.IO.FileStream(_Path, IO.FileMode.Create)
-        _fs.Write(_Info, 0, _Info.Length)
-        _fs.Close() : _fs = Nothing
-        _Stream = Nothing
+            _fs = New System.IO.FileStream(_Path, IO.FileMode.Create)
+            _fs.Write(_Info, 0, _Info.Length)
+        Finally
+            If _fs IsNot Nothing Then _fs.Close() : _fs = Nothing
+            If _Stream IsNot Nothing Then _Stream.Dispose()
+            _Stream = Nothing
+        End Try
     End Sub
     ''' <summary>
     ''' Same acceptance rules as ReadProjection, applied to the embedded zone definition.
