@@ -127,15 +127,15 @@ Friend Class clsPanel
         ' Clearing first keeps old rows off screen during the load and fires DataSourceChanged,
         ' which resets the record count label.
         m_Grid.DataSource = Nothing
-        ' A busy worker gets one 3-second wait on the calling thread; if it is still running after
-        ' that, this call starts nothing.
+        ' A busy worker gets a wait of up to 3 seconds on the calling thread, which keeps handling
+        ' messages meanwhile; if it is still running after that, this call starts nothing.
         If m_Worker.IsBusy = False Then
             m_Worker.RunWorkerAsync()
         Else
             LastActivity.Start()
 
-            While LastActivity.ElapsedMilliseconds < 3000
-
+            While LastActivity.ElapsedMilliseconds < 3000 AndAlso m_Worker.IsBusy
+                Application.DoEvents()
             End While
             LastActivity.Stop()
             If m_Worker.IsBusy = False Then
@@ -146,8 +146,8 @@ Friend Class clsPanel
     End Sub
 
     ''' <summary>
-    ''' Runs off the UI thread. Any exception is only written to debug output, so RunWorkerCompleted
-    ''' sees whatever m_DS holds at that point.
+    ''' Runs off the UI thread. Any exception clears m_DS and is passed on to RunWorkerCompleted
+    ''' through e.Error.
     ''' </summary>
     Private Sub m_Worker_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles m_Worker.DoWork
         Try
@@ -159,9 +159,9 @@ Friend Class clsPanel
             Dim strToDate As String = g_Form.DTTo.Value.Month & "/" & g_Form.DTTo.Value.Day & "/" & g_Form.DTTo.Value.Year
             strFromDate = g_Form.DTFrom.Value.Month & "/" & g_Form.DTFrom.Value.Day & "/" & g_Form.DTFrom.Value.Year
             ' The end date moves one day later so rows from any time on the chosen last day pass
-            ' the <= test. After this line strToDate takes the current culture's date format,
-            ' while strFromDate stays month/day/year.
-            strToDate = DateAdd(DateInterval.Day, 1, CDate(strToDate))
+            ' the <= test. Both strToDate and strFromDate stay month/day/year.
+            Dim dtToNext As Date = g_Form.DTTo.Value.Date.AddDays(1)
+            strToDate = dtToNext.Month & "/" & dtToNext.Day & "/" & dtToNext.Year
             Dim strSQL As String
             If Me.m_IsSchema = False Then
                 If g_LocalDashboard And Me.m_IsMainPanel = True Then
@@ -187,10 +187,15 @@ Friend Class clsPanel
                 Else
                     If Me.m_View.ToLower.StartsWith("select") Then
                         Select Case g_MapSyncType.ToLower
-                            ' No query runs for these types, so m_DS keeps whatever the previous
-                            ' load left.
+                            ' For these types the stored query runs with its placeholders filled
+                            ' but without the appended where clause.
                             Case "ma", "ma2"
                                 ' 11112020 remove the where clause 
+                                Dim SQLNoWhere As String = Me.m_View.Replace("[date1]", strFromDate)
+                                SQLNoWhere = SQLNoWhere.Replace("[date2]", strToDate)
+                                Me.m_DS = Nothing
+                                Me.m_DS = cls.modGetOdbcDataSet(Me.m_CN, SQLNoWhere, Me.m_View, "")
+                                Me.m_SQL = SQLNoWhere
                                 Exit Select
                             Case Else
                                 ' [date1] and [date2] inside the stored query get the same dates
@@ -285,10 +290,15 @@ Friend Class clsPanel
 
         Catch ex As Exception
             Debug.WriteLine(ex.Message)
+            Me.m_DS = Nothing
+            Throw
         End Try
     End Sub
 
     Private Sub m_Worker_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_Worker.RunWorkerCompleted
+        If e.Error IsNot Nothing Then
+            MessageBox.Show(e.Error.Message)
+        End If
         ' The date pickers stay disabled unless the loaded data depends on the date range.
         g_Form.DTFrom.Enabled = False
         g_Form.DTTo.Enabled = False
