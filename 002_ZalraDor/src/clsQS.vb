@@ -248,10 +248,10 @@ Public Class clsQS
                 ' Matches when the centre lies inside the feature box grown by W and H on each
                 ' side.
                 strBaseSQL += " where ([X] >= mingx - [W] and [X] <= maxgx + [W] and [Y] >= mingy - [H] and [Y] <= maxgy + [H])"
-                strBaseSQL = strBaseSQL.Replace("[X]", X.ToString)
-                strBaseSQL = strBaseSQL.Replace("[Y]", Y.ToString)
-                strBaseSQL = strBaseSQL.Replace("[W]", W.ToString)
-                strBaseSQL = strBaseSQL.Replace("[H]", H.ToString)
+                strBaseSQL = strBaseSQL.Replace("[X]", X.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                strBaseSQL = strBaseSQL.Replace("[Y]", Y.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                strBaseSQL = strBaseSQL.Replace("[W]", W.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                strBaseSQL = strBaseSQL.Replace("[H]", H.ToString(System.Globalization.CultureInfo.InvariantCulture))
                 ' The table name is put in last so that the [X], [Y], [W] and [H] substitutions
                 ' cannot alter it.
                 strBaseSQL = strBaseSQL.Replace("[L]", m_Table)
@@ -337,10 +337,10 @@ Public Class clsQS
 
                 ' Matches vehicles whose position is within W and H of the window centre.
                 strBaseSQL += " where ([X] >= xcoord - [W] and [X] <= xcoord + [W] and [Y] >= ycoord - [H] and [Y] <= ycoord + [H])"
-                strBaseSQL = strBaseSQL.Replace("[X]", X.ToString)
-                strBaseSQL = strBaseSQL.Replace("[Y]", Y.ToString)
-                strBaseSQL = strBaseSQL.Replace("[W]", W.ToString)
-                strBaseSQL = strBaseSQL.Replace("[H]", H.ToString)
+                strBaseSQL = strBaseSQL.Replace("[X]", X.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                strBaseSQL = strBaseSQL.Replace("[Y]", Y.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                strBaseSQL = strBaseSQL.Replace("[W]", W.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                strBaseSQL = strBaseSQL.Replace("[H]", H.ToString(System.Globalization.CultureInfo.InvariantCulture))
                 strBaseSQL = strBaseSQL.Replace("[L]", m_Table)
 
                 strSQL = strBaseSQL & " and " & m_Field
@@ -406,10 +406,10 @@ Public Class clsQS
                 H = H / 2
 
                 strBaseSQL += " where ([X] >= longitude - [W] and [X] <= longitude + [W] and [Y] >= latitude - [H] and [Y] <= latitude + [H])"
-                strBaseSQL = strBaseSQL.Replace("[X]", X.ToString)
-                strBaseSQL = strBaseSQL.Replace("[Y]", Y.ToString)
-                strBaseSQL = strBaseSQL.Replace("[W]", W.ToString)
-                strBaseSQL = strBaseSQL.Replace("[H]", H.ToString)
+                strBaseSQL = strBaseSQL.Replace("[X]", X.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                strBaseSQL = strBaseSQL.Replace("[Y]", Y.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                strBaseSQL = strBaseSQL.Replace("[W]", W.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                strBaseSQL = strBaseSQL.Replace("[H]", H.ToString(System.Globalization.CultureInfo.InvariantCulture))
                 strBaseSQL = strBaseSQL.Replace("[L]", m_Table)
 
                 strSQL = strBaseSQL & " and " & m_Field
