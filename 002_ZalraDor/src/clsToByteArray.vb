@@ -8,7 +8,7 @@ Public Class clsToByteArray
     '-------------------------------------------- BEGIN === READ/WRITE FILE FUNCTIONS --------------------------
     Friend Function ReadFiletoByteArray(ByVal argFile As String) As Byte()
         Try
-            Dim fs As New FileStream(argFile, FileMode.Open)
+            Dim fs As New FileStream(argFile, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
             Dim r As New BinaryReader(fs)
             ' A missing file, or a length above Integer.MaxValue, throws and returns Nothing.
             Dim bytes() As Byte = r.ReadBytes(CInt(fs.Length))
@@ -41,7 +41,7 @@ Public Class clsToByteArray
                 fs.Dispose()
             End If
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
     '----------- POINTS/ARRAYS/XML -------------------------------------------------------------------
