@@ -15,9 +15,9 @@ Public Class clsXGGeoCodeResults
 #End Region
 
     Private m_FullStreet As String = ""
-    Private m_City As String = "'"
+    Private m_City As String = ""
     Private m_State As String = ""
-    Private m_County As String = "'"
+    Private m_County As String = ""
     Private m_ZipCode As String = ""
     ''' <summary>
     ''' The coordinates stay at 0 until a result is assigned.
