@@ -110,6 +110,7 @@ Public Class clsXGGs
             l_cn = New clsCN
             m_RootPath = GetRootPath2()
             m_DBPath = argDBPath
+            m_Initialized = False
             If IO.File.Exists(argDBPath) = False Then
                 m_DBPath = m_RootPath & m_DBPath
             End If
@@ -213,7 +214,7 @@ Public Class clsXGGs
                     End While
                 End If
 
-                l_dr2 = l_cn.modGetOdbcDataReader(argDBPath, "select * from xgsuffixdir", "settings", m_Pwd)
+                l_dr2 = l_cn.modGetOdbcDataReader(m_DBPath, "select * from xgsuffixdir", "settings", m_Pwd)
                 If l_dr2 Is Nothing = False Then
                     While l_dr2.Read
                         l_strType = AddSuffixType()
@@ -234,7 +235,7 @@ Public Class clsXGGs
     Private m_ResultsCnt As Integer
     Private Sub ClearResults()
         m_ResultsCnt = 0
-        ReDim m_Results(m_ResultsCnt)
+        ReDim m_Results(m_ResultsCnt - 1)
     End Sub
     Private Sub AddtoResults(ByVal argResult As clsXGGeoCodeResults)
 
@@ -956,7 +957,7 @@ Public Class clsXGGs
                         m_GoProjection = "kynz.txt"
                     Case "nad_1983_stateplane_kentucky_fips_1600_feet_prj"
                         m_GoProjection = "ky1z.txt"
-                    Case "nad_1983_statelane_tennessee_fips_4100_feet_prj"
+                    Case "nad_1983_stateplane_tennessee_fips_4100_feet_prj"
                         m_GoProjection = "tn1z.txt"
                 End Select
                 Return True
@@ -1030,6 +1031,13 @@ Public Class clsXGGs
                         l_Row.Item("featuretype") = .FeatureType
                         l_Row.Item("MUIDG") = .MUIDG
                         l_Row.Item("Layername") = .LayerName
+                        If .FInfo Is Nothing = False AndAlso .Info Is Nothing = False Then
+                            For j As Integer = 0 To Math.Min(.FInfo.Length, .Info.Length) - 1
+                                If .FInfo(j) <> "" AndAlso l_Table.Columns.Contains(.FInfo(j)) Then
+                                    l_Row.Item(.FInfo(j)) = .Info(j)
+                                End If
+                            Next
+                        End If
                         l_Row.Item("geometry") = ""
                         l_Row.Item("geometrytype") = "POINT"
                         If .gsPolygon <> "" Then
@@ -1243,8 +1251,10 @@ Public Class clsXGGs
                     l_Result.y1 = l_Dr("y1")
                     If m_MP > 0 Then
                         l_Xy = GetXYbyMP(m_MP, l_Dr("fid"))
-                        l_Result.X1 = l_Xy.X
-                        l_Result.y1 = l_Xy.Y
+                        If l_Xy Is Nothing = False Then
+                            l_Result.X1 = l_Xy.X
+                            l_Result.y1 = l_Xy.Y
+                        End If
                     End If
 
                     AddtoResults(l_Result)
@@ -1500,8 +1510,10 @@ Public Class clsXGGs
                         l_Result.y1 = l_Dr("y1")
                         If m_AddNum > 0 Then
                             l_XY = GetXYbyAddNum(m_AddNum, l_Dr("fid"))
-                            l_Result.X1 = l_XY.X
-                            l_Result.y1 = l_XY.Y
+                            If l_XY Is Nothing = False Then
+                                l_Result.X1 = l_XY.X
+                                l_Result.y1 = l_XY.Y
+                            End If
                         End If
                         AddtoResults(l_Result)
                         l_ls += 1
@@ -1608,8 +1620,10 @@ Public Class clsXGGs
                         l_Result.y1 = l_Dr("y1")
                         If m_AddNum > 0 Then
                             l_XY = GetXYbyAddNum(m_AddNum, l_Dr("fid"))
-                            l_Result.X1 = l_XY.X
-                            l_Result.y1 = l_XY.Y
+                            If l_XY Is Nothing = False Then
+                                l_Result.X1 = l_XY.X
+                                l_Result.y1 = l_XY.Y
+                            End If
                         End If
 
 
