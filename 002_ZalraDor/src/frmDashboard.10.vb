@@ -132,6 +132,7 @@ Partial Public Class frmDashboard
 
     Private Sub CalculateLatLngByZipcodeToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles CalculateLatLngByZipcodeToolStripMenuItem.Click
         Dim RenamingColumn As String = ""
+        If nObj.Grid Is Nothing Then Exit Sub
         Dim dtWork As DataTable = nObj.Grid.DataSource
         If dtWork Is Nothing Then Exit Sub
 
@@ -249,8 +250,8 @@ Partial Public Class frmDashboard
             Dim sqlUPDATE As String = ""
             Dim gsID As Integer
             For Each rw In dtWork.Rows
-                ' gsid is converted to Integer. Any exception in the loop lands in the empty
-                ' Catch, which stops the remaining rows and falls through to the refresh.
+                ' gsid is converted to Integer. Any exception in the loop lands in the Catch,
+                ' which reports it, stops the remaining rows and falls through to the refresh.
                 gsID = rw("gsid")
                 ' Rebuilds geo from the text in the GEOLIST column with SRID 4326. MakeValid runs
                 ' only when this rebuild reports success, so a failed row is never validated.
@@ -263,6 +264,7 @@ Partial Public Class frmDashboard
                 End If
             Next
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "DalneRex Go")
         End Try
         If ToolStrip1.BackColor = Color.OrangeRed Then
             Call butViewClearFilter_Click(butViewClearFilter, New EventArgs)
@@ -314,7 +316,7 @@ Partial Public Class frmDashboard
 
 
             Dim Muidx As String = ""
-            If DataTableColumnExists(DataGridView1.DataSource, "muid_g") Then
+            If DataGridView1.CurrentRow IsNot Nothing AndAlso DataTableColumnExists(DataGridView1.DataSource, "muid_g") Then
                 Muidx = DataGridView1.CurrentRow.Cells("muid_g").Value
             End If
             m_LinkMedia.MapMuidg = Muidx
