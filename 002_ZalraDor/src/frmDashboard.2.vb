@@ -41,8 +41,7 @@ Partial Public Class frmDashboard
                 ' to start, only the header line is returned.
                 If GeoClient.InitializeSearch(CheckforSlash(g_RootWebIDPath) & "geosearchlayers\addressgeosearch.gse") = True Then
                     ' Table 0 must have x1 (longitude), y1 (latitude) and muid_g columns. A
-                    ' missing column or a value that won't convert lands in the catch and returns
-                    ' "".
+                    ' missing column or a value that won't convert throws to the caller.
                     For Each row As Object In argDS.Tables(0).Rows
                         Dim nLon As Double = row("x1")
                         Dim nLat As Double = row("y1")
@@ -61,7 +60,7 @@ Partial Public Class frmDashboard
                             End If
                             If GeoClient.m_CalcMP <> "" Then result &= "|" & GeoClient.m_CalcMP
                             ' Remove(0, 6) drops the first six characters; a place text shorter
-                            ' than six throws, and the catch then returns "" for the whole export.
+                            ' than six throws, and the exception reaches the caller.
                             If GeoClient.m_CalcPlace <> "" Then result &= "|" & GeoClient.m_CalcPlace.Remove(0, 6).Trim
                             If GeoClient.m_CalcStreet <> "" Then
                                 result &= "|" & GeoClient.m_CalcStreet
@@ -77,7 +76,7 @@ Partial Public Class frmDashboard
             GeoClient = Nothing
             Return resultText
         Catch ex As Exception
-            Return ""
+            Throw
         End Try
 
     End Function
@@ -166,7 +165,7 @@ Partial Public Class frmDashboard
             End If
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
