@@ -8,8 +8,7 @@ Partial Public Class frmDashboard
 #End Region
     ''' <summary>
     ''' Writes argDT to argPath\argNm.csv as a header line plus one line per row, every value in
-    ''' double quotes. Any exception is swallowed, so a failed export gives no message and writes no
-    ''' file.
+    ''' double quotes. Any exception is shown in a message and no file is written.
     ''' </summary>
     Friend Sub ExportCSV(argPath As String, argNm As String, argDT As DataTable, Optional ByVal ShowMsg As Boolean = True)
         Try
@@ -76,7 +75,7 @@ Partial Public Class frmDashboard
                                 ' header.
                                 If Not dt.Columns(i).DataType Is GetType(System.Object) Then
                                     If Not IsDBNull(dr(i)) Then
-                                        pFieldName = """" & dr(i).ToString & ""","
+                                        pFieldName = """" & dr(i).ToString.Replace("""", """""") & ""","
                                         pStr = pStr.Append(pFieldName)
                                     Else
                                         pFieldName = """"","
@@ -107,6 +106,7 @@ Partial Public Class frmDashboard
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Data Manager")
         End Try
         g_Form.Cursor = Cursors.Default
     End Sub
@@ -248,6 +248,7 @@ Partial Public Class frmDashboard
 
             pDS = iCN.modGetOdbcDataSet(g_CN, "Select * from gsworkflows", "dashboard", "")
             If pDS Is Nothing Then MsgBox("nothing")
+            If Not pDS Is Nothing Then
             pDT = pDS.Tables(0)
 
             pRootNode = TreeView1.Nodes.Add("Workflow Reports")
@@ -341,6 +342,7 @@ Partial Public Class frmDashboard
                 pChildNode.Tag = pPanel
 
             Next
+            End If
             pDS = iCN.modGetOdbcDataSet(g_CN, "Select * from gslayers", "dashboard", "")
             ' A Nothing dataset leaves out the "GIS Layers" root altogether.
             If Not pDS Is Nothing Then
