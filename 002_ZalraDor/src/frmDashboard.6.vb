@@ -4,6 +4,7 @@ Imports System.Data.SqlClient
 Imports System, System.IO, System.Text, System.Net.Mail
 Imports Microsoft.VisualBasic
 Imports System.Drawing.Printing
+Imports System.Text.RegularExpressions
 Imports GsGoGenericPrint
 Partial Public Class frmDashboard
     Inherits System.Windows.Forms.Form
@@ -98,7 +99,7 @@ Partial Public Class frmDashboard
             aObj.ComboBox1.Items.Add(xStr)
         Next
 
-        For Each obj In TreeView1.Nodes
+        For Each obj In TreeView1.SelectedNode.Parent.Parent.Nodes
             If Not obj.Text.ToLower = "schema" Then
                 aObj.ComboBox2.Items.Add(obj.Text)
             End If
@@ -144,7 +145,7 @@ Partial Public Class frmDashboard
                                 ' writes a pipe before each entry, so every stored entry has one.
                                 ' The match is case-insensitive on all three fields, but Replace
                                 ' removes the exact stored text.
-                                fstr2 = fstr2.Replace("|" & wStr, "")
+                                fstr2 = Regex.Replace(fstr2, "\|" & Regex.Escape(wStr) & "(?=\||\s*$)", "")
                             End If
                         End If
                     End If
@@ -193,7 +194,7 @@ Partial Public Class frmDashboard
                 If f(2).ToLower = obj.Parent.Text.ToLower Then
                     If f(0).ToLower = obj.Text.ToLower Then
                         If f(1).ToLower = pan.ViewName.ToLower Then
-                            fstr2 = fstr2.Replace("|" & wStr, "")
+                            fstr2 = Regex.Replace(fstr2, "\|" & Regex.Escape(wStr) & "(?=\||\s*$)", "")
                         End If
                     End If
                 End If
@@ -229,6 +230,8 @@ Partial Public Class frmDashboard
             ' Lets the working indicator repaint before the loop blocks the UI thread.
             Application.DoEvents()
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "DalneRex Go")
+            Return
         End Try
         Try
             Dim xl As New clsGoHydrantCalc
@@ -260,6 +263,7 @@ Partial Public Class frmDashboard
             Next 'dr
             xl = Nothing
         Catch ex As Exception
+            MsgBox("FlowGPM update stopped before all records were updated: " & ex.Message, MsgBoxStyle.Critical, "DalneRex Go")
         End Try
         ' When the toolbar is OrangeRed the filter is cleared first. The panel is refilled either
         ' way so the new values show.
@@ -320,6 +324,7 @@ Partial Public Class frmDashboard
             Next 'dr
             xl = Nothing
         Catch ex As Exception
+            MsgBox("Flow20PSI update stopped before all records were updated: " & ex.Message, MsgBoxStyle.Critical, "DalneRex Go")
         End Try
         If ToolStrip1.BackColor = Color.OrangeRed Then
             butViewClearFilter_Click(butViewClearFilter, New EventArgs)
