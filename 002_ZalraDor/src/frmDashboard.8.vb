@@ -67,6 +67,7 @@ Partial Public Class frmDashboard
                 End If
             Next
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "DalneRex Go")
 
         End Try
         If ToolStrip1.BackColor = Color.OrangeRed Then
@@ -134,6 +135,7 @@ Partial Public Class frmDashboard
             UpdateODBCTable(nObj.CN, sView, sSQL)
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "DalneRex Go")
 
         End Try
         If ToolStrip1.BackColor = Color.OrangeRed Then
@@ -190,6 +192,7 @@ Partial Public Class frmDashboard
             UpdateODBCTable(nObj.CN, sView, sSQL)
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "DalneRex Go")
 
         End Try
         If ToolStrip1.BackColor = Color.OrangeRed Then
@@ -241,6 +244,7 @@ Partial Public Class frmDashboard
             DeleteODBCTable(nObj.CN, sView, sSQL)
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "DalneRex Go")
 
         End Try
         If ToolStrip1.BackColor = Color.OrangeRed Then
@@ -288,6 +292,7 @@ Partial Public Class frmDashboard
             UpdateODBCTable(nObj.CN, sView, sSQL)
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "DalneRex Go")
 
         End Try
         If ToolStrip1.BackColor = Color.OrangeRed Then
@@ -491,6 +496,7 @@ Partial Public Class frmDashboard
             f = Nothing
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "DalneRex Go")
 
         End Try
 
