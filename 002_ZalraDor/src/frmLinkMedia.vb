@@ -214,7 +214,11 @@ Public Class frmLinkMedia
                         ' target already exists. That failure is swallowed per file, so the
                         ' remaining files are still moved.
                         If cboOption.SelectedIndex = 0 Then
-                            File.Copy(sFile, CheckforSlash(m_Folder) + filename, True)
+                            Try
+                                File.Copy(sFile, CheckforSlash(m_Folder) + filename, True)
+                            Catch ex As Exception
+                                MsgBox(ex.Message, MsgBoxStyle.Exclamation, "DalneRex Go")
+                            End Try
                         Else
                             Try
                                 File.Move(sFile, CheckforSlash(m_Folder) + filename)
