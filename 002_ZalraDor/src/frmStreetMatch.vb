@@ -58,8 +58,8 @@ Public Class frmStreetMatch
                 nCmdStr = nCmdStr & " where gsid = ?"
 
                 ' With no street picked, the street is written as an empty string.
-                If UpdateODBCTable(nObj.CN, EditTable, nCmdStr, New Object() {If(newstreet, ""), Date.Now.ToString, gsid}) Then
-
+                If Not UpdateODBCTable(nObj.CN, EditTable, nCmdStr, New Object() {If(newstreet, ""), Date.Now.ToString, gsid}) Then
+                    MessageBox.Show("Record " & gsid & " was not saved.")
                 End If
             Next
         Catch ex As Exception
@@ -91,12 +91,11 @@ Public Class frmStreetMatch
 
             nAdapter.UpdateCommand.ExecuteNonQuery()
 
-            nConn.Close()
-            nConn.Dispose()
-
-
         Catch ex As Exception
             Return False
+        Finally
+            nConn.Close()
+            nConn.Dispose()
         End Try
         Return True
 
