@@ -99,6 +99,8 @@ Module modDashboard
 
         Catch ex As Exception
 
+        Finally
+            cn.Close()
         End Try
 
     End Sub
@@ -255,7 +257,7 @@ Module modDashboard
             Return textEncoding.GetString(ms.ToArray())
 
         Catch ex As Exception
-            Return ex.Message
+            Return ""
 
         End Try
     End Function
