@@ -167,8 +167,10 @@ Partial Public Class Form1
                                         ' The centre point set in the branch above becomes
                                         ' xlong/ylat, so each row holds both the full geometry and
                                         ' a single position.
-                                        l_NewRow("xlong") = pnt.X
-                                        l_NewRow("ylat") = pnt.Y
+                                        If json <> "" Then
+                                            l_NewRow("xlong") = pnt.X
+                                            l_NewRow("ylat") = pnt.Y
+                                        End If
                                         l_NewRow("geojson") = json
 
                                     Else
@@ -193,12 +195,14 @@ Partial Public Class Form1
                         End If
                     Catch ex As Exception
                         Debug.WriteLine(ex.Message)
+                        Throw
                     End Try
                 Catch ex As Exception
-
+                    e.Result = ex.Message
+                    Continue For
                 End Try
             End If
-            ' This runs even when the schema fetch returned nothing or the copy failed.
+            ' This runs even when the schema fetch returned nothing.
             UpdateGsLayer(tablename, lvi.SubItems(1).Text.ToLower, "NewWebLayer")
         Next
     End Sub
@@ -207,8 +211,13 @@ Partial Public Class Form1
     ''' This runs after DoWork returns, whether or not the work succeeded.
     ''' </summary>
     Private Sub m_publishWorker_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_publishWorker.RunWorkerCompleted
-        labelPublishing.Text = "Publish Complete..."
-        labelPublishing.ForeColor = System.Drawing.Color.Green
+        If e.Error IsNot Nothing OrElse (Not e.Cancelled AndAlso e.Result IsNot Nothing) Then
+            labelPublishing.Text = "Publish Failed..."
+            labelPublishing.ForeColor = System.Drawing.Color.Red
+        Else
+            labelPublishing.Text = "Publish Complete..."
+            labelPublishing.ForeColor = System.Drawing.Color.Green
+        End If
         butPublishLayers.Enabled = True
         butPublishSync.Enabled = True
     End Sub
@@ -305,7 +314,7 @@ Partial Public Class Form1
                                             Dim pnt As PNT2D = GeoListtoPNT2d(record("geolist"))
 
                                             Dim nad83pnt As PNT2D = WGS84toNAD83(pnt, dx, dy, dshift)
-                                            l_NewRow("geolist") = "point (" & nad83pnt.X.ToString & " " & nad83pnt.Y.ToString & ")"
+                                            l_NewRow("geolist") = "point (" & nad83pnt.X.ToString(System.Globalization.CultureInfo.InvariantCulture) & " " & nad83pnt.Y.ToString(System.Globalization.CultureInfo.InvariantCulture) & ")"
                                             ' dx and dy are scaled by 1,000,000 before storing, so
                                             ' 0.0000123 becomes 12.3; dshift is stored as
                                             ' returned.
@@ -341,6 +350,7 @@ Partial Public Class Form1
                         pSQLTools.DropField(g_CS, g_DB & ".dbo.[" & Item.Text & "]", "xlong")
                     End If
                 Catch ex As Exception
+                    e.Result = ex.Message
 
                 End Try
 
@@ -358,8 +368,13 @@ Partial Public Class Form1
         butSyncWF.Enabled = True
         butImportWF.Enabled = True
         labelRunning.Visible = True
-        labelRunning.Text = "Complete..."
-        labelRunning.ForeColor = System.Drawing.Color.Green
+        If e.Error IsNot Nothing OrElse (Not e.Cancelled AndAlso e.Result IsNot Nothing) Then
+            labelRunning.Text = "Import Failed..."
+            labelRunning.ForeColor = System.Drawing.Color.Red
+        Else
+            labelRunning.Text = "Complete..."
+            labelRunning.ForeColor = System.Drawing.Color.Green
+        End If
     End Sub
 
 End Class
