@@ -51,10 +51,9 @@ Partial Public Class Form1
                     If oFds.Tables(0).Rows.Count > 0 Then
                         If Not IsDBNull(oFds.Tables(0).Rows(0).Item("lastdate")) Then
                             dtLastUpdate = oFds.Tables(0).Rows(0).Item("lastdate")
-                            ' Only field rows changed more than one minute after the newest
-                            ' archived lastupdated are pulled. For example, an archive max of
-                            ' 10:15:30 makes the query take rows after 10:16:30.
-                            dtLastUpdate = DateAdd(DateInterval.Minute, 1, dtLastUpdate)
+                            ' Only field rows changed after the newest archived lastupdated
+                            ' (to the whole second) are pulled. For example, an archive max of
+                            ' 10:15:30 makes the query take rows after 10:15:30.
                         Else
                             ' An empty or all-null archive table has no max date, so every field
                             ' row changed after 1/1/2000 is pulled.
@@ -72,7 +71,7 @@ Partial Public Class Form1
                 End If
                 ' so now we are bringing back all data in the destination table since the lastupdate or we are
                 ' bringing back all data in the table if it isn't there at all.
-                oFds = GetODBCDataSet(GsGO_CS(False, "60"), "select *, geo.ToString() as geolist from " & item.Name & " where lastupdated > '" & dtLastUpdate.ToString & "'", item.Name)
+                oFds = GetODBCDataSet(GsGO_CS(False, "60"), "select *, geo.ToString() as geolist from " & item.Name & " where lastupdated > '" & dtLastUpdate.ToString("s", System.Globalization.CultureInfo.InvariantCulture) & "'", item.Name)
                 ' Any failure abandons the rest of this layer silently, and the loop goes on to
                 ' the next layer.
                 Try
@@ -266,6 +265,8 @@ Partial Public Class Form1
         Catch ex As Exception
             CreateLayerIndex = False
             Exit Function
+        Finally
+            OCNImp.Close()
         End Try
 
 
