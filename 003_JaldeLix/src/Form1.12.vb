@@ -32,12 +32,15 @@ Partial Public Class Form1
         Dim tmplist_gsid As List(Of Int32)
         Dim myitem As ListViewItem
         Dim muidlist As List(Of String)
+        Dim layerfailed As Boolean
+        Dim failedlayers As New List(Of String)
 
         exportmuid = New List(Of String)
         tmplist_gsid = New List(Of Int32)
         muidlist = New List(Of String)
         For Each myitem In m_tmpList
             tableName = "amlayer" + myitem.Text
+            layerfailed = False
             exportmuid.Clear()
             tmplist_gsid.Clear()
             muidlist.Clear()
@@ -78,7 +81,7 @@ Partial Public Class Form1
                     ' For source columns muid_g, geom, lastupdated and geolist, this builds
                     ' "select GsID,
                     ' [muid_g],[lastupdated],[geolist],[xlong],[ylat],[geometrytype],[geojson]
-                    ' from amlayerRoads".
+                    ' from amlayerRoads order by gsid".
                     qcliste = "select GsID, "
                     For Each c As DataColumn In dstemp.Tables(0).Columns
                         Select Case c.Caption.ToLower
@@ -91,7 +94,7 @@ Partial Public Class Form1
                     Next
                     qcliste += "[xlong],[ylat],[geometrytype],[geojson],"
                     qcliste = qcliste.TrimEnd(",")
-                    qcliste += " from " + tableName
+                    qcliste += " from " + tableName + " order by gsid"
                     Dim da As New OdbcDataAdapter(qcliste, New OdbcConnection(GsGO_CS(True, "60")))
                     Dim ds As New DataSet
 
@@ -114,6 +117,7 @@ Partial Public Class Form1
                     Dim geojson, tmppath As String
                     Dim toData As clsToByteArray
                     Dim myval2 As String
+                    Dim geomok As Boolean
                     counter = 0
                     dorow = False
                     gsid = -1 'set to -1 to start
@@ -191,6 +195,7 @@ Partial Public Class Form1
                                             Case "geojson"
                                                 geojson = ""
                                                 myval2 = ""
+                                                geomok = True
                                                 toData = New clsToByteArray
                                                 geolisttype = myitem.SubItems(1).Text.ToLower()
                                                 Select Case geolisttype
@@ -218,13 +223,19 @@ Partial Public Class Form1
                                                             myDataRow("geometrytype") = "polygon"
                                                         Catch ex As Exception
                                                             'not able to convert polygon
+                                                            geomok = False
                                                         End Try
 
                                                 End Select
                                                 toData = Nothing
 
-                                                myDataRow("xlong") = mypoint.X
-                                                myDataRow("ylat") = mypoint.Y
+                                                If geomok Then
+                                                    myDataRow("xlong") = mypoint.X
+                                                    myDataRow("ylat") = mypoint.Y
+                                                Else
+                                                    myDataRow("xlong") = DBNull.Value
+                                                    myDataRow("ylat") = DBNull.Value
+                                                End If
                                                 myDataRow("geojson") = geojson
 
 
@@ -273,19 +284,25 @@ Partial Public Class Form1
                         End If
 
                     Catch ex As Exception
-
+                        Throw
                     End Try
                 Catch exc As Exception
-
+                    layerfailed = True
+                    failedlayers.Add(myitem.Text)
                 End Try
             End If
 
 
-            ' This runs for every checked layer, even when the schema read returned Nothing or the
-            ' sync failed.
-            UpdateGsLayer(tableName, myitem.SubItems(1).Text.ToLower, "NewWebLayer")
+            ' This runs for every checked layer whose sync did not fail, even when the schema read
+            ' returned Nothing.
+            If Not layerfailed Then
+                UpdateGsLayer(tableName, myitem.SubItems(1).Text.ToLower, "NewWebLayer")
+            End If
 
         Next
+        If failedlayers.Count > 0 Then
+            Throw New Exception("Sync failed for layers: " + String.Join(", ", failedlayers))
+        End If
     End Sub
 
 
@@ -313,10 +330,14 @@ Partial Public Class Form1
     End Sub
 
     Private Sub m_publishSyncWorker_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_publishSyncWorker.RunWorkerCompleted
-        ' This also runs when DoWork ended with an exception, so the label shows complete either
-        ' way.
-        labelPublishing.Text = "Sync Complete..."
-        labelPublishing.ForeColor = System.Drawing.Color.Green
+        ' This also runs when DoWork ended with an exception, so the label shows the outcome.
+        If e.Error IsNot Nothing Then
+            labelPublishing.Text = "Sync Failed..."
+            labelPublishing.ForeColor = System.Drawing.Color.Red
+        Else
+            labelPublishing.Text = "Sync Complete..."
+            labelPublishing.ForeColor = System.Drawing.Color.Green
+        End If
         butPublishLayers.Enabled = True
         butPublishSync.Enabled = True
     End Sub
