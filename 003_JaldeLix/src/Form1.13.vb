@@ -63,13 +63,17 @@ Partial Public Class Form1
 
                     li.SubItems.Add(xmlds.Tables(1).Rows(0)("geometrytype"))
                     li.SubItems.Add(xmlds.Tables(0).Rows.Count.ToString)
-                    ' If any extent column is missing, the remaining extent cells are filled with
+                    ' If any extent column is missing, all four extent cells are filled with
                     ' "0".
                     Try
-                        li.SubItems.Add(xmlds.Tables(1).Rows(0)("minx"))
-                        li.SubItems.Add(xmlds.Tables(1).Rows(0)("maxx"))
-                        li.SubItems.Add(xmlds.Tables(1).Rows(0)("miny"))
-                        li.SubItems.Add(xmlds.Tables(1).Rows(0)("maxy"))
+                        Dim minx As String = xmlds.Tables(1).Rows(0)("minx")
+                        Dim maxx As String = xmlds.Tables(1).Rows(0)("maxx")
+                        Dim miny As String = xmlds.Tables(1).Rows(0)("miny")
+                        Dim maxy As String = xmlds.Tables(1).Rows(0)("maxy")
+                        li.SubItems.Add(minx)
+                        li.SubItems.Add(maxx)
+                        li.SubItems.Add(miny)
+                        li.SubItems.Add(maxy)
 
                     Catch ex As Exception
                         li.SubItems.Add("0")
