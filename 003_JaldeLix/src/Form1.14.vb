@@ -161,7 +161,7 @@ Partial Public Class Form1
                                                 ' The text is WKT with X first, for example
                                                 ' x1=-81.5, y1=28.4 gives "point (-81.5 28.4)". It
                                                 ' feeds STGeomFromText later.
-                                                newrow("geolist") = "point (" & row("x1").ToString & " " & row("y1").ToString & ")"
+                                                newrow("geolist") = "point (" & Convert.ToString(row("x1"), System.Globalization.CultureInfo.InvariantCulture) & " " & Convert.ToString(row("y1"), System.Globalization.CultureInfo.InvariantCulture) & ")"
                                                 ttt = GeoLib.Convert.PointToJson(pt.X, pt.Y)
                                                 newrow("geometrytype") = "point"
                                             Case "polyline", "linestring"
@@ -172,14 +172,15 @@ Partial Public Class Form1
 
                                                     newrow("geolist") = modJaldeLix.GetGeomList("polyline", p2d)
 
+                                                    ' The line's midpoint becomes the row's xlong/ylat.
+                                                    pt = GetMidPointofPolyline2(p2d)
                                                     ttt = GeoLib.Convert.PolylineToJson(pt.X, pt.Y, gg)
                                                     newrow("geometrytype") = "polyline"
 
-                                                    ' The line's midpoint becomes the row's xlong/ylat.
-                                                    pt = GetMidPointofPolyline2(p2d)
                                                     newrow("_dist") = MeasureDistanceLL2(p2d)
 
                                                 Catch ex As Exception
+                                                    ds2.Tables(0).Rows.Remove(newrow)
                                                 End Try
 
                                             Case "polygon"
@@ -260,6 +261,10 @@ Partial Public Class Form1
                         End If
 
                     Catch ex As Exception
+                    Finally
+                        cb.Dispose()
+                        da.SelectCommand.Connection.Dispose()
+                        da.Dispose()
                     End Try
 
                 Catch ex As Exception
@@ -279,10 +284,17 @@ Partial Public Class Form1
     ''' buttons can be set here.
     ''' </summary>
     Private Sub m_publishXMLWorker_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_publishXMLWorker.RunWorkerCompleted
-        labelPublishingXML.Text = "Publish Complete..."
-        labelPublishingXML2.Text = "Publish Complete..."
-        labelPublishingXML.ForeColor = Color.Green
-        labelPublishingXML2.ForeColor = Color.Green
+        If e.Error Is Nothing Then
+            labelPublishingXML.Text = "Publish Complete..."
+            labelPublishingXML2.Text = "Publish Complete..."
+            labelPublishingXML.ForeColor = Color.Green
+            labelPublishingXML2.ForeColor = Color.Green
+        Else
+            labelPublishingXML.Text = "Publish Failed: " & e.Error.Message
+            labelPublishingXML2.Text = "Publish Failed: " & e.Error.Message
+            labelPublishingXML.ForeColor = Color.Red
+            labelPublishingXML2.ForeColor = Color.Red
+        End If
         butPublishXML.Enabled = True
         butPublishXML2.Enabled = True
         butPublishSyncXML.Enabled = True
