@@ -94,7 +94,7 @@ Partial Public Class Form1
 
                     ' Drops the comma left after the last column.
                     queryString = queryString.TrimEnd(",")
-                    queryString = queryString & " from " & tablename
+                    queryString = queryString & " from " & tablename & " order by gsid"
 
                     Dim dataAdapter As New OdbcDataAdapter(queryString, New OdbcConnection(GsGo_CS(True, "60")))
                     Dim dataSet As New System.Data.DataSet()
@@ -147,6 +147,7 @@ Partial Public Class Form1
                         End If
 
                         If go = True Then
+                            Dim geomFailed As Boolean = False
                             ' queryString was built from the file's columns, so every column
                             ' that reaches Case Else also exists in the file row.
                             For Each colx As DataColumn In dataSet.Tables(0).Columns
@@ -178,7 +179,7 @@ Partial Public Class Form1
 
                                                 ' For example, x1 = -80.1 and y1 = 25.7 give "point
                                                 ' (-80.1 25.7)".
-                                                newrow("geolist") = "point (" & rowfrome("x1").ToString & " " & rowfrome("y1").ToString & ")"
+                                                newrow("geolist") = "point (" & Convert.ToString(rowfrome("x1"), System.Globalization.CultureInfo.InvariantCulture) & " " & Convert.ToString(rowfrome("y1"), System.Globalization.CultureInfo.InvariantCulture) & ")"
                                                 genjson = MapSync.GeoLib.Convert.PointToJson(ppp.X, ppp.Y)
                                                 newrow("geometrytype") = "point"
                                             Case "polyline", "linestring"
@@ -186,12 +187,12 @@ Partial Public Class Form1
                                                     json_geometry = rowfrome("geometry")
                                                     Dim pfx1() As PNT2D = GetPNTF(json_geometry)
                                                     newrow("geolist") = GetGeomList("polyline", pfx1)
+                                                    ppp = GetMidPointofPolyline2(pfx1)
                                                     genjson = MapSync.GeoLib.Convert.PolylineToJson(ppp.X, ppp.Y, json_geometry)
                                                     newrow("geometrytype") = "polyline"
 
-                                                    ppp = GetMidPointofPolyline2(pfx1)
                                                 Catch ex As Exception
-
+                                                    geomFailed = True
                                                 End Try
 
                                             Case "polygon"
@@ -206,7 +207,7 @@ Partial Public Class Form1
                                                     genjson = MapSync.GeoLib.Convert.PolygonToJson(ppp.X, ppp.Y, json_geometry)
                                                     newrow("geometrytype") = "polygon"
                                                 Catch ex As Exception
-
+                                                    geomFailed = True
                                                 End Try
                                         End Select
                                         newrow.Item("xlong") = ppp.X
@@ -219,6 +220,14 @@ Partial Public Class Form1
                                 End Select
 
                             Next
+                            If geomFailed = True Then
+                                If newrow.RowState = Data.DataRowState.Added Then
+                                    newrow.Delete()
+                                    matchGSID.RemoveAt(matchGSID.Count - 1)
+                                Else
+                                    newrow.RejectChanges()
+                                End If
+                            End If
 
 
                         End If
@@ -293,11 +302,11 @@ Partial Public Class Form1
     End Sub
 
     Private Sub cboProjects_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboProjects.SelectedIndexChanged
-        ' The first project whose GoProjectID appears anywhere in the combo text wins. If none
+        ' The first project whose "(GoProjectID)" ends the combo text wins. If none
         ' matches, the last project in m_Projects stays selected.
         For Each pj As GalveRio.GoProjectEntity In m_Projects
             g_GoProject = pj
-            If cboProjects.Text.Contains(g_GoProject.GoProjectID) Then
+            If cboProjects.Text.EndsWith("(" & g_GoProject.GoProjectID & ")") Then
                 Exit For
             End If
         Next
