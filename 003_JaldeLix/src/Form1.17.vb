@@ -27,31 +27,31 @@ Partial Public Class Form1
                     Else
                         Select Case argOper.ToLower
                             Case "<"
-                                ' These comparisons are late bound between the cell value and the
-                                ' lowercased filter text, so how they compare depends on the
-                                ' column type.
-                                If dr(argCol) < argFilter.ToLower Then
+                                ' These comparisons are late bound between the cell value, lowercased
+                                ' when it is text, and the lowercased filter text, so how they
+                                ' compare depends on the column type.
+                                If LowerIfText(dr(argCol)) < argFilter.ToLower Then
                                     drX = dtCopy.Rows.Add()
                                     For Each drCol As DataColumn In dr.Table.Columns
                                         drX(drCol.Caption) = dr(drCol.Caption)
                                     Next
                                 End If
                             Case "<="
-                                If dr(argCol) <= argFilter.ToLower Then
+                                If LowerIfText(dr(argCol)) <= argFilter.ToLower Then
                                     drX = dtCopy.Rows.Add()
                                     For Each drCol As DataColumn In dr.Table.Columns
                                         drX(drCol.Caption) = dr(drCol.Caption)
                                     Next
                                 End If
                             Case ">"
-                                If dr(argCol) > argFilter.ToLower Then
+                                If LowerIfText(dr(argCol)) > argFilter.ToLower Then
                                     drX = dtCopy.Rows.Add()
                                     For Each drCol As DataColumn In dr.Table.Columns
                                         drX(drCol.Caption) = dr(drCol.Caption)
                                     Next
                                 End If
                             Case ">="
-                                If dr(argCol) >= argFilter.ToLower Then
+                                If LowerIfText(dr(argCol)) >= argFilter.ToLower Then
                                     drX = dtCopy.Rows.Add()
                                     For Each drCol As DataColumn In dr.Table.Columns
                                         drX(drCol.Caption) = dr(drCol.Caption)
@@ -91,7 +91,7 @@ Partial Public Class Form1
                                     For Each drCol As DataColumn In dr.Table.Columns
                                         drX(drCol.Caption) = dr(drCol.Caption)
                                     Next
-                                ElseIf dr(argCol) = "" Then
+                                ElseIf dr(argCol).ToString = "" Then
                                     drX = dtCopy.Rows.Add()
                                     For Each drCol As DataColumn In dr.Table.Columns
                                         drX(drCol.Caption) = dr(drCol.Caption)
@@ -105,9 +105,14 @@ Partial Public Class Form1
             ' previous source.
             argDG.DataSource = dtCopy
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
 
         End Try
     End Sub
+    Private Function LowerIfText(argVal As Object) As Object
+        If TypeOf argVal Is String Then Return CStr(argVal).ToLower
+        Return argVal
+    End Function
     Private Sub butViewClearFilter_Click(sender As Object, e As EventArgs) Handles butViewClearFilter.Click
         butViewFilter.Tag = Nothing
 
@@ -231,6 +236,7 @@ Partial Public Class Form1
         Next
         ' Marks the new index values as unchanged so they are not treated as pending edits.
         dt.AcceptChanges()
+        fm.Dispose()
 
         Return argDS
     End Function
