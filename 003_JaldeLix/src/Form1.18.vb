@@ -124,7 +124,7 @@ Partial Public Class Form1
                                         Dim otxt As String = ds2.Caption
                                         For Each p As String In pp
                                             Dim f As String() = p.Split(":")
-                                            If f(1).ToLower.Contains(otxt.ToLower) Then
+                                            If f.Length > 1 AndAlso f(1).ToLower.Contains(otxt.ToLower) Then
                                                 otxt = f(0)
                                                 ds2.ColumnName = otxt
                                                 ds2.Caption = otxt
@@ -157,7 +157,7 @@ Partial Public Class Form1
                                             For Each p As String In pp
                                                 Dim f As String() = p.Split(":")
 
-                                                If f(1).ToLower.Contains(otxt.ToLower) Then
+                                                If f.Length > 1 AndAlso f(1).ToLower.Contains(otxt.ToLower) Then
                                                     otxt = f(0)
                                                 End If
                                             Next
@@ -444,8 +444,11 @@ Partial Public Class Form1
         ' The folder suffix is year-month-day-millisecond without zero padding.
         Dim dt2 As String = System.DateTime.Now.Year.ToString + "-" + System.DateTime.Now.Month.ToString + "-" + System.DateTime.Now.Day.ToString + "-" + System.DateTime.Now.Millisecond.ToString
 
-        If IO.Directory.Exists(System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Export\CSV\exp-" & dt2) = True Then
-            dt2 = System.DateTime.Now.Year.ToString + "-" + System.DateTime.Now.Month.ToString + "-" + System.DateTime.Now.Day.ToString + "-" + System.DateTime.Now.Millisecond.ToString
+        If IO.Directory.Exists(System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Export\csv\exp-" & dt2) = True Then
+            Do While IO.Directory.Exists(System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Export\csv\exp-" & dt2)
+                System.Threading.Thread.Sleep(1)
+                dt2 = System.DateTime.Now.Year.ToString + "-" + System.DateTime.Now.Month.ToString + "-" + System.DateTime.Now.Day.ToString + "-" + System.DateTime.Now.Millisecond.ToString
+            Loop
             modJaldeLix.CreateFolder(System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Export\csv\exp-" & dt2)
         Else
             modJaldeLix.CreateFolder(System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Export\csv\exp-" & dt2)
