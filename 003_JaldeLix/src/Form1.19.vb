@@ -68,7 +68,7 @@ Partial Public Class Form1
 
 
             Me.TabControl2.Visible = True
-            Me.TabControl2.TabIndex = 0
+            Me.TabControl2.SelectedIndex = 0
             ' The shapefile export and GeoSearch build buttons stay hidden unless "SQLite Layers"
             ' is selected.
             butExportSQLiteShp.Visible = False
@@ -517,6 +517,8 @@ Partial Public Class Form1
                 m_ZToolsProcess.StartInfo.FileName = txtZToolsPath.Text
                 m_ZToolsProcess.StartInfo.Arguments = "gps2gis3250|professional"
                 m_ZToolsProcess.StartInfo.WindowStyle = ProcessWindowStyle.Normal
+                m_ZToolsProcess.SynchronizingObject = Me
+                m_ZToolsProcess.EnableRaisingEvents = True
                 m_ZToolsProcess.Start()
             End If
 
