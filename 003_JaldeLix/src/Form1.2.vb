@@ -228,7 +228,9 @@ Partial Public Class Form1
                     c.UpdateODBCTable2(GsGO_CS(False, "60"), item, sql)
 
                     ds = GetODBCDataSet(GsGO_CS(False, "60"), "select *, geo.STSrid as SRID, geo.STGeometryType() as geom_type from " & item, item)
-                    If ds Is Nothing Then MsgBox("Error in " & item & " Cannot Continue.")
+                End If
+                If ds Is Nothing Then
+                    MsgBox("Error in " & item & " Cannot Continue.")
                 Else
                     Dim gsid_exists As Boolean = DataTableColumnExists(ds.Tables(0), "gsid")
                     Dim muid_G_exists As Boolean = DataTableColumnExists(ds.Tables(0), "muid_g")
