@@ -516,6 +516,8 @@ Partial Public Class Form1
 
                         Catch ex As Exception
                             AddGsGOErr("frmDesktop", "butPrintReport_Click_2", ex.Message)
+                        Finally
+                            Me.Cursor = Cursors.Default
                         End Try
                     End If
                     pickForm.Dispose()
@@ -547,12 +549,18 @@ Partial Public Class Form1
         r.SelectionFont = f
         ' The value starts right after the padded label.
         r.Select(argText1.Length, argText2.Length)
-        r.SelectionFont = New System.Drawing.Font(New System.Drawing.FontFamily("Segoe UI"), 11, FontStyle.Regular, GraphicsUnit.Point)
+        Dim fValue As New System.Drawing.Font(New System.Drawing.FontFamily("Segoe UI"), 11, FontStyle.Regular, GraphicsUnit.Point)
+        r.SelectionFont = fValue
         If argCenter = True Then
             ' Alignment applies to the whole paragraph, so both label and value are centred.
             r.SelectionAlignment = HorizontalAlignment.Center
         End If
-        Return r.Rtf
+        Dim strRtf As String = r.Rtf
+        fValue.Dispose()
+        f.Dispose()
+        gr.Dispose()
+        r.Dispose()
+        Return strRtf
     End Function
 
     ''' <summary>
@@ -560,9 +568,11 @@ Partial Public Class Form1
     ''' photo at 400 becomes 400x300. The caller still owns and disposes the passed images.
     ''' </summary>
     Private Function RTF_Img2(ByVal Imgs() As Image, ByVal argW As Single, Optional argCenter As Boolean = False) As String
+        Dim r As System.Windows.Forms.RichTextBox = Nothing
+        Dim bmp As Bitmap = Nothing
+        Dim img As Image = Nothing
         Try
-            Dim r As New System.Windows.Forms.RichTextBox
-            Dim bmp As Bitmap
+            r = New System.Windows.Forms.RichTextBox
             Dim W As Single = argW
             Dim H As Single
             For i As Integer = 0 To Imgs.Length - 1
@@ -570,7 +580,7 @@ Partial Public Class Form1
                 ' The / operator divides as floating point in Visual Basic, so the ratio is not
                 ' truncated before scaling.
                 H = W * (bmp.Height / bmp.Width)
-                Dim img As Image = ResizeImage(bmp, New Drawing.Size(CInt(W), CInt(H)), True)
+                img = ResizeImage(bmp, New Drawing.Size(CInt(W), CInt(H)), True)
                 r.SelectionStart = r.TextLength
 
                 If argCenter = True Then
@@ -599,6 +609,10 @@ Partial Public Class Form1
             r = Nothing
             Return RTF
         Catch ex As Exception
+            AddGsGOErr("frmDesktop", "RTF_Img2", ex.Message)
+            If img IsNot Nothing Then img.Dispose()
+            If bmp IsNot Nothing Then bmp.Dispose()
+            If r IsNot Nothing Then r.Dispose()
         End Try
         ' Any failure yields empty text, so the caller's image placeholder ends up blank.
         Return ""
