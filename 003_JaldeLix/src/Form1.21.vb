@@ -443,6 +443,7 @@ Partial Public Class Form1
         Me.pbar_ss.Visible = True
 
         Dim cidx As Integer = 0
+        Dim failedLayers As New List(Of String)
         Dim exportfolder As String = ""
         Dim expstamp As String
 
@@ -454,10 +455,14 @@ Partial Public Class Form1
         ' 7 appear as "3" and "7". It says nothing of the hour, minute or second.
         expstamp = CStr(Date.Now.Year.ToString & "-" & Date.Now.Month.ToString & "-" & Date.Now.Day.ToString & "-" & Date.Now.Millisecond.ToString)
 
-        ' If a folder with this stamp already exists, the stamp is rebuilt from the clock. The
-        ' export folder always uses the latest stamp.
+        ' If a folder with this stamp already exists, a counter is appended until the name is
+        ' free. The export folder always uses the latest stamp.
         If System.IO.Directory.Exists(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) + "\DalneRex Go\Export\ShapeFiles\exp-" & expstamp) = True Then
-            expstamp = CStr(Date.Now.Year.ToString & "-" & Date.Now.Month.ToString & "-" & Date.Now.Day.ToString & "-" & Date.Now.Millisecond.ToString)
+            Dim n As Integer = 1
+            Do While System.IO.Directory.Exists(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) + "\DalneRex Go\Export\ShapeFiles\exp-" & expstamp & "-" & n.ToString)
+                n += 1
+            Loop
+            expstamp = expstamp & "-" & n.ToString
             modJaldeLix.CreateFolder(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) + "\DalneRex Go\Export\ShapeFiles\exp-" & expstamp)
         Else
             modJaldeLix.CreateFolder(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) + "\DalneRex Go\Export\ShapeFiles\exp-" & expstamp)
@@ -611,7 +616,7 @@ Partial Public Class Form1
                         ' lowercased from the second column of the list.
                         ExportShapeFiles2(ds, ds2, Replace(CType(xitem, ListViewItem).Text, " ", "_"), CType(xitem, ListViewItem).SubItems.Item(1).Text.ToLower, exportfolder, expstamp, Flg_SrcSR)
                     Catch ex As Exception
-
+                        failedLayers.Add(CType(xitem, ListViewItem).Text)
                     End Try
 
 
@@ -628,7 +633,11 @@ Partial Public Class Form1
             Next
             Me.Cursor = Cursors.Default
 
-            ShowExportComplete(exportfolder, "")
+            If failedLayers.Count > 0 Then
+                ShowFormMessage("These layers could not be exported: " & String.Join(", ", failedLayers))
+            Else
+                ShowExportComplete(exportfolder, "")
+            End If
         End If
         xForm.Dispose()
         xForm = Nothing
