@@ -24,6 +24,7 @@ Partial Public Class Form1
 
       ' The last setting whose trimmed name matches the layer name, ignoring case, supplies the
       ' field list.
+      theFields2 = ""
       For Each sqliteLy As clsSQLiteLySettings In g_SQLiteLySettings
         If sqliteLy.Name.Trim.ToLower = theLayerName.ToLower Then
           theFields2 = sqliteLy.LayerFields
@@ -96,7 +97,7 @@ Partial Public Class Form1
               ' Defaults apply when created is null or not a date.
               row("c_mo") = "00"
               row("c_yr") = "0000"
-              row("c_gp") = "no"
+              If DataTableColumnExists(tmpDS.Tables(0), "c_gp") Then row("c_gp") = "no"
               row("c_qr") = "0"
               If Not (IsDBNull(row("created"))) Then
                 If IsDate(row("created")) Then
@@ -187,7 +188,7 @@ Partial Public Class Form1
                           ' Every point type is reduced to one point, so a multipoint keeps only
                           ' the point GeoListtoPNT2d returns.
                           Dim tmpPoint As PNT2D = GeoListtoPNT2d(dr1("geolist"))
-                          nrow("geolist") = "POINT (" & tmpPoint.X.ToString & " " & tmpPoint.Y.ToString & ")"
+                          nrow("geolist") = "POINT (" & tmpPoint.X.ToString(System.Globalization.CultureInfo.InvariantCulture) & " " & tmpPoint.Y.ToString(System.Globalization.CultureInfo.InvariantCulture) & ")"
 
                           Try
                             If nrow("geolist").ToString.ToLower.StartsWith("multipoint") Then
@@ -248,6 +249,7 @@ Partial Public Class Form1
                       Dim tmpPts As String = ""
                       Dim tmpPnts() As PNT2D
                       Dim tmpCtr As New clsToByteArray
+                      Dim tmpPntOK As Boolean = True
                       Select Case item.SubItems(1).Text.ToLower
                         Case "point", "pointz", "multipoint"
                           tmpPNT = GeoListtoPNT2d(dr1("geolist"))
@@ -276,7 +278,7 @@ Partial Public Class Form1
                             tmpGeoJson = MapSync.GeoLib.Convert.PolygonToJson(tmpPNT.X, tmpPNT.Y, tmpPts)
                             nrow("geometrytype") = "polygon"
                           Catch ex As Exception
-
+                            tmpPntOK = False
                           End Try
 
                         Case "multipolygon", "multipolygonz"
@@ -288,12 +290,14 @@ Partial Public Class Form1
                             tmpGeoJson = MapSync.GeoLib.Convert.PolygonToJson(tmpPNT.X, tmpPNT.Y, tmpPts)
                             nrow("geometrytype") = "polygon"
                           Catch ex As Exception
-
+                            tmpPntOK = False
                           End Try
                       End Select
                       tmpCtr = Nothing
-                      nrow("xlong") = tmpPNT.X
-                      nrow("ylat") = tmpPNT.Y
+                      If tmpPntOK Then
+                        nrow("xlong") = tmpPNT.X
+                        nrow("ylat") = tmpPNT.Y
+                      End If
 
                       nrow("geojson") = tmpGeoJson
                     Case Else
