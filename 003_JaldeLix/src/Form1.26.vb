@@ -372,8 +372,11 @@ Partial Public Class Form1
         cboSourceNode.Text = ""
         cboSourcePolyline.Text = ""
         If File.Exists(networkFileName) Then
-            ' Any read error is ignored. Fields assigned before the failing column keep their new
-            ' values, and the rest stay as they were.
+            ' A read error is shown in the build log. Fields assigned before the failing column keep
+            ' their new values, and the rest stay blank.
+            txtPolylineWhere.Text = ""
+            txtNodeWhere.Text = ""
+            txtNetTolerance.Text = ""
             Try
                 networkDS = New DataSet
                 networkDS.ReadXml(networkFileName, XmlReadMode.ReadSchema)
@@ -393,6 +396,7 @@ Partial Public Class Form1
                 End If
                 m_NetMap.SetNetworkDS(networkDS)
             Catch ex
+                txtNetBuildLog.Text = ex.Message
             End Try
         End If
     End Sub
@@ -416,6 +420,9 @@ Partial Public Class Form1
         ListView7.Sort()
         If Not networkFileName.ToLower.EndsWith(".xml") Then
             networkFileName = networkFileName & ".xml"
+        End If
+        If Not File.Exists(networkFileName) Then
+            Exit Sub
         End If
         wkDS = New DataSet
         wkDS.ReadXml(networkFileName, XmlReadMode.ReadSchema)
