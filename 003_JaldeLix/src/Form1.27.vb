@@ -277,16 +277,17 @@ Partial Public Class Form1
 
                     ' strToInvert, from this row, goes in the from_invert column, and
                     ' strFromInvert, from the downstream row, goes in to_invert, so the values
-                    ' follow the header. Only the geometry is quoted, because WKT holds commas.
+                    ' follow the header. The geometry is always quoted, because WKT holds commas;
+                    ' names and sources are quoted when they hold a comma or a quote.
                     Dim newLine As String = Row("ogc_fid").ToString & _
                         "," & _
-                        filename(i) & _
+                        CsvField(filename(i)) & _
                         "," & _
-                        filename(index) & _
+                        CsvField(filename(index)) & _
                         "," & _
-                        strFromSource & _
+                        CsvField(strFromSource) & _
                         "," & _
-                        strToSource & _
+                        CsvField(strToSource) & _
                         "," & _
                         strFromRim & _
                         "," & _
@@ -328,6 +329,14 @@ Partial Public Class Form1
         'end of build link file================================
 
     End Sub
+
+    Private Function CsvField(ByVal value As String) As String
+        If value Is Nothing Then Return ""
+        If value.Contains(",") Or value.Contains("""") Then
+            Return """" & value.Replace("""", """""") & """"
+        End If
+        Return value
+    End Function
 
     Private Function SearchArray(ByVal argS As String, ByVal sArray() As String) As Integer
 
@@ -406,10 +415,10 @@ Partial Public Class Form1
                     Dim GeoRow As Integer
 
                     Dim YResult As Double = trueY / 0.016666666666
-                    ' The integer part is the text before ".", so this relies on ToString writing
-                    ' a "." decimal point. A whole value has no "." and is used as it is. The
-                    ' fraction left over is always from 0 up to 1.
-                    Dim YSplit() As String = YResult.ToString.Split(".")
+                    ' The integer part is the text before ".", and ToString uses the invariant
+                    ' culture, so "." is the decimal point. A whole value has no "." and is used
+                    ' as it is. The fraction left over is always from 0 up to 1.
+                    Dim YSplit() As String = YResult.ToString(System.Globalization.CultureInfo.InvariantCulture).Split(".")
                     GeoRow = YSplit(0)
                     YResult = YResult - GeoRow
                     YFraction = YResult
@@ -421,7 +430,7 @@ Partial Public Class Form1
                     'find out what the starting row is
 
                     Dim GeoRowYH As Double = trueY / 0.016666666
-                    Dim RowYHSplit() As String = GeoRowYH.ToString.Split(".")
+                    Dim RowYHSplit() As String = GeoRowYH.ToString(System.Globalization.CultureInfo.InvariantCulture).Split(".")
 
                     Dim GeoRowMark As Integer = CInt(RowYHSplit(0)) + X
                     'modify the georow mark
@@ -449,7 +458,7 @@ Partial Public Class Form1
 
                     Dim GeoCol As Integer
                     Dim XResult As Double = trueX / 0.016666666
-                    Dim XSplit() As String = XResult.ToString.Split(".")
+                    Dim XSplit() As String = XResult.ToString(System.Globalization.CultureInfo.InvariantCulture).Split(".")
                     GeoCol = XSplit(0)
                     XResult = XResult - GeoCol
                     XFraction = XResult
