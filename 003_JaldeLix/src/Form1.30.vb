@@ -104,7 +104,7 @@ Partial Public Class Form1
                 End If
 
             Catch ex As Exception
-
+                ShowFormMessage(ex.Message)
             End Try
 
         End If
@@ -291,7 +291,7 @@ Partial Public Class Form1
                 End If
 
             Catch ex As Exception
-
+                ShowFormMessage(ex.Message)
             End Try
 
 
@@ -474,9 +474,10 @@ Partial Public Class Form1
                         g_dsWF.Tables(0).Columns.Remove("geolist")
 
                         ExportWFLayerXML(lv, strExportFolder & "\" & lv.Text & ".shp.gse.xml", "")
+                        boolGCVW = True
 
                     Catch ex As Exception
-
+                        ShowFormMessage(lv.Text & ": " & ex.Message)
                     End Try
 
                 End If
@@ -523,7 +524,7 @@ Partial Public Class Form1
         If ds Is Nothing Then Return
         If Not DataTableColumnExists(ds.Tables(0), "_gslength") Then
             Dim clsWF As New clsWorkFlows
-            clsWF.AddField(GsGO_CS(True, "60"), argItem.Text, "_gslength", "double", "")
+            clsWF.AddField(GsGO_CS(True, "60"), argItem.Name, "_gslength", "double", "")
             clsWF = Nothing
         End If
 
@@ -539,7 +540,7 @@ Partial Public Class Form1
             Dim clsWF As New clsWorkFlows
             ' Single quotes in muid_g are doubled so the value stays inside the SQL string
             ' literal.
-            Dim strUPDATE As String = "update " & argItem.Text & " set _gslength = " & dblDistance.ToString & " where muid_g = '" & dr("muid_g").ToString.Replace("'", "''") & "'"
+            Dim strUPDATE As String = "update " & argItem.Name & " set _gslength = " & dblDistance.ToString(Globalization.CultureInfo.InvariantCulture) & " where muid_g = '" & dr("muid_g").ToString.Replace("'", "''") & "'"
             clsWF.UpdateODBCTable2(GsGO_CS(True, "60"), argItem.Text, strUPDATE)
             clsWF = Nothing
         Next
