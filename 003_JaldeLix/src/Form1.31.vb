@@ -169,9 +169,9 @@ Partial Public Class Form1
         Dim ds As DataSet = BuildGseXMLDataset2(lflds)
         Dim dt As DataTable = ds.Tables("gslayer")
         Dim sql As String
-        ' There is no "geo is not null" filter here, so rows without geometry reach the loop with
-        ' empty geo2 and genv text.
-        sql = "select *, geo.ToString() as geo2, geo.STEnvelope().ToString() as genv, Xlong as X1, yLat as Y1 from " + argItem.Name
+        ' Rows without geometry are excluded here, because every row below is parsed from geo2 and
+        ' genv.
+        sql = "select *, geo.ToString() as geo2, geo.STEnvelope().ToString() as genv, Xlong as X1, yLat as Y1 from " + argItem.Name + " where geo is not null"
         Debug.WriteLine(ds.Tables(0).Rows.Count)
         Dim ds2 As DataSet = GetODBCDataSet(GsGO_CS(False, "60"), sql, argItem.Text)
         Dim geotype As String = "point"
@@ -234,9 +234,8 @@ Partial Public Class Form1
                     drs("miny") = p(0).Y
                     drs("maxx") = p(2).X
                     drs("maxy") = p(2).Y
-                ' Only "polygon" matches here. A layer typed "multipolygon" matches no case, so
-                ' its rows keep only the copied fields and get no geometry, centroid or bounds.
-                Case "polygon"
+                ' Layers typed "polygon" or "multipolygon" are handled here.
+                Case "polygon", "multipolygon"
                     geotype = "polygon"
                     drs("geometrytype") = "polygon"
                     Dim p As PNT2D()
@@ -317,8 +316,8 @@ Partial Public Class Form1
         If pbar_gis1.Visible Then
             Me.Cursor = Cursors.WaitCursor
             For Each item As ListViewItem In ListView3.CheckedItems
-                ' No CSV path is passed, so each layer writes only its XML here.
-                ExportGIS1LayerXML(item, dir & "\" + item.Text + ".shp.gse.xml")
+                ' Each layer writes its XML here and its CSV into the GPKG folder.
+                ExportGIS1LayerXML(item, dir & "\" + item.Text + ".shp.gse.xml", outfolder)
                 n += 1
                 ' The count is at least 1 here because of the earlier exit. For example, 1 of 3
                 ' gives 33.33, which is stored as 33.
@@ -328,6 +327,7 @@ Partial Public Class Form1
                 Application.DoEvents()
             Next
             ProcessCSVtoGPKG(outfolder, "gis1-")
+            l_success = True
             Me.Cursor = Cursors.Default
             If l_success Then
                 ShowExportComplete(dir, "")
@@ -342,6 +342,7 @@ Partial Public Class Form1
         If Not File.Exists(pname) Then
             Dim f2 As New frmMessage
             f2.label1.Text = "Can't find program. " + pname
+            f2.ShowDialog()
             Exit Sub
         End If
         Dim proc As String
@@ -375,6 +376,7 @@ Partial Public Class Form1
         If Not File.Exists(pname) Then
             Dim f2 As New frmMessage
             f2.label1.Text = "Can't find program. " + pname
+            f2.ShowDialog()
             Exit Sub
         End If
         Dim proc As String
@@ -502,7 +504,7 @@ Partial Public Class Form1
     End Sub
     Private Sub ProcessSQLITEtoGPKG(argFolder As String, argSQLITE As String)
         ' This uses a fixed converter path rather than the txtOSGeo4W64 folder, and nothing checks
-        ' it first. If it is missing, Start throws and the catch below swallows it.
+        ' it first. If it is missing, Start throws and the catch below reports it.
         Dim pname As String = "c:\gsgo3d\osgeo4w64\bin\ogr2ogr.exe"
         Dim proc As String = "-f GPKG ""<OUT>"" ""<IN>"""
         For Each file1 As String In {argSQLITE}
@@ -536,11 +538,10 @@ Partial Public Class Form1
                 command.Dispose()
                 command = Nothing
             Catch ex As Exception
-
+                ShowFormMessage(ex.Message)
             End Try
-            ' At this point fn holds the caller's input path, not the features.sqlite copy, so
-            ' that input path is what gets passed to DeleteFile2.
-            DeleteFile2(fn)
+            ' Only the features.sqlite copy is removed here. The caller's input file is kept.
+            DeleteFile2(argFolder & "\" & "features.sqlite")
             If File.Exists(sqlname) Then
                 Try
                     File.Copy(sqlname, argFolder + "\" + tblname + ".gpkg", True)
