@@ -25,6 +25,7 @@ Partial Public Class Form1
             frm = New frmMessage
 
             frm.Label1.Text = "Can't find program. " & strOSGeo4w
+            frm.ShowDialog()
 
         Else
 
@@ -89,6 +90,7 @@ Partial Public Class Form1
             frm = New frmMessage
 
             frm.Label1.Text = "Can't find program. " & strOSGeo4w
+            frm.ShowDialog()
 
         Else
 
@@ -164,6 +166,7 @@ Partial Public Class Form1
                             System.IO.File.Copy(strPathCSVOut, strPath & argPrefix.ToLower & strOut & ".gpkg", True)
                             DeleteFile2(strPathCSVOut)
                         Catch ex As Exception
+                            MessageBox.Show(ex.Message)
 
                         End Try
                     End If
@@ -203,12 +206,12 @@ Partial Public Class Form1
         Dim boolDirectoryExists As Boolean = System.IO.Directory.Exists(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Export\ShapeFiles\exp-" & strExportSHPFolder)
 
         If boolDirectoryExists = True Then
-            ' A second clock reading usually gives a different millisecond, but this is not
-            ' guaranteed, and the name is not checked again.
-            strExportSHPFolder = Date.Now.Year.ToString & "-" &
-                  Date.Now.Month.ToString & "-" &
-                  Date.Now.Day.ToString & "-" &
-                  Date.Now.Millisecond.ToString
+            ' A counter is appended until the name is free.
+            Dim n As Integer = 1
+            Do While System.IO.Directory.Exists(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Export\ShapeFiles\exp-" & strExportSHPFolder & "-" & n.ToString)
+                n += 1
+            Loop
+            strExportSHPFolder = strExportSHPFolder & "-" & n.ToString
 
             CreateFolder(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Export\ShapeFiles\exp-" & strExportSHPFolder)
         Else
@@ -219,12 +222,12 @@ Partial Public Class Form1
         folderExport = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Export\ShapeFiles\exp-" & strExportSHPFolder
 
 
-        ' ToTable makes a copy, so the grid keeps its columns. When the source is a DataTable, the
-        ' columns below are removed from the table the grid is bound to.
+        ' ToTable makes a copy, so the grid keeps its columns. When the source is a DataTable, a
+        ' copy is taken as well.
         If TypeOf DataGridView1.DataSource Is DataView Then
             dtForDownoad = DataGridView1.DataSource.totable
         Else
-            dtForDownoad = DataGridView1.DataSource
+            dtForDownoad = CType(DataGridView1.DataSource, DataTable).Copy
         End If
 
 
@@ -243,8 +246,8 @@ Partial Public Class Form1
         ds3ForDownoad = New DataSet
         ds3ForDownoad.Tables.Add(dtForDownoad.Copy)
 
-        If DataTableColumnExists(ds2ForDownoad.Tables(0), "geometrytype") Then
-            ' The geometry type comes from the first row, so the table must have at least one row.
+        If DataTableColumnExists(ds2ForDownoad.Tables(0), "geometrytype") AndAlso ds2ForDownoad.Tables(0).Rows.Count > 0 Then
+            ' The geometry type comes from the first row when the table has one.
             ' A node must be selected in TreeView2.
             strGeoType = ds2ForDownoad.Tables(0).Rows(0)("geometrytype")
             exportResult = Me.ExportShapeFiles2(ds2ForDownoad, ds3ForDownoad, TreeView2.SelectedNode.Text & "-" & strExportSHPFolder, strGeoType, folderExport, strExportSHPFolder, False)
@@ -334,7 +337,7 @@ Partial Public Class Form1
             ' Each zone's top is the previous zone's bottom. For example, bottoms 20, 45, 70 give
             ' tops 0, 20, 45.
             For i = 1 To 4
-                If m_track(i) >= 0 Then
+                If m_track(i) <> "" AndAlso m_track(i) >= 0 Then
                     m_depth(i) = m_track(i - 1)
                 End If
             Next
@@ -343,26 +346,26 @@ Partial Public Class Form1
             For Each col As DataColumn In ds.Tables(0).Columns
                 Select Case col.Caption.ToLower
                     Case "z1_top"
-                        ' A top is written only when it is smaller than the zone's bottom. Depths
-                        ' must parse as integers, because a failed conversion here is not caught
-                        ' and stops the method before Update.
-                        If CType(m_depth(0), Integer) < CType(m_track(0), Integer) Then
+                        ' A top is written only when it is smaller than the zone's bottom. Empty
+                        ' depths are skipped; others must parse as integers, because a failed
+                        ' conversion here is not caught and stops the method before Update.
+                        If m_depth(0) <> "" AndAlso m_track(0) <> "" AndAlso CType(m_depth(0), Integer) < CType(m_track(0), Integer) Then
                             row(col.Caption) = m_depth(0)
                         End If
                     Case "z2_top"
-                        If CType(m_depth(1), Integer) < CType(m_track(1), Integer) Then
+                        If m_depth(1) <> "" AndAlso m_track(1) <> "" AndAlso CType(m_depth(1), Integer) < CType(m_track(1), Integer) Then
                             row(col.Caption) = m_depth(1)
                         End If
                     Case "z3_top"
-                        If CType(m_depth(2), Integer) < CType(m_track(2), Integer) Then
+                        If m_depth(2) <> "" AndAlso m_track(2) <> "" AndAlso CType(m_depth(2), Integer) < CType(m_track(2), Integer) Then
                             row(col.Caption) = m_depth(2)
                         End If
                     Case "z4_top"
-                        If CType(m_depth(3), Integer) < CType(m_track(3), Integer) Then
+                        If m_depth(3) <> "" AndAlso m_track(3) <> "" AndAlso CType(m_depth(3), Integer) < CType(m_track(3), Integer) Then
                             row(col.Caption) = m_depth(3)
                         End If
                     Case "z5_top"
-                        If CType(m_depth(4), Integer) < CType(m_track(4), Integer) Then
+                        If m_depth(4) <> "" AndAlso m_track(4) <> "" AndAlso CType(m_depth(4), Integer) < CType(m_track(4), Integer) Then
                             row(col.Caption) = m_depth(4)
                         End If
                 End Select
