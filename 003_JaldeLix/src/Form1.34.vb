@@ -137,6 +137,7 @@ Partial Public Class Form1
             DataGridView12.DataSource = Nothing
         Else
             If panDashMedia.Tag Is Nothing Then Exit Sub
+            If DataGridView1.SelectedRows.Count = 0 Then Exit Sub
 
             Me.Cursor = Cursors.WaitCursor
 
@@ -195,6 +196,7 @@ Partial Public Class Form1
         ' same order. The grid's original table is left untouched.
         Dim dtNew = dt.Clone
         For Each dr As DataRow In dt.Rows
+            If dr("xlong").ToString = "" Or dr("ylat").ToString = "" Then Continue For
             Dim xlong = CDbl(dr("xlong"))
             Dim ylat = CDbl(dr("ylat"))
             Dim IsInside = PointInPolygon2(polygon, xlong, ylat)
@@ -407,7 +409,7 @@ Partial Public Class Form1
             If Not DataTableColumnExists(dt, "pressure") Then bCanUpdate = False
             If Not DataTableColumnExists(dt, "lossgpm") Then bCanUpdate = False
             If Not DataTableColumnExists(dt, "cwidth") Then bCanUpdate = False
-            If Not DataTableColumnExists(dt, "cwidth") Then bCanUpdate = False
+            If Not DataTableColumnExists(dt, "clength") Then bCanUpdate = False
             If Not DataTableColumnExists(dt, "edittable") Then bCanUpdate = False
 
             If Not bCanUpdate Then
@@ -483,7 +485,7 @@ Partial Public Class Form1
                 DataGridView1.DataSource = dt
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "DalneRex Go")
         End Try
     End Sub
 
@@ -501,7 +503,7 @@ Partial Public Class Form1
             If Not DataTableColumnExists(dt, "pressure") Then bCanUpdate = False
             If Not DataTableColumnExists(dt, "lossgpm") Then bCanUpdate = False
             If Not DataTableColumnExists(dt, "cwidth") Then bCanUpdate = False
-            If Not DataTableColumnExists(dt, "cwidth") Then bCanUpdate = False
+            If Not DataTableColumnExists(dt, "clength") Then bCanUpdate = False
             If Not DataTableColumnExists(dt, "edittable") Then bCanUpdate = False
 
             If Not bCanUpdate Then
@@ -559,7 +561,7 @@ Partial Public Class Form1
                 Next
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "DalneRex Go")
         End Try
     End Sub
 
