@@ -4,6 +4,7 @@ Partial Public Class Form1
     Friend WithEvents Label3 As System.Windows.Forms.Label
     Friend WithEvents TextBox3 As System.Windows.Forms.TextBox
     Friend WithEvents TextBox4 As System.Windows.Forms.TextBox
+    Private m_exportingGPKG As Boolean = False
 
     Private Sub ReadCloudSettings()
         Dim strProjFolder As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.MyDocuments)
@@ -69,6 +70,7 @@ Partial Public Class Form1
             line = txtExportFolder.Text & "|" & txtWFSourceID.Text & "|" & txtGIS1SourceID.Text & "|" & txtCloudMediaID.Text & "|" & txtWFLinkOptions.Text
             System.IO.File.WriteAllText(strProjFolder & "\cloudsettings.txt", line)
         Catch ex As Exception
+            ShowFormMessage("Settings could not be saved. " & ex.Message)
 
         End Try
     End Sub
@@ -542,6 +544,8 @@ Partial Public Class Form1
     End Sub
 
     Private Sub butExportGPKG_Click(sender As System.Object, e As System.EventArgs) Handles butExportGPKG.Click
+        ' A click while an export is running does nothing.
+        If m_exportingGPKG Then Exit Sub
         ' gcvw* sources are rejected before any folder is touched.
         If HasGCVWChecked(ListView2) Then
             ShowFormMessage("gcvw* Data Sources are not supported. Uncheck and try again.")
@@ -560,54 +564,59 @@ Partial Public Class Form1
                 Dim bSuccess As Boolean = True
                 ' With nothing checked, the method exits before the progress UI is shown.
                 If ListView2.CheckedItems.Count = 0 Then Exit Sub
-                labelRunning.Visible = True
+                m_exportingGPKG = True
+                Try
+                    labelRunning.Visible = True
 
-                Dim gsSQL As New clsSQLTools
-                pbar_wf.Visible = True
-                Dim c As Integer = 0
-                Dim wkFolder As String = ""
-                wkFolder = System.Environment.GetFolderPath(System.Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Export"
-                CreateFolder(wkFolder & "\GPKGTmp")
-                CreateFolder(wkFolder & "\GPKGTmp\xml")
-                ' Both folders are created and then emptied, so files from an earlier export never
-                ' mix into this one.
-                ClearFolder(wkFolder & "\GPKGTmp")
-                ClearFolder(wkFolder & "\GPKGTmp\xml")
-                wkFolder = wkFolder & "\GPKGTmp"
-                Dim destFolder As String = wkFolder
-                Dim xmlFolder As String = wkFolder & "\xml"
-                If pbar_wf.Visible Then
-                    Me.Cursor = Cursors.WaitCursor
+                    Dim gsSQL As New clsSQLTools
+                    pbar_wf.Visible = True
+                    Dim c As Integer = 0
+                    Dim wkFolder As String = ""
+                    wkFolder = System.Environment.GetFolderPath(System.Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Export"
+                    CreateFolder(wkFolder & "\GPKGTmp")
+                    CreateFolder(wkFolder & "\GPKGTmp\xml")
+                    ' Both folders are created and then emptied, so files from an earlier export never
+                    ' mix into this one.
+                    ClearFolder(wkFolder & "\GPKGTmp")
+                    ClearFolder(wkFolder & "\GPKGTmp\xml")
+                    wkFolder = wkFolder & "\GPKGTmp"
+                    Dim destFolder As String = wkFolder
+                    Dim xmlFolder As String = wkFolder & "\xml"
+                    If pbar_wf.Visible Then
+                        Me.Cursor = Cursors.WaitCursor
 
-                    For Each lvi As ListViewItem In ListView2.CheckedItems
-                        ' Each layer is written as XML plus data into destFolder. The CSV-to-GPKG
-                        ' step that follows depends on those files.
-                        Call ExportWFLayerXML(lvi, xmlFolder & "\" & lvi.Text & ".shp.gse.xml", destFolder)
-                        c = c + 1
-                        ' Progress is c of n as a percent. For example, 3 of 8 gives CInt(37.5) =
-                        ' 38.
-                        pbar_wf.Value = CInt((100 * c) / ListView2.CheckedItems.Count)
-                        ' Lets the bar repaint during the loop. Other UI events can also run here.
-                        Application.DoEvents()
-                    Next
-                    ' GeoPackages are built only after every layer has been written.
-                    ProcessCSVtoGPKG(destFolder, "wf-")
+                        For Each lvi As ListViewItem In ListView2.CheckedItems
+                            ' Each layer is written as XML plus data into destFolder. The CSV-to-GPKG
+                            ' step that follows depends on those files.
+                            Call ExportWFLayerXML(lvi, xmlFolder & "\" & lvi.Text & ".shp.gse.xml", destFolder)
+                            c = c + 1
+                            ' Progress is c of n as a percent. For example, 3 of 8 gives CInt(37.5) =
+                            ' 38.
+                            pbar_wf.Value = CInt((100 * c) / ListView2.CheckedItems.Count)
+                            ' Lets the bar repaint during the loop. Other UI events can also run here.
+                            Application.DoEvents()
+                        Next
+                        ' GeoPackages are built only after every layer has been written.
+                        ProcessCSVtoGPKG(destFolder, "wf-")
 
-                    ' The folder is listed after the GPKG step, so newly created .gpkg files are
-                    ' included in the shapefile conversion.
-                    Dim fList() As String = System.IO.Directory.GetFiles(destFolder)
-                    For Each f As String In fList
-                        If f.ToLower.EndsWith(".gpkg") Then
-                            ProcessGPKGtoSHP(f, destFolder)
+                        ' The folder is listed after the GPKG step, so newly created .gpkg files are
+                        ' included in the shapefile conversion.
+                        Dim fList() As String = System.IO.Directory.GetFiles(destFolder)
+                        For Each f As String In fList
+                            If f.ToLower.EndsWith(".gpkg") Then
+                                ProcessGPKGtoSHP(f, destFolder)
+                            End If
+                        Next
+                        If bSuccess = True Then
+                            ShowExportComplete(destFolder, "")
                         End If
-                    Next
-                    If bSuccess = True Then
-                        ShowExportComplete(destFolder, "")
                     End If
-                End If
-                Me.Cursor = Cursors.Default
-                labelRunning.Visible = False
-                pbar_wf.Visible = False
+                    Me.Cursor = Cursors.Default
+                    labelRunning.Visible = False
+                    pbar_wf.Visible = False
+                Finally
+                    m_exportingGPKG = False
+                End Try
 
             End If
         End If
