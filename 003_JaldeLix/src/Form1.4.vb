@@ -180,7 +180,7 @@ Partial Public Class Form1
 
             End If
             TabControl2.Visible = True
-            TabControl2.TabIndex = 0
+            TabControl2.SelectedIndex = 0
             Me.FillListView()
             Dim li As ListViewItem
             For Each li2 As ListViewItem In ListView1.Items
@@ -279,9 +279,10 @@ Partial Public Class Form1
             da.DeleteCommand = olecn.CreateCommand()
             da.DeleteCommand.CommandText = argSQL
             da.DeleteCommand.ExecuteNonQuery()
+        Catch ex As Exception
+        Finally
             olecn.Close()
             olecn.Dispose()
-        Catch ex As Exception
         End Try
     End Sub
 
@@ -345,11 +346,12 @@ Partial Public Class Form1
                 da.UpdateCommand = olecn.CreateCommand()
                 da.UpdateCommand.CommandText = argSQL
                 Dim i As Integer = da.UpdateCommand.ExecuteNonQuery()
-                olecn.Close()
-                olecn.Dispose()
                 txtSQLMsg.Text = "Update; Number of rows affected: " & i
             Catch ex As Exception
                 txtSQLMsg.Text = "Update; Error: " & ex.Message
+            Finally
+                olecn.Close()
+                olecn.Dispose()
             End Try
         Catch ex As Exception
 
@@ -415,7 +417,7 @@ Partial Public Class Form1
                 ' SubItems(8) set to "false" means MUID_G is added as a 50-character string field.
                 If ListView1.SelectedItems.Item(0).SubItems(8).Text.ToLower = "false" Then
                     Dim x As New clsSQLTools
-                    x.AddField(g_CS, g_DB & ".dbo.[" & ListView1.SelectedItems.Item(0).Text & "]", "MUID_G", "string", "50")
+                    x.AddField(g_CS, g_DB & ".dbo.[" & ListView1.SelectedItems.Item(0).Text.Replace("]", "]]") & "]", "MUID_G", "string", "50")
                 End If
                 ' The list is refilled after CheckMUIDG so the flag columns reflect the altered
                 ' table.
