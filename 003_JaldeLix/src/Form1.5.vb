@@ -285,7 +285,7 @@ Partial Public Class Form1
                   ' The layer's shape type is taken from the first row only. For "POINT (-84.5
                   ' 38.2 250)", the text before "(" is "POINT" and the first coordinate has three
                   ' tokens, so the type becomes "POINTZ".
-                  lgSplit = lcGeometryType.Split("(")
+                  lgSplit = lcGeometryType.Split(New Char() {"("c}, StringSplitOptions.RemoveEmptyEntries)
                   lgSplit2 = lgSplit(1).Split(",")
                   lgSplit2 = lgSplit2(0).Split(" ")
                   lcGeometryType = lgSplit(0).Trim
@@ -567,7 +567,7 @@ Partial Public Class Form1
               lnRecordCount = lds.Tables(0).Rows.Count
               If lnRecordCount > 0 Then
                 lcGeo = lds.Tables(0).Rows(0).Item("wkt_geometry")
-                lgSplit = lcGeo.Split("(")
+                lgSplit = lcGeo.Split(New Char() {"("c}, StringSplitOptions.RemoveEmptyEntries)
                 lgSplit2 = lgSplit(1).Split(",")
                 lgSplit2 = lgSplit2(0).Split(" ")
                 lcGeo = lgSplit(0).Trim
