@@ -3,7 +3,7 @@ Partial Public Class Form1
 
     ''' <summary>
     ''' Creates a SQL Server table from a chosen .gse.xml dataset and refreshes the list. Any error
-    ''' is swallowed with no message.
+    ''' outside CreateTable is swallowed with no message.
     ''' </summary>
     Private Sub CreateTableFromGseXMLToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CreateTableFromGseXMLToolStripMenuItem.Click
         Try
@@ -94,7 +94,7 @@ Partial Public Class Form1
                                 ' is the identity key. Copying them from the source as well would
                                 ' name a column twice and the CREATE TABLE would fail.
                                 Case "geo", "geometry", "geometrytype", "geolist", "gsid", "geom", "xlong", "ylat", _
-                                    "geolist1", "xlong1", "ylat1", "wkt_geometry", "ogc_fid"
+                                    "geolist1", "xlong1", "ylat1", "wkt_geometry", "ogc_fid", "geojson"
                                     'Do nothing - these fields are always created or skipped
 
                                 Case "created"
@@ -118,8 +118,10 @@ Partial Public Class Form1
 
 
                                             Qry &= "[" & fld.Caption.Replace("]", "]]") & "] [nvarchar](" & CalcLen & ") NULL,"
-                                        Case "integer", "int32", "int16", "int64"
+                                        Case "integer", "int32", "int16"
                                             Qry &= "[" & fld.Caption.Replace("]", "]]") & "] [int] NULL,"
+                                        Case "int64"
+                                            Qry &= "[" & fld.Caption.Replace("]", "]]") & "] [bigint] NULL,"
                                         Case "double", "single", "decimal"
                                             Qry &= "[" & fld.Caption.Replace("]", "]]") & "] [float] NULL,"
                                         Case "datetime", "date"
@@ -156,11 +158,14 @@ Partial Public Class Form1
                 cmd.ExecuteNonQuery()
 
             Catch ex As Exception
-
+                AddGsGOErr("frmDesktop", "CreateTableGIS1", ex.Message)
             End Try
 
         Catch ex As Exception
-
+            AddGsGOErr("frmDesktop", "CreateTableGIS1", ex.Message)
+        Finally
+            conn.Close()
+            conn.Dispose()
         End Try
     End Sub
     ''' <summary>
@@ -190,7 +195,7 @@ Partial Public Class Form1
                 Qry &= "[GsID] [int] IDENTITY(1,1) NOT NULL,"
                 For Each fld As DataColumn In argDS.Tables(0).Columns
                     Select Case fld.Caption.ToLower
-                        Case "geo", "geometry", "geometrytype", "geolist", "gsid"
+                        Case "geo", "geometry", "geometrytype", "geolist", "gsid", "geom"
                             'Do nothing - these fields are always created
                         Case Else
                             Select Case fld.DataType.Name.ToLower
@@ -225,8 +230,8 @@ Partial Public Class Form1
 
                 cmd = New Odbc.OdbcCommand(Qry, conn)
                 cmd.ExecuteNonQuery()
-                ' The connection is closed only on the success path. Nothing here closes it after
-                ' an exception.
+                ' The connection is closed here on the success path, and by the Finally block
+                ' after an exception.
                 conn.Close()
                 conn.Dispose()
                 conn = Nothing
@@ -238,6 +243,11 @@ Partial Public Class Form1
 
         Catch ex As Exception
             Debug.WriteLine(ex.Message)
+        Finally
+            If conn IsNot Nothing Then
+                conn.Close()
+                conn.Dispose()
+            End If
         End Try
     End Sub
     ''' <summary>
@@ -328,11 +338,14 @@ Partial Public Class Form1
                 cmd = New Odbc.OdbcCommand(Qry, conn)
                 cmd.ExecuteNonQuery()
             Catch ex As Exception
-
+                MessageBox.Show(ex.Message)
             End Try
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
+        Finally
+            conn.Close()
+            conn.Dispose()
         End Try
     End Sub
 
@@ -410,7 +423,7 @@ Partial Public Class Form1
         Debug.WriteLine(tmp1)
         ' The clipboard is read as tab-separated rows with a header row. If no header is MUID_G,
         ' fldNum stays 0 and the first column is read.
-        Dim tmp() As String = tmp1.Split(Chr(13))
+        Dim tmp() As String = tmp1.Replace(vbCrLf, vbCr).Split(Chr(13))
         Dim t() As String
         Dim linenum As Integer = 0
         Dim fldNum As Integer = 0
