@@ -287,6 +287,8 @@ Partial Public Class Form1
         Dim mItemNew As ListViewItem
         Dim mGsGoItems As New List(Of ListViewItem)
 
+        If Me.m_importWorker.IsBusy Then Exit Sub
+
         ' Both buttons are disabled because RunWorkerAsync throws if its worker is still busy, and
         ' both workers take their input from m_tmpList2.
         Me.butSyncWF.Enabled = False
