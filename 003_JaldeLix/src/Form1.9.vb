@@ -36,6 +36,8 @@ Partial Public Class Form1
 
         Me.labelRunning.Visible = False
         Dim bGood As Boolean = False
+        Dim bAnyGood As Boolean = False
+        Dim strFailed As String = ""
 
         If Me.ListView2.CheckedItems.Count = 0 Then
             Exit Sub
@@ -56,10 +58,15 @@ Partial Public Class Form1
 
         Dim strTS As String
         strTS = DateTime.Now.Year.ToString + "-" + DateTime.Now.Month.ToString + "-" + DateTime.Now.Day.ToString + "-" + DateTime.Now.Millisecond.ToString
-        ' If the folder exists, the stamp is taken again before the folder is created. Month, day
-        ' and millisecond are not zero-padded.
+        ' If the folder exists, a numeric suffix is added to the stamp until the folder name is
+        ' unused. Month, day and millisecond are not zero-padded.
         If System.IO.Directory.Exists(Environment.GetFolderPath(Environment.SpecialFolder.Personal) + "\DalneRex Go\Export\ShapeFiles\exp-" + strTS) Then
-            strTS = DateTime.Now.Year.ToString + "-" + DateTime.Now.Month.ToString + "-" + DateTime.Now.Day.ToString + "-" + DateTime.Now.Millisecond.ToString
+            Dim strTSBase As String = strTS
+            Dim nSuffix As Integer = 1
+            Do
+                strTS = strTSBase + "-" + nSuffix.ToString
+                nSuffix = nSuffix + 1
+            Loop While System.IO.Directory.Exists(Environment.GetFolderPath(Environment.SpecialFolder.Personal) + "\DalneRex Go\Export\ShapeFiles\exp-" + strTS)
             CreateFolder(Environment.GetFolderPath(Environment.SpecialFolder.Personal) + "\DalneRex Go\Export\ShapeFiles\exp-" + strTS)
         Else
             CreateFolder(Environment.GetFolderPath(Environment.SpecialFolder.Personal) + "\DalneRex Go\Export\ShapeFiles\exp-" + strTS)
@@ -89,9 +96,9 @@ Partial Public Class Form1
                 Else
                     myDS2 = GetODBCDataSetSchema(GsGO_CS(False, "60"), "select *,  Xlong as X1, yLat as Y1 from " & lvi.Name, lvi.Name)
                     If frmExo.CheckBox2.Checked Then
-                        ' These are this form's radio buttons. The dialog's radio buttons are only
-                        ' shown or hidden above.
-                        If RadioButton1.Checked Then
+                        ' These are the dialog's radio buttons, so the link option chosen there
+                        ' decides how muid_g is filled.
+                        If frmExo.RadioButton1.Checked Then
                             Try
                                 For Each dr As DataRow In myds.Tables(0).Rows
                                     ' Rows whose linkid is null or empty keep their current
@@ -108,7 +115,7 @@ Partial Public Class Form1
                             Catch ex As Exception
 
                             End Try
-                        ElseIf RadioButton2.Checked Then
+                        ElseIf frmExo.RadioButton2.Checked Then
                             If DataTableColumnExists(myds.Tables(0), "r_muid_g") Then
                                 Try
                                     For Each dr As DataRow In myds.Tables(0).Rows
@@ -130,18 +137,19 @@ Partial Public Class Form1
                             End If
                         End If
                     End If
+                    bGood = False
                     Try
-                        ' These removals share one Try, so a missing column stops every removal
-                        ' after it, in both tables.
+                        ' Each removal is skipped when its column is missing, so both tables
+                        ' lose the same columns.
                         Try
-                            myds.Tables(0).Columns.Remove("xlong")
-                            myds.Tables(0).Columns.Remove("geo")
-                            myds.Tables(0).Columns.Remove("ylat")
-                            myds.Tables(0).Columns.Remove("flagdelete")
-                            myDS2.Tables(0).Columns.Remove("xlong")
-                            myDS2.Tables(0).Columns.Remove("geo")
-                            myDS2.Tables(0).Columns.Remove("ylat")
-                            myDS2.Tables(0).Columns.Remove("flagdelete")
+                            If DataTableColumnExists(myds.Tables(0), "xlong") Then myds.Tables(0).Columns.Remove("xlong")
+                            If DataTableColumnExists(myds.Tables(0), "geo") Then myds.Tables(0).Columns.Remove("geo")
+                            If DataTableColumnExists(myds.Tables(0), "ylat") Then myds.Tables(0).Columns.Remove("ylat")
+                            If DataTableColumnExists(myds.Tables(0), "flagdelete") Then myds.Tables(0).Columns.Remove("flagdelete")
+                            If DataTableColumnExists(myDS2.Tables(0), "xlong") Then myDS2.Tables(0).Columns.Remove("xlong")
+                            If DataTableColumnExists(myDS2.Tables(0), "geo") Then myDS2.Tables(0).Columns.Remove("geo")
+                            If DataTableColumnExists(myDS2.Tables(0), "ylat") Then myDS2.Tables(0).Columns.Remove("ylat")
+                            If DataTableColumnExists(myDS2.Tables(0), "flagdelete") Then myDS2.Tables(0).Columns.Remove("flagdelete")
                         Catch ex As Exception
 
                         End Try
@@ -318,7 +326,13 @@ Partial Public Class Form1
 
 
                         End If
+                        If bGood Then
+                            bAnyGood = True
+                        Else
+                            strFailed = strFailed + lvi.Name + vbCrLf
+                        End If
                     Catch ex As Exception
+                        strFailed = strFailed + lvi.Name + ": " + ex.Message + vbCrLf
 
                     End Try
 
@@ -333,10 +347,13 @@ Partial Public Class Form1
                 Application.DoEvents()
             Next
             Me.Cursor = Cursors.Default
-            ' bGood reflects only the last exported layer, so the completion dialog depends on
-            ' that one result.
-            If bGood Then
+            ' The completion dialog shows when any layer was exported, and every layer that
+            ' failed is listed afterwards.
+            If bAnyGood Then
                 ShowExportComplete(strFolder)
+            End If
+            If strFailed <> "" Then
+                ShowFormMessage("These layers were not exported:" + vbCrLf + strFailed)
             End If
 
         End If
