@@ -43,6 +43,11 @@ Public Class GMapMarker_Dups
         graphics.DrawEllipse(pen, rec)
         graphics.FillEllipse(System.Drawing.Brushes.Cyan, rec)
 
+        pen.Dispose()
+        br.Dispose()
+        bl.Dispose()
+        lf.Dispose()
+
     End Sub
 
 End Class
