@@ -52,6 +52,10 @@ Public Class GMapMarker_GeoSearch
         pen.Width = 3
         graphics.DrawEllipse(pen, rec)
 
+        pen.Dispose()
+        br.Dispose()
+        bl.Dispose()
+        lf.Dispose()
     End Sub
 
 End Class
