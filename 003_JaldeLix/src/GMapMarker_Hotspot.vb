@@ -80,7 +80,8 @@ Public Class GMapMarker_Hotspot
                 If modJaldeLix.g_MapNoImage = True Then
                     ' No-image labels use a 10-point font on yellow. All other labels use the
                     ' 8-point font on white.
-                    Dim size As SizeF = graphics.MeasureString(_label, New Font("Arial", 10))
+                    Dim nf As Font = New Font("Arial", 10)
+                    Dim size As SizeF = graphics.MeasureString(_label, nf)
                     Dim r2 As Rectangle = New Rectangle
                     ' The label box starts 6 pixels right of the marker and 4 above it, so a
                     ' position of (100, 50) places the label at (106, 42).
@@ -92,8 +93,10 @@ Public Class GMapMarker_Hotspot
                     graphics.DrawRectangle(pen, r2)
                     graphics.FillRectangle(System.Drawing.Brushes.Yellow, r2)
 
+                    bl.Dispose()
                     bl = New System.Drawing.SolidBrush(Color.Black)
-                    graphics.DrawString(_label, New Font("Arial", 10), bl, r2.X, r2.Y)
+                    graphics.DrawString(_label, nf, bl, r2.X, r2.Y)
+                    nf.Dispose()
                 End If
 
             Else
@@ -109,6 +112,7 @@ Public Class GMapMarker_Hotspot
                         graphics.DrawRectangle(pen, r2)
                         graphics.FillRectangle(System.Drawing.Brushes.White, r2)
 
+                        bl.Dispose()
                         bl = New System.Drawing.SolidBrush(Color.Black)
                         graphics.DrawString(_label, lf, bl, r2.X, r2.Y)
                     End If
@@ -123,6 +127,7 @@ Public Class GMapMarker_Hotspot
                     graphics.DrawRectangle(pen, r2)
                     graphics.FillRectangle(System.Drawing.Brushes.White, r2)
 
+                    bl.Dispose()
                     bl = New System.Drawing.SolidBrush(Color.Black)
                     graphics.DrawString(_label, lf, bl, r2.X, r2.Y)
                 End If
@@ -132,6 +137,11 @@ Public Class GMapMarker_Hotspot
         End If
 
 
+
+        pen.Dispose()
+        br.Dispose()
+        bl.Dispose()
+        lf.Dispose()
 
     End Sub
 
