@@ -64,11 +64,12 @@ Partial Friend Class GsGoBlobService
                              Select DirectCast(t, CloudBlockBlob))
 
             ' Sums Properties.Length of every blob, in bytes, as a Double. Any error, including a
-            ' blob that is not a block blob failing the DirectCast, returns 0 without setting
-            ' m_LastErrorEx, so 0 means either an empty container or a failure.
+            ' blob that is not a block blob failing the DirectCast, returns 0 and sets
+            ' m_LastErrorEx, so check m_LastErrorEx to tell an empty container from a failure.
             Dim _result As Double = _blobbytes.Sum(Function(x) x.Properties.Length)
             Return _result
         Catch ex As Exception
+            m_LastErrorEx = ex
             Return 0
         End Try
 
