@@ -111,7 +111,7 @@ Partial Friend Class GsGoBlobService
             ' Table keys can't be changed in place, so a new key means writing a new row and
             ' removing the old one. The comparison is case-sensitive, while the new key is
             ' lowercased.
-            If argPartionKey <> argWebMap.PartitionKey Then
+            If argPartionKey <> "" AndAlso argPartionKey <> argWebMap.PartitionKey Then
                 ' Have to add then delete.
                 Dim tmp As GoProjectWeb = Nothing
                 AddGoProjectWeb(argPartionKey.ToLower)
@@ -134,7 +134,7 @@ Partial Friend Class GsGoBlobService
                 End With
                 ' This passes tmp's own keys, so the nested call takes the in-place branch and
                 ' recurses no further.
-                UpdateGoProjectWeb(tmp, tmp.PartitionKey, tmp.RowKey)
+                If Not UpdateGoProjectWeb(tmp, tmp.PartitionKey, tmp.RowKey) Then Return False
                 ' The old row is deleted last, so it is still there if any earlier step throws.
                 DeleteGoProjectWeb(maps)
             Else
