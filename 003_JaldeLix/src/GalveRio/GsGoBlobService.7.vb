@@ -202,9 +202,12 @@ Namespace GalveRio
                         DeleteFile2(m_TargetFolder.TrimEnd("\"c) & "\" & blobName)
                     End If
                     Dim foutput As FileStream = System.IO.File.OpenWrite(m_TargetFolder.TrimEnd("\"c) & "\" & blobName)
-                    blob.DownloadToStream(foutput, options)
-                    foutput.Close()
-                    foutput.Dispose()
+                    Try
+                        blob.DownloadToStream(foutput, options)
+                    Finally
+                        foutput.Close()
+                        foutput.Dispose()
+                    End Try
                     foutput = Nothing
                 Next
 
@@ -245,9 +248,9 @@ Namespace GalveRio
                     ' Non-managers get the device ID as a prefix, e.g. folder "p1", device "d7",
                     ' file "a.shp" gives "p1/d7-a.shp"; managers write "p1/a.shp".
                     If g_IsManager = False Then
-                        cpath = m_ProjectFolder & "/" & g_DeviceID & "-" & lname
+                        cpath = m_ProjectFolder.ToLower & "/" & g_DeviceID & "-" & lname
                     Else
-                        cpath = m_ProjectFolder & "/" & lname
+                        cpath = m_ProjectFolder.ToLower & "/" & lname
                     End If
 
                     Dim options As BlobRequestOptions = New BlobRequestOptions() With {.Timeout = TimeSpan.FromMinutes(15)}
