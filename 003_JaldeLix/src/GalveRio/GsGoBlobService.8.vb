@@ -211,15 +211,15 @@ Namespace GalveRio
             End Try
         End Function
         ''' <summary>
-        ''' The inner query uses the folder name as returned by QueryBlobsFolders("b"), without
-        ''' adding a "b/" prefix.
+        ''' The inner query uses the folder name as returned by QueryBlobsFolders("b"), with
+        ''' a "b/" prefix added.
         ''' </summary>
         Friend Function GetAccountStorageb() As Double
             Try
                 Dim sz As Double = 0
                 Dim folders As List(Of String) = QueryBlobsFolders("b")
                 For Each folder As String In folders
-                    Dim cloudblobs As List(Of GoCloudBlob) = QueryBlobs(folder)
+                    Dim cloudblobs As List(Of GoCloudBlob) = QueryBlobs("b/" & folder)
                     For Each cloudblob As GoCloudBlob In cloudblobs
                         sz += cloudblob.Blob.Properties.Length
                     Next
