@@ -53,7 +53,7 @@ Public Class GoXMLHandler
     Friend Function FindLocalFormbyID(ByVal argFormID As String) As DataSet
 
         Try
-            Dim alldocs() = Directory.GetFiles(CheckforSlash(g_RootWebIDPath) & "forms", "*.goforms.xml")
+            Dim alldocs() = Directory.GetFiles(CheckforSlash(g_RootWebIDPath) & "forms", "*.goform.xml")
             Dim tmpds As DataSet
             For Each doc In alldocs
                 tmpds = New DataSet
