@@ -65,6 +65,7 @@ Partial Public Class WorkflowWizard
             g_AllowXMLEdit = chkAllowAdd.Checked
             g_AllowODBCEdit = chkAllowEdit.Checked
 
+            Try
             For Each itm As ListViewItem In ListView4.Items
                 If itm.Checked = True Then
                     Dim prj As GoProjectEntity = itm.Tag
@@ -78,8 +79,10 @@ Partial Public Class WorkflowWizard
                     WriteODBCtoXML(m_Array, m_ODBC.CS, "lyr" + txtWFTable.Text + sLayer, 1, "MUID_G", strConfigFile, m_Prec, m_AssociateImage, m_MapDefaults, txtRelates.Text, "", txtWFTable.Text + sLayer, intAuto)
                 End If
             Next
+            Finally
             g_AllowXMLEdit = AllowXMLEdit
             g_AllowODBCEdit = AllowODBCEdit
+            End Try
         Catch ex As Exception
             AddGsGOErr("WorkflowWizard", "butBuildInspLayer_Click_1", ex.Message)
         End Try
@@ -315,6 +318,7 @@ Partial Public Class WorkflowWizard
                             Dim itm As ListViewItem = lsvForms.Items.Add(frm.FormName)
                             itm.ImageKey = "bluearrow"
                             itm.Tag = frm
+                            itm.Name = frm.FormID
                             itm.Selected = True
                         End If
                     End If
