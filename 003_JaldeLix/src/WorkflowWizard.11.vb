@@ -254,6 +254,8 @@ Partial Public Class WorkflowWizard
             aConn.Dispose()
         Catch ex As Exception
             Me.ListBox1.Items.Add("Clear Error: " & ex.Message)
+            aConn.Close()
+            aConn.Dispose()
             Return False
         End Try
         Return True
