@@ -72,7 +72,7 @@ Partial Public Class WorkflowWizard
             Else
                 m_WFDs = ds
 
-                If g_GoProject.MapSyncType.ToLower = "em" Then
+                If g_GoProject IsNot Nothing AndAlso g_GoProject.MapSyncType.ToLower = "em" Then
                 End If
 
             End If
@@ -237,6 +237,7 @@ Partial Public Class WorkflowWizard
                         Dim lstItem = lsvForms.Items.Add(LGForm.FormName)
                         lstItem.ImageKey = "bluearrow"
                         lstItem.Tag = LGForm
+                        lstItem.Name = LGForm.FormID
                         lstItem.Selected = True
                     Else
                         MsgBox("Unable to complete process ")
@@ -391,10 +392,9 @@ Partial Public Class WorkflowWizard
                 UserDef.Rows.Insert(rindex - 1, 1)
 
                 Dim zrow As DataGridViewRow = row
-                UserDef.Rows(rindex - 1).Cells(0).Value = row.Cells(0).Value
-                UserDef.Rows(rindex - 1).Cells(1).Value = row.Cells(1).Value
-                UserDef.Rows(rindex - 1).Cells(2).Value = row.Cells(2).Value
-                UserDef.Rows(rindex - 1).Cells(3).Value = row.Cells(3).Value
+                For i As Integer = 0 To row.Cells.Count - 1
+                    UserDef.Rows(rindex - 1).Cells(i).Value = row.Cells(i).Value
+                Next
 
                 ' The colours are reset first because the inserted row may have inherited styling.
                 UserDef.Rows(rindex - 1).Cells(0).Style.BackColor = Color.White
