@@ -225,8 +225,9 @@ Partial Public Class WorkflowWizard
                     ' Numeric suffixes are appended until WorkflowExists reports the name as free.
                     ' The table row and the workflow are then created under the name reached.
                     If WFs.WorkflowExists(m_ODBC.CS, WFName) = True Then
+                        Dim BaseName As String = WFName
                         For i As Integer = 1 To 999
-                            WFName &= i.ToString
+                            WFName = BaseName & i.ToString
                             If WFs.WorkflowExists(m_ODBC.CS, WFName) = False Then
                                 Exit For
                             End If
@@ -274,8 +275,9 @@ Partial Public Class WorkflowWizard
                     Else
                         Dim WFs As New clsWorkFlows
                         If WFs.WorkflowExists(m_ODBC.CS, newname) = True Then
+                            Dim BaseNewName As String = newname
                             For i As Integer = 1 To 999
-                                newname &= i.ToString
+                                newname = BaseNewName & i.ToString
                                 If WFs.WorkflowExists(m_ODBC.CS, newname) = False Then
                                     Exit For
                                 End If
@@ -485,6 +487,8 @@ Partial Public Class WorkflowWizard
 
 
             End If
+            ofrm.Dispose()
+            ofrm = Nothing
         Catch ex As Exception
             AddGsGOErr("WorkflowWizard", "ODBCSourceToolStripMenuItem_click", ex.Message)
         End Try
