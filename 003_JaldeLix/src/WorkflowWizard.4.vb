@@ -26,10 +26,9 @@ Partial Public Class WorkflowWizard
                 ' copy ends at 4.
                 UserDef.Rows.Insert(SelIndex + 2, 1)
                 With SelRow
-                    UserDef.Rows.Item(SelIndex + 2).Cells(0).Value = SelRow.Cells(0).Value
-                    UserDef.Rows.Item(SelIndex + 2).Cells(1).Value = SelRow.Cells(1).Value
-                    UserDef.Rows.Item(SelIndex + 2).Cells(2).Value = SelRow.Cells(2).Value
-                    UserDef.Rows.Item(SelIndex + 2).Cells(3).Value = SelRow.Cells(3).Value
+                    For i As Integer = 0 To SelRow.Cells.Count - 1
+                        UserDef.Rows.Item(SelIndex + 2).Cells(i).Value = SelRow.Cells(i).Value
+                    Next
                     UserDef.Rows.Item(SelIndex + 2).Cells(0).Style.BackColor = Color.White
                     UserDef.Rows.Item(SelIndex + 2).Cells(1).Style.BackColor = Color.White
                     UserDef.Rows.Item(SelIndex + 2).Cells(2).Style.BackColor = Color.White
@@ -286,6 +285,7 @@ Partial Public Class WorkflowWizard
                         newItem = lsvForms.Items.Add(newForm.FormName)
                         newItem.ImageKey = "bluearrow"
                         newItem.Tag = newForm
+                        newItem.Name = newForm.FormID
                         newItem.Selected = True
                     Else
                         MsgBox("Unable to complete process ")
@@ -394,7 +394,7 @@ Partial Public Class WorkflowWizard
                     frmOptions.RadioButton7.Checked = True
                 Case "<pickfile>"
                     frmOptions.fOption = 1
-                    frmOptions.RadioButton7.Checked = True
+                    frmOptions.RadioButton1.Checked = True
                 Case "<pickfolder>"
                     frmOptions.fOption = 2
                     frmOptions.RadioButton2.Checked = True
