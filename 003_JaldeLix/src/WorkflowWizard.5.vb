@@ -29,10 +29,12 @@ Partial Public Class WorkflowWizard
                 ' table as "temp99" whatever the source file was called. The copy overwrites any
                 ' temp99.dbf already in that folder.
                 System.IO.File.Copy(sourceFC, newFolder & "temp99.dbf", True)
+                Try
                 sourceFC = newFolder & "temp99.dbf"
                 newName = "temp99" 'have to work with ESRI shapefile format on export
                 If newName <> "" Then
                     Dim frmPick As New frmPickTable
+                    Try
                     frmPick.Text = "Select Columns..."
 
                     frmPick.ListBox1.SelectionMode = SelectionMode.MultiSimple
@@ -76,16 +78,19 @@ Partial Public Class WorkflowWizard
                                         itm.SubItems.Add(sStr(1)) 'add the type and length
                                         itm.SubItems.Add(sStr(2))
                                         ' The item is added to the list before AddField runs. If
-                                        ' AddField throws, the item stays in the list, the Catch
-                                        ' ends the loop, and the selections after it are not
+                                        ' AddField fails, the item is taken out of the list, the
+                                        ' error is reported, and the remaining selections are still
                                         ' added.
                                         itm.Checked = True
                                         ' The same name, type and length go to both tables, so the
                                         ' feature and inspection schemas stay parallel. For a
                                         ' workflow table "Poles" the second call targets
                                         ' "PolesInspection".
-                                        pWorkFlow.AddField(m_ODBC.CS, txtWFTable.Text, itm.Text, itm.SubItems(1).Text, itm.SubItems(2).Text)
-                                        pWorkFlow.AddField(m_ODBC.CS, txtWFTable.Text & "Inspection", itm.Text, itm.SubItems(1).Text, itm.SubItems(2).Text) 'add to table and add new field to inspection schema
+                                        If Not (pWorkFlow.AddField(m_ODBC.CS, txtWFTable.Text, itm.Text, itm.SubItems(1).Text, itm.SubItems(2).Text) AndAlso
+                                                pWorkFlow.AddField(m_ODBC.CS, txtWFTable.Text & "Inspection", itm.Text, itm.SubItems(1).Text, itm.SubItems(2).Text)) Then 'add to table and add new field to inspection schema
+                                            lsvFeature.Items.Remove(itm)
+                                            MsgBox("Error: " + itm.Text)
+                                        End If
                                     Else
                                     End If
                                 Else
@@ -95,10 +100,14 @@ Partial Public Class WorkflowWizard
                             pWorkFlow = Nothing
                         End If
                     End If
+                    Finally
                     frmPick.Dispose()
+                    End Try
                     frmPick = Nothing
                 End If
+                Finally
                 System.IO.File.Delete(newFolder & "temp99.dbf")
+                End Try
             End If
 
             OFD.Dispose()
@@ -163,6 +172,7 @@ Partial Public Class WorkflowWizard
                             Dim itm As ListViewItem
                             For Each itmStr As String In frmPick.ListBox1.SelectedItems
                                 Dim sStr() As String = itmStr.Split(",") 'if it is the string (name, string, length) if not we are done
+                                If sStr.Length > 3 Then sStr = New String() {String.Join(",", sStr, 0, sStr.Length - 2), sStr(sStr.Length - 2), sStr(sStr.Length - 1)}
                                 Dim sCol As String = sStr(0)
                                 'Adjust column names to be acceptable in esri personal geodatabase
                                 sCol = sCol.Replace(" ", "_")
@@ -206,7 +216,7 @@ Partial Public Class WorkflowWizard
                     frmPick.Dispose()
                     frmPick = Nothing
                 End If
-                System.IO.File.Delete(newFolder & "temp99.dbf")
+                If newFolder <> "" Then System.IO.File.Delete(newFolder & "temp99.dbf")
             End If
 
             OFD.Dispose()
@@ -262,10 +272,9 @@ Partial Public Class WorkflowWizard
                     frmPick.Text = "Select Columns..."
 
                     frmPick.ListBox1.SelectionMode = SelectionMode.MultiSimple
-                    ' The table name goes straight into the query, so a name containing spaces or
-                    ' other special characters reaches the provider exactly as it appears in the
-                    ' list.
-                    Dim ds As DataSet = GetMDBDataSetSchema(sourceFC, "select * from " & newName, newName)
+                    ' The table name is bracketed in the query, so a name containing spaces or
+                    ' other special characters reaches the provider as one name.
+                    Dim ds As DataSet = GetMDBDataSetSchema(sourceFC, "select * from [" & newName & "]", newName)
                     If Not (ds Is Nothing) Then
                         Dim t As DataTable = ds.Tables(0)
                         For Each dc As DataColumn In t.Columns
@@ -316,9 +325,9 @@ Partial Public Class WorkflowWizard
             OFD = Nothing
 
         Catch ex As Exception
-            ' Unlike ImportDBF and ImportGSEXML, failures here are only logged and not shown to
-            ' the user.
+            ' As in ImportDBF and ImportGSEXML, failures here are logged and shown to the user.
             AddGsGOErr("WorkflowWizard", "ImportMDB", ex.Message)
+            MsgBox("Error: " + ex.Message)
         End Try
 
     End Sub
@@ -516,8 +525,9 @@ Partial Public Class WorkflowWizard
                 frmPick = Nothing
             End If
         Catch ex As Exception
-            ' As in ImportMDB, errors are only logged.
+            ' As in ImportMDB, errors are logged and shown to the user.
             AddGsGOErr("WorkflowWizard", "ImportPOSTGIS", ex.Message)
+            MsgBox("Error: " + ex.Message)
         End Try
 
     End Sub
