@@ -276,11 +276,11 @@ Partial Public Class WorkflowWizard
                                 End If
                             Else
                                 If Not m_FieldList Is Nothing Then
-                                    ' Names are matched as a comma-terminated substring. For
-                                    ' example, "id," is found inside "projectid,", so a name that
-                                    ' ends another listed name counts as present. Unmatched names
-                                    ' are marked coral.
-                                    If m_FieldList.ToLower.Contains(dr(0).ToString.ToLower & ",") = False Then
+                                    ' Names are matched as whole comma-delimited entries. For
+                                    ' example, ",id," is not found inside ",projectid,", so a name
+                                    ' that ends another listed name does not count as present.
+                                    ' Unmatched names are marked coral.
+                                    If ("," & m_FieldList.ToLower).Contains("," & dr(0).ToString.ToLower & ",") = False Then
                                         gr.Cells(0).Style.BackColor = Color.LightCoral
                                     End If
                                 Else
