@@ -128,7 +128,7 @@ Partial Public Class WorkflowWizard
             ' Positions used below: 0 min zoom, 1 max zoom, 4 allow edit, 5 allow add, 6 relate
             ' list, 7 auto publish.
             Dim strS() As String = txtMapDefaults.Text.Split(",")
-            If strS.Length < 4 Then
+            If strS.Length < 6 Then
                 txtMapDefaults.Text = "2,19,500,,True,True"
                 strS = txtMapDefaults.Text.Split(",")
             End If
@@ -180,7 +180,7 @@ Partial Public Class WorkflowWizard
                         If strIS.Length = 1 Then
                             wf.UpdateWFRelates(m_ODBC.CS, itmSel("wfname"), strIS(0), "MUID_G", "LINKID", "NA")
                         Else
-                            wf.UpdateWFRelates(m_ODBC.CS, itmSel("wfname"), strIS(0), strIS(1), strIS(2), "NA")
+                            wf.UpdateWFRelates(m_ODBC.CS, itmSel("wfname"), strIS(0), strIS(1), If(strIS.Length > 2, strIS(2), "LINKID"), "NA")
                         End If
                     Next
                     ' Single quotes are doubled so the workflow name stays inside the SQL string
@@ -313,7 +313,7 @@ Partial Public Class WorkflowWizard
                 rw.Cells(3).Style.BackColor = Color.LightGreen
             Else
                 If Not m_FieldList Is Nothing Then
-                    If Not m_FieldList.ToLower.Contains(rw.Cells(0).Value.ToString.ToLower & ",") Then
+                    If Not ("," & m_FieldList.ToLower).Contains("," & rw.Cells(0).Value.ToString.ToLower & ",") Then
                         rw.Cells(0).Style.BackColor = Color.LightCoral
                     End If
                 Else
