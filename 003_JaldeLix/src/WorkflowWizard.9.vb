@@ -317,7 +317,7 @@ Partial Public Class WorkflowWizard
             Else
                 lv = f.ListView1.Items.Add(ss(0))
                 lv.SubItems.Add(ss(1))
-                lv.SubItems.Add(ss(2))
+                lv.SubItems.Add(If(ss.Length > 2, ss(2), "LINKID"))
                 If ss.Length = 4 Then
                     lv.SubItems.Add(ss(3))
                 Else
