@@ -13,6 +13,7 @@ Class clsAsciiDEM
     Private m_nSize As Double
     Private m_llx As Double
     Private m_lly As Double
+    Private m_NoData As Double
     Private m_dx As Double
     Private m_dy As Double
     Private m_dSize As Double
@@ -186,6 +187,7 @@ Class clsAsciiDEM
                         m_lly = lYcoord
                     Case "nodata_value"
                         lNoData = Val(sLine2(sLine2.Length - 1))
+                        m_NoData = lNoData
                     Case "dx"
                         ldX = Val(sLine2(sLine2.Length - 1))
                         m_dx = ldX
@@ -305,14 +307,14 @@ Class clsAsciiDEM
                 ' line (6) gives 100, and the last (105) gives 1.
                 Dim lRowNum As Integer = lRows2 - m_MaxElev.Y
                 lNcols = m_MaxElev.X
-                ' Column index to map X minus half a cell. With cell size 10 and xllcorner 1000,
-                ' column 3 gives 30 + 1000 - 5 = 1025.
-                m_MaxElev.X = lNcols * lSize + lXcoord - (lSize) / 2.0
+                ' Column index to map X plus half a cell. With cell size 10 and xllcorner 1000,
+                ' column 3 gives 30 + 1000 + 5 = 1035.
+                m_MaxElev.X = lNcols * lSize + lXcoord + (lSize) / 2.0
                 m_MaxElev.Y = (lRowNum) * lSize + lYcoord - (lSize) / 2.0
 
                 lRowNum = lRows2 - m_MinElev.Y
                 lNcols = m_MinElev.X
-                m_MinElev.X = lNcols * lSize + lXcoord - (lSize) / 2.0
+                m_MinElev.X = lNcols * lSize + lXcoord + (lSize) / 2.0
                 m_MinElev.Y = (lRowNum) * lSize + lYcoord - (lSize) / 2.0
 
                 Return m_MaxElev.Z
@@ -461,7 +463,7 @@ Class clsAsciiDEM
             lCell = 0
             If rowcount > lrowcount - 1 Then
                 For lCell = 0 To lVolr.Length - 1
-                    If sData(lCell) <> "NODATA_Value" Then
+                    If sData(lCell) <> "NODATA_Value" AndAlso Val(sData(lCell)) <> m_NoData Then
                         ' The cell text is converted implicitly. A non-numeric cell that is not
                         ' "NODATA_Value" throws out of this method.
                         lValue = lVolr(lCell)
@@ -473,8 +475,8 @@ Class clsAsciiDEM
                             lVolume = lVolume + (area * lValue)
                             lVolr(lCell) = lValue.ToString
                             'Write the XYZ
-                            lXcoord = rowcount * nSize + m_llx - nSize / 2.0
-                            lYcoord = lCell * nSize + m_lly - nSize / 2.0
+                            lXcoord = lCell * nSize + m_llx + nSize / 2.0
+                            lYcoord = (m_nRows + lrowcount - rowcount) * nSize + m_lly - nSize / 2.0
                             ' The option text must match exactly. "HAG 1X" writes the height
                             ' difference, "HAG 10X" writes it scaled by 10, and anything else
                             ' writes the absolute elevation.
@@ -549,8 +551,8 @@ Class clsAsciiDEM
                             lVolume = lVolume + (area * lValue)
                             lVolr(lCell) = lValue.ToString
                             'Write the XYZ
-                            lXcoord = rowcount * nSize + m_llx - nSize / 2.0
-                            lYcoord = lCell * nSize + m_lly - nSize / 2.0
+                            lXcoord = lCell * nSize + m_llx + nSize / 2.0
+                            lYcoord = (m_nRows + lrowcount - rowcount) * nSize + m_lly - nSize / 2.0
                             Select Case arg3DOption
                                 Case "HAG 1X"
                                     m_XYZ.Add(lXcoord.ToString & "," & lYcoord.ToString & "," & lValue.ToString)
@@ -717,11 +719,10 @@ Class clsAsciiDEM
                 'Total Rows and Cols
                 Dim lRows2 As Integer = lYCells + ldX
                 Dim lRowNum As Integer
-                ' Floors, so row 0 at the bottom edge is excluded by the test below, as in
-                ' SafeGetDemValue2.
+                ' Floors, so row 0 is the bottom row and is accepted by the test below.
                 Dim lColNum As Integer = Int((lY - lYcoord) / lddY)
 
-                If lColNum > 0 And lColNum < lYCells Then
+                If lColNum >= 0 And lColNum < lYCells Then
                     'Based on Lower Left Coord we can find the appropriate cell number
                     lColNum = lRows2 - (lColNum)
 
