@@ -137,7 +137,7 @@ Partial Public Class clsCacheTiles
             Next
 
         Catch ex As Exception
-
+            lastError = ex
         End Try
     End Sub
 
@@ -149,6 +149,10 @@ Partial Public Class clsCacheTiles
         RaiseEvent PubDeleteProgressPCT(0)
     End Sub
     Private Sub pubworkerdelete_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles pubworkerdelete.RunWorkerCompleted
+        If Not lastError Is Nothing Then
+            MsgBox("Error occurred:" & lastError.Message)
+            lastError = Nothing
+        End If
         RaiseEvent PubDeleteProcessComplete(e.Cancelled)
     End Sub
 
@@ -187,8 +191,9 @@ Partial Public Class clsCacheTiles
 
             For Each l As String In m_LevelList
                 ' Levels in the list are zero-padded, like "07", but local folders are not, like
-                ' "7". "0" or "00" trims to empty, which points at the cache folder itself.
+                ' "7". "0" or "00" trims to empty, so it is kept as "0".
                 Dim sLevel As String = l.TrimStart("0"c)
+                If sLevel = "" Then sLevel = "0"
                 Dim folders As String() = System.IO.Directory.GetDirectories(sFolder + sLevel)
 
                 For Each f As String In folders
@@ -216,7 +221,7 @@ Partial Public Class clsCacheTiles
                 Next
             Next
         Catch ex As Exception
-
+            lastError = ex
         End Try
     End Sub
 
@@ -224,6 +229,10 @@ Partial Public Class clsCacheTiles
         RaiseEvent PubProgressPCT(0)
     End Sub
     Private Sub pubworker_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles pubworker.RunWorkerCompleted
+        If Not lastError Is Nothing Then
+            MsgBox("Error occurred:" & lastError.Message)
+            lastError = Nothing
+        End If
         RaiseEvent PubProcessComplete(e.Cancelled)
     End Sub
 
@@ -251,7 +260,6 @@ Partial Public Class clsCacheTiles
     End Sub
     Friend Sub StartWork(ByVal argFolder As String, ByVal argP As GMapProvider, ByVal argZ As Integer, ByVal argArea As RectLatLng, Optional GridOnly As Boolean = False, Optional argPackageNM As String = "")
         provider = argP
-        provider = KYArcGISMapProvider.Instance
         zoom = argZ
         area = argArea
         baseFolder = argFolder
