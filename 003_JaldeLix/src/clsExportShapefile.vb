@@ -73,6 +73,7 @@ Public Class clsExportShapeFile
     Friend Sub WriteShapeFile(ByVal argDT As DataTable, ByVal outPth As String, ByVal outNm As String, ByVal argType As String, Optional IsReport As Boolean = False)
         Try
             m_DT = argDT
+            m_TotalFileSize = 0
             DeleteFile2(m_TargetPath & m_TargetName & ".shp")
             DeleteFile2(m_TargetPath & m_TargetName & ".shx")
 
@@ -145,14 +146,17 @@ Public Class clsExportShapeFile
             Else
                 File.WriteAllText(outPth & "\" & outNm & ".prj", "GEOGCS[""GCS_North_American_1983"",DATUM[""D_North_American_1983"",SPHEROID[""GRS_1980"",6378137,298.257222101]],PRIMEM[""Greenwich"",0],UNIT[""Degree"",0.017453292519943295]]")
             End If
-            ' Last, so a .dbf that Jet could not write (Mono) leaves the other files in place.
-            File.Copy(m_TargetPath & m_TargetName & ".dbf", outPth & "\" & outNm & ".dbf", True)
+            ' Last; under Mono, where Jet wrote no .dbf, there is none to copy.
+            If Type.GetType("Mono.Runtime") Is Nothing Then File.Copy(m_TargetPath & m_TargetName & ".dbf", outPth & "\" & outNm & ".dbf", True)
 
 
 
         Catch ex As Exception
-            ' Any error ends the export after closing open files, and no message is shown.
+            ' Any error ends the export after closing open files; a message is shown and the
+            ' error is passed on to the caller.
             FileClose()
+            MsgBox("Error in exporting shapefile " & ex.Message)
+            Throw
         End Try
 
     End Sub
@@ -201,7 +205,7 @@ Public Class clsExportShapeFile
                                     If .Columns(dc).DataType IsNot GetType(Object) Then
                                         If IsDBNull(dr(dc)) = False Then
                                             ' Values are quoted; header captions are not.
-                                            strRow = """" & dr(dc).ToString & ""","
+                                            strRow = """" & dr(dc).ToString.Replace("""", """""") & ""","
                                             sb = sb.Append(strRow)
                                         Else
                                             strRow = """"","
@@ -375,8 +379,8 @@ Public Class clsExportShapeFile
 
             pointCt = plist.Count
 
+            m_NumPoints = pointCt
             If pointCt > 0 Then
-                m_NumPoints = pointCt
                 For Each p2 As PNT2D In plist
                     m_nPoints.X = p2.X
                     m_nPoints.Y = p2.Y
@@ -553,14 +557,15 @@ Public Class clsExportShapeFile
 
                     Dim Iz As Integer = 0
                     For Each img As String In listMedia
-                        Iz += 1
                         GetFileName(img, s, s2)
                         Try
                             File.Copy(img, m_ImageFolder & "\" & MuidGFull & "\" & s, True)
+                            Iz += 1
                         Catch ex As Exception
+                            Continue For
                         End Try
 
-                        ' Only the path of the first image found goes into the gsimage field.
+                        ' Only the path of the first image copied goes into the gsimage field.
                         If Iz = 1 Then
                             dest = m_ImageFolder & "\" & MuidGFull & "\" & s
                             dr("gsimage") = dest
@@ -580,7 +585,7 @@ Public Class clsExportShapeFile
             da = Nothing
 
         Catch ex As Exception
-            MsgBox("Error")
+            Throw
         End Try
 
     End Sub
@@ -676,10 +681,10 @@ Public Class clsExportShapeFile
                 End If
             End If
 
-            If pt.X < m_Min.X Then m_Min.X = pt.X
-            If pt.Y < m_Min.Y Then m_Min.Y = pt.Y
-            If pt.X > m_Max.X Then m_Max.X = pt.X
-            If pt.Y > m_Max.Y Then m_Max.Y = pt.Y
+            If ptx.X < m_Min.X Then m_Min.X = ptx.X
+            If ptx.Y < m_Min.Y Then m_Min.Y = ptx.Y
+            If ptx.X > m_Max.X Then m_Max.X = ptx.X
+            If ptx.Y > m_Max.Y Then m_Max.Y = ptx.Y
 
             fPos = m_BytePosition 'FSR1: NO CASTING LOSS
             m_RecNum += 1 'FSR1: NO CASTING LOSS
