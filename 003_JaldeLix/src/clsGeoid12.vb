@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Globalization
 Imports System.Math
 Imports MapSync.MapSyncGeoLib
 Imports Newtonsoft
@@ -88,8 +89,8 @@ Class clsGeoid12
                 ' the position between the two rows and drives the corner tests below.
                 dblRodDist = (dlgy / 0.016666666666)
                 ' The whole part is taken by cutting the text at the first "."; this truncates
-                ' toward zero and relies on ToString writing "." as the decimal separator.
-                Dim strTF() As String = dblRodDist.ToString.Split(".")
+                ' toward zero, and ToString uses the invariant culture so "." is the decimal separator.
+                Dim strTF() As String = dblRodDist.ToString(CultureInfo.InvariantCulture).Split(".")
                 Dim iRod1 As Integer = ((strTF(0)))
                 dblRodDist -= iRod1
                 dblRodAngle = dblRodDist
@@ -98,7 +99,7 @@ Class clsGeoid12
                 ' at a whole number of steps the row index and the fraction can fall on different
                 ' sides of it.
                 dblGridIndex = (dlgy / 0.016666666)
-                strTF = dblGridIndex.ToString.Split(".")
+                strTF = dblGridIndex.ToString(CultureInfo.InvariantCulture).Split(".")
                 Dim iRod2 As Integer = CInt(((strTF(0)))) + iMatrix
                 iRod2 = iRod2 + ((iRod2 - 1) * 142)
 
@@ -113,13 +114,13 @@ Class clsGeoid12
                 Next
 
                 dblPoleDist = (dlgx / 0.016666666)
-                strTF = dblPoleDist.ToString.Split(".")
+                strTF = dblPoleDist.ToString(CultureInfo.InvariantCulture).Split(".")
                 Dim iPoleTop1 As Integer = CInt(((strTF(0))))
                 dblPoleDist -= iPoleTop1
                 dblPoleAngle = dblPoleDist
 
                 dblGridIndex = (dlgx / 0.016666666)
-                strTF = dblGridIndex.ToString.Split(".")
+                strTF = dblGridIndex.ToString(CultureInfo.InvariantCulture).Split(".")
                 Dim iPoleTop2 As Integer = CInt(((strTF(0))))
 
                 ' The row's value list must hold both column c and c+1. Otherwise List.Item
@@ -147,7 +148,7 @@ Class clsGeoid12
                     iCorner = 2
                 ElseIf dblPoleDist > 0.5 And dblRodDist > 0.5 Then
                     iCorner = 4
-                ElseIf dblPoleDist > 0.5 And dblRodDist < 0.5 Then
+                ElseIf dblPoleDist > 0.5 And dblRodDist <= 0.5 Then
                     iCorner = 3
                 End If
             Next
@@ -365,13 +366,13 @@ Class clsGeoid12
             For iMatrix As Integer = 1 To 2
 
                 dblRodDist = (dlgy / 0.016666666666)
-                Dim strTF() As String = dblRodDist.ToString.Split(".")
+                Dim strTF() As String = dblRodDist.ToString(CultureInfo.InvariantCulture).Split(".")
                 Dim iRod1 As Integer = ((strTF(0)))
                 dblRodDist -= iRod1
                 dblRodAngle = dblRodDist
 
                 dblGridIndex = (dlgy / 0.016666666)
-                strTF = dblGridIndex.ToString.Split(".")
+                strTF = dblGridIndex.ToString(CultureInfo.InvariantCulture).Split(".")
                 Dim iRod2 As Integer = CInt(((strTF(0)))) + iMatrix
                 iRod2 = iRod2 + ((iRod2 - 1) * 525)
 
@@ -386,13 +387,13 @@ Class clsGeoid12
                 Next
 
                 dblPoleDist = (dlgx / 0.016666666)
-                strTF = dblPoleDist.ToString.Split(".")
+                strTF = dblPoleDist.ToString(CultureInfo.InvariantCulture).Split(".")
                 Dim iPoleTop1 As Integer = CInt(((strTF(0))))
                 dblPoleDist -= iPoleTop1
                 dblPoleAngle = dblPoleDist
 
                 dblGridIndex = (dlgx / 0.016666666)
-                strTF = dblGridIndex.ToString.Split(".")
+                strTF = dblGridIndex.ToString(CultureInfo.InvariantCulture).Split(".")
                 Dim iPoleTop2 As Integer = CInt(((strTF(0))))
 
                 Dim IPoleTop1StrPole1 As String = strArrayList.Item(iPoleTop2)
@@ -412,7 +413,7 @@ Class clsGeoid12
                     iCorner = 2
                 ElseIf dblPoleDist > 0.5 And dblRodDist > 0.5 Then
                     iCorner = 4
-                ElseIf dblPoleDist > 0.5 And dblRodDist < 0.5 Then
+                ElseIf dblPoleDist > 0.5 And dblRodDist <= 0.5 Then
                     iCorner = 3
                 End If
             Next
