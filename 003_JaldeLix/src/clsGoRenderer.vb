@@ -67,6 +67,7 @@ Public Class clsGoRenderer
     Friend Sub ResetRenderer()
         m_RenderList.Clear()
         m_GoRenderField = ""
+        m_Default = ""
         m_Active = False
         Dim S As String
         Dim i As Integer
@@ -105,6 +106,7 @@ Public Class clsGoRenderer
     Friend Sub ResetRendererPC()
         m_RenderList.Clear()
         m_GoRenderField = ""
+        m_Default = ""
         m_Active = False
         Dim S As String
         Dim i As Integer
@@ -140,6 +142,7 @@ Public Class clsGoRenderer
     Friend Sub ResetBaseRenderer(argINI As String)
         m_RenderList.Clear()
         m_GoRenderField = ""
+        m_Default = ""
         m_Active = False
         Dim S As String
         Dim i As Integer
