@@ -31,7 +31,7 @@ Friend Class clsHydrantCalc
 
         On Error GoTo L0
         Dim T As Double = 29.83 * mvarHydrant_Diameter ^ 2 * mvarHydrant_Coef * argFlowPressure ^ 0.5
-        Return Val(Format(T, "0.0"))
+        Return Math.Round(T, 1, MidpointRounding.AwayFromZero)
 
 L0:
     End Function
@@ -46,7 +46,7 @@ L0:
         On Error GoTo L0
         If argStaticPressure > argResidualPressure Then
             Dim T As Double = argFlowGPM * (argStaticPressure - 20) ^ 0.54 / (argStaticPressure - argResidualPressure) ^ 0.54
-            Return Val(Format(T, "0.0"))
+            Return Math.Round(T, 1, MidpointRounding.AwayFromZero)
         End If
         Return -1
 
