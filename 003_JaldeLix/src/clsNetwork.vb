@@ -97,8 +97,7 @@ Public Class clsNetwork
 
     Private Sub BuildGValveList(argField As String)
         ' Reads the valve file's first table. The ID comes from argField, or "UNK" when it is
-        ' null, and the coordinates come from x1 and y1. Any error ends the read silently: the
-        ' list stays Nothing if the file could not be read, or keeps the valves added so far.
+        ' null, and the coordinates come from x1 and y1. Any error is passed on to the caller.
         Try
             Dim ds As New DataSet
             ds.ReadXml(m_FileValve, XmlReadMode.ReadSchema)
@@ -119,7 +118,7 @@ Public Class clsNetwork
                 m_GValveList.Add(v)
             Next
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
     Friend Function ReadGeometry(argGeo As String) As PNT2D()
@@ -192,7 +191,11 @@ Public Class clsNetwork
 
         Dim Cnt As Integer
         If System.IO.File.Exists(m_FileValve) Then
-            BuildGValveList(argValveField)
+            Try
+                BuildGValveList(argValveField)
+            Catch ex As Exception
+                Return Nothing
+            End Try
         End If
         onewayField = False
         onewayField = DataTableColumnExists(dT0, "oneway")
@@ -805,6 +808,7 @@ Public Class clsNetwork
             Next
             ReDim m_Search(nodecnt)
             ReDim m_Dist(nodecnt)
+            m_FromNode = 0
             tableN = dsN.Tables("network")
 
             usegeo = True
@@ -982,6 +986,7 @@ Public Class clsNetwork
                 m_BufferScore = BP_BIG_INFINITY
                 m_ScoreNext = 0
                 ValveON = False
+                Dim bufSet As Boolean = False
                 For m = 1 To 5
                     If m_LineArray(cur, m) = 0 Then Exit For
                     ' Links back to the start are skipped so its distance stays 0.
@@ -1006,7 +1011,8 @@ Public Class clsNetwork
                                         m_PBuffer(cur).X = m_Nodes(cur).X + bdist * (argDist - curdist) / m_LineDist(cur, m)
                                         m_PBuffer(cur).Y = m_Nodes(cur).Y + bdisty * (argDist - curdist) / m_LineDist(cur, m)
                                         m_PBufferDist(cur) = curdist
-                                    Else
+                                        bufSet = True
+                                    ElseIf Not bufSet Then
                                         m_PBuffer(cur) = New PointF
                                         m_PBufferDist(cur) = 0
                                     End If
