@@ -30,10 +30,11 @@ Class clsOrientJPG
 
     Friend Function OrientImage(ByVal argFileJPG As String, Optional ByVal argResize As Boolean = False) As Integer
 
+        Dim img1 As Image = Nothing, img2 As Image = Nothing, img3 As Image = Nothing
+
         Try
 
             Dim o As UInt16
-            Dim img1, img2, img3 As Image
             Dim gfx As Graphics
 
             ' The result is returned to the caller: 0 to 8 from EXIF, or -1 if anything below
@@ -131,6 +132,9 @@ Class clsOrientJPG
 
         Catch ex As Exception
 
+            If img1 IsNot Nothing Then img1.Dispose()
+            If img2 IsNot Nothing Then img2.Dispose()
+            If img3 IsNot Nothing Then img3.Dispose()
             Return (-1)
         End Try
     End Function
