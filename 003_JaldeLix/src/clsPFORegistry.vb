@@ -114,17 +114,22 @@ gvarErr.Clear()
 'open the first key, Software\\Trimble\Pathfinder\Office\Installation
 oRegBase = Registry.LocalMachine
 oRegKey = oRegBase.OpenSubKey("Software\\Trimble\Pathfinder\Office\Installation", False)
+If Not oRegKey Is Nothing Then oRegKey.Close()
 
 'get the value
 sTemp = GetSetting("GPS2GIS", "PFOSettings", "PFOInstallPath", "")
 ' A path the user saved earlier wins over the registry and the folder checks.
 If sTemp <> "" Then
     mvarPFOInstallPath = sTemp
+    If Not mvarPFOInstallPath.EndsWith("\") Then mvarPFOInstallPath = sTemp & "\"
 Else
     oRegBase = Registry.LocalMachine
     oRegKey = oRegBase.OpenSubKey("Software\\Trimble\Pathfinder\Office\Installation", False)
     'get the value
-    sTemp = oRegKey.GetValue("System Directory", "")
+    If Not oRegKey Is Nothing Then
+        sTemp = oRegKey.GetValue("System Directory", "")
+        oRegKey.Close()
+    End If
     If sTemp <> "" Then
         mvarPFOInstallPath = sTemp
         'add ending / if it's not there
@@ -213,7 +218,10 @@ Else
     oRegBase = Registry.LocalMachine
     oRegKey = oRegBase.OpenSubKey("Software\\Microsoft\Windows\CurrentVersion\App Paths\dataxfer.exe", False)
     'get the value
-    sTemp = oRegKey.GetValue("", "")
+    If Not oRegKey Is Nothing Then
+        sTemp = oRegKey.GetValue("", "")
+        oRegKey.Close()
+    End If
 
     If sTemp <> "" Then
         mvarDataTransferLocation = sTemp
@@ -261,9 +269,10 @@ Else
     'get the value
     If Not oRegKey Is Nothing Then
         sTemp = oRegKey.GetValue("", "")
-        If sTemp <> "" Then
-            mvarQuickPlanLocation = sTemp
-        End If
+        oRegKey.Close()
+    End If
+    If sTemp <> "" Then
+        mvarQuickPlanLocation = sTemp
     Else
         'trimble office has always put it here
         fiFileCheck = New System.IO.FileInfo("C:\Program Files\Common Files\Trimble\Plan\plan.exe")
@@ -294,11 +303,18 @@ Else
     oRegBase = Registry.CurrentUser
     oRegKey = oRegBase.OpenSubKey("Software\\Trimble\Pathfinder\Common\Office Export", False)
 
-    sTemp = oRegKey.GetValue("Output Directory", "")
+    If Not oRegKey Is Nothing Then
+        sTemp = oRegKey.GetValue("Output Directory", "")
+        oRegKey.Close()
+    End If
     If sTemp <> "" Then
-        ' A backslash is always appended here, so names can be joined straight onto the export
+        ' A backslash is added here when missing, so names can be joined straight onto the export
         ' folder.
-        mvarExportDirectory = sTemp & "\"
+        If sTemp.EndsWith("\") Then
+            mvarExportDirectory = sTemp
+        Else
+            mvarExportDirectory = sTemp & "\"
+        End If
     Else
         mvarExportDirectory = ""
     End If
