@@ -16,7 +16,7 @@ Class clsSQLTools
             Dim da As New OdbcDataAdapter
 
 
-            Dim cn As New OdbcConnection(argCN)
+            Using cn As New OdbcConnection(argCN)
             cn.Open()
 
 
@@ -25,6 +25,7 @@ Class clsSQLTools
             Dim sSQL As String = "ALTER TABLE " & argTable & " Drop Column " & argField
             Dim sqlcmd As New OdbcCommand(sSQL, cn)
             sqlcmd.ExecuteNonQuery()
+            End Using
         Catch ex As Exception
 
         End Try
@@ -36,7 +37,7 @@ Class clsSQLTools
 
             Dim da As New OdbcDataAdapter
 
-            Dim cn As New OdbcConnection(argCN)
+            Using cn As New OdbcConnection(argCN)
 
             cn.Open()
 
@@ -65,6 +66,7 @@ Class clsSQLTools
             Dim sqlcmd As New OdbcCommand(sSQL, cn)
 
             sqlcmd.ExecuteNonQuery()
+            End Using
 
 
         Catch ex As Exception
@@ -92,6 +94,7 @@ Class clsSQLTools
             cn.Dispose()
 
         Catch ex As Exception
+            cn.Dispose()
             Return False
         End Try
         Return True
