@@ -36,6 +36,7 @@ Friend Class clsWorkFlows
       Dim xSQL As String = "ALTER TABLE " + argTable + " Drop Column " + argField
       xCmd = New Odbc.OdbcCommand(xSQL, xCN)
       xCmd.ExecuteNonQuery()
+      xCN.Dispose()
     Catch ex As Exception
       AddGsGOErr("clsWorkFlows", "DropField", ex.Message)
     End Try
@@ -58,6 +59,8 @@ Friend Class clsWorkFlows
     Catch ex As Exception
       AddGsGOErr("clsWorkFlows", "ClearWFData", ex.Message)
       Return False
+    Finally
+      xCN.Dispose()
     End Try
     Return True
   End Function
@@ -134,6 +137,7 @@ Friend Class clsWorkFlows
         xSQL = "EXEC sp_addrolemember '" & Replace(dbRole, "'", "''") & "', '" & Replace(dbUser, "'", "''") & "';" & vbCrLf
         xSQLCmd.CommandText = xSQL : xSQLCmd.ExecuteNonQuery()
       End Using
+      Return True
     Catch ex As Exception
       AddGsGOErr("clsWorkFlows", "AddUserDatabaseDalneRexSQL", ex.Message)
     End Try
@@ -228,6 +232,7 @@ Friend Class clsWorkFlows
         xSQL = "EXEC sp_addrolemember 'db_datawriter', '" & Replace(xGSL, "'", "''") & "';" & vbCrLf
         xSQLCmd.CommandText = xSQL : xSQLCmd.ExecuteNonQuery()
       End Using
+      Return True
     Catch ex As Exception
       AddGsGOErr("clsWorkFlows", "CreateDatabaseDalneRexSQL", ex.Message)
     End Try
@@ -258,6 +263,7 @@ Friend Class clsWorkFlows
         xSQL = "EXEC sp_addrolemember 'db_owner', 'gsgosql';" & vbCrLf
         xSQLCmd.CommandText = xSQL : xSQLCmd.ExecuteNonQuery()
       End Using
+      Return True
     Catch ex As Exception
       AddGsGOErr("clsWorkFlows", "CreateDatabaseDalneRexSQL", ex.Message)
     End Try
@@ -861,7 +867,7 @@ Friend Class clsWorkFlows
         Next
         Dim xDS2 As DataSet = GetODBCDataSet(argCS, "select * from " & argWFName & " where muid_g = '" & Replace(argMuidg, "'", "''") & "'", argWFName)
         If xDS2 Is Nothing = False Then
-          If xDS2.Tables(0) Is Nothing = False Then
+          If xDS2.Tables(0) Is Nothing = False AndAlso xDS2.Tables(0).Rows.Count > 0 Then
             For Each xField In xList1
               If xField.ToLower = "muid_g" Then
                 xList2.Add(argMuidg)
@@ -1005,10 +1011,12 @@ Friend Class clsWorkFlows
 
     Catch ex As Exception
       AddGsGOErr("clsWorkFlows", "AddTrigger", ex.Message)
+    Finally
+      If xCN IsNot Nothing Then xCN.Dispose()
     End Try
   End Sub
 
-  Friend Sub AddField(argCN As String, argTable As String, argFld As String, argFldType As String, argWidth As String)
+  Friend Function AddField(argCN As String, argTable As String, argFld As String, argFldType As String, argWidth As String) As Boolean
     Dim xSQLOut As String
     Dim xOD As Odbc.OdbcDataAdapter
     Dim xCN As Odbc.OdbcConnection
@@ -1040,8 +1048,12 @@ Friend Class clsWorkFlows
       xCmd.ExecuteNonQuery()
     Catch ex As Exception
       AddGsGOErr("clsWorkFlows", "AddField", ex.Message)
+      Return False
+    Finally
+      If xCN IsNot Nothing Then xCN.Dispose()
     End Try
-  End Sub
+    Return True
+  End Function
 
   Friend Sub CreateGsGOUpdateProcessesTable(argCN As String)
     Dim xOD As New Odbc.OdbcDataAdapter
@@ -1369,7 +1381,7 @@ Friend Class clsWorkFlows
     Dim xCmd As Odbc.OdbcCommand
     Dim xSQL As String
     xCN.Open()
-    xSQL = "RESTORE [c:\projects\cwmapsyncL.mdf] from DISK = 'c:\Projects\cwmapsyncl.bac'"
+    xSQL = "RESTORE DATABASE " & QuoteIdentifier(argTarget) & " from DISK = '" & Replace(argSource, "'", "''") & "'"
     xCmd = New Odbc.OdbcCommand(xSQL, xCN)
     xCmd.ExecuteNonQuery()
   End Sub
@@ -1501,6 +1513,8 @@ Friend Class clsWorkFlows
 
     Catch ex As Exception
       AddGsGOErr("clsWorkFlows", "CreateWorkflow_5", ex.Message)
+    Finally
+      xCN.Dispose()
     End Try
   End Sub
   Friend Sub CreateRoadSearchTable(argCN As String, argName As String)
@@ -1941,6 +1955,7 @@ Friend Class clsWorkFlows
     Catch ex As Exception
       AddGsGOErr("clsWorkFlows", "CreateViews_9", ex.Message)
     End Try
+    xCN.Dispose()
   End Sub
   Private Function GetWFList(argType As String) As String
     Dim xStr As String
