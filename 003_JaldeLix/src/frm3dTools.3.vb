@@ -14,10 +14,15 @@ Partial Public Class frm3dTools
             library = library & """cameraPosition"": [" & argPosition & "], "
             library = library & """cameraTarget"": [" & argTarget & "], "
         End If
-        ' Title and description are placed between double quotes exactly as passed.
-        library = library & """title"": """ & argTitle & """, "
-        library = library & """description"": """ & argDesc & """});"
+        ' Title and description are escaped and placed between double quotes.
+        library = library & """title"": """ & EscapeScriptString(argTitle) & """, "
+        library = library & """description"": """ & EscapeScriptString(argDesc) & """});"
         Return library
+    End Function
+
+    Private Function EscapeScriptString(ByVal argText As String) As String
+        If argText Is Nothing Then Return ""
+        Return argText.Replace("\", "\\").Replace("""", "\""").Replace(vbCr, "\r").Replace(vbLf, "\n")
     End Function
 
     Private Function CreateClippingVolume(ByVal argPosition As String, ByVal argScale As String, ByVal argRotation As String, ByVal argVisible As String) As String
@@ -119,6 +124,10 @@ Partial Public Class frm3dTools
             ' In local mode, no worker starts if the web folder is missing.
             If Directory.Exists(txtLocalWebPath.Text) Then
                 m_workertools.RunWorkerAsync("countpointslocal")
+            Else
+                g_Form.Cursor = System.Windows.Forms.Cursors.Default
+                butRefreshFolders.Enabled = True
+                statusRunning.Text = ""
             End If
         Else
             m_workertools.RunWorkerAsync("countpoints")
@@ -164,11 +173,13 @@ Partial Public Class frm3dTools
         ds.WriteXml(m_XMLFolder & "\3d_settings.xml", XmlWriteMode.WriteSchema)
 
         Dim dsAnnot As New DataSet
-        ' The grid's DataSource must be a DataTable. A copy is saved so the bound table stays
+        ' When the grid is bound, its DataSource is a DataTable. A copy is saved so the bound table stays
         ' attached to the grid.
         Dim dt As DataTable = CType(DataGridView1.DataSource, DataTable)
-        dsAnnot.Tables.Add(dt.Copy)
-        dsAnnot.WriteXml(m_XMLFolder & "\3d_annotations.xml", XmlWriteMode.WriteSchema)
+        If dt IsNot Nothing Then
+            dsAnnot.Tables.Add(dt.Copy)
+            dsAnnot.WriteXml(m_XMLFolder & "\3d_annotations.xml", XmlWriteMode.WriteSchema)
+        End If
     End Sub
 
     Private Sub FillHTMLSettings()
