@@ -172,8 +172,8 @@ Partial Public Class frm3dTools
         ' Quotes both paths so that names with spaces reach lasinfo as single arguments.
         Dim lCommand As String = """" & argLAS & """ -no_check  -o """ & lPathFile & """"
 
-        ' The old report is removed first. If lasinfo fails, ReadAllText below throws instead of
-        ' returning an earlier file's header.
+        ' The old report is removed first. If lasinfo fails, an empty string is returned instead of
+        ' an earlier file's header.
         DeleteFile2(lPathFile)
         Try
 
@@ -191,7 +191,7 @@ Partial Public Class frm3dTools
         lProc.Dispose()
         lProc = Nothing
 
-        lPath = File.ReadAllText(lPathFile)
+        If File.Exists(lPathFile) Then lPath = File.ReadAllText(lPathFile)
 
         Return lPath
     End Function
@@ -275,6 +275,8 @@ Partial Public Class frm3dTools
         ' Waiting here keeps the worker busy until the converter exits, so RunWorkerCompleted
         ' reports the actual end of conversion.
         lProc.WaitForExit()
+        e.Result = lProc.ExitCode
+        lProc.Dispose()
     End Sub
 
     Private Sub m_workerpotree_RunWorkerCompleted(ByVal sender As Object, _
@@ -286,6 +288,11 @@ Partial Public Class frm3dTools
         statusRunning.Text = "Paused"
         statusRunning.ForeColor = Color.Black
         Button1.Enabled = True
+        If e.Error IsNot Nothing Then
+            MsgBox(e.Error.Message)
+        ElseIf CInt(e.Result) <> 0 Then
+            MsgBox("Conversion failed with exit code " & e.Result.ToString)
+        End If
     End Sub
 
     Private Sub cboLasFiles_DropDown(sender As Object, e As EventArgs) Handles cboLasFiles.DropDown
@@ -349,7 +356,8 @@ Partial Public Class frm3dTools
             End If
         Else
             Dim lFileName As String = txtLocalLASPath.Text & "\" & cboLasFiles.Text
-            Dim lJpgDirs() As String = Directory.GetFiles(lFileName)
+            Dim lJpgDirs() As String = {}
+            If Directory.Exists(lFileName) Then lJpgDirs = Directory.GetFiles(lFileName)
             For Each lFile As String In lJpgDirs
                 ' In folder mode only .las and .laz files are listed.
                 If lFile.ToLower.EndsWith(".las") Or lFile.ToLower.EndsWith(".laz") Then
@@ -500,7 +508,7 @@ Partial Public Class frm3dTools
         lHTML = lHTML.Replace("<POINTSIZE>", txtPointSize.Text)
         lHTML = lHTML.Replace("<POINTSIZETYPE>", cboSizeType.Text)
         ' The form holds opacity as a percentage. For example, 75 becomes 0.75.
-        lHTML = lHTML.Replace("<OPACITY>", (NumericUpDown3.Value / 100).ToString)
+        lHTML = lHTML.Replace("<OPACITY>", (NumericUpDown3.Value / 100).ToString(System.Globalization.CultureInfo.InvariantCulture))
         Try
             lHTML = lHTML.Replace("<HTMIN>", txtHtMin.Text)
             lHTML = lHTML.Replace("<HTMAX>", txtHtMax.Text)
@@ -564,6 +572,7 @@ Partial Public Class frm3dTools
                 ' <local>\<name>\3dviewer\xml\<name>\3d_settings.xml.
                 Dim lList() As String = txtPointCloudList.Text.Split(",")
                 For Each s As String In lList
+                    Try
 
                     ' The template is read again for each cloud, because Replace has already used
                     ' up the placeholders in the previous copy.
@@ -582,7 +591,7 @@ Partial Public Class frm3dTools
                     sAddPC = sAddPC.Replace("<POINTSIZE>", dr3d("pointsize"))
                     sAddPC = sAddPC.Replace("<POINTSIZETYPE>", dr3d("sizetype"))
                     ' Stored opacity is a percentage, like the form value.
-                    sAddPC = sAddPC.Replace("<OPACITY>", dr3d("opacity") / 100)
+                    sAddPC = sAddPC.Replace("<OPACITY>", CDbl(dr3d("opacity") / 100).ToString(System.Globalization.CultureInfo.InvariantCulture))
                     Try
                         sAddPC = sAddPC.Replace("<HTMIN>", dr3d("htmin"))
                         sAddPC = sAddPC.Replace("<HTMAX>", dr3d("htmax"))
@@ -593,9 +602,11 @@ Partial Public Class frm3dTools
                         sAddPC = sAddPC.Replace("<HTMAX>", "10000")
                     End Try
 
-                    ' If a later cloud fails, the outer Catch ends the loop. Clouds appended
-                    ' before the failure are kept.
+                    ' A cloud that fails is skipped, and the loop goes on with the next one.
                     lAddPC &= sAddPC
+                    Catch exPC As Exception
+                        Debug.WriteLine(exPC.Message)
+                    End Try
                 Next
             End If
         Catch ex As Exception
