@@ -261,7 +261,7 @@ Partial Public Class frm3dTools
                     Else
                         If pFolder.EndsWith(".svg") Then Continue For
                         If pFolder.EndsWith(".html") Then Continue For
-                        g_Blob.UploadTo3d(pfolder2, pFolder, "", "")
+                        If Not g_Blob.UploadTo3d(pfolder2, pFolder, "", "") Then Throw New IOException("Upload failed: " & pFolder)
                     End If
 
 
@@ -279,6 +279,10 @@ Partial Public Class frm3dTools
         Me.statusRunning.ForeColor = Color.Black
 
         Me.Button2.Enabled = True
+
+        If e.Error IsNot Nothing Then
+            MessageBox.Show(e.Error.Message)
+        End If
 
     End Sub
 
@@ -320,7 +324,7 @@ Partial Public Class frm3dTools
         Next
 
 
-        Debugger.Break()
+        If Debugger.IsAttached Then Debugger.Break()
     End Sub
 
 
@@ -392,18 +396,17 @@ Partial Public Class frm3dTools
 
                         ' Each comma-separated item that contains "points" adds the number after
                         ' its first colon. For the item "points": 1234567, the part " 1234567"
-                        ' adds 1234567. CInt limits each value to the Integer range and throws on
-                        ' non-numeric text.
+                        ' adds 1234567. CLng throws on non-numeric text, and the error is passed on.
                         For Each pItem In pText.Split(","c)
                             If pItem.Contains("points") Then
                                 Dim ptemp() As String = pItem.Split(":"c)
-                                ptotalpoints += CInt(ptemp(1))
+                                ptotalpoints += CLng(ptemp(1))
                             End If
                         Next
                     End If
                 Next
             Catch ex As Exception
-
+                Throw
             End Try
 
         Next
@@ -478,7 +481,7 @@ Partial Public Class frm3dTools
                     For Each pItem In pText.Split(","c)
                         If pItem.Contains("points") Then
                             Dim ptemp() As String = pItem.Split(":"c)
-                            ptotalpoints += CInt(ptemp(1))
+                            ptotalpoints += CLng(ptemp(1))
                         End If
                     Next
                 End If
@@ -552,7 +555,13 @@ Partial Public Class frm3dTools
     Private Sub m_workertools_RunWorkerCompleted(sender As System.Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_workertools.RunWorkerCompleted
 
         g_Form.Cursor = Cursors.Default
-        Dim pckmd As Object = e.Result
+        Dim pckmd As Object = Nothing
+        If e.Error IsNot Nothing Then
+            MessageBox.Show(e.Error.Message)
+            Me.butRefreshFolders.Enabled = True
+        Else
+            pckmd = e.Result
+        End If
 
         ' The colorize command sets no Result, so pckmd is Nothing and neither comparison holds.
         ' Only the count commands refresh the tree and enable the controls.
