@@ -47,6 +47,8 @@ Public Class frmAddressDupsTool
 
     Private Sub butFind_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butFind.Click
 
+        If m_ds Is Nothing OrElse cboSearchFields.Text = "" Then Return
+
         Me.Cursor = Cursors.WaitCursor
         m_FindList.Clear()
 
