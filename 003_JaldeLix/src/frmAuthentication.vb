@@ -161,13 +161,16 @@ Public Class frmAuthentication
             Dim filePath As String
             Dim ct() As String
             For Each filePath In filePaths
+                Try
+                    Dim s1 As String = System.IO.File.ReadAllText(filePath)
+                    s1 = Decrypt(s1, param1)
 
-                Dim s1 As String = System.IO.File.ReadAllText(filePath)
-                s1 = Decrypt(s1, param1)
+                    ct = s1.Split("|"c)
+                    m_AList.Add(s1)
+                    txtWebID.Items.Add(ct(0))
+                Catch ex As Exception
 
-                ct = s1.Split("|"c)
-                m_AList.Add(s1)
-                txtWebID.Items.Add(ct(0))
+                End Try
             Next
         Catch ex As Exception
 
