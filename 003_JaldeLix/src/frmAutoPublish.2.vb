@@ -57,7 +57,7 @@ Partial Public Class frmAutoPublish
 
                     Dim OurDataset As New DataSet
                     OurDataset.ReadXml(aFile, Data.XmlReadMode.ReadSchema)
-                    If OurDataset.Tables.Count > 0 Then
+                    If OurDataset.Tables.Count > 1 Then
                         Dim aTable As DataTable = OurDataset.Tables(1)
                         Dim StoreString As String = ""
                         Dim ConnString As String
@@ -123,6 +123,7 @@ Partial Public Class frmAutoPublish
 
                             ' Reset before reading this layer's values, so a layer that leaves
                             ' them null does not inherit the previous layer's permissions.
+                            Try
                             g_AllowODBCEdit = False
                             g_AllowXMLEdit = False
 
@@ -178,8 +179,10 @@ Partial Public Class frmAutoPublish
                                     End If
 
                             End Select
+                            Finally
                             g_AllowODBCEdit = aODBCOK
                             g_AllowXMLEdit = aXMLOK
+                            End Try
 
                         End If
                     End If
