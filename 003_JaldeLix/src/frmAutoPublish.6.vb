@@ -30,7 +30,7 @@ Partial Public Class frmAutoPublish
         ' In run-once mode, completion calls Button4_Click while Button4 is Flat, which switches
         ' to the stopped state. Exit Sub skips re-arming the timer.
         If m_PublishRunOnce = True Then
-            Call Button4_Click(Button4, New EventArgs)
+            If m_PubRunning Then Call Button4_Click(Button4, New EventArgs)
             labDateTime.Text = Date.Now.ToLongTimeString
             Exit Sub
         End If
