@@ -50,7 +50,7 @@ Partial Class frmAutoPublish
 
             For Each sFolder In lstFolders
                 ' Levels are shown padded to two digits, e.g. "7" becomes "07". The click handler
-                ' strips the zeros again, so "00" is sent as an empty string.
+                ' strips the leading zeros again, so "00" is sent as "0".
                 sFolder = sFolder.PadLeft(2, "0"c)
                 Me.CheckedListBox2.Items.Add(sFolder)
             Next
@@ -73,7 +73,7 @@ Partial Class frmAutoPublish
             Dim lstProgs As New List(Of String)
 
             For Each oItem As Object In Me.CheckedListBox2.CheckedItems
-                lstProgs.Add(oItem.ToString.TrimStart("0"c))
+                lstProgs.Add(If(oItem.ToString.TrimStart("0"c) = "", "0", oItem.ToString.TrimStart("0"c)))
             Next
 
             ' Only PubDeleteProcessComplete re-enables this button, so a second deletion cannot
