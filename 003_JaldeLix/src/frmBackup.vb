@@ -10,6 +10,7 @@ Public Class frmBackup
         Dim sFN As String
         Dim sArr() As String
 
+        Try
         For i As Integer = 0 To ListBox1.Items.Count - 1
 
             sName = Me.ListBox1.Items(i)
@@ -35,8 +36,10 @@ Public Class frmBackup
 
         Next
 
+        Finally
         Me.Cursor = Cursors.Default
         Me.Button1.Enabled = True
+        End Try
     End Sub
 
     Private Sub LinkLabel1_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
@@ -95,6 +98,7 @@ Public Class frmBackup
 
         CreateFolder(sSQLite)
 
+        Try
         For Each s As ListViewItem In Me.ListView1.CheckedItems
 
             Dim sFold As String
@@ -122,8 +126,10 @@ Public Class frmBackup
 
         Next
 
+        Finally
         Me.Cursor = Cursors.Default
         Me.Button2.Enabled = True
+        End Try
 
 
     End Sub
@@ -132,6 +138,7 @@ Public Class frmBackup
         Me.Cursor = Cursors.WaitCursor
         Me.Button3.Enabled = False
 
+        Try
         For Each s As ListViewItem In Me.ListView1.CheckedItems
             Dim cc As GalveRio.GoCloudBlob
             cc = s.Tag
@@ -141,8 +148,10 @@ Public Class frmBackup
 
         Next
 
+        Finally
         Me.Cursor = Cursors.Default
         Me.Button3.Enabled = True
+        End Try
 
         Me.ListView1.Items.Clear()
         Dim foldx As List(Of GalveRio.GoCloudBlob)
