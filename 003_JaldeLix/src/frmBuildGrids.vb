@@ -307,7 +307,9 @@ Public Class frmBuildGrids
             End If
 
         Catch ex As Exception
-
+            Me.Cursor = Cursors.Default
+            Me.Button1.Enabled = True
+            Me.labLevel.Visible = False
         End Try
 
     End Sub
@@ -329,6 +331,7 @@ Public Class frmBuildGrids
             If IO.Directory.Exists(gridFolder) Then
                 Dim strFiles As String() = IO.Directory.GetFiles(gridFolder)
                 Dim fil As String
+                Dim blnFailed As Boolean = False
                 For Each fil In strFiles
                     ' Only files ending in ".grid.csv" are deleted, in any case. A file that fails
                     ' to delete is skipped, so the rest are still removed.
@@ -336,12 +339,16 @@ Public Class frmBuildGrids
                         Try
                             IO.File.Delete(fil)
                         Catch ex As Exception
-
+                            blnFailed = True
                         End Try
                     End If
                 Next
-                ' This message is shown even when some deletions failed.
-                ShowMessageGo(False, "Grid files cleared")
+                ' The message reports whether every grid file was deleted.
+                If blnFailed Then
+                    ShowMessageGo(False, "Some grid files could not be deleted")
+                Else
+                    ShowMessageGo(False, "Grid files cleared")
+                End If
             Else
                 ShowMessageGo(False, "Directory not found")
             End If
@@ -384,7 +391,7 @@ Public Class frmBuildGrids
                         m_TileBuilder.StartWorkFilter(Me.cboFolders.Text, Me.MainMap.MapProvider, CInt(lItem.Text), m_SelArea, Me.CheckBox4.Checked, "")
                     End If
                 Else
-                    m_TileBuilder.StartWork(Me.cboFolders.Text, Me.MainMap.MapProvider, CInt(lItem.Text), m_SelArea, Me.CheckBox4.Checked, "")
+                    m_TileBuilder.StartWork(Me.cboFolders.Text, Me.MainMap.MapProvider, CInt(lItem.Text), m_SelArea, False, "")
                 End If
                 Me.labLevel.Text = "Building Level: " & lItem.Text
                 lItem.BackColor = Color.LightGreen
