@@ -235,6 +235,7 @@ Class frmBuildTemplate
     Private Sub butUpdateName_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butUpdateName.Click
         ' Settings always holds exactly one row, replaced as a whole on each update.
         m_dt4.Rows.Clear()
+        If Not DataTableColumnExists(m_dt4, "MapHeader") Then m_dt4.Columns.Add("MapHeader", GetType(Boolean))
         Dim r = m_dt4.Rows.Add
         r(0) = txtPrintReportName.Text
         r(1) = chkPhotoHeader.Checked
@@ -358,14 +359,13 @@ Class frmBuildTemplate
         End If
     End Sub
     Private Sub TabControl1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TabControl1.SelectedIndexChanged
-        ' The preview builds only when the last tab is selected, and it needs an opened template
-        ' with at least one Settings row.
+        ' The preview builds only when the last tab is selected, and it needs an opened template.
         If TabControl1.SelectedIndex = TabControl1.TabCount - 1 Then
 
             'Build Html and Put in Browser
             Dim ds = m_ds.Copy
             'check photo and map settings
-            If ds.Tables(3).Rows(0)(1) = True Then
+            If ds.Tables(3).Rows.Count > 0 AndAlso ds.Tables(3).Rows(0)(1) = True Then
                 Dim row = ds.Tables(0).Rows.Add
                 row(0) = "gsgophotos"
                 row(1) = "Photos"
@@ -386,7 +386,7 @@ Class frmBuildTemplate
             End If
             ' Files with only two Settings columns have no map flag, so no map row is added for
             ' them.
-            If ds.Tables(3).Columns.Count > 2 Then
+            If ds.Tables(3).Columns.Count > 2 AndAlso ds.Tables(3).Rows.Count > 0 Then
                 If ds.Tables(3).Rows(0)(2) = True Then
                     Dim row = ds.Tables(0).Rows.Add
                     row(0) = "gsmap"
