@@ -29,9 +29,9 @@ Public Class frmCIS2GIS
             ' A failed drop, as when the table is absent, is only logged, so the rebuild still
             ' runs.
             Try
-                Dim ds As OdbcCommand
-                ds = New OdbcCommand("drop table usmappingexport", dbConn)
-                ds.ExecuteNonQuery()
+                Using ds As New OdbcCommand("drop table usmappingexport", dbConn)
+                    ds.ExecuteNonQuery()
+                End Using
                 TextBox1.Text &= "usmappingexport - dropped" & vbCrLf
             Catch ex As Exception
                 AddGsGOErr("frmcis2gis", "UnitedSystemsRefresh_1", ex.Message)
@@ -40,11 +40,11 @@ Public Class frmCIS2GIS
             'load up usmappingexport; the database name is the WebID with "L" appended
 
             Try
-                Dim ds1 As OdbcCommand
                 ' SELECT INTO fails if the target exists, hence the drop first. GISID is the first
                 ' 10 characters of FormattedAccountNumber.
-                ds1 = New OdbcCommand("select *, LEFT(FormattedAccountNumber, 10) AS GISID into usmappingexport from um60.dbo.view_mappingexportsql", dbConn)
-                ds1.ExecuteNonQuery()
+                Using ds1 As New OdbcCommand("select *, LEFT(FormattedAccountNumber, 10) AS GISID into usmappingexport from um60.dbo.view_mappingexportsql", dbConn)
+                    ds1.ExecuteNonQuery()
+                End Using
                 TextBox1.Text &= "usmappingexport - new table created" & vbCrLf
                 TextBox1.Text &= "Process successful" & vbCrLf
             Catch ex1 As Exception
@@ -56,6 +56,8 @@ Public Class frmCIS2GIS
             AddGsGOErr("clsWorkFlows", "UnitedSystemsRefresh_3", ex2.Message)
             TextBox1.Text = "Error: " & ex2.Message
             TextBox1.Text &= "Process Failed" & vbCrLf
+        Finally
+            dbConn.Dispose()
         End Try ' opening server to workarea
 
         Button1.Enabled = True
