@@ -6,7 +6,7 @@ Public Class frmChart
         Chart1.Series.Clear()
         Dim s1 As New DataVisualization.Charting.Series
         s1.IsValueShownAsLabel = True
-        s1.ChartType = DataVisualization.Charting.SeriesChartType.RangeBar
+        s1.ChartType = DataVisualization.Charting.SeriesChartType.Bar
         s1.Points.AddXY("Jan", 100)
         s1.Points.AddXY("Feb", 300)
         s1.Points.AddXY("Mar", 1600)

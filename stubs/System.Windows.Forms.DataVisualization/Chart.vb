@@ -16,7 +16,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
         Point
         Line
         Column
-        RangeBar
+        Bar
     End Enum
 
     Public Enum MarkerStyle
@@ -78,7 +78,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             Dim yMin As Double = Double.MaxValue, yMax As Double = Double.MinValue
             Dim hasBars As Boolean = False
             For Each s As Series In Series
-                If s.ChartType = SeriesChartType.Column Or s.ChartType = SeriesChartType.RangeBar Then hasBars = s.Points.Count > 0 Or hasBars
+                If s.ChartType = SeriesChartType.Column Or s.ChartType = SeriesChartType.Bar Then hasBars = s.Points.Count > 0 Or hasBars
                 For Each p As DataPoint In s.Points
                     xMin = Math.Min(xMin, p.XValue) : xMax = Math.Max(xMax, p.XValue)
                     yMin = Math.Min(yMin, p.YValues(0)) : yMax = Math.Max(yMax, p.YValues(0))
@@ -138,7 +138,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
                                 g.DrawLines(pen, pts)
                             End Using
                         End If
-                    Case SeriesChartType.Column, SeriesChartType.RangeBar
+                    Case SeriesChartType.Column, SeriesChartType.Bar
                         Dim barWidth As Single = CSng(plot.Width / (xMax - xMin) * 0.6)
                         Using brush As New SolidBrush(lineColor)
                             For i As Integer = 0 To pts.Length - 1
