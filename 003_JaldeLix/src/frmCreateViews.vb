@@ -155,7 +155,7 @@ Public Class frmCreateViews
     End Sub
     Private Sub ToolStripButton4_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripButton4.Click
         TextBox1.Text &= vbCrLf & "select * from " & ComboBox1.Text
-        TextBox1.Text = TextBox1.Text.TrimStart(vbCr(0))
+        TextBox1.Text = TextBox1.Text.TrimStart(vbCr(0), vbLf(0))
     End Sub
     ''' <summary>
     ''' This repeats the list loading in ToolStripComboBox1_SelectedIndexChanged, so the two must
@@ -234,7 +234,10 @@ Public Class frmCreateViews
             Dim TemplateName As String = Mid(FileName, 5)
             TemplateName = TemplateName.Replace(".txt", "")
             Me.ToolStripTextBox1.Text = TemplateName
-            Dim FileContents As String = System.IO.File.ReadAllText(FilesPath & "\" & FileName)
+            Dim FileContents As String = ""
+            If System.IO.File.Exists(FilesPath & "\" & FileName) Then
+                FileContents = System.IO.File.ReadAllText(FilesPath & "\" & FileName)
+            End If
             Me.TextBox1.Text = FileContents
         End If
     End Sub
