@@ -57,7 +57,7 @@ Partial Public Class Form1
                     aStrings = m_uri.Split("?")
                     ' Double quotes are removed from the ID because the URI is wrapped in quotes
                     ' on the command line.
-                    m_uri = aStrings(0) & "/media/layer/" & txtCloudMediaID.Text.Replace(Chr(34), "") & "?" & aStrings(1)
+                    m_uri = aStrings(0) & "/media/layer/" & CStr(txtCloudMediaID.Invoke(New Func(Of String)(Function() txtCloudMediaID.Text))).Replace(Chr(34), "") & "?" & aStrings(1)
                     actionUri = Application.StartupPath & "\azcopy\azcopy.exe"
                     If System.IO.File.Exists(actionUri) Then
                         Dim proc As System.Diagnostics.Process = New System.Diagnostics.Process
@@ -151,14 +151,19 @@ Partial Public Class Form1
 
             Try
                 ' Entries are "folder|full path". Windows file names cannot contain "|", so the
-                ' split gives exactly two parts. Any exception stops the remaining images.
+                ' split gives exactly two parts. An exception on one image is logged and the
+                ' remaining images continue.
                 For Each m_image In m_Images
-                    Dim astring() As String = m_image.Split("|")
-                    Dim OrientJPG As clsOrientJPG
-                    OrientJPG = New clsOrientJPG()
-                    OrientJPG.OrientImage(astring(1), False)
-                    OrientJPG = Nothing
-                    g_Blob.UploadTo("lm/" & astring(0), astring(1), "", "image\jpg")
+                    Try
+                        Dim astring() As String = m_image.Split("|")
+                        Dim OrientJPG As clsOrientJPG
+                        OrientJPG = New clsOrientJPG()
+                        OrientJPG.OrientImage(astring(1), False)
+                        OrientJPG = Nothing
+                        g_Blob.UploadTo("lm/" & astring(0), astring(1), "", "image/jpeg")
+                    Catch ex As Exception
+                        AddGsGOErr("frmDesktop", "m_WorkerGetMedia_DoWork_2", ex.Message)
+                    End Try
                 Next
             Catch ex As Exception
 
@@ -245,7 +250,7 @@ Partial Public Class Form1
                                 'lets delete it.
                                 DeleteFile2(File)
                             End If
-                        ElseIf File.ToLower = "gsgodefault.jpg" Then
+                        ElseIf Path.GetFileName(File).ToLower = "gsgodefault.jpg" Then
                             m_folderExists = True
                         ElseIf File.ToLower.EndsWith(".gomedia.txt") Then
                         ElseIf SyncLocalFolders Then
