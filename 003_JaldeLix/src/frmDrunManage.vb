@@ -60,6 +60,8 @@ Public Class frmDrunManage
         Me.chkTableFound.Checked = False
         Me.chkDatabaseFound.Checked = False
         Me.txtEPSG.Text = "99999"
+        m_EPSG = 0
+        m_DefaultXY = Nothing
 
         Dim lstFolders() As String = Directory.GetDirectories(CheckforSlash(txtProjectFolder.Text) & g_DeedProject)
 
@@ -260,13 +262,16 @@ Public Class frmDrunManage
 
 
         Catch ex As Exception
-
+            Throw
         End Try
 
 
     End Sub
 
     Private Sub m_importWorker_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_importWorker.RunWorkerCompleted
+        If e.Error IsNot Nothing Then
+            MessageBox.Show(e.Error.Message)
+        End If
 
     End Sub
 
@@ -520,7 +525,7 @@ Public Class frmDrunManage
         Dim w As Single = argPic.Width / (argDeed.Extent.rectRight - argDeed.Extent.rectLeft)
         Dim h As Single = argPic.Height / (argDeed.Extent.rectTop - argDeed.Extent.rectBottom)
 
-        If w < h Then h = w
+        If w < h Then h = w Else w = h
 
         Dim g As Graphics = argG
         g.CompositingQuality = System.Drawing.Drawing2D.CompositingQuality.HighQuality
@@ -545,6 +550,7 @@ Public Class frmDrunManage
             Dim myP As New Pen(Color.Green, 2)
             myP.DashStyle = Drawing2D.DashStyle.Dash
             g.DrawLine(myP, strPnt1, strPnt2)
+            myP.Dispose()
 
         Next
 
@@ -567,11 +573,14 @@ Public Class frmDrunManage
         ' DrawPolygon joins the last point back to the first. That closing segment is painted over
         ' in white, then drawn red and dashed, to set it apart from the deed lines.
         g.DrawPolygon(Pen1, Pts)
-        g.DrawLine(New Pen(Brushes.White, 2), Pts(0), Pts(Pts.Length - 1))
+        Using whitePen As New Pen(Brushes.White, 2)
+            g.DrawLine(whitePen, Pts(0), Pts(Pts.Length - 1))
+        End Using
 
         Dim myP1 As New Pen(Brushes.Red, 2)
         myP1.DashStyle = Drawing2D.DashStyle.Dash
         g.DrawLine(myP1, Pts(0), Pts(Pts.Length - 1))
+        myP1.Dispose()
 
         Pen1.Width = 5
         Pen1.Color = Color.Yellow
@@ -675,6 +684,9 @@ Public Class frmDrunManage
             Pen1.Width = 3
             Pen1.Color = Color.Red
 
+            fnt.Dispose()
+            brush.Dispose()
+
         Next
 
         'Draw the selected corner
@@ -695,6 +707,8 @@ Public Class frmDrunManage
             Pen1.Color = Color.Yellow
             g.DrawEllipse(Pen1, rect)
         End If
+
+        Pen1.Dispose()
 
     End Sub
 
