@@ -76,7 +76,7 @@ Public Class frmEditFeature
                     frmOpt.RadioButton7.Checked = True
                 Case "<pickfile>"
                     frmOpt.fOption = 1
-                    frmOpt.RadioButton7.Checked = True
+                    frmOpt.RadioButton1.Checked = True
                 Case "<pickfolder>"
                     frmOpt.fOption = 2
                     frmOpt.RadioButton2.Checked = True
@@ -934,11 +934,16 @@ Public Class frmEditFeature
 
             dr.AcceptChanges()
 
-            If IsDalneRexCloudHistory Then
-                UpdateRelateODBCLINKID()
-            Else
-                UpdateRelateODBC()
-            End If
+            Try
+                If IsDalneRexCloudHistory Then
+                    UpdateRelateODBCLINKID()
+                Else
+                    UpdateRelateODBC()
+                End If
+            Catch ex As Exception
+                ShowMessageGo(False, ex.Message)
+                Exit Sub
+            End Try
 
             Try
                 Dim odbcAPI As New clsCloudAPI
@@ -955,17 +960,21 @@ Public Class frmEditFeature
                 If m_INILookUp IsNot Nothing Then
                     For Each lk As String In m_INILookUp
                         Dim Values() As String = lk.Split(CType(":", Char))
+                        If Values.Length < 2 Then Continue For
                         Dim sArray() As String = Values(1).Split(CType(",", Char))
                         For Each s As String In sArray
                             If dc.Caption.ToLower = s.ToLower Then
                                 pname = Values(0)
                             End If
                         Next
-                        If Values(1).ToLower.Contains(pname.ToLower) Then
+                        If ("," & Values(1).ToLower & ",").Contains("," & pname.ToLower & ",") Then
                             pname = Values(0)
                         End If
                     Next
-                    m_DGR.Cells(pname).Value = dr(dc.Caption)
+                    Try
+                        m_DGR.Cells(pname).Value = dr(dc.Caption)
+                    Catch ex As Exception
+                    End Try
 
                 Else
                     Try
@@ -1129,6 +1138,7 @@ Public Class frmEditFeature
             da.Update(ds, tbl)
 
         Catch ex As Exception
+            Throw
         End Try
 
 
@@ -1294,6 +1304,7 @@ Public Class frmEditFeature
                 End If
             End If
         Catch ex As Exception
+            Throw
         End Try
 
 
