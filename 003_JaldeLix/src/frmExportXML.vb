@@ -74,6 +74,7 @@ Public Class frmExportXML
         BA = New clsToByteArray
 
         For Each r As DataRow In ds.Tables(0).Rows
+            If IsDBNull(r("geo2")) OrElse IsDBNull(r("genv")) Then Continue For
             sdr = sdt.Rows.Add
             sdr("muid_g") = r("muid_g")
             For Each fld In sdt.Columns
