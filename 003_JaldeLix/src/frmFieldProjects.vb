@@ -106,6 +106,10 @@ Public Class frmFieldProjects
 
         'section 5 Pass Phrase
         hValue = txtPassPhrase.Text
+        If hValue.Contains("|") Then
+            MessageBox.Show("The pass phrase cannot contain the | character.")
+            Exit Sub
+        End If
         sectionValue = sectionValue & hValue & "|"
 
         'section 6 Expiry Date
@@ -121,6 +125,7 @@ Public Class frmFieldProjects
         Else
             hName = hName & ".amd"
         End If
+        Dim oldFile As String = hLI.Name
         hLI.Text = hName
         hLI.Name = Folder & "\" & hName
 
@@ -136,6 +141,9 @@ Public Class frmFieldProjects
         sectionValue = sectionValue & ivK & "|" & Encrypt(g_pwd, Mid(ivK, 1, 8)) & "|"
 
         IO.File.WriteAllText(Folder & "\" & hName, Encrypt(sectionValue, g_Key))
+        If oldFile <> "" AndAlso IO.Path.GetFileName(oldFile).ToLower <> hName.ToLower Then
+            DeleteFile2(oldFile)
+        End If
 
     End Sub
 
@@ -146,6 +154,7 @@ Public Class frmFieldProjects
 
         ' Add any initialization after the InitializeComponent() call.
         Dim Folder As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\FieldProjects"
+        CreateFolder(Folder)
         Dim files() As String = IO.Directory.GetFiles(Folder, "*.amd")
         Dim name As String = Nothing
         Dim value As String
