@@ -16,6 +16,7 @@ Partial Public Class frmGPS2GIS
     ' =================================================================================================================
     Private Sub UpdateTableSHP(ByVal argUpdate As Boolean)
         Dim incrementbysubid As Integer
+        Dim br As BinaryReader = Nothing
 
         ' Any failure before Update stops the whole import and logs FAILED. Rows changed in memory
         ' up to that point are not saved.
@@ -59,7 +60,7 @@ Partial Public Class frmGPS2GIS
                     Case "geometry", "geo", "geom", "shape"
 
                     Case Else
-                        SQL += dc.Caption & ", "
+                        SQL += "[" & dc.Caption.Replace("]", "]]") & "], "
 
                 End Select
 
@@ -119,7 +120,7 @@ Partial Public Class frmGPS2GIS
             ' The shapefile header is 100 bytes: 32 bytes, then the Int32 shape type at offset 32,
             ' then 64 bytes of bounds. Codes used below: 1 point, 3 polyline, 5 polygon, 11
             ' PointZ, 13 PolylineZ, 15 PolygonZ, 23 PolylineM.
-            Dim br As New BinaryReader(File.OpenRead(g_RootData & "\_Temp\temp.shp"))
+            br = New BinaryReader(File.OpenRead(g_RootData & "\_Temp\temp.shp"))
             br.ReadBytes(32)
             Dim shapetype As Integer = br.ReadInt32
             br.ReadBytes(64)
@@ -141,9 +142,9 @@ Partial Public Class frmGPS2GIS
             Dim mediafields As New List(Of String)
             If Not dsSHPH Is Nothing Then
                 For Each dc In dsSHPH.Tables(0).Columns
-                    ' The lowercased caption is compared with the text as typed, so upper-case
-                    ' letters in txtMediaField never match. An empty field matches every column.
-                    If dc.Caption.ToLower.StartsWith(txtMediaField.Text) Then
+                    ' The lowercased caption is compared with the lowercased text, so letter case
+                    ' does not matter. An empty field matches every column.
+                    If dc.Caption.ToLower.StartsWith(txtMediaField.Text.ToLower) Then
                         mediafields.Add(dc.Caption)
                     End If
                 Next
@@ -381,7 +382,8 @@ Partial Public Class frmGPS2GIS
                             '       P O L Y G O N, M U L T I P O L Y 
                             '       C A L C  P O I N T S - C E N T E R O I D
                             ' ===================================================================================
-                            bpoint = br.ReadDouble
+                            br.ReadInt32()
+                            Dim contentBytes As Integer = System.Net.IPAddress.NetworkToHostOrder(br.ReadInt32) * 2
                             Dim nTPoints As Integer = br.ReadInt32
                             br.ReadBytes(32)
                             Dim nParts As Integer = br.ReadInt32
@@ -407,9 +409,6 @@ Partial Public Class frmGPS2GIS
                             For i = 0 To nPPoints - 1
                                 nx = br.ReadDouble
                                 ny = br.ReadDouble
-                                If shapetype = 13 Or shapetype = 15 Then
-                                    nz = br.ReadDouble
-                                End If
 
                                 ' load the first part of the points for the area
                                 If i < nMin Then
@@ -418,6 +417,11 @@ Partial Public Class frmGPS2GIS
                                 End If
                             Next
 
+
+                            ' z values and any m values follow all the points - required to skip past
+                            If shapetype = 13 Or shapetype = 15 Then
+                                br.ReadBytes(contentBytes - (44 + 4 * nParts + 16 * nPPoints))
+                            End If
 
                             ' m values - required to skip past
                             If shapetype = 23 Then
@@ -580,6 +584,10 @@ Partial Public Class frmGPS2GIS
                         Debug.WriteLine(ex.Message)
                         Exit Try
                     End Try
+                Else
+                    ' skip this row's shape record so the next row reads its own geometry
+                    br.ReadInt32()
+                    br.ReadBytes(System.Net.IPAddress.NetworkToHostOrder(br.ReadInt32) * 2)
                 End If
             End While
 
@@ -655,6 +663,8 @@ Partial Public Class frmGPS2GIS
             ListBox1.Items.Add("Error:" & ex.Message)
             ListBox1.Items.Add("FAILED")
 
+        Finally
+            If br IsNot Nothing Then br.Close()
         End Try
 
     End Sub
