@@ -41,7 +41,7 @@ Partial Public Class frmGPS2GIS
 
         Dim strGeom As String = m_sqLITE(2)
 
-        Dim shpReader As System.IO.BinaryReader
+        Dim shpReader As System.IO.BinaryReader = Nothing
 
         Try
             Dim sqlDS As DataSet
@@ -120,9 +120,9 @@ Partial Public Class frmGPS2GIS
             Dim lstMediaImages As New List(Of String)
             If Not tblDBF Is Nothing Then
                 For Each datcol As DataColumn In tblDBF.Tables(0).Columns
-                    ' Captions are lowercased before the comparison, so a value in txtMediaField
-                    ' containing uppercase letters never matches.
-                    If datcol.Caption.ToLower.StartsWith(txtMediaField.Text) Then
+                    ' Captions and the txtMediaField value are both lowercased before the
+                    ' comparison.
+                    If datcol.Caption.ToLower.StartsWith(txtMediaField.Text.ToLower) Then
                         lstMediaFields.Add(datcol.Caption)
                     End If
                 Next
@@ -154,6 +154,7 @@ Partial Public Class frmGPS2GIS
             Dim bMediaField As Boolean = False
 
             While dtr.Read
+                bLoad = False
                 strTargetMuidFieldName = ""
                 Dim strMuidValue As String = ""
 
@@ -372,9 +373,10 @@ Partial Public Class frmGPS2GIS
 
                         If iShapeType = 5 Or iShapeType = 3 Or iShapeType = 13 Or iShapeType = 15 Or iShapeType = 23 Then
                             ' These 12 bytes are the record header and the record's own shape
-                            ' type. They are read only to move the reader forward, and the values
-                            ' are not used. The 32 bytes after them are the bounding box.
-                            Dim dblSArea As Double = shpReader.ReadDouble()
+                            ' type. Only the content length (big-endian, in 16-bit words) is
+                            ' used. The 32 bytes after them are the bounding box.
+                            shpReader.ReadInt32()
+                            Dim iContentBytes As Integer = System.Net.IPAddress.NetworkToHostOrder(shpReader.ReadInt32()) * 2
                             Dim iNPoints As Integer = shpReader.ReadInt32()
                             Dim iFPoint As Integer = 0
                             shpReader.ReadBytes(32)
@@ -403,14 +405,18 @@ Partial Public Class frmGPS2GIS
                             For i As Integer = 0 To iTPoints - 1
                                 dblX = shpReader.ReadDouble()
                                 dblY = shpReader.ReadDouble()
-                                If iShapeType = 13 Or iShapeType = 15 Then
-                                    dblZValue = shpReader.ReadDouble()
-                                End If
                                 If i < iLPoint Then
                                     polyline(i).X = dblX
                                     polyline(i).Y = dblY
                                 End If
                             Next
+
+                            ' A Z record stores its Z range and values, and any M values, after
+                            ' all the points. They are read only so the next record starts at the
+                            ' right position.
+                            If iShapeType = 13 Or iShapeType = 15 Then
+                                shpReader.ReadBytes(iContentBytes - (44 + 4 * iNParts + 16 * iTPoints))
+                            End If
 
                             ' An M record ends with an M range and one M value per point. These
                             ' are read only so the next record starts at the right position.
@@ -582,9 +588,9 @@ Partial Public Class frmGPS2GIS
 
                             ' A pointz target always gets a Z of 0, whatever Z the record held.
                             If strGeom.ToLower = "pointz" Then
-                                strWKT = "POINT (" & dblPX.ToString & " " & dblPY.ToString & " 0)"
+                                strWKT = "POINT (" & dblPX.ToString(System.Globalization.CultureInfo.InvariantCulture) & " " & dblPY.ToString(System.Globalization.CultureInfo.InvariantCulture) & " 0)"
                             Else
-                                strWKT = "POINT (" & dblPX.ToString & " " & dblPY.ToString & ")"
+                                strWKT = "POINT (" & dblPX.ToString(System.Globalization.CultureInfo.InvariantCulture) & " " & dblPY.ToString(System.Globalization.CultureInfo.InvariantCulture) & ")"
                             End If
                             ' This column is not checked for existence. If it is missing, the
                             ' catch below ends geometry handling for this feature, and the row
@@ -599,6 +605,15 @@ Partial Public Class frmGPS2GIS
                         Debug.WriteLine(ex.Message)
                     End Try
 
+                Else
+                    ' A row that is not loaded still has its record passed over, so later rows
+                    ' stay in step with their geometry. The content length is big-endian, in
+                    ' 16-bit words.
+                    Dim bytRecHeader() As Byte = shpReader.ReadBytes(8)
+                    If bytRecHeader.Length = 8 Then
+                        Dim iContentLength As Integer = (CInt(bytRecHeader(4)) << 24) Or (CInt(bytRecHeader(5)) << 16) Or (CInt(bytRecHeader(6)) << 8) Or CInt(bytRecHeader(7))
+                        shpReader.ReadBytes(iContentLength * 2)
+                    End If
                 End If
 
             End While
@@ -652,6 +667,8 @@ Partial Public Class frmGPS2GIS
         Catch ex As Exception
             ListBox1.Items.Add("Error:" & ex.Message)
             ListBox1.Items.Add("FAILED")
+        Finally
+            If shpReader IsNot Nothing Then shpReader.Close()
         End Try
 
     End Sub
