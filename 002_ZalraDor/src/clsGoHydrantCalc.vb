@@ -37,7 +37,7 @@ Public Class clsGoHydrantCalc
         _Result = _Result * (argFlowPressure ^ 0.5)
 
         ' Rounds to one decimal place. Any runtime error jumps to L0 and yields 0.
-        Return Val(Format(_Result, "0.0"))
+        Return Math.Round(_Result, 1, MidpointRounding.AwayFromZero)
 L0:
         Return 0
 
@@ -54,7 +54,7 @@ L0:
         ' For example, static 60, residual 40 and flow 1000 give 1000 × (40/20)^0.54 ≈ 1454.0.
         _Result = _Result * ((argStaticPressure - 20) ^ 0.54) / ((argStaticPressure - argResidualPressure) ^ 0.54)
 
-        Return Val(Format(_Result, "0.0"))
+        Return Math.Round(_Result, 1, MidpointRounding.AwayFromZero)
 
 L0:
         Return 0
