@@ -87,6 +87,19 @@ Public Class OutsideLibraryJobsTests
         End Using
     End Sub
 
+    ''' <summary>The same point's height from the grid where the decimal separator is a comma.</summary>
+    <Fact>
+    Public Sub GeoidHeightAt37_93North76_02WestUnderACommaLocale()
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Dim height As Double = New JaldeLix.clsGeoid12().GetGeoidHt(37.93, -76.02)
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Assert.Equal(height, New JaldeLix.clsGeoid12().GetGeoidHt(37.93, -76.02))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+    End Sub
+
     <Fact>
     Public Sub StartUpShowsWhetherTheUserMayRunAsAdministrator()
         Dim groups As String = Run("id", "-Gn")
