@@ -289,6 +289,19 @@ Public Class MapTests
         End Using
     End Sub
 
+    ''' <summary>The flow keeps its tenth where the decimal separator is a comma.</summary>
+    <Fact>
+    Public Sub HydrantFlowGpmUnderACommaLocale()
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Dim calc As New clsHydrantCalc With {.Hydrant_Diameter = 2.5, .Hydrant_Coef = 0.9}
+            Assert.Equal({671.2, 1809.9}, {calc.CalculateHydrantFlow_GPM(16), calc.CalculateHydrantFlow_20PSI(80, 60, 1000)})
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+    End Sub
+
     ''' <summary>
     ''' The project's GeoSearchLayers link (LinkLabel2) and, in the split view, the media link of the
     ''' row's media folder (linkDashOpenMedia) hand their folder to Process.Start. Mono 6.8 can't open a
