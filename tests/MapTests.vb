@@ -390,6 +390,22 @@ Public Class MapTests
         End Using
     End Sub
 
+    ''' <summary>A LAS file picked in the 3D tools where lasinfo can't be had: no header lines are listed.</summary>
+    <Fact>
+    Public Sub ThreeDToolsPickALasFileWithoutLasinfo()
+        Using main As Form1 = StartForm1()
+            g_Blob.GoUser.GoPlan = "Gold-3d" : g_GoPlan = g_Blob.GoUser.GoPlan
+            CallPrivate(main, "Open3dTools", main.TabControl1.TabPages.Count)
+            Dim tools As frm3dTools = Field(Of frm3dTools)(main, "m_3dTools")
+            tools.txtLocalLASPath.Text = NewFolder()
+            IO.File.WriteAllText(IO.Path.Combine(tools.txtLocalLASPath.Text, "site1.las"), "")
+            CallPrivate(tools, "cboLasFiles_DropDown", tools.cboLasFiles, EventArgs.Empty)
+            tools.cboLasFiles.SelectedItem = "site1.las"
+            Assert.Empty(tools.ListBox1.Items)
+            tools.Dispose()
+        End Using
+    End Sub
+
     ''' <summary>
     ''' Form1's Grid Builder tab on a new home (no Cache folder yet): a layer picked from the ArcMap
     ''' export folder gives the area, levels 8 to 22 are listed with their tile counts, and Build with
