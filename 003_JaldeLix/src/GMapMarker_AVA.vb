@@ -58,6 +58,10 @@ Public Class GMapMarker_AVA
                 sf.Alignment = StringAlignment.Center
                 sf.LineAlignment = StringAlignment.Center
                 graphics.DrawString(_label, lf, System.Drawing.Brushes.White, rec, sf)
+                sf.Dispose()
+                pen.Dispose()
+                br.Dispose()
+                lf.Dispose()
                 Return
             Case "square"
                 graphics.FillRectangle(br, rec)
@@ -73,6 +77,10 @@ Public Class GMapMarker_AVA
             graphics.FillRectangle(System.Drawing.Brushes.White, r2)
             graphics.DrawString(_label, lf, System.Drawing.Brushes.Black, r2.X, r2.Y)
         End If
+
+        pen.Dispose()
+        br.Dispose()
+        lf.Dispose()
 
     End Sub
 
