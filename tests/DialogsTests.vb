@@ -92,6 +92,26 @@ Public Class DialogsTests
     End Sub
 
     ''' <summary>
+    ''' A field moved up and then down in the form's field grid keeps all its cells, its default and
+    ''' required among them.
+    ''' </summary>
+    <Fact>
+    Public Sub MovedFieldKeepsItsDefaultAndRequired()
+        Dim wiz As WorkflowWizard = NewWizard()
+        wiz.GetForms()
+        wiz.DataGridView1.Rows.Add("Group1", "Group1", "Group", "", "", "", "No")
+        wiz.DataGridView1.Rows.Add("Color", "Colour", "Text", "", "col1", "", "No")
+        wiz.DataGridView1.Rows.Add("Height", "Height", "Text", "", "col2", "7", "Yes")
+        Dim rowText = Function(i As Integer) String.Join("|", wiz.DataGridView1.Rows(i).Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(c.Value)))
+        wiz.DataGridView1.Rows(2).Selected = True
+        CallPrivate(wiz, "butMoveUp_Click", Nothing, EventArgs.Empty)
+        Assert.Equal("Height|Height|Text||col2|7|Yes", rowText(1))
+        CallPrivate(wiz, "butMoveDown_Click", Nothing, EventArgs.Empty)
+        Assert.Equal("Height|Height|Text||col2|7|Yes", rowText(2))
+        wiz.Dispose()
+    End Sub
+
+    ''' <summary>
     ''' frmODBC from Send to Field Options: choosing a configured connection fills its DSN and user,
     ''' and OK sends the form's list options to that source; Cancel sends nothing.
     ''' </summary>
@@ -152,6 +172,25 @@ Public Class DialogsTests
             Dim li As ListViewItem = rel.ListView1.Items(0)
             Assert.Equal({"PoleRepairs", "MUID_G", "PoleID"}, {li.Text, li.SubItems(1).Text, li.SubItems(2).Text})
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' The wizard's Relates button lists a relate saved as table:layer field with LINKID as its
+    ''' relate field, and keeps it so.
+    ''' </summary>
+    <Fact>
+    Public Sub RelateWithoutRelateFieldIsListedWithLinkid()
+        Dim wiz As WorkflowWizard = NewWizard()
+        wiz.SetODBC(New ODBCConnectionInfo With {.CS = NewDb("create table gsworkflows (gsid integer primary key, wfname text, wftable text)",
+                                                             "create table gsworkflowsrelates (gsid integer primary key, wfname text, relatetable text, layerfield text, relatefield text, reporttemplate text)")})
+        wiz.txtWFTable.Text = "Poles"
+        wiz.txtRelates.Text = "Repairs:MUID_G"
+        Dim listed As String = ""
+        WhenShown(Of frmRelates)(Sub(f) listed = String.Join("|", f.ListView1.Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text)))
+        CallPrivate(wiz, "Button4_Click", Nothing, EventArgs.Empty)
+        Assert.Equal("Repairs|MUID_G|LINKID|NA", listed)
+        Assert.Equal("Repairs:MUID_G:LINKID:NA", wiz.txtRelates.Text)
+        wiz.Dispose()
     End Sub
 
     ''' <summary>
