@@ -106,6 +106,27 @@ Public Class WorkflowJobsTests
         main.Close()
     End Sub
 
+    ''' <summary>A form copied in the wizard, and that copy copied again, are each stored as full copies of the form.</summary>
+    <Fact>
+    Public Sub CopyOfACopiedFormHoldsTheForm()
+        Dim main As Form1 = OpenForm1()
+        HydrantForm("Height")
+        Dim wizard As WorkflowWizard = OpenWizard("Hydrant")
+        ShowTabsOf(wizard.lsvForms)
+        For copies As Integer = 1 To 2
+            Dim last As ListViewItem = wizard.lsvForms.Items(wizard.lsvForms.Items.Count - 1)
+            For Each item As ListViewItem In wizard.lsvForms.Items
+                item.Selected = (item Is last)
+            Next
+            CallPrivate(wizard, "butCopy_Click", wizard.butCopy, EventArgs.Empty)
+        Next
+        wizard.Close()
+        main.Close()
+        Dim forms As List(Of GoFormEntity) = g_Blob.QueryGoForms(g_Acct)
+        Assert.Equal({" Copy of - Copy of -Hydrant Check", " Copy of -Hydrant Check", "Hydrant Check"}, forms.Select(Function(f) f.FormName).OrderBy(Function(n) n, StringComparer.Ordinal))
+        Assert.All(forms, Sub(f) Assert.Contains("<field>Height</field>", f.FormDefinition))
+    End Sub
+
     ''' <summary>A form of workflow Hydrant, given to the project, as the wizard stores one.</summary>
     Private Shared Function HydrantForm(ParamArray fields() As String) As String
         Dim id As String = Guid.NewGuid().ToString()
@@ -530,6 +551,20 @@ Public Class WorkflowJobsTests
         Assert.Equal("Poles of the north", Workflows("select wfdescription from gsworkflows where wftable = ?", t).Rows(0)(0).ToString)
         Assert.Equal({0, 0}, {CInt(Workflows("select count(*) from " & t).Rows(0)(0)), CInt(Workflows("select count(*) from " & t & "Inspection").Rows(0)(0))})
         DropWorkflow(t)
+    End Sub
+
+    ''' <summary>A workflow whose saved map settings hold only five items opens with the default settings.</summary>
+    <Fact>
+    Public Sub WorkflowWithFiveSettingsOpensWithTheDefaults()
+        Dim main As Form1 = OpenForm1()
+        Dim t As String = NewWorkflow()
+        Workflows("update gsworkflows set wfsettings = '5,17,500,,True' where wftable = ?", t)
+        Dim wizard As WorkflowWizard = OpenWizard(t)
+        Dim settings As String = wizard.txtMapDefaults.Text & "|" & wizard.txtMinZoom.Text
+        wizard.Close()
+        main.Close()
+        DropWorkflow(t)
+        Assert.Equal("2,19,500,,True,True|2", settings)
     End Sub
 
     ''' <summary>
