@@ -203,7 +203,7 @@ Partial Public Class frmDashboard
     ''' <summary>
     ''' Each cell's text is lower-cased and compared as a string, so "&lt;", "&lt;=", "&gt;" and
     ''' "&gt;=" are text comparisons: "10" &lt; "9" is true because '1' sorts before '9'. A blank
-    ''' operator means "=". An unknown operator adds no rows. Any exception is swallowed, and the
+    ''' operator means "=". An unknown operator adds no rows. Any exception is shown, and the
     ''' grid keeps its previous data source.
     ''' </summary>
     Private Sub FilterGrid(ByVal argObj As clsPanel, ByVal argDG As DataGridView, ByVal argCol As String, ByVal argFilter As String, Optional ByVal argOper As String = "")
@@ -291,7 +291,7 @@ Partial Public Class frmDashboard
                                         nr.Item(c.Caption) = r.Item(c.Caption)
                                     Next
                                 Else
-                                    If r.Item(argCol) = "" Then
+                                    If r.Item(argCol).ToString = "" Then
                                         nr = dt.Rows.Add()
                                         For Each c As DataColumn In r.Table.Columns
                                             nr.Item(c.Caption) = r.Item(c.Caption)
@@ -304,6 +304,7 @@ Partial Public Class frmDashboard
             Next
             argDG.DataSource = dt
         Catch msg As Exception
+            MsgBox(msg.Message)
         End Try
     End Sub
 
