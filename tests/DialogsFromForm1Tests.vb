@@ -252,4 +252,26 @@ Public Class DialogsFromForm1Tests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The view filter without the builder: "&gt;" compares text cells lower-cased like the value,
+    ''' and "Is Empty" on a number column keeps only its null cells.
+    ''' </summary>
+    <Fact>
+    Public Sub ViewFilterComparesTextCaselessAndFindsEmptyNumbers()
+        Using main As Form1 = StartForm1()
+            Dim dt As New DataTable("vwHydrant")
+            dt.Columns.Add("gsstreet", GetType(String))
+            dt.Columns.Add("size", GetType(Integer))
+            dt.Rows.Add("MAIN ST", 6) : dt.Rows.Add("OAK ST", DBNull.Value)
+            main.DataGridView1.DataSource = dt
+            main.cboViewCols.Items.Add("gsstreet") : main.cboViewCols.SelectedIndex = 0 : main.cboViewOper.Text = ">" : main.cboViewValues.Text = "n"
+            main.butViewFilter.PerformClick()
+            Assert.Equal({"OAK ST"}, main.DataGridView1.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells("gsstreet").Value)))
+            main.DataGridView1.DataSource = dt
+            main.cboViewCols.Items.Add("size") : main.cboViewCols.SelectedIndex = 1 : main.cboViewOper.Text = "Is Empty" : main.cboViewValues.Text = ""
+            main.butViewFilter.PerformClick()
+            Assert.Equal({"OAK ST"}, main.DataGridView1.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells("gsstreet").Value)))
+        End Using
+    End Sub
+
 End Class
