@@ -335,4 +335,16 @@ Public Class Form1Tests
         Assert.Equal({"Private Map|AUTOPROCESS", "Private Map"}, g_Blob.QueryGoProjects(True).OrderBy(Function(p) p.RowKey).Select(Function(p) p.KeyWord))
     End Sub
 
+    ''' <summary>Picking a project in cboProjects makes that project current, also when another project's ID is part of its ID.</summary>
+    <Fact>
+    Public Sub ProjectPickMakesThePickedProjectCurrent()
+        Dim f1 As Form1 = StartSignedIn()
+        For Each id As String In {"p1", "p12"}
+            Assert.True(g_Blob.AddGoProject(id))
+        Next
+        CallPrivate(f1, "GetProjects")
+        f1.cboProjects.SelectedItem = f1.cboProjects.Items.Cast(Of String).Single(Function(i) i.EndsWith("(p12)"))
+        Assert.Equal("p12", g_GoProject.GoProjectID)
+    End Sub
+
 End Class
