@@ -115,7 +115,7 @@ Partial Public Class Form1
                         ' runs. The point is first built from x1 and y1 in "x y" order.
                         If IsDBNull(rs("geolist")) Then
 
-                            rs("geolist") = "point (" & rs("x1") & " " & rs("y1") & ")"
+                            rs("geolist") = "point (" & Convert.ToString(rs("x1"), System.Globalization.CultureInfo.InvariantCulture) & " " & Convert.ToString(rs("y1"), System.Globalization.CultureInfo.InvariantCulture) & ")"
 
                             If modJaldeLix.DataTableColumnExists(dstable.Tables(0), "engineType") Then
 
@@ -129,7 +129,7 @@ Partial Public Class Form1
 
                                         Dim pp As PNT2D = modJaldeLix.WGS84toNAD83(sPoint, dx, dy, uq)
 
-                                        rs("geolist") = "point (" & pp.X.ToString & " " & pp.Y.ToString & ")"
+                                        rs("geolist") = "point (" & pp.X.ToString(System.Globalization.CultureInfo.InvariantCulture) & " " & pp.Y.ToString(System.Globalization.CultureInfo.InvariantCulture) & ")"
                                         ' The shifts are scaled by 1,000,000, so a shift of
                                         ' 0.0000012 is stored as 1.2.
                                         rs("dx") = dx * 1000000.0#
@@ -579,13 +579,17 @@ Partial Public Class Form1
         ' to 999, is the only thing separating exports made on the same day.
         Dim filename1 As String = DateTime.Now.Year.ToString & "-" & DateTime.Now.Month.ToString & "-" & DateTime.Now.Day.ToString & "-" & DateTime.Now.Millisecond.ToString
 
-        ' If that folder already exists, the name is rebuilt from the current clock before the
+        ' If that folder already exists, a counter is appended until the name is free before the
         ' folder is created.
         If System.IO.Directory.Exists(Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\DalneRex Go\Export\" & snapShotType & "\exp-" & filename1) Then
 
 
             ''then create new file name.
-            filename1 = DateTime.Now.Year.ToString & "-" & DateTime.Now.Month.ToString & "-" & DateTime.Now.Day.ToString & "-" & DateTime.Now.Millisecond.ToString
+            Dim n As Integer = 1
+            Do While System.IO.Directory.Exists(Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\DalneRex Go\Export\" & snapShotType & "\exp-" & filename1 & "-" & n.ToString)
+                n += 1
+            Loop
+            filename1 = filename1 & "-" & n.ToString
 
             modJaldeLix.CreateFolder(Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\DalneRex Go\Export\" & snapShotType & "\exp-" & filename1)
 
