@@ -128,6 +128,7 @@ Partial Public Class Form1
                     ProcessGPKGtoGeoJSON(l_export_Stem, fname)
                 End If
             Next
+            l_all_worked = True
             If l_all_worked = True Then ShowExportComplete(l_export_Stem, "")
         End If
         Me.Cursor = Cursors.Default
@@ -184,6 +185,7 @@ Partial Public Class Form1
                 If fname.ToLower.EndsWith(".gpkg") Then g_Blob.UploadTo("snapshots", fname, "", "")
             Next
 
+            l_all_worked = True
             If l_all_worked = True Then ShowExportComplete(l_export_Stem, "")
         End If
         Me.Cursor = Cursors.Default
@@ -478,11 +480,15 @@ Partial Public Class Form1
         CreateFolder(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Export")
         CreateFolder(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Export\gis-1")
 
-        ' The stamp is year-month-day-millisecond with no zero padding. The retry takes a fresh
-        ' millisecond value.
+        ' The stamp is year-month-day-millisecond with no zero padding. If that folder exists, a
+        ' counter is appended until the name is free.
         Dim expF As String = Date.Now.Year.ToString & "-" & Date.Now.Month.ToString & "-" & Date.Now.Day.ToString & "-" & Date.Now.Millisecond.ToString
         If IO.Directory.Exists(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Export\gis-1\exp-" & expF) Then
-            expF = Date.Now.Year.ToString & "-" & Date.Now.Month.ToString & "-" & Date.Now.Day.ToString & "-" & Date.Now.Millisecond.ToString
+            Dim n As Integer = 1
+            Do While IO.Directory.Exists(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Export\gis-1\exp-" & expF & "-" & n.ToString)
+                n += 1
+            Loop
+            expF = expF & "-" & n.ToString
             CreateFolder(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Export\gis-1\exp-" & expF)
         Else
             CreateFolder(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Export\gis-1\exp-" & expF)
@@ -505,6 +511,7 @@ Partial Public Class Form1
                 ' exports don't overwrite each other.
                 If fname.ToLower.EndsWith(".gpkg") Then ProcessGPKGtoSHP(fname, l_folder_out)
             Next
+            l_all_worked = True
             If l_all_worked = True Then ShowExportComplete(l_export_Stem, "")
         End If
         Me.Cursor = Cursors.Default
