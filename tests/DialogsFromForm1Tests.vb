@@ -42,6 +42,10 @@ Public Class DialogsFromForm1Tests
                                             End Sub)
             ' Its .dbf needs Jet OLE DB, which Mono lacks: the export says so in a message box
             Dim told As Timer = Answering(Sub(x) If x.GetType().Name = "MessageBoxForm" Then x.Close())
+            ' Earlier exports of today hold every millisecond stamp
+            Dim earlier As String() = Enumerable.Range(0, 1000).Select(Function(ms) Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "/DalneRex Go/Export/ShapeFiles/exp-" & Now.Year & "-" & Now.Month & "-" & Now.Day & "-" & ms).ToArray()
+            Dim made As String() = earlier.Where(Function(d) Not IO.Directory.Exists(d)).ToArray()
+            For Each d As String In made : IO.Directory.CreateDirectory(d) : Next
             For Each ok As Boolean In {False, True}
                 WhenShown(Of frmExportSettings)(Sub(f)
                                                     f.CheckBox1.Checked = True
@@ -54,11 +58,13 @@ Public Class DialogsFromForm1Tests
                     Assert.NotNull(completed)
                     Assert.Contains("exp-", folder)
                     Assert.True(IO.Directory.Exists(folder))
+                    Assert.DoesNotContain(folder.Replace("\", "/"), earlier)
                 Else
                     Assert.Null(completed)
                 End If
             Next
             told.Dispose()
+            For Each d As String In made : IO.Directory.Delete(d) : Next
         End Using
     End Sub
 

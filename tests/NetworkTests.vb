@@ -119,6 +119,11 @@ Public Class NetworkTests
             Assert.Equal({1L, 2L, 1L, 0L}, Flagged(folder, "mains"))
             Assert.Equal({0L, 1L}, Flagged(folder, "valves"))
             Assert.Contains("Isolation complete - 1 Nodes Returned", main.txtTraceLog.Text)
+
+            ' With no network chosen, Valves lists nothing
+            main.cboTargetNetwork.Text = ""
+            main.butNetValves.PerformClick()
+            Assert.Empty(main.ListView7.Items)
         End Using
     End Sub
 
