@@ -315,6 +315,27 @@ Public Class Form1Tests
         map.Dispose()
     End Sub
 
+    ''' <summary>Z-Tools started from the Map button starts again from it once it has closed.</summary>
+    <Fact>
+    Public Sub ZToolsStartsAgainAfterItCloses()
+        Dim f1 As Form1 = StartSignedIn()
+        Dim folder As String = NewFolder()
+        Dim log As String = IO.Path.Combine(folder, "started.txt")
+        f1.txtZToolsPath.Text = IO.Path.Combine(folder, "ztools.sh")
+        IO.File.WriteAllText(f1.txtZToolsPath.Text, "#!/bin/sh" & vbLf & "echo started >> '" & log & "'" & vbLf)
+        Process.Start("chmod", "+x """ & f1.txtZToolsPath.Text & """").WaitForExit()
+        For Each n As Integer In {1, 2}
+            f1.butMap.PerformClick()
+            Dim until As Date = Now.AddSeconds(10)
+            While Now < until AndAlso (Not IO.File.Exists(log) OrElse IO.File.ReadAllLines(log).Length < n OrElse Field(Of Process)(f1, "_m_ZToolsProcess") IsNot Nothing)
+                Application.DoEvents()
+                Threading.Thread.Sleep(50)
+            End While
+            Assert.Equal(n, IO.File.ReadAllLines(log).Length)
+        Next
+        Application.OpenForms.OfType(Of frmZMap).Single().Dispose()
+    End Sub
+
     ''' <summary>
     ''' Picking a project in cboProjects shows its auto-process flag (the "|AUTOPROCESS" in its KeyWord)
     ''' in cboAutoProcess and writes nothing: picking between two flagged projects leaves both flags
