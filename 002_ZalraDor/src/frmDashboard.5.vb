@@ -436,7 +436,8 @@ Partial Public Class frmDashboard
         sDateSTR = modDashboard.g_Form.DTFrom.Value.Month & "/" & modDashboard.g_Form.DTFrom.Value.Day & "/" & modDashboard.g_Form.DTFrom.Value.Year
 
         'add a day to the end date
-        eDateSTR = DateAdd(DateInterval.Day, 1, CDate(eDateSTR))
+        Dim eDateNext As Date = modDashboard.g_Form.DTTo.Value.Date.AddDays(1)
+        eDateSTR = eDateNext.Month & "/" & eDateNext.Day & "/" & eDateNext.Year
 
 
         ' The end date is pushed one day past DTTo, so rows created at any time on the chosen last
