@@ -59,16 +59,17 @@ Partial Module modJaldeLix
             Dim str(3) As String
             Dim j As Integer
 
-            Dim coDB As OdbcConnection = New OdbcConnection(CN)
-            coDB.Open()
-            'Return DataTable containing schema information for the specified collection
-            If getViews Then
-                dt = coDB.GetSchema("Views")
-            Else
-                dt = coDB.GetSchema("Tables")
-            End If
+            Using coDB As OdbcConnection = New OdbcConnection(CN)
+                coDB.Open()
+                'Return DataTable containing schema information for the specified collection
+                If getViews Then
+                    dt = coDB.GetSchema("Views")
+                Else
+                    dt = coDB.GetSchema("Tables")
+                End If
 
-            Return dt
+                Return dt
+            End Using
         Catch ex As Exception
             dt = Nothing
         End Try
@@ -552,9 +553,9 @@ Partial Module modJaldeLix
                                 If DataTableColumnExists(rs, "geolist") Then
                                     val2 = row("geolist").ToString()
                                 ElseIf DataTableColumnExists(rs, "x1") Then
-                                    val2 = "point (" & row("x1").ToString() & " " & row("y1").ToString() & ")"
+                                    val2 = "point (" & Convert.ToString(row("x1"), System.Globalization.CultureInfo.InvariantCulture) & " " & Convert.ToString(row("y1"), System.Globalization.CultureInfo.InvariantCulture) & ")"
                                 ElseIf DataTableColumnExists(rs, "xlong") Then
-                                    val2 = "point (" & row("xlong").ToString() & " " & row("ylat").ToString() & ")"
+                                    val2 = "point (" & Convert.ToString(row("xlong"), System.Globalization.CultureInfo.InvariantCulture) & " " & Convert.ToString(row("ylat"), System.Globalization.CultureInfo.InvariantCulture) & ")"
                                 End If
                             Case "polyline"
                                 If DataTableColumnExists(rs, "geometry") Then
