@@ -28,10 +28,10 @@ Partial Module modJaldeLix
         Dim pp(sParts.Length - 1) As PNT2D
         For Each s As String In sParts
             ' Each pair must be separated by a comma, with X and Y split by exactly one space. Any
-            ' third value is ignored, so Z stays 0. CDbl parses with the current culture.
+            ' third value is ignored, so Z stays 0. Both are read with the invariant culture.
             Dim ss() As String = s.Trim.Split(" "c)
-            pp(iCnt).X = CDbl(ss(0))
-            pp(iCnt).Y = CDbl(ss(1))
+            pp(iCnt).X = Double.Parse(ss(0), System.Globalization.CultureInfo.InvariantCulture)
+            pp(iCnt).Y = Double.Parse(ss(1), System.Globalization.CultureInfo.InvariantCulture)
             iCnt += 1
         Next
         Return pp
@@ -257,9 +257,7 @@ Public Class clsToByteArray
      ''' </summary>
      Friend Function ReadFiletoByteArray(argFile As String) As Byte()   'converts a file to a byte array
         Try
-            ' This FileStream overload requests read/write access, so a read-only or locked file
-            ' fails and returns Nothing.
-            Dim fs As New System.IO.FileStream(argFile, IO.FileMode.Open)
+            Dim fs As New System.IO.FileStream(argFile, IO.FileMode.Open, IO.FileAccess.Read)
             Dim br As New System.IO.BinaryReader(fs)
 
             ' CInt limits this to files under 2 GB. A larger length throws, and the function
@@ -297,7 +295,7 @@ Public Class clsToByteArray
                 fs.Dispose()
             End If
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
     ''' <summary>
@@ -315,9 +313,9 @@ Public Class clsToByteArray
                 s = "POLYGON ("
             End If
             For Each pt As System.Drawing.PointF In argPoints
-                ' Numbers are written with the current culture. The polygon ring is not closed,
+                ' Numbers are written with the invariant culture. The polygon ring is not closed,
                 ' because the first point is not repeated.
-                s += pt.X & " " & pt.Y & ", "
+                s += pt.X.ToString(System.Globalization.CultureInfo.InvariantCulture) & " " & pt.Y.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", "
             Next
             ' Removes the trailing ", ". An empty array gives "LINESTRING ()" rather than an EMPTY
             ' geometry.
@@ -342,7 +340,7 @@ Public Class clsToByteArray
                 s = "POLYGON Z (("
             End If
             For Each pt As PNT2D In argPoints
-                s += pt.X & " " & pt.Y & " " & pt.Z & ", "
+                s += pt.X.ToString(System.Globalization.CultureInfo.InvariantCulture) & " " & pt.Y.ToString(System.Globalization.CultureInfo.InvariantCulture) & " " & pt.Z.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", "
             Next
             s = s.TrimEnd(" "c).TrimEnd(","c)
             If argType.ToLower = "polyline" Then
@@ -367,7 +365,7 @@ Public Class clsToByteArray
                 s = "POLYGON (("
             End If
             For Each pt As PNT2D In argPoints
-                s += pt.X & " " & pt.Y & ", "
+                s += pt.X.ToString(System.Globalization.CultureInfo.InvariantCulture) & " " & pt.Y.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", "
             Next
             s = s.TrimEnd(" "c).TrimEnd(","c)
             If argType.ToLower = "polyline" Then
