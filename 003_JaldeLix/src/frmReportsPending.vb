@@ -493,7 +493,7 @@ Public Class frmReportsPending
                                 ' each row keeps the header's column count.
                                 If Not dt.Columns(I).DataType Is GetType(System.Object) Then
                                     If Not IsDBNull(ro(I)) Then
-                                        str = """" & ro(I).ToString & ""","
+                                        str = """" & ro(I).ToString.Replace("""", """""") & ""","
                                         sb = sb.Append(str)
                                     Else
                                         str = """" & "" & ""","
@@ -515,7 +515,7 @@ Public Class frmReportsPending
                 End If
             End If
         Catch ex As Exception
-
+            ShowMessageGo(False, ex.Message)
         End Try
     End Sub
 
