@@ -265,7 +265,12 @@ Public Class frmLinkMedia
                         ' Index 0 copies and overwrites. Move throws if the target exists; that
                         ' error is ignored and the source stays put.
                         If cboOption.SelectedIndex = 0 Then
-                            System.IO.File.Copy(lcFile, CheckforSlash(m_Folder) & lcName, True)
+                            Try
+                                System.IO.File.Copy(lcFile, CheckforSlash(m_Folder) & lcName, True)
+                            Catch ex As Exception
+                                MsgBox(ex.Message, MsgBoxStyle.Exclamation, "DalneRex Go")
+                                Continue For
+                            End Try
                         Else
                             Try
                                 System.IO.File.Move(lcFile, CheckforSlash(m_Folder) & lcName)
