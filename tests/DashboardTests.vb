@@ -321,6 +321,7 @@ Public Class DashboardTests
     Public Sub Z9_ExportViewToCsv()
         Dim target As String = NewFolder()
         Dim d As frmDashboard = Host()
+        Scalar("update Hydrant set gsaddress = '12 ""A"" St' where gsid = 2")
         Using dlg As New Dialogs(Sub(f)
                                      DirectCast(f, frmExport).TextBox1.Text = target
                                      DirectCast(f, frmExport).TextBox2.Text = "hydrants"
@@ -334,6 +335,7 @@ Public Class DashboardTests
             Assert.EndsWith(",edittable,exp23_x", lines(0))
             Assert.StartsWith("""1"",""abc"",", lines(1))
             Assert.EndsWith(",""Hydrant"",""-84.87""", lines(1))
+            Assert.Contains(",""12 """"A"""" St"",", lines(2))
             Assert.Contains("File exported.", dlg.Seen.Last())
         End Using
     End Sub
@@ -387,6 +389,19 @@ Public Class DashboardTests
         End Using
     End Sub
 
+    ''' <summary>Deleting a report leaves an entry that it is the start of (same name and view, longer folder).</summary>
+    <Fact>
+    Public Sub Z12_DeleteUserReportKeepsTheLongerEntry()
+        Dim d As frmDashboard = Host()
+        Dim list As String = Path.Combine(m_Folder, "DashboardReportList.go.txt")
+        File.WriteAllText(list, "|My Hydrants^vwHydrant^Hydrants|My Hydrants^vwHydrant^Hydrants Old")
+        Using New Dialogs()
+            d.TreeView1.SelectedNode = Node(d.TreeView1, "User Reports\Hydrants\My Hydrants")
+            d.DeleteReportMenuItem1.PerformClick()
+            Assert.Equal("|My Hydrants^vwHydrant^Hydrants Old", File.ReadAllText(list))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub Z13_QueryTool()
         Dim d As frmDashboard = Host()
@@ -415,6 +430,24 @@ Public Class DashboardTests
             d.butSaveUserReport.PerformClick()
             Assert.Contains("Statement is not formatted properly.", dlg.Seen.Last())
             Assert.Single(Directory.GetFiles(m_Folder, "*.sql.txt"))
+        End Using
+    End Sub
+
+    ''' <summary>An "ma" account opens a user SQL report: its query runs and fills the grid.</summary>
+    <Fact>
+    Public Sub Z14_UserSqlReportOpensForAnMaAccount()
+        Dim d As frmDashboard = Host()
+        File.WriteAllText(Path.Combine(m_Folder, "hyd.sql.txt"), "select * from (select * from Hydrant) msqry")
+        File.WriteAllText(Path.Combine(m_Folder, "DashboardReportList.go.txt"), "|Hyd^hyd.sql.txt^Hydrants")
+        Using New Dialogs()
+            d.SetIxtaVikType("ma", True)
+            Try
+                d.FillReportList()
+                Open(d, "User Reports\Hydrants\Hyd")
+                Assert.Equal(3, d.DataGridView1.RowCount)
+            Finally
+                d.SetIxtaVikType("", True)
+            End Try
         End Using
     End Sub
 
