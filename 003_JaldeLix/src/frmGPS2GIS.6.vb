@@ -159,9 +159,9 @@ Partial Public Class frmGPS2GIS
             gpsMediaColumnList = New List(Of String)
             If Not exportDS Is Nothing Then
                 For Each dataCol In exportDS.Tables(0).Columns
-                    ' The caption is lowercased but the prefix is not, so only a lowercase value
-                    ' in txtMediaField can match.
-                    If dataCol.Caption.ToLower.StartsWith(txtMediaField.Text) Then
+                    ' The caption and the prefix are both lowercased, so letter case does not
+                    ' matter.
+                    If dataCol.Caption.ToLower.StartsWith(txtMediaField.Text.ToLower) Then
                         gpsMediaColumnList.Add(dataCol.Caption)
                     End If
                 Next
