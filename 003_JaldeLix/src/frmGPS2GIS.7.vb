@@ -89,9 +89,9 @@ Partial Public Class frmGPS2GIS
             Dim mediaFields As New List(Of String)
             If dsEXP IsNot Nothing Then
                 For Each dc1 As DataColumn In dsEXP.Tables(0).Columns
-                    ' The prefix is compared with the lowercased caption, so it has to be entered
-                    ' in lowercase.
-                    If dc1.Caption.ToLower.StartsWith(txtMediaField.Text) Then
+                    ' The prefix and the caption are both lowercased, so it may be entered in
+                    ' any case.
+                    If dc1.Caption.ToLower.StartsWith(txtMediaField.Text.ToLower) Then
                         mediaFields.Add(dc1.Caption)
                     End If
                 Next
@@ -346,9 +346,9 @@ Partial Public Class frmGPS2GIS
                             ' For pointz targets a Z value of 0 is appended, giving "POINT (x y
                             ' 0)".
                             If strGeomField.ToLower = "pointz" Then
-                                strFileOut = "POINT (" & dblX.ToString & " " & dblY.ToString & " 0)"
+                                strFileOut = "POINT (" & dblX.ToString(System.Globalization.CultureInfo.InvariantCulture) & " " & dblY.ToString(System.Globalization.CultureInfo.InvariantCulture) & " 0)"
                             Else
-                                strFileOut = "POINT (" & dblX.ToString & " " & dblY.ToString & ")"
+                                strFileOut = "POINT (" & dblX.ToString(System.Globalization.CultureInfo.InvariantCulture) & " " & dblY.ToString(System.Globalization.CultureInfo.InvariantCulture) & ")"
                             End If
                         Case "polyline", "polygon"
                             Dim mypntarray() As PNT2D = modJaldeLix.ReadGeometry(drExp("geometry"))
