@@ -196,7 +196,7 @@ Partial Public Class frmGPS2GIS
             If myDataSet Is Nothing = False Then
                 Dim dc As DataColumn
                 For Each dc In myDataSet.Tables(0).Columns
-                    If dc.Caption.ToLower.StartsWith(txtMediaField.Text) Then
+                    If dc.Caption.ToLower.StartsWith(txtMediaField.Text.ToLower) Then
                         AdditionalNotesList.Add(dc.Caption)
                     End If
                 Next
