@@ -58,7 +58,7 @@ Partial Public Class frmAutoPublish
                             ' feature columns and table 1 the settings, and only the first
                             ' settings row is read.
                             tmpds.ReadXml(thisFile, XmlReadMode.ReadSchema)
-                            If tmpds.Tables.Count > 0 Then
+                            If tmpds.Tables.Count > 1 Then
                                 Dim dt As DataTable = tmpds.Tables(1)
                                 Dim mz As String = ""
 
@@ -228,7 +228,7 @@ Partial Public Class frmAutoPublish
                                 If File.Exists(thisFile) Then
                                     Dim tmpds As New DataSet
                                     tmpds.ReadXml(thisFile, XmlReadMode.ReadSchema)
-                                    If tmpds.Tables.Count > 0 Then
+                                    If tmpds.Tables.Count > 1 Then
                                         Dim dt As DataTable = tmpds.Tables(1)
                                         Dim mz As String = ""
 
