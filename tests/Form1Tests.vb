@@ -274,6 +274,9 @@ Public Class Form1Tests
         Dim tool As frmAddressDupsTool = Application.OpenForms.OfType(Of frmAddressDupsTool).Single()
         f1.DataGridView1.CurrentCell = f1.DataGridView1.Rows(1).Cells(0)
         Assert.Equal({"m2", "Hydrant", "dup"}, {tool.txtMuid_G.Text, tool.txtTable.Text, tool.txtDupsFlag.Text})
+        ' Find before a search field is chosen finds nothing
+        tool.butFind.PerformClick()
+        Assert.Empty(tool.ListBox1.Items)
         tool.cboSearchFields.Text = "address"
         tool.TextBox1.Text = "main"
         tool.butFind.PerformClick()
