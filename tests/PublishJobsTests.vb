@@ -189,6 +189,29 @@ Public Class PublishJobsTests
         main.Close()
     End Sub
 
+    ''' <summary>A cloud tile level 0, listed as "00", deleted.</summary>
+    <Fact>
+    Public Sub MapTilesOfLevelZeroDeleted()
+        Dim map As String = "map" & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Dim tile As String = IO.Path.Combine(NewFolder(), "0.png")
+        IO.File.WriteAllBytes(tile, New Byte(3) {})
+        Dim main As Form1 = StartForm1(NewFolder())
+        main.PublishMapTilesToolStripMenuItem.PerformClick()
+        Dim pub As frmAutoPublish = Field(Of frmAutoPublish)(main, "m_PublishTiles")
+        g_Blob.CreatePubContainer()
+        g_Blob.LoadTileToPub(map, "0", "0", tile)
+        pub.TabControl1.SelectedIndex = 1
+        CallPrivate(pub, "cboCloudMaps_DropDown", pub.cboCloudMaps, EventArgs.Empty)
+        pub.cboCloudMaps.SelectedItem = map
+        Assert.Equal({"00"}, pub.CheckedListBox2.Items.Cast(Of String))
+        pub.CheckedListBox2.SetItemChecked(0, True)
+        pub.butDeleteTiles.PerformClick()
+        Pump(Function() pub.txtDeleteStatus.Text = "Process Complete")
+        Assert.Empty(g_Blob.QueryBlobsPub("tile/" & map & "/0/0"))
+        pub.Close()
+        main.Close()
+    End Sub
+
     ''' <summary>A new account's first project (none listed at sign-in): its cloud record and its local folders.</summary>
     <Fact>
     Public Sub ProjectCreatedInCloud()
