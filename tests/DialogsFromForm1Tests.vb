@@ -170,6 +170,32 @@ Public Class DialogsFromForm1Tests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Field Projects (frmFieldProjects) on a new machine: Save keeps one file under the project's
+    ''' name, saved again or renamed.
+    ''' </summary>
+    <Fact>
+    Public Sub FieldProjectSavedUnderItsNameOnly()
+        SignedIn()
+        Dim folder As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "DalneRex Go", "FieldProjects")
+        If IO.Directory.Exists(folder) Then IO.Directory.Delete(folder, True)
+        Try
+            Using fp As New frmFieldProjects
+                fp.Show()
+                fp.Button1.PerformClick()
+                fp.ListView1.Items(0).Selected = True
+                For Each name As String In {"Hydrants", "Hydrants", "Valves"}
+                    fp.txtName.Text = name
+                    fp.Button3.PerformClick()
+                    Assert.Equal({name & ".amd"}, IO.Directory.GetFiles(folder).Select(Function(f) IO.Path.GetFileName(f)))
+                Next
+            End Using
+        Finally
+            ' Saved projects can't be read back here (placeholder keys), so none is left for the next test
+            If IO.Directory.Exists(folder) Then IO.Directory.Delete(folder, True)
+        End Try
+    End Sub
+
     ''' <summary>The map's Find: the lat/lon given in frmFindonMap places the pick point there at zoom 4.</summary>
     <Fact>
     Public Sub FindOnMapPlacesThePickPoint()
