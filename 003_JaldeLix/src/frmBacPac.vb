@@ -45,11 +45,14 @@ Public Class frmBacPac
         ' "-3-7-45".
         FolderDate = DateTime.Now.Year.ToString & "-" & DateTime.Now.Month.ToString & "-" & DateTime.Now.Day.ToString & "-" & DateTime.Now.Millisecond.ToString
 
-        ' On a clash the stamp is read again from the clock. Within one day only the millisecond
-        ' part can differ, and the new name is not checked again.
+        ' On a clash a counter is appended until the name is free.
         If Directory.Exists(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\SQLBackup\exp-" & FolderDate) Then
 
-            FolderDate = DateTime.Now.Year.ToString & "-" & DateTime.Now.Month.ToString & "-" & DateTime.Now.Day.ToString & "-" & DateTime.Now.Millisecond.ToString
+            Dim n As Integer = 1
+            Do While Directory.Exists(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\SQLBackup\exp-" & FolderDate & "-" & n.ToString)
+                n += 1
+            Loop
+            FolderDate = FolderDate & "-" & n.ToString
 
             modJaldeLix.CreateFolder(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\SQLBackup\exp-" & FolderDate)
 
