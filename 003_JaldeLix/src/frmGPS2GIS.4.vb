@@ -497,7 +497,7 @@ Partial Public Class frmGPS2GIS
                     Select Case sGeomType.ToLower
                         Case "point"
                             ' WKT puts longitude first, for example "point (-93.2 44.9)".
-                            sGeomString = "point (" & drWFX("xlong").ToString & " " & drWFX("ylat").ToString & ")"
+                            sGeomString = "point (" & Convert.ToString(drWFX("xlong"), System.Globalization.CultureInfo.InvariantCulture) & " " & Convert.ToString(drWFX("ylat"), System.Globalization.CultureInfo.InvariantCulture) & ")"
 
                         Case "polyline", "polygon"
                             'need to rebuild geometry
