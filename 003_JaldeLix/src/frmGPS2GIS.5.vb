@@ -417,9 +417,9 @@ Partial Public Class frmGPS2GIS
 
                             ' pointz layers get a zero Z, as in "POINT (x y 0)".
                             If GeoType.ToLower = "pointz" Then
-                                sWKT = "POINT (" & xVal.ToString & " " & yVal.ToString & " 0)"
+                                sWKT = "POINT (" & xVal.ToString(System.Globalization.CultureInfo.InvariantCulture) & " " & yVal.ToString(System.Globalization.CultureInfo.InvariantCulture) & " 0)"
                             Else
-                                sWKT = "POINT (" & xVal.ToString & " " & yVal.ToString & ")"
+                                sWKT = "POINT (" & xVal.ToString(System.Globalization.CultureInfo.InvariantCulture) & " " & yVal.ToString(System.Globalization.CultureInfo.InvariantCulture) & ")"
                             End If
                         Case "polyline", "polygon"
 
