@@ -110,12 +110,12 @@ Partial Public Class frmGPS2GIS
                             'no feature type
                         End If
                         ' dx=-97.1, dy=49.8 gives "POINT (-97.1 49.8 0)" for pointz layers.
-                        ' Double.ToString follows the current culture, so the WKT needs a period
-                        ' decimal separator.
+                        ' ToString uses the invariant culture, so the WKT gets a period decimal
+                        ' separator.
                         If epsg.ToLower = "pointz" Then
-                            gt = "POINT (" & dx.ToString & " " & dy.ToString & " 0)"
+                            gt = "POINT (" & dx.ToString(System.Globalization.CultureInfo.InvariantCulture) & " " & dy.ToString(System.Globalization.CultureInfo.InvariantCulture) & " 0)"
                         Else
-                            gt = "POINT (" & dx.ToString & " " & dy.ToString & ")"
+                            gt = "POINT (" & dx.ToString(System.Globalization.CultureInfo.InvariantCulture) & " " & dy.ToString(System.Globalization.CultureInfo.InvariantCulture) & ")"
                         End If
                     Case "polyline", "polygon"
 
