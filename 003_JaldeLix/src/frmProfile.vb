@@ -459,7 +459,7 @@ Public Class frmProfile
 
                 ' The WKT column is overwritten with the projected sample point, not its
                 ' geographic position.
-                rwClone2(wktClm) = "point (" & demPnts(i).X.ToString & " " & demPnts(i).Y.ToString & ")"
+                rwClone2(wktClm) = "point (" & demPnts(i).X.ToString(System.Globalization.CultureInfo.InvariantCulture) & " " & demPnts(i).Y.ToString(System.Globalization.CultureInfo.InvariantCulture) & ")"
                 Dim demtext As String = "0"
                 ' demtext stays "0" when the elevation source matches no case.
                 If Me.cboAsciiDEM.Text.ToLower = "" Or Me.cboAsciiDEM.Text.ToLower = "none" Then
