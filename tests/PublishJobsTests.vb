@@ -66,6 +66,23 @@ Public Class PublishJobsTests
         main.Close()
     End Sub
 
+    ''' <summary>The new point's WKT keeps its decimal points where the decimal separator is a comma.</summary>
+    <Fact>
+    Public Sub FieldXmlExportPointUnderACommaLocale()
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Dim layers As String = NewFolder(), exports As String = NewFolder()
+            Dim file As String = SqliteLayer(layers, "valves")
+            Dim main As Form1 = StartForm1(layers)
+            ConnectMatchRun(Gps2GisOnExport(main, exports, FieldExport(exports, "new-1", withOld:=False)))
+            Assert.Equal("POINT (-84.5 38.2)", Sqlite(file, "select wkt_geometry from valves where muid_g = 'new-1'").Rows(0)(0))
+            main.Close()
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+    End Sub
+
     ''' <summary>
     ''' Into PostGIS the geometry goes in first and the attributes then go to the row of the same
     ''' muid_g; a rerun adds nothing. A shapefile can't go to PostGIS, and Connect says so.
