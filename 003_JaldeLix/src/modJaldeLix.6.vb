@@ -496,11 +496,9 @@ Partial Module modJaldeLix
                 For i As Integer = 0 To argPoints.Length - 1
                     pnt = argPoints(i)
                     If i = argPoints.Length - 1 Then
-                        ' The & operator formats X and Y using the current culture's number
-                        ' format.
-                        sb.Append(pnt.X & " " & pnt.Y)
+                        sb.Append(pnt.X.ToString(System.Globalization.CultureInfo.InvariantCulture) & " " & pnt.Y.ToString(System.Globalization.CultureInfo.InvariantCulture))
                     Else
-                        sb.Append(pnt.X & " " & pnt.Y & ", ")
+                        sb.Append(pnt.X.ToString(System.Globalization.CultureInfo.InvariantCulture) & " " & pnt.Y.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", ")
                     End If
                 Next
 
