@@ -518,14 +518,14 @@ Partial Module modJaldeLix
 
     ''' <summary>
     ''' Expects "POINT (x y)" with exactly one space between the values. For example, "POINT (500000
-    ''' 4649776)" gives X = 500000 and Y = 4649776. The strings are converted implicitly to Double.
+    ''' 4649776)" gives X = 500000 and Y = 4649776. The strings are read as Doubles with the invariant culture.
     ''' </summary>
     Friend Function GeoListtoPNT2d(ByVal argGeoList As String) As PNT2D
         Dim strArray() As String
         strArray = argGeoList.Split("(")
         strArray = strArray(1).Split(" ")
-        GeoListtoPNT2d.X = strArray(0)
-        GeoListtoPNT2d.Y = strArray(1).TrimEnd(")")
+        GeoListtoPNT2d.X = Double.Parse(strArray(0), System.Globalization.CultureInfo.InvariantCulture)
+        GeoListtoPNT2d.Y = Double.Parse(strArray(1).TrimEnd(")"), System.Globalization.CultureInfo.InvariantCulture)
     End Function
 
     ''' <summary>
@@ -541,8 +541,8 @@ Partial Module modJaldeLix
         Dim strPair As String
         For Each strPair In str
             strArray = strPair.Trim.Split(" ")
-            arrUTM(i).X = CDbl(strArray(0))
-            arrUTM(i).Y = CDbl(strArray(1).TrimEnd(")"))
+            arrUTM(i).X = Double.Parse(strArray(0), System.Globalization.CultureInfo.InvariantCulture)
+            arrUTM(i).Y = Double.Parse(strArray(1).TrimEnd(")"), System.Globalization.CultureInfo.InvariantCulture)
             i += 1
         Next
         Return arrUTM
@@ -562,8 +562,8 @@ Partial Module modJaldeLix
         Dim strPair As String
         For Each strPair In str
             strArray = strPair.Trim.Split(" ")
-            arrUTM(i).X = CDbl(strArray(0))
-            arrUTM(i).Y = CDbl(strArray(1))
+            arrUTM(i).X = Double.Parse(strArray(0), System.Globalization.CultureInfo.InvariantCulture)
+            arrUTM(i).Y = Double.Parse(strArray(1), System.Globalization.CultureInfo.InvariantCulture)
             i += 1
         Next
         Return arrUTM
