@@ -101,6 +101,7 @@ Partial Public Class frmGPS2GIS
             conn.Dispose()
         Catch ex As Exception
             ListBox1.Items.Add("Clear Error: " & ex.Message)
+            conn.Dispose()
             Return False
         End Try
 
@@ -116,7 +117,7 @@ Partial Public Class frmGPS2GIS
         Dim conn As OdbcConnection
         Dim adapter As New OdbcDataAdapter
 
-        conn = New OdbcConnection(g_CS)
+        conn = New OdbcConnection(argConnString)
 
         Try
             conn.Open()
@@ -127,6 +128,7 @@ Partial Public Class frmGPS2GIS
             conn.Dispose()
         Catch ex As Exception
             ListBox1.Items.Add("Clear Error: " & ex.Message)
+            conn.Dispose()
             Return False
         End Try
 
@@ -278,12 +280,13 @@ Partial Public Class frmGPS2GIS
             ' columns leaves 200, so Warnings becomes 250.
             leftoverSpace = DataGridView3.Width - totalWidth
 
-            DataGridView3.Columns(5).Width = DataGridView3.Columns(5).Width + leftoverSpace - 50
+            DataGridView3.Columns(5).Width = Math.Max(DataGridView3.Columns(5).MinimumWidth, CInt(DataGridView3.Columns(5).Width + leftoverSpace - 50))
 
             butSaveLookup.Enabled = True
             butOpenLookup.Enabled = True
 
         Catch ex As Exception
+            ListBox1.Items.Add("Lookup Error: " & ex.Message)
         End Try
 
     End Sub
@@ -426,12 +429,13 @@ Partial Public Class frmGPS2GIS
 
             leftoverSpace = DataGridView3.Width - totalWidth
 
-            DataGridView3.Columns(5).Width = DataGridView3.Columns(5).Width + leftoverSpace - 50
+            DataGridView3.Columns(5).Width = Math.Max(DataGridView3.Columns(5).MinimumWidth, CInt(DataGridView3.Columns(5).Width + leftoverSpace - 50))
 
             butSaveLookup.Enabled = True
             butOpenLookup.Enabled = True
 
         Catch ex As Exception
+            ListBox1.Items.Add("Lookup Error: " & ex.Message)
         End Try
 
     End Sub
