@@ -30,7 +30,7 @@ Partial Public Class frmGPS2GIS
             Dim sColList As String = ""
             'Loads all columns from source to be used in source list of dropdown
             Dim col As DataColumn
-            m_DsGPS = modJaldeLix.GetODBCDataSet(modJaldeLix.GsGO_CS(False, "60"), "select * from " & cboWorkflowTables.Text, "source")
+            m_DsGPS = modJaldeLix.GetODBCDataSet(modJaldeLix.GsGO_CS(False, "60"), "select * from [" & cboWorkflowTables.Text.Replace("]", "]]") & "]", "source")
             ' The target name is bracket-quoted with any ] doubled, so a layer name containing ]
             ' stays one identifier; it is read from the dbo schema of g_DB.
             m_DsGIS = GetODBCDataSetSchema(sCs_to, "select * from " & g_DB & ".dbo.[" & cboTargetFeature.Text.Replace("]", "]]") & "]", cboTargetFeature.Text)
@@ -150,7 +150,7 @@ Partial Public Class frmGPS2GIS
             ' The last column absorbs the spare grid width minus 50 pixels. Example: an 800 wide
             ' grid with six default 100 wide columns leaves 200, so Warnings becomes 100 + 200 -
             ' 50 = 250.
-            DataGridView3.Columns(5).Width = (DataGridView3.Columns(5).Width + iremainWidth) - 50
+            DataGridView3.Columns(5).Width = Math.Max(DataGridView3.Columns(5).MinimumWidth, CInt((DataGridView3.Columns(5).Width + iremainWidth) - 50))
 
             butSaveLookup.Enabled = True
             butOpenLookup.Enabled = True
@@ -159,6 +159,7 @@ Partial Public Class frmGPS2GIS
         Catch ex As Exception
             ' Any failure leaves the grid as far as it got and the lookup buttons in their
             ' previous state; they are enabled only after a full build.
+            ListBox1.Items.Add("Lookup Error: " & ex.Message)
             Return
         End Try
 
@@ -177,7 +178,7 @@ Partial Public Class frmGPS2GIS
             'Loads all columns from source to be used in source list of dropdown
             Dim col As DataColumn
 
-            m_DsGPS = modJaldeLix.GetODBCDataSet(modJaldeLix.GsGO_CS(False, "60"), "select * from " & cboWorkflowTables.Text, "source")
+            m_DsGPS = modJaldeLix.GetODBCDataSet(modJaldeLix.GsGO_CS(False, "60"), "select * from [" & cboWorkflowTables.Text.Replace("]", "]]") & "]", "source")
 
             m_DsGIS = GetSQLite(sCS_to, "select * from [" & sTable & "]", "sqlite")
 
@@ -288,13 +289,14 @@ Partial Public Class frmGPS2GIS
 
             iremainWidth = DataGridView3.Width - iTotalWidth
 
-            DataGridView3.Columns(5).Width = (DataGridView3.Columns(5).Width + iremainWidth) - 50
+            DataGridView3.Columns(5).Width = Math.Max(DataGridView3.Columns(5).MinimumWidth, CInt((DataGridView3.Columns(5).Width + iremainWidth) - 50))
 
             butSaveLookup.Enabled = True
             butOpenLookup.Enabled = True
 
 
         Catch ex As Exception
+            ListBox1.Items.Add("Lookup Error: " & ex.Message)
             Return
         End Try
 
