@@ -20,7 +20,7 @@ Partial Public Class frmGPS2GIS
             Dim sPath As String = CheckforSlash(txtExportFolder.Text) + cboExportFiles.Text
             m_DsGPS = New Data.DataSet
             ' ReadSchema takes column types from the inline schema in the file. Only Tables(0) is
-            ' used; a file with no table throws and is swallowed below.
+            ' used; a file with no table throws and is reported below.
             m_DsGPS.ReadXml(sPath, XmlReadMode.ReadSchema)
 
             ' Doubling "]" keeps a table name that contains "]" inside the bracketed identifier.
@@ -136,14 +136,14 @@ Partial Public Class frmGPS2GIS
             ' grows by 150. If the columns already overflow the grid, Warnings shrinks instead.
             maxColumnWidth = DataGridView3.Width - totalColumnWidth
 
-            DataGridView3.Columns.Item(5).Width += maxColumnWidth - 50
-            ' Any exception jumps to the empty Catch and skips this step, so the lookup buttons
+            DataGridView3.Columns.Item(5).Width = Max(DataGridView3.Columns.Item(5).MinimumWidth, CInt(DataGridView3.Columns.Item(5).Width + maxColumnWidth - 50))
+            ' Any exception jumps to the Catch and skips this step, so the lookup buttons
             ' are enabled only after a full build.
             butSaveLookup.Enabled = True
             butOpenLookup.Enabled = True
 
         Catch ex As Exception
-
+            ListBox1.Items.Add("Lookup Error: " & ex.Message)
         End Try
 
 
@@ -261,14 +261,14 @@ Partial Public Class frmGPS2GIS
             Dim maxColumnWidth As Single
             maxColumnWidth = DataGridView3.Width - totalColumnWidth
 
-            ' Any exception jumps to the empty Catch and skips this step, so the lookup buttons
+            ' Any exception jumps to the Catch and skips this step, so the lookup buttons
             ' are enabled only after a full build.
-            DataGridView3.Columns.Item(5).Width += maxColumnWidth - 50
+            DataGridView3.Columns.Item(5).Width = Max(DataGridView3.Columns.Item(5).MinimumWidth, CInt(DataGridView3.Columns.Item(5).Width + maxColumnWidth - 50))
             butSaveLookup.Enabled = True
             butOpenLookup.Enabled = True
 
         Catch ex As Exception
-
+            ListBox1.Items.Add("Lookup Error: " & ex.Message)
         End Try
 
 
