@@ -26,7 +26,7 @@ Partial Public Class frmGPS2GIS
 
     Private Sub CreateLookupGridXMLPOST()
         ' Both parts are read before the Try, so a target with fewer than three ":"-separated
-        ' parts throws IndexOutOfRangeException to the caller instead of being swallowed below.
+        ' parts throws IndexOutOfRangeException to the caller instead of being reported below.
         Dim tbsplit As String = m_postGIS(1)
         Dim fldsplit As String = m_postGIS(2)
         Try
@@ -143,7 +143,7 @@ Partial Public Class frmGPS2GIS
 
             ' Column 5 is stretched to fill the grid. For example, columns totalling 600 in an
             ' 800-wide grid give wDiff 200, and column 5 grows by 150. A width below the column's
-            ' MinimumWidth throws, which the Catch swallows before the lookup buttons are enabled.
+            ' MinimumWidth is raised to it, so a narrow grid still gets its lookup buttons.
             wAvail = CType(DataGridView3.Columns(0).Width, Single)
             wAvail += CType(DataGridView3.Columns(1).Width, Single)
             wAvail += CType(DataGridView3.Columns(2).Width, Single)
@@ -151,13 +151,14 @@ Partial Public Class frmGPS2GIS
             wAvail += CType(DataGridView3.Columns(4).Width, Single)
             wAvail += CType(DataGridView3.Columns(5).Width, Single)
             wDiff = DataGridView3.Width - wAvail
-            DataGridView3.Columns(5).Width = CType(DataGridView3.Columns(5).Width + wDiff - 50, Single)
+            DataGridView3.Columns(5).Width = Math.Max(DataGridView3.Columns(5).MinimumWidth, CInt(DataGridView3.Columns(5).Width + wDiff - 50))
 
             ' These buttons are enabled only when every earlier step succeeded.
             butSaveLookup.Enabled = True
             butOpenLookup.Enabled = True
 
         Catch ex As Exception
+            ListBox1.Items.Add("Lookup Error: " & ex.Message)
         End Try
     End Sub
     Private Sub CreateLookupGridWFPOST()
@@ -180,7 +181,7 @@ Partial Public Class frmGPS2GIS
 
             ' Here the source columns come from the workflow table chosen on tab 1, not from an
             ' XML file.
-            m_DsGPS = GetODBCDataSet(GsGO_CS(False, "60"), "select * from " & cboWorkflowTables.Text, "source")
+            m_DsGPS = GetODBCDataSet(GsGO_CS(False, "60"), "select * from [" & cboWorkflowTables.Text.Replace("]", "]]") & "]", "source")
             m_DsGIS = GetODBCDataSet(strConn, "select * from " & tbsplit & "", tbsplit)
 
             For Each col As DataColumn In m_DsGPS.Tables(0).Columns
@@ -267,12 +268,13 @@ Partial Public Class frmGPS2GIS
             wAvail += CType(DataGridView3.Columns(4).Width, Single)
             wAvail += CType(DataGridView3.Columns(5).Width, Single)
             wDiff = DataGridView3.Width - wAvail
-            DataGridView3.Columns(5).Width = CType(DataGridView3.Columns(5).Width + wDiff - 50, Single)
+            DataGridView3.Columns(5).Width = Math.Max(DataGridView3.Columns(5).MinimumWidth, CInt(DataGridView3.Columns(5).Width + wDiff - 50))
 
             butSaveLookup.Enabled = True
             butOpenLookup.Enabled = True
 
         Catch ex As Exception
+            ListBox1.Items.Add("Lookup Error: " & ex.Message)
         End Try
     End Sub
 
