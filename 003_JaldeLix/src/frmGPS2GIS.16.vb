@@ -261,7 +261,7 @@ Partial Public Class frmGPS2GIS
       End If
       'Workflow table
     ElseIf lk.Name.ToLower = "linklabel2" Then
-      Dim WFDS As DataSet = modJaldeLix.GetODBCDataSet(modJaldeLix.GsGO_CS(False, "60"), "select * from " & cboWorkflowTables.Text, "source")
+      Dim WFDS As DataSet = modJaldeLix.GetODBCDataSet(modJaldeLix.GsGO_CS(False, "60"), "select * from [" & cboWorkflowTables.Text.Replace("]", "]]") & "]", "source")
       If WFDS IsNot Nothing AndAlso modJaldeLix.DataTableColumnExists(WFDS.Tables(0), "muid_g") Then
         Dim FileContent As String = ""
         For Each XRow As DataRow In WFDS.Tables(0).Rows
@@ -271,7 +271,7 @@ Partial Public Class frmGPS2GIS
         Successful = True
       End If
       'SQLITE
-    ElseIf lk.Name.ToLower = "linklabel3" Then
+    ElseIf lk.Name.ToLower = "linklabel3" AndAlso cboTargetFeature.Text.StartsWith("sqlite|") Then
       Dim TargetSqLite() As String
       TargetSqLite = cboTargetFeature.Text.Split("|")
       MuidExportFile = TargetSqLite(4)
