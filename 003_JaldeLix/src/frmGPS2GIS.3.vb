@@ -59,7 +59,7 @@ Partial Public Class frmGPS2GIS
                 End Select
 
 
-                Dim l_Data As DataSet = modJaldeLix.GetODBCDataSet(l_CS, "select * from " & l_pginfo, "sqlite")
+                Dim l_Data As DataSet = modJaldeLix.GetODBCDataSet(l_CS, "select * from """ & l_pginfo & """", "sqlite")
                 If Not l_Data Is Nothing Then
                     Dim l_DT As DataTable = l_Data.Tables(0)
                     .Items.Add("Connected Successfully..." & l_DT.Rows.Count.ToString & " Records")
@@ -225,7 +225,7 @@ Partial Public Class frmGPS2GIS
             Dim l_CS As String = modJaldeLix.g_CS
             Dim l_pass As Boolean = False
             Dim l_SHP As String = modJaldeLix.CheckforSlash(txtSHPFolder.Text) & cboSHPfiles.Text
-            Dim l_PRJ As String = l_SHP.Replace(".shp", ".prj")
+            Dim l_PRJ As String = System.IO.Path.ChangeExtension(l_SHP, ".prj")
             Dim l_GeoRef As String = ""
             '--------------
 
@@ -375,7 +375,7 @@ Partial Public Class frmGPS2GIS
                     Exit Sub
                 End If
 
-                Dim l_Data As DataSet = modJaldeLix.GetODBCDataSet(l_CS, "select * from " & l_pginfo, "sqlite")
+                Dim l_Data As DataSet = modJaldeLix.GetODBCDataSet(l_CS, "select * from """ & l_pginfo & """", "sqlite")
                 If Not l_Data Is Nothing Then
                     Dim l_DT As DataTable = l_Data.Tables(0)
                     .Items.Add("Connected Successfully..." & l_DT.Rows.Count.ToString & " Records")
@@ -511,7 +511,7 @@ Partial Public Class frmGPS2GIS
                     ' target type is not checked. Type names here use a space, e.g. "point z",
                     ' unlike the PostGIS tests.
                     Select Case g_geo.ToLower
-                        Case "linestring", "multilinestring", "linestring z", "multiline z"
+                        Case "linestring", "multilinestring", "linestring z", "multiline z", "multilinestring z", "multilinestringz"
                             Select Case g_geoold.ToLower
                                 Case "point"
                                     .Items.Add("Geometries don't match...")
@@ -621,7 +621,7 @@ Partial Public Class frmGPS2GIS
 
                     'Valid
                     Select Case g_geo.ToLower
-                        Case "linestring", "multilinestring", "linestring z", "multiline z"
+                        Case "linestring", "multilinestring", "linestring z", "multiline z", "multilinestring z", "multilinestringz"
                             If l_gTarget.ToLower = "point" Then
                                 .Items.Add("Geometries don't match...")
                                 .Items.Add("Can't continue")
