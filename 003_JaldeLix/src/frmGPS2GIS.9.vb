@@ -57,7 +57,7 @@ Partial Public Class frmGPS2GIS
                 strGeomType2 = "point"
             End Try
             Dim bRecord As Boolean = False
-            Dim strmuid As String = dr("muid_g")
+            Dim strmuid As String = If(DataTableColumnExists(myDataSet.Tables(0), "muid_g"), dr("muid_g").ToString, "")
             Dim nval As Integer = mylist.IndexOf(strmuid)
             If nval >= 0 Then
                 If nval >= 0 Then
@@ -75,7 +75,7 @@ Partial Public Class frmGPS2GIS
                 End If
             End If
             If bRecord Then
-                Dim strtext2 As String
+                Dim strtext2 As String = ""
                 Select Case strGeomType2.ToLower
                     Case "point"
                         Dim n As Double = dr("x1")
@@ -100,9 +100,9 @@ Partial Public Class frmGPS2GIS
                         End If
 
                         If strGeomType.ToLower = "pointz" Then
-                            strtext2 = "POINT (" + n.ToString + " " + m.ToString + " 0)"
+                            strtext2 = "POINT (" + n.ToString(System.Globalization.CultureInfo.InvariantCulture) + " " + m.ToString(System.Globalization.CultureInfo.InvariantCulture) + " 0)"
                         Else
-                            strtext2 = "POINT (" + n.ToString + " " + m.ToString + ")"
+                            strtext2 = "POINT (" + n.ToString(System.Globalization.CultureInfo.InvariantCulture) + " " + m.ToString(System.Globalization.CultureInfo.InvariantCulture) + ")"
                         End If
 
 
@@ -110,10 +110,10 @@ Partial Public Class frmGPS2GIS
 
                         pnts = ReadGeometry(dr("geometry"))
 
-                        If strGeomType2 = "polygon" Then
+                        If strGeomType2.ToLower = "polygon" Then
                             Dim myText As String = toBytes.PointstoList2(pnts, "polygon")
                             strtext2 = myText
-                        ElseIf strGeomType2 = "polyline" Then
+                        ElseIf strGeomType2.ToLower = "polyline" Then
                             strtext2 = toBytes.PointstoList2(pnts, "polyline")
                         End If
                 End Select
@@ -123,11 +123,14 @@ Partial Public Class frmGPS2GIS
                     Else
                         Dim strSQL As String = "insert into """ & strTargetTable & """ (muid_g, geom) values ('" & strmuid.Replace("'", "''") & "', ST_Transform(ST_GeomFromEWKT('SRID=4269;" & strtext2 & "')," & g_PostSRID.ToString & "))"
                         Dim clsWF As New clsWorkFlows
-                        clsWF.UpdatePOSTGISTable2(g_PostGIS, strTargetTable, strSQL)
-                        updatedmuids.Add(strmuid)
+                        If clsWF.UpdatePOSTGISTable2(g_PostGIS, strTargetTable, strSQL) Then
+                            updatedmuids.Add(strmuid)
+                        Else
+                            ListBox1.Items.Add("Error: " + strmuid + "-" + g_GsGoErrList(g_GsGoErrList.Count - 1).errMessage)
+                        End If
                     End If
                 Catch ex As Exception
-
+                    ListBox1.Items.Add("Error: " + strmuid + "-" + ex.Message)
                 End Try
             End If
         End While
@@ -155,11 +158,11 @@ Partial Public Class frmGPS2GIS
             sSql = "select "
             For Each acol As DataColumn In aDataset.Tables(0).Columns
                 If acol.Caption.ToLower <> "geom" Then
-                    sSql = sSql & acol.Caption & ", "
+                    sSql = sSql & """" & acol.Caption & """, "
                 End If
             Next
             sSql = sSql.Trim.Trim(",")
-            sSql = sSql & " from " & strTargetTable & ""
+            sSql = sSql & " from """ & strTargetTable & """"
             'Check for existing Data.
             Dim aList As New List(Of String)
             Dim aList2 As New List(Of Integer)
@@ -177,6 +180,8 @@ Partial Public Class frmGPS2GIS
             Dim aDataset2 As New DataSet()
             link.Fill(aDataset2, "import")
             Dim cb As New OdbcCommandBuilder(link)
+            cb.QuotePrefix = """"
+            cb.QuoteSuffix = """"
             aDataTable = aDataset2.Tables(0)
 
             If Not aDataTable Is Nothing Then
@@ -277,11 +282,11 @@ Partial Public Class frmGPS2GIS
                 End If
 
                 If bNewRecordCreated Then
-
+                    nval = aList.IndexOf(strText)
                     Dim aRowT As DataRow
                     If nval >= 0 Then
                         If nval >= 0 Then
-                            aRowT = aDataTable.Rows(aList2(aList.IndexOf(argList(nval))))
+                            aRowT = aDataTable.Rows(aList2(nval))
                         Else
                             aRowT = aDataTable.Rows.Add()
                             If DataTableColumnExists(aDataTable, "costfactor") Then
@@ -364,7 +369,7 @@ Partial Public Class frmGPS2GIS
                                                                 End If
                                                             End If
                                                         End If
-                                                    Case "double", "integer", "int16", "int32"
+                                                    Case "double", "integer", "int16", "int32", "int64"
                                                         aRowT(aColumn2.Caption) = Val(nrow.Cells(2).Value.ToString)
                                                     Case Else
                                                         aRowT(aColumn2.Caption) = nrow.Cells(2).Value.ToString
