@@ -260,6 +260,7 @@ Public Class frmLinkMedia
                     Dim lcName As String = ""
                     Dim lcExt As String = ""
                     For Each lcFile In lcDlg.FileNames
+                        Try
                         GetFileName(lcFile, lcName, lcExt)
 
                         ' Index 0 copies and overwrites. Move throws if the target exists; that
@@ -285,6 +286,9 @@ Public Class frmLinkMedia
                             System.IO.File.Copy(CheckforSlash(m_Folder) & lcName, CheckforSlash(m_SendMediaFolder) & "(" & m_MUIDG & ")" & lcName, True)
 
                         End If
+                        Catch lcErr As Exception
+                            MsgBox(lcErr.Message, MsgBoxStyle.Exclamation, "DalneRex Go")
+                        End Try
 
                     Next
                     ' A drive root such as "C:\" is 3 characters and keeps its backslash, because
@@ -423,7 +427,7 @@ Public Class frmLinkMedia
                 End If
 
             Next
-            GetMediaFiles(m_MUIDG)
+            GetMediaFiles2(m_MUIDG)
         Catch ex As Exception
 
         End Try
