@@ -80,9 +80,11 @@ Public Class frmMediaMonitor
             ' The count matches the blobs listed because AllowUserToAddRows is False, so there is
             ' no placeholder row.
             statusCount.Text = DataGridView2.Rows.Count
+            statusLastRefresh.Text = DateTime.Now.ToString
 
 
         Catch ex As Exception
+            ShowMessageGo(False, ex.Message)
         End Try
         ' This runs after any failure as well, because the catch above ends without rethrowing.
         Me.Cursor = Cursors.Default
@@ -96,8 +98,6 @@ Public Class frmMediaMonitor
         Me.Cursor = Cursors.WaitCursor
         RefreshCloudList()
         Me.Cursor = Cursors.Default
-        ' The timestamp is set even when the refresh failed.
-        statusLastRefresh.Text = DateTime.Now.ToString
     End Sub
 
     Private Function ShowMessageGo(argYesNo As Boolean, argMsg As String) As Boolean
@@ -128,17 +128,21 @@ Public Class frmMediaMonitor
             RowX = DataGridView2.CurrentRow
             Size = m_MediaSize
             If ShowMessageGo(True, "Are you sure want to delete this file?" & vbCrLf & RowX.Cells("name").Value) = True Then
-                m_MediaSize = Size - RowX.Cells("size").Value
                 ' p séparateur / exemple  "/lm/folder"
-                g_Blob.DeleteBlob("lm/" & RowX.Cells("folder").Value, RowX.Cells("name").Value)
-                ' The row is removed only after DeleteBlob returns, so a failed delete leaves the
+                ' DeleteBlob gives False when the delete fails; the row and the total are then kept.
+                If g_Blob.DeleteBlob("lm/" & RowX.Cells("folder").Value, RowX.Cells("name").Value) = False Then
+                    ShowMessageGo(False, "The file could not be deleted." & vbCrLf & RowX.Cells("name").Value)
+                    Exit Sub
+                End If
+                m_MediaSize = Size - RowX.Cells("size").Value
+                ' The row is removed only after DeleteBlob succeeds, so a failed delete leaves the
                 ' row listed.
                 DataGridView2.Rows.Remove(RowX)
                 statusCount.Text = DataGridView2.Rows.Count
                 statusSize.Text = Format(m_MediaSize / 1000000, "0.00 MB")
             End If
         Catch ex As Exception
-
+            ShowMessageGo(False, ex.Message)
         End Try
     End Sub
 
@@ -171,7 +175,7 @@ Public Class frmMediaMonitor
             startInfo.FileName = argFile
             Process.Start(startInfo)
         Catch ex As Exception
-
+            ShowMessageGo(False, ex.Message)
         End Try
 
     End Sub
