@@ -312,11 +312,10 @@ Partial Class frmNetMap
 
         m_RefOverlay.Routes.Clear()
 
-        ' Lines are flagged by ogc_fid used directly as an index, so every ogc_fid in the list and
-        ' in the network table must lie between 0 and 100000, or the lookup throws.
-        Dim arystatus(100000) As Boolean
+        ' Lines are flagged by putting their ogc_fid in a set, so any ogc_fid value can be looked up.
+        Dim arystatus As New HashSet(Of Integer)
         For Each val As Integer In m_FIDList
-            arystatus(val) = True
+            arystatus.Add(val)
         Next
 
         Dim cntr As Integer = 0
@@ -344,7 +343,7 @@ Partial Class frmNetMap
             tn = row("tonode")
 
             add = False
-            If arystatus(row("ogc_fid")) Then
+            If arystatus.Contains(CInt(row("ogc_fid"))) Then
                 Dim rlist As New List(Of PointLatLng)
                 ' Results are drawn as straight segments between the two end nodes, not along the
                 ' stored geometry.
@@ -356,7 +355,7 @@ Partial Class frmNetMap
                 m_RefOverlay.Routes.Add(rt)
                 ' The flag is cleared once drawn, so a fid that appears on several network rows is
                 ' drawn only for its first row.
-                arystatus(row("ogc_fid")) = False
+                arystatus.Remove(CInt(row("ogc_fid")))
             End If
 
         Next
