@@ -100,6 +100,7 @@ Public Class frmPFO
 
         If T Is Nothing = False Then
             RetFolder = T.GetValue("Configuration directory", "")
+            T.Close()
             If RetFolder <> "" Then
                 ExportFilePath = RetFolder & "\expfiles.txt"
                 ExportFile = New IO.FileInfo(ExportFilePath)
@@ -176,6 +177,7 @@ Public Class frmPFO
 
             If T Is Nothing = False Then
                 RetFolder = T.GetValue("Configuration directory", "")
+                T.Close()
                 If RetFolder <> "" Then
 
                     ExportFilePath = RetFolder & "\expfiles.txt"
@@ -192,13 +194,15 @@ Public Class frmPFO
                         ' The first line holds the export folder, and each following line is the
                         ' full path of one exported file.
                         For x As Integer = 1 To lines.Length - 1
-                            ' If a listed file no longer exists, reading its Length throws, and
-                            ' the Catch ends the listing at that entry.
+                            ' If a listed file no longer exists, it is skipped and the listing
+                            ' continues with the next entry.
                             Dim FI As New IO.FileInfo(lines(x))
-                            Dim itm As ListViewItem = ListView1.Items.Add(FI.Name)
-                            ' Bytes are divided by 1000, so 2500 bytes shows as "2.5 KB".
-                            itm.SubItems.Add(CDbl(FI.Length / 1000).ToString & " KB")
-                            itm.SubItems.Add(FI.LastWriteTime.ToString)
+                            If FI.Exists Then
+                                Dim itm As ListViewItem = ListView1.Items.Add(FI.Name)
+                                ' Bytes are divided by 1000, so 2500 bytes shows as "2.5 KB".
+                                itm.SubItems.Add(CDbl(FI.Length / 1000).ToString & " KB")
+                                itm.SubItems.Add(FI.LastWriteTime.ToString)
+                            End If
                         Next
 
                     Else
