@@ -71,6 +71,8 @@ Friend Class frmPIckFieldProject
             Dim Project As clsFieldProject = CType(ListView1.SelectedItems(0).Tag, clsFieldProject)
             If Project.PassPhrase = txtPassPhrase.Text Then
                 Button1.Enabled = True
+            Else
+                Button1.Enabled = (Project.PassPhrase = "")
             End If
         End If
     End Sub
