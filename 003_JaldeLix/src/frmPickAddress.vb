@@ -47,14 +47,17 @@ Public Class frmPickAddress
 
             Dim sourceToken As String
             Dim sourceUri As String = "http://www.mapquestapi.com/geocoding/v1/reverse?key=YOUR_MAPQUEST_KEY&inFormat=kvp&outFormat=json&location="
-            sourceUri &= argLat.ToString + "," + argLng.ToString
+            sourceUri &= argLat.ToString(System.Globalization.CultureInfo.InvariantCulture) + "," + argLng.ToString(System.Globalization.CultureInfo.InvariantCulture)
             sourceUri += "&MaxResults=100&callback=renderReverse"
 
             objrequest = WebRequest.Create(sourceUri)
             objresponse = objrequest.GetResponse
-
-            jsonReader = New StreamReader(objresponse.GetResponseStream())
-            sourceToken = jsonReader.ReadToEnd
+            Using objresponse
+                jsonReader = New StreamReader(objresponse.GetResponseStream())
+                Using jsonReader
+                    sourceToken = jsonReader.ReadToEnd
+                End Using
+            End Using
 
             Dim dataStart As Integer = 0
             Dim dataEnd As Integer = 0
@@ -283,13 +286,16 @@ Public Class frmPickAddress
 
             Dim sourceToken As String
             Dim sourceUri As String = "http://open.mapquestapi.com/nominatim/v1/reverse.php?format=json&json_callback=ValreRen&"
-            sourceUri &= "lat=" + argLat.ToString + "&lon=" + argLng.ToString
+            sourceUri &= "lat=" + argLat.ToString(System.Globalization.CultureInfo.InvariantCulture) + "&lon=" + argLng.ToString(System.Globalization.CultureInfo.InvariantCulture)
 
             objrequest = WebRequest.Create(sourceUri)
             objresponse = objrequest.GetResponse
-
-            jsonReader = New StreamReader(objresponse.GetResponseStream())
-            sourceToken = jsonReader.ReadToEnd
+            Using objresponse
+                jsonReader = New StreamReader(objresponse.GetResponseStream())
+                Using jsonReader
+                    sourceToken = jsonReader.ReadToEnd
+                End Using
+            End Using
 
             Dim dataStart As Integer = 0
             Dim dataEnd As Integer = 0
@@ -359,7 +365,7 @@ Public Class frmPickAddress
     ''' <summary>
     ''' dSeconds first holds the minutes and dMinutes holds the seconds. Example: 38.8977 gives 38,
     ''' then 53.862 minutes, then 51.72 seconds, shown as 38°53'51.720". For a negative angle only
-    ''' the degrees carry the sign.
+    ''' the degrees carry the sign, with a leading minus when the degrees are zero.
     ''' </summary>
     Friend Function DegtoDMS(ByVal dAngle As Double) As String
         On Error Resume Next
@@ -396,7 +402,7 @@ Public Class frmPickAddress
 
         ' Create the result
         Dim answerStr As String
-        answerStr = CInt(dDegrees).ToString + Chr(176)
+        answerStr = If(bIsNegative And CInt(dDegrees) = 0, "-", "") + CInt(dDegrees).ToString + Chr(176)
         answerStr += Format(CInt(dSeconds), "00") + "'"
         answerStr += Format(dMinutes, "0.000") + """"
 
