@@ -83,7 +83,7 @@ Friend Class frmPostMessage
             Dim files() As String = IO.Directory.GetFiles(foldername)
             If IO.File.Exists(foldername & "\" & "Notify." & g_GoProject.GoProjectID & ".ini") Then
                 If ReadINI(foldername & "\" & "Notify." & g_GoProject.GoProjectID & ".ini", "[active]").ToLower = "true" Then
-                    txtURL.Text = ReadINI(foldername & "\" & "Notify." & g_GoProject.GoProjectID & ".ini", "[mapurl]").ToLower
+                    txtURL.Text = ReadINI(foldername & "\" & "Notify." & g_GoProject.GoProjectID & ".ini", "[mapurl]")
                     For Each member In files
                         GetFileName(member, path, folder)
                         If path.ToLower.StartsWith("notifygroup") Then
@@ -137,7 +137,8 @@ Friend Class frmPostMessage
         End If
         Me.Cursor = Cursors.WaitCursor
         PostMessage(Me.NewPost)
-        ' Any failure while building or sending the notification is swallowed. The post has
+        m_Cancel = False
+        ' Any failure while building or sending the notification is reported to the user. The post has
         ' already been made and the form still closes.
         Try
             If Me.chkSendNotification.Checked Then
@@ -151,11 +152,10 @@ Friend Class frmPostMessage
                     ' argument.
                     Dim txt As String = IO.File.ReadAllText(foldername & "\NotifyGroup." & Me.cboGroup.Text & ".txt")
                     Dim linkvar As String = " <a href='" & Me.txtURL.Text & "'>Map</a>!"
-                    ' Placeholders are replaced case-sensitively in lowercase. This works only
-                    ' because the map URL was lowercased when read at load, so a typed "[LAT]"
-                    ' would stay in the link.
-                    linkvar = linkvar.Replace("[lat]", Me.NewPost.Latitude.ToString)
-                    linkvar = linkvar.Replace("[lng]", Me.NewPost.Longitude.ToString)
+                    ' Placeholders are replaced case-insensitively, so a typed "[LAT]" is also
+                    ' replaced while the rest of the map URL keeps its case.
+                    linkvar = Strings.Replace(linkvar, "[lat]", Me.NewPost.Latitude.ToString, Compare:=CompareMethod.Text)
+                    linkvar = Strings.Replace(linkvar, "[lng]", Me.NewPost.Longitude.ToString, Compare:=CompareMethod.Text)
                     Dim msg As String = Me.NewPost.Message & "  <br/>"
                     msg &= "Location: " & Me.NewPost.Address & "<br/> <br/>"
                     msg &= linkvar
@@ -163,7 +163,7 @@ Friend Class frmPostMessage
                 End If
             End If
         Catch ex As Exception
-
+            MessageBox.Show(Me, "The notification could not be sent: " & ex.Message)
         End Try
         Me.Cursor = Cursors.Default
         Me.Close()
