@@ -256,7 +256,7 @@ Public Class frmProfile
             Dim tmpText, tmpLines(), tmpRow(), tmpClms() As String
             tmpText = Clipboard.GetText
             ' The first clipboard line is the header, and each line is split on tabs.
-            tmpLines = tmpText.Split(vbNewLine)
+            tmpLines = tmpText.Split(New String() {vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries)
             Dim ds As New DataSet
             ds.Tables.Add()
             tmpRow = tmpLines(0).Split(vbTab)
@@ -273,14 +273,14 @@ Public Class frmProfile
                 nRow = ds.Tables(0).Rows.Add
                 tmpClms = tmpLines(i).Split(vbTab)
                 For j = 0 To tmpClms.Length - 1
-                    ' A row with more fields than the header throws. Through the empty Catch, the
+                    ' A row with more fields than the header throws. The Catch reports it, and the
                     ' grid is then left empty.
                     nRow(j) = tmpClms(j)
                 Next
             Next
             Me.DataGridView10.DataSource = ds.Tables(0)
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -331,6 +331,10 @@ Public Class frmProfile
             ' The grid must be bound to a DataTable, as Refresh and paste do. Clone copies only
             ' the schema.
             Dim dt As System.Data.DataTable = DataGridView10.DataSource
+            If dt Is Nothing Then
+                g_Form.Cursor = Cursors.Default
+                Exit Sub
+            End If
             Dim dtClone As System.Data.DataTable = dt.Clone
 
             ' These two added columns hold each sample's elevation and station.
@@ -634,8 +638,8 @@ Public Class frmProfile
         ' The output is opened for append, so each run adds to any earlier image_new.xyz.
         Dim newFile As StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Dalnerex GO\DEMS\image_new.xyz", True)
         Try
-            ' The loop has no exit test. It ends when a ReadLine returns Nothing at the end of a
-            ' file and Split throws; the empty Catch absorbs this before the writer is closed.
+            ' The loop ends when a ReadLine returns Nothing at the end of a file. A line that
+            ' cannot be read is reported by the Catch before the writer is closed.
             Do
                 Dim nwpnt As New PNT2D
                 Dim value1str, value1str1, value1str2, value2str As String
@@ -644,6 +648,7 @@ Public Class frmProfile
                 value1str1 = yread.ReadLine
                 value1str2 = wread.ReadLine
                 value2str = zread.ReadLine
+                If value1str Is Nothing OrElse value1str1 Is Nothing OrElse value1str2 Is Nothing OrElse value2str Is Nothing Then Exit Do
 
                 wrkpnt = value1str.Split(" ")
                 ptX = Val(wrkpnt(0))
@@ -679,8 +684,13 @@ Public Class frmProfile
                 i += 1
             Loop
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
         newFile.Close()
+        xread.Close()
+        yread.Close()
+        zread.Close()
+        wread.Close()
     End Sub
 
     Private Sub cboLayer_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles cboLayer.SelectedIndexChanged
