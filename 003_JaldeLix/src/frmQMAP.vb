@@ -122,7 +122,6 @@ Public Class frmQMAP
 
     Private Function BuildDSIndex(argDS As DataTable) As DataTable
 
-        Dim m As New frmQMAP
         BuildDSIndex = argDS
         BuildDSIndex.Columns.Add("_index8", GetType(System.String))
         BuildDSIndex.Columns.Add("_index10", GetType(System.String))
@@ -149,7 +148,7 @@ Public Class frmQMAP
             gx = r(sX)
             gY = r(sY)
 
-            With m.MainMap
+            With Me.MainMap
                 Dim g8 = .MapProvider.Projection.FromLatLngToPixel(New PointLatLng(gY, gx), 8)
                 Dim t8 = .MapProvider.Projection.FromPixelToTileXY(g8)
                 r.Item("_index8") = t8.X.ToString & "-" & t8.Y.ToString
@@ -177,9 +176,6 @@ Public Class frmQMAP
 
         Next
         BuildDSIndex.AcceptChanges()
-
-        m.Dispose()
-        m = Nothing
 
     End Function
     Private Sub butGetRecords_Click(sender As System.Object, e As System.EventArgs) Handles butGetRecords.Click
@@ -560,7 +556,7 @@ Public Class frmQMAP
                     sMarkerType = "Circlecnt;30;blue"
                 ElseIf iCnt >= 500 And iCnt < 1000 Then
                     sMarkerType = "Circlecnt;30;black"
-                ElseIf iCnt > 1000 Then
+                ElseIf iCnt >= 1000 Then
                     sMarkerType = "Circlecnt;30;red"
                 End If
                 Dim lyr As New clsLayer
@@ -714,7 +710,7 @@ Public Class frmQMAP
                             sMarkerType = "Circlecnt;30;blue"
                         ElseIf iPointscnt >= 500 And iPointscnt < 1000 Then
                             sMarkerType = "Circlecnt;30;black"
-                        ElseIf iPointscnt > 1000 Then
+                        ElseIf iPointscnt >= 1000 Then
                             sMarkerType = "Circlecnt;30;red"
                         End If
                         Dim lyr As New clsLayer
@@ -771,7 +767,7 @@ Public Class frmQMAP
                             sMarkerType = "Circlecnt;30;blue"
                         ElseIf iPointscnt >= 500 And iPointscnt < 1000 Then
                             sMarkerType = "Circlecnt;30;black"
-                        ElseIf iPointscnt > 1000 Then
+                        ElseIf iPointscnt >= 1000 Then
                             sMarkerType = "Circlecnt;30;red"
                         End If
                         Dim lyr As New clsLayer
@@ -828,7 +824,7 @@ Public Class frmQMAP
                             sMarkerType = "Circlecnt;30;blue"
                         ElseIf iPointscnt >= 500 And iPointscnt < 1000 Then
                             sMarkerType = "Circlecnt;30;black"
-                        ElseIf iPointscnt > 1000 Then
+                        ElseIf iPointscnt >= 1000 Then
                             sMarkerType = "Circlecnt;30;red"
                         End If
                         Dim lyr As New clsLayer
@@ -884,7 +880,7 @@ Public Class frmQMAP
                             sMarkerType = "Circlecnt;30;blue"
                         ElseIf iPointscnt >= 500 And iPointscnt < 1000 Then
                             sMarkerType = "Circlecnt;30;black"
-                        ElseIf iPointscnt > 1000 Then
+                        ElseIf iPointscnt >= 1000 Then
                             sMarkerType = "Circlecnt;30;red"
                         End If
                         Dim lyr As New clsLayer
@@ -1017,7 +1013,7 @@ Public Class frmQMAP
                     If lstCluster.Count = 0 Then
                         lstCluster.Add(lstClusterItem)
                         bClustered(i) = True
-                        If d > 10 And d < 14 Then
+                        If d > 10 And d <= 14 Then
 
                             sIndex = .Item("_index12")
                             mIndex = m_GsIndex12.GetGsIndex(sIndex)
@@ -1063,7 +1059,7 @@ Public Class frmQMAP
                             Next
 
 
-                        ElseIf d > 14 And d <= 16 Then
+                        ElseIf d > 14 And d < 17 Then
                             sIndex = .Item("_index16")
                             mIndex = m_GsIndex16.GetGsIndex(sIndex)
                             For iP = 0 To mIndex.Points.Count - 1
@@ -1133,7 +1129,7 @@ Public Class frmQMAP
                                 sMarkerType = "Circlecnt;30;blue"
                             ElseIf lstCluster.Count >= 500 And lstCluster.Count < 1000 Then
                                 sMarkerType = "Circlecnt;30;black"
-                            ElseIf lstCluster.Count > 1000 Then
+                            ElseIf lstCluster.Count >= 1000 Then
                                 sMarkerType = "Circlecnt;30;red"
                             End If
                             Dim lyr As New clsLayer
@@ -1185,7 +1181,7 @@ Public Class frmQMAP
                     sMarkerType = "Circlecnt;30;blue"
                 ElseIf lstCluster.Count >= 500 And lstCluster.Count < 1000 Then
                     sMarkerType = "Circlecnt;30;black"
-                ElseIf lstCluster.Count > 1000 Then
+                ElseIf lstCluster.Count >= 1000 Then
                     sMarkerType = "Circlecnt;30;red"
                 End If
                 Dim lyr As New clsLayer
@@ -1316,7 +1312,7 @@ Public Class frmQMAP
         m_PickPnt.IsVisible = False
         m_FindList.Clear()
         Dim sNameszReally As String = TextBox1.Text
-        bOK = True
+        bOK = (m_DSSearch IsNot Nothing)
         ListBox1.Items.Clear()
         Dim iCnt As Integer = 0
         If bOK = True Then
@@ -1358,7 +1354,7 @@ Public Class frmQMAP
     Private Sub butAdd_Click(sender As System.Object, e As System.EventArgs) Handles butAdd.Click
 
         Me.Cursor = Cursors.WaitCursor
-        If m_PickPnt.IsVisible = True Then
+        If m_PickPnt.IsVisible = True AndAlso ListBox1.SelectedIndex >= 0 Then
             Dim WF As New clsWorkFlows
             Dim sInsert As String
             Dim outF As DeedUTM = m_FindList(ListBox1.SelectedIndex)
