@@ -48,14 +48,14 @@ Friend Class frmRazorPreview
             newRow(2) = "4"
             newRow.AcceptChanges()
 
-            ' picnum rises once per file, matched or not, so a photo is taken only when its name
-            ' ends with its 1-based position in the listing. For example, the third file must end
-            ' in 3.jpg or 3.png.
+            ' picnum rises once per matched photo, so the next photo taken is the one whose name
+            ' ends with the next number. For example, the third photo must end in 3.jpg or 3.png.
             Dim picnum As Integer = 1
             Dim leftright As Boolean = True
             Dim files As String() = Directory.GetFiles(CheckforSlash(g_RootData) & "_Temp\Printing")
             For Each filePath In files
                 If filePath.ToLower.EndsWith(picnum.ToString & ".jpg") Then
+                    picnum += 1
                     newRow = ds2.Tables(2).Rows.Add()
                     ' Photos alternate between the two photo columns, left then right.
                     If leftright Then
@@ -72,6 +72,7 @@ Friend Class frmRazorPreview
                 End If
 
                 If filePath.ToLower.EndsWith(picnum.ToString & ".png") Then
+                    picnum += 1
                     newRow = ds2.Tables(2).Rows.Add()
                     If leftright Then
                         newRow(0) = "1-gsgophotos"
@@ -85,7 +86,6 @@ Friend Class frmRazorPreview
                     newRow(4) = ""
                     newRow.AcceptChanges()
                 End If
-                picnum += 1
             Next
 
             ds2.AcceptChanges()
