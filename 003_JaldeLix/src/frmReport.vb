@@ -123,12 +123,16 @@ Public Class frmReport
                         If argValue IsNot Nothing Then
                             col3.Tag = argValue
                         End If
-                    ' A fresh GUID is shown each time the tab is built; argValue is not used here.
+                    ' The stored GUID is shown when there is one; otherwise a fresh GUID is made.
                     Case "guid"
 
                         col1 = New TextBox
                         col1.ReadOnly = True
-                        col1.Text = System.Guid.NewGuid.ToString
+                        If argValue IsNot Nothing AndAlso argValue.ToString <> "" Then
+                            col1.Text = argValue.ToString
+                        Else
+                            col1.Text = System.Guid.NewGuid.ToString
+                        End If
                         col1.Dock = DockStyle.Top
                         col1.Visible = True
                         .Controls.Add(col1, 1, .RowCount - 1)
@@ -264,10 +268,16 @@ Public Class frmReport
                             col2.Visible = True
 
                             .Controls.Add(col2, 1, .RowCount - 1)
-                            ' The saved entry is restored through Text, which is compared with the
-                            ' Display part, while UpdateReportDS saves the Value part.
+                            ' The saved entry is matched against the Value part, which
+                            ' UpdateReportDS saves; Text covers entries stored as display text.
                             If argValue IsNot Nothing Then
                                 col2.Text = argValue.ToString
+                                For Each item As cValue In col2.Items
+                                    If item.Value.ToString = argValue.ToString Then
+                                        col2.SelectedItem = item
+                                        Exit For
+                                    End If
+                                Next
                             End If
 
                         End If
@@ -950,6 +960,7 @@ Public Class frmReport
         m_CustomProject = CustomProject
         Try
 
+            ComboBox1.Items.Clear()
             Me.GetForms()
             ' Names are compared ignoring case; if several match, the last one wins.
             For Each f As Object In ComboBox1.Items
@@ -1728,7 +1739,7 @@ Public Class frmReport
                         ' A "list" row is drawn as a text field with options, which AddtoForm
                         ' shows as a combo box.
                         If row(2).ToString.ToLower = "list" Then
-                            AddtoForm(row(1), "text", row(0).Value, row("value"), "")
+                            AddtoForm(row(1), "text", row(3), row("value"), "")
                         Else
                             AddtoForm(row(1), row(2), row(3), row("value"), "")
                         End If
