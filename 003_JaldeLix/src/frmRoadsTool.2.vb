@@ -201,7 +201,8 @@ Partial Public Class frmRoadsTool
         Dim nPoints As Integer
         Dim nPartPoints As Integer
         Dim pt As PointF
-        Dim pts() As PointF
+        Dim pts(,) As Double
+        Dim aParts() As Integer
 
         Try
             msU = New IO.MemoryStream(argC)
@@ -231,26 +232,30 @@ Partial Public Class frmRoadsTool
             nPoints = brReader.ReadInt32
             Call bwWriter.Write(nPoints) ' point count
 
-            ' Part entries are copied unchanged while the points are reversed across the whole
-            ' record.
+            ' Part start entries are rewritten so each part starts where its reversed points begin.
+            ReDim aParts(0 To nParts - 1)
             For i = 0 To nParts - 1
-                nPartPoints = brReader.ReadInt32
+                aParts(i) = brReader.ReadInt32
+            Next
+            For i = 0 To nParts - 1
+                If i = 0 Then
+                    nPartPoints = 0
+                Else
+                    nPartPoints = nPoints - aParts(nParts - i)
+                End If
                 Call bwWriter.Write(nPartPoints)
             Next
 
-            ReDim pts(0 To nPoints - 1)
+            ReDim pts(0 To nPoints - 1, 0 To 1)
             For i = 0 To nPoints - 1
-                pt = New PointF
-                pt.X = brReader.ReadDouble
-                pt.Y = brReader.ReadDouble
-                pts(i) = pt
+                pts(i, 0) = brReader.ReadDouble
+                pts(i, 1) = brReader.ReadDouble
             Next
 
             ' Writing from the last point down to the first is what flips the line's direction.
             For i = nPoints - 1 To 0 Step -1
-                pt = pts(i)
-                Call bwWriter.Write(CDbl(pt.X))
-                Call bwWriter.Write(CDbl(pt.Y))
+                Call bwWriter.Write(pts(i, 0))
+                Call bwWriter.Write(pts(i, 1))
             Next
 
             brReader.Close()
