@@ -51,6 +51,7 @@ Partial Public Class frmRoadsTool
                 Next i
             Next
         Catch ex As Exception
+            m_SegmentOrderPass = False
         End Try
     End Sub
 
@@ -341,7 +342,7 @@ Partial Public Class frmRoadsTool
                     End If
 
                     ' Or is not short-circuit, so both sides are always compared. A null in rfrom,
-                    ' lto or rto throws here and the remaining labels keep their old text.
+                    ' lto or rto throws here and the remaining labels are reset to blank.
                     If (rR.Item("lfrom") > rR.Item("lto") Or rR.Item("rfrom") > rR.Item("rto")) Then tBO = True
 
                     If rR.Item("rfrom") > 0 Then
@@ -378,6 +379,11 @@ Partial Public Class frmRoadsTool
                 tlRangeHigh.Text = "Hi:"
             End If
         Catch ex As Exception
+            tlRangeOdd.Text = "O:"
+            tlRangeReverse.Text = "R:"
+            tlRangeUnit.Text = "0/Ft"
+            tlRangeLow.Text = "Lw:"
+            tlRangeHigh.Text = "Hi:"
         End Try
     End Sub
 
@@ -485,10 +491,15 @@ Partial Public Class frmRoadsTool
                 mrow.Item("lasteditor") = My.Computer.Name
                 mrow.Item("flag_2") = "UPDATEATTR"
             End With
-            ' The cached row is accepted so it does not appear modified. The database write
-            ' happens only through dat.Update.
+            ' Once dat.Update succeeds, the cached row is accepted so it does not appear modified.
+            ' If the write fails, the cached edits are rejected.
+            Try
+                dat.Update(ds, "roadslayer")
+            Catch
+                mrow.RejectChanges()
+                Throw
+            End Try
             mrow.AcceptChanges()
-            dat.Update(ds, "roadslayer")
             ds.Dispose()
             ds = Nothing
             MsgBox("Attributes Updated.")
