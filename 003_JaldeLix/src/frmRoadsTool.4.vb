@@ -461,7 +461,7 @@ Partial Public Class frmRoadsTool
             argItem.SubItems(1).Text = rowcaption
             ' Everything from here on runs after the database write. An exception below still
             ' shows the error message although the new range is already stored.
-            rowcaption = CStr(dr.Item("fullname"))
+            rowcaption = dr.Item("fullname").ToString
             argItem.SubItems(2).Text = rowcaption
             ' The same segment may also appear in ListView2, keyed by muid_g. Its captions are
             ' refreshed only if it is found there.
@@ -473,7 +473,7 @@ Partial Public Class frmRoadsTool
                 rowcaption = "RF:" & dr.Item("rfrom").ToString.PadLeft(5, "0"c) & "-"
                 rowcaption = rowcaption & "RT:" & dr.Item("rto").ToString.PadLeft(5, "0"c)
                 l_Match_Items(0).SubItems(1).Text = rowcaption
-                rowcaption = CStr(dr.Item("fullname"))
+                rowcaption = dr.Item("fullname").ToString
                 l_Match_Items(0).SubItems(2).Text = rowcaption
             End If
 
