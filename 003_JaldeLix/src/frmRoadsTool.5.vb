@@ -140,7 +140,7 @@ Partial Public Class frmRoadsTool
                 item.SubItems(1).Text = text
 
                 ' The select from GetOrderedListSQL must return fullname, or this line throws.
-                text = row.Item("fullname")
+                text = row.Item("fullname").ToString
                 item.SubItems(2).Text = text
 
                 'update item in available list
@@ -153,7 +153,7 @@ Partial Public Class frmRoadsTool
                     text &= "RT:" & row.Item("rto").ToString.PadLeft(5, "0")
                     itemsAL(0).SubItems(1).Text = text
 
-                    text = row.Item("fullname")
+                    text = row.Item("fullname").ToString
                     itemsAL(0).SubItems(2).Text = text
                 End If
 
@@ -438,11 +438,11 @@ Partial Public Class frmRoadsTool
 
 
             txtLUnit.Text = ""
-            ' A blank LT makes intLen negative, which clears the unit. An intLen of 0 divides as
-            ' Double and shows infinity instead of throwing.
+            ' A blank LT makes intLen negative and an equal LT makes it 0; both leave the unit
+            ' blank.
             intLen = Val(txtLT.Text) - Val(txtLF.Text)
 
-            If intLen >= 0 Then
+            If intLen > 0 Then
                 Dim dblLength As Double = Val(TxtLength.Text)
 
                 If dblLength > 0 Then
@@ -482,7 +482,7 @@ Partial Public Class frmRoadsTool
 
             txtRUnit.Text = ""
             intLen = Val(txtRT.Text) - Val(txtRF.Text)
-            If intLen >= 0 Then
+            If intLen > 0 Then
 
                 Dim dblLength As Double = Val(TxtLength.Text)
 
@@ -511,7 +511,7 @@ Partial Public Class frmRoadsTool
         Dim W As New clsWorkFlows
         Try
 
-            ' Any exception ends the loop silently. Earlier segments stay reversed and no
+            ' Any exception ends the loop and shows an error. Earlier segments stay reversed and no
             ' completion message is shown.
             For Each item As ListViewItem In ListView1.Items
                 If item.Checked Then
@@ -540,7 +540,7 @@ Partial Public Class frmRoadsTool
             Next
             MsgBox("Process Complete - Reload Segments")
         Catch ex As Exception
-
+            MsgBox("Error reversing segments. " & vbCrLf & ex.Message)
         End Try
 
 
