@@ -90,7 +90,7 @@ Partial Public Class frmRoadsTool
         ' Val reads non-numeric text as 0. For example, from 100 to 200 gives 100 units, and a
         ' length of 500 then gives 5.00 per unit.
         tLeft = CInt(Val(txtLT.Text) - Val(txtLF.Text))
-        If tLeft >= 0 Then
+        If tLeft > 0 Then
             Dim tLength As Double = Val(TxtLength.Text)
             If tLength > 0 Then
                 txtLUnit.Text = Format(tLength / tLeft, "0.00")
@@ -102,7 +102,7 @@ Partial Public Class frmRoadsTool
         Dim tRght As Integer
         txtRUnit.Text = ""
         tRght = CInt(Val(txtRT.Text) - Val(txtRF.Text))
-        If tRght >= 0 Then
+        If tRght > 0 Then
             Dim tLength As Double = Val(TxtLength.Text)
             If tLength > 0 Then
                 txtRUnit.Text = Format(tLength / tRght, "0.00")
