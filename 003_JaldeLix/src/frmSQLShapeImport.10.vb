@@ -9,8 +9,8 @@ Partial Public Class frmSQLShapeImport
 
     ''' <summary>
     ''' Builds the mapping grid with one row per target table column and a drop-down of source file
-    ''' fields. Any exception leaves the grid partly built, and the save and open buttons keep their
-    ''' previous state.
+    ''' fields. Any exception leaves the grid partly built, writes the error to ListBox1, and disables
+    ''' the save and open buttons.
     ''' </summary>
     Private Sub CreateLookupGridXML()
         Try
@@ -107,12 +107,15 @@ Partial Public Class frmSQLShapeImport
             Dim wTotal As Single = DataGridView3.Columns(0).Width
             wTotal = wTotal + DataGridView3.Columns(1).Width + DataGridView3.Columns(2).Width + DataGridView3.Columns(3).Width + DataGridView3.Columns(4).Width + DataGridView3.Columns(5).Width
             Dim wBalance As Single = DataGridView3.Width - wTotal
-            DataGridView3.Columns(5).Width = DataGridView3.Columns(5).Width + wBalance - 50
+            DataGridView3.Columns(5).Width = Math.Max(DataGridView3.Columns(5).MinimumWidth, CInt(DataGridView3.Columns(5).Width + wBalance - 50))
             ' Reached only when nothing above threw, so a mapping can be saved or opened only
             ' against a built grid.
             butSaveLookup.Enabled = True
             butOpenLookup.Enabled = True
         Catch ex As Exception
+            butSaveLookup.Enabled = False
+            butOpenLookup.Enabled = False
+            ListBox1.Items.Add("Lookup Error: " & ex.Message)
         End Try
     End Sub
 
@@ -197,10 +200,13 @@ Partial Public Class frmSQLShapeImport
             Dim wTotal As Single = DataGridView3.Columns(0).Width
             wTotal = wTotal + DataGridView3.Columns(1).Width + DataGridView3.Columns(2).Width + DataGridView3.Columns(3).Width + DataGridView3.Columns(4).Width + DataGridView3.Columns(5).Width
             Dim wBalance As Single = DataGridView3.Width - wTotal
-            DataGridView3.Columns(5).Width = DataGridView3.Columns(5).Width + wBalance - 50
+            DataGridView3.Columns(5).Width = Math.Max(DataGridView3.Columns(5).MinimumWidth, CInt(DataGridView3.Columns(5).Width + wBalance - 50))
             butSaveLookup.Enabled = True
             butOpenLookup.Enabled = True
         Catch ex As Exception
+            butSaveLookup.Enabled = False
+            butOpenLookup.Enabled = False
+            ListBox1.Items.Add("Lookup Error: " & ex.Message)
         End Try
     End Sub
     ''' <summary>
