@@ -41,8 +41,7 @@ Partial Public Class frmSQLShapeImport
             Dim sql1 As String
             sql1 = ""
             ' The whole target table is read once only to record which muid_g values already
-            ' exist; importids keeps each row's position so a match can be found again in importdt
-            ' later.
+            ' exist; a match is found again in importdt by its muid_g later.
             ods = GetODBCDataSet(m_ODBC.CS, "select * from " & cboSQL.Text, cboSQL.Text)
 
             ' Builds a column list without the geometry column, e.g. columns gsid, address,
@@ -78,8 +77,8 @@ Partial Public Class frmSQLShapeImport
                 sql1 = "select * from " & cboSQL.Text
             End If
 
-            ' The positions in importids are used to index importdt, so they only line up if this
-            ' read returns rows in the same order as the first read.
+            ' The row to update is found in importdt by its muid_g, so this read may return rows
+            ' in any order.
             Dim da1 As New OdbcDataAdapter(sql1, New OdbcConnection(CS))
             Dim InputData As New DataSet
             da1.Fill(InputData, "import")
@@ -171,7 +170,7 @@ Partial Public Class frmSQLShapeImport
                     Dim dr As DataRow
                     If importids_idx >= 0 Then
                         If importids_idx >= 0 Then
-                            dr = importdt.Rows(importids.Item(importids_idx))
+                            dr = FindRowByGuid(importdt, uuidval)
                         Else
                             dr = importdt.Rows.Add
                         End If
@@ -359,5 +358,12 @@ Partial Public Class frmSQLShapeImport
     Private Sub ConnectGSEWFSQLite()
 
     End Sub
+
+    Private Function FindRowByGuid(argTable As DataTable, argGuid As String) As DataRow
+        For Each r As DataRow In argTable.Rows
+            If Not IsDBNull(r("muid_g")) AndAlso r("muid_g").ToString = argGuid Then Return r
+        Next
+        Return Nothing
+    End Function
 
 End Class
