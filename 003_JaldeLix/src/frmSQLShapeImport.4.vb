@@ -20,6 +20,7 @@ Partial Public Class frmSQLShapeImport
             odbmage_Conn.Dispose()
         Catch ex As Exception
             ListBox1.Items.Add("Clear Error: " & ex.Message)
+            odbmage_Conn.Dispose()
             Return False
         End Try
 
@@ -46,6 +47,7 @@ Partial Public Class frmSQLShapeImport
             odbmage_Conn.Dispose()
         Catch ex As Exception
             ListBox1.Items.Add("Clear Error: " & ex.Message)
+            odbmage_Conn.Dispose()
             Return False
         End Try
 
@@ -290,7 +292,7 @@ Partial Public Class frmSQLShapeImport
                 ' example, "MULTIPOLYGON(((..." splits to "MULTIPOLYGON".
                 tmpGeometryType = ds.Tables(0).Rows(0)("wkt_geometry")
                 varSplit = tmpGeometryType.Split("("c)
-                Select Case varSplit(0).ToLower.Trim
+                Select Case varSplit(0).ToLower.Trim.Replace(" ", "")
                     Case "point", "pointz", "multipoint", "multipointz"
                         tmpGeoType = "point"
                     Case "linestring", "linestringz", "multilinestring", "multilinestringz"
@@ -318,6 +320,7 @@ Partial Public Class frmSQLShapeImport
             bolFIPS = False
 
             While drxx.Read
+                bolAdd = False
                 tmpFLD = ""
                 strMUID = ""
 
