@@ -98,8 +98,8 @@ Partial Public Class frmSQLShapeImport
 
 
             ' Rows with a null muid_g are skipped but still counted, so each stored position stays
-            ' the row's index in the full result. These positions are later used against ODBC_DT,
-            ' which assumes the second select returns the rows in the same order.
+            ' the row's index in the full result. The matching row in ODBC_DT is later found by its
+            ' muid_g value, so the second select may return the rows in any order.
             For Each dr1 As DataRow In DS.Tables(0).Rows
                 If Not IsDBNull(dr1("muid_g")) Then
 
@@ -159,7 +159,7 @@ Partial Public Class frmSQLShapeImport
             If DataTableColumnExists(DSFrom.Tables(0), "wkt_geometry") = True Then
                 Dim sWKT As String = DSFrom.Tables(0).Rows(0)("wkt_geometry")
                 Dim sWKTSplit() As String = sWKT.Split("(")
-                Select Case sWKTSplit(0).ToLower.Trim
+                Select Case sWKTSplit(0).ToLower.Trim.Replace(" ", "")
                     Case "point", "pointz"
                         s_geometrytype = "point"
                     Case "multipoint", "multipointz"
@@ -277,7 +277,13 @@ Partial Public Class frmSQLShapeImport
 
                     If iKeyPositioninODBC >= 0 Then
                         If iKeyPositioninODBC >= 0 Then
-                            gRow = ODBC_DT.Rows(keyrowlist(iKeyPositioninODBC))
+                            gRow = Nothing
+                            For Each drKey As DataRow In ODBC_DT.Rows
+                                If Not IsDBNull(drKey("muid_g")) AndAlso drKey("muid_g").ToString = sMUID_G Then
+                                    gRow = drKey
+                                    Exit For
+                                End If
+                            Next
                         Else
                             gRow = ODBC_DT.Rows.Add()
                             gRow("created") = Date.Now
