@@ -144,6 +144,7 @@ Partial Public Class frmSQLShapeImport
             blnMatchGUID = False
             While rs2.Read
 
+                blnFoundRecord = False
                 strGSID = ""
                 MUID = ""
                 Dim strGeomType As String = "point"
@@ -202,7 +203,10 @@ Partial Public Class frmSQLShapeImport
 
                     If intLoc >= 0 Then
                         If intLoc >= 0 Then
-                            R = dt.Rows(GSIDList(intLoc))
+                            R = Nothing
+                            For Each drKey As DataRow In dt.Rows
+                                If IsDBNull(drKey("muid_g")) = False AndAlso drKey("muid_g").ToString = MUID Then R = drKey : Exit For
+                            Next
                         Else
                             R = dt.Rows.Add()
                             R("created") = DateTime.Now
