@@ -11,7 +11,7 @@ Partial Public Class frmSQLShapeImport
     ''' <summary>
     ''' Builds the mapping grid for an ODBC source. There is one row per target column from the
     ''' cboSQL query, and each row's combo lists the source table's columns. Any exception leaves
-    ''' the grid as far as it got and is swallowed.
+    ''' the grid as far as it got and is written to ListBox1.
     ''' </summary>
     Private Sub CreateLookupGridPOSTGIS(argODBC As String, argTable As String)
         Try
@@ -128,14 +128,14 @@ Partial Public Class frmSQLShapeImport
             allwidths += DataGridView3.Columns(4).Width
             allwidths += DataGridView3.Columns(5).Width
             Dim df As Single = DataGridView3.Width - allwidths
-            DataGridView3.Columns(5).Width = CInt(DataGridView3.Columns(5).Width + df - 50)
+            DataGridView3.Columns(5).Width = Math.Max(DataGridView3.Columns(5).MinimumWidth, CInt(DataGridView3.Columns(5).Width + df - 50))
 
             ' The lookup buttons are enabled only once the grid has been built without error.
             butSaveLookup.Enabled = True
             butOpenLookup.Enabled = True
 
         Catch ex As Exception
-
+            ListBox1.Items.Add("Lookup Error: " & ex.Message)
         End Try
     End Sub
 
@@ -242,13 +242,13 @@ Partial Public Class frmSQLShapeImport
             allwidths += DataGridView3.Columns(4).Width
             allwidths += DataGridView3.Columns(5).Width
             Dim df As Single = DataGridView3.Width - allwidths
-            DataGridView3.Columns(5).Width = CInt(DataGridView3.Columns(5).Width + df - 50)
+            DataGridView3.Columns(5).Width = Math.Max(DataGridView3.Columns(5).MinimumWidth, CInt(DataGridView3.Columns(5).Width + df - 50))
 
             butSaveLookup.Enabled = True
             butOpenLookup.Enabled = True
 
         Catch ex As Exception
-
+            ListBox1.Items.Add("Lookup Error: " & ex.Message)
         End Try
     End Sub
 #End Region
