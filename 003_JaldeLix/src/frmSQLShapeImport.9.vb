@@ -21,8 +21,8 @@ Partial Public Class frmSQLShapeImport
 
     ''' <summary>
     ''' Builds the field-matching grid for a shapefile import. Source fields come from the schema of
-    ''' the temp DBF and targets from the selected SQL table. Any exception is swallowed, and then
-    ''' the lookup buttons are not enabled.
+    ''' the temp DBF and targets from the selected SQL table. Any exception is written to ListBox1,
+    ''' and then the lookup buttons are not enabled.
     ''' </summary>
     Private Sub CreateLookupGrid()
         Try
@@ -168,13 +168,14 @@ Partial Public Class frmSQLShapeImport
             ' - 50 = 250.
             percent = DataGridView3.Width - needWidth
 
-            DataGridView3.Columns(5).Width = CInt(DataGridView3.Columns(5).Width + percent - 50)
+            DataGridView3.Columns(5).Width = Math.Max(DataGridView3.Columns(5).MinimumWidth, CInt(DataGridView3.Columns(5).Width + percent - 50))
 
             ' The buttons are enabled only once the grid has been fully built.
             butSaveLookup.Enabled = True
             butOpenLookup.Enabled = True
 
         Catch ex As Exception
+            ListBox1.Items.Add("Lookup Error: " & ex.Message)
 
         End Try
 
@@ -316,12 +317,13 @@ Partial Public Class frmSQLShapeImport
 
             ' This uses the same sizing as the shapefile grid: Warnings takes the spare width less
             ' 50.
-            DataGridView3.Columns(5).Width = CInt(DataGridView3.Columns(5).Width + percent - 50)
+            DataGridView3.Columns(5).Width = Math.Max(DataGridView3.Columns(5).MinimumWidth, CInt(DataGridView3.Columns(5).Width + percent - 50))
 
             butSaveLookup.Enabled = True
             butOpenLookup.Enabled = True
 
         Catch ex As Exception
+            ListBox1.Items.Add("Lookup Error: " & ex.Message)
 
         End Try
 
