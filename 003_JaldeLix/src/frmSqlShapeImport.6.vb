@@ -93,8 +93,8 @@ Partial Public Class frmSQLShapeImport
                 ' Rows with a null muid_g are not listed, so no imported record can ever match
                 ' them.
                 If Not IsDBNull(dr1.Item("muid_g")) Then
-                    ' muidID keeps the row's position in this result, and that position later
-                    ' picks the row to update in dt.
+                    ' muidID keeps the row's position in this result. The row to update in dt
+                    ' is then found by its muid_g.
                     muids.Add(dr1.Item("muid_g")) : muidID.Add(i)
                 End If
                 i += 1
@@ -157,7 +157,7 @@ Partial Public Class frmSQLShapeImport
                 previous = "" : sMuid_v = ""
                 Try
                     ' A missing or unreadable geometrytype makes the record a point.
-                    GEtype = dr("geometrytype")
+                    GEtype = dr("geometrytype") : GEtype = GEtype.ToLower
                 Catch ex
                     GEtype = "point"
                 End Try
@@ -209,6 +209,9 @@ Partial Public Class frmSQLShapeImport
                     If rowIndex >= 0 Then
                         If rowIndex >= 0 Then
                             row = dt.Rows(muidID.Item(rowIndex))
+                            For Each dr1 In dt.Rows
+                                If Not IsDBNull(dr1.Item("muid_g")) AndAlso CStr(dr1.Item("muid_g")) = muids.Item(rowIndex) Then row = dr1 : Exit For
+                            Next
                         Else
                             row = dt.Rows.Add
                             row.Item("created") = Date.Now : If DataTableColumnExists(dt, "costfactor") Then row.Item("costfactor") = 1.0
@@ -230,7 +233,7 @@ Partial Public Class frmSQLShapeImport
                                 For Each Dgdrow In DataGridView3.Rows
                                     If col.Caption.ToLower = Dgdrow.Cells(0).Value.ToString.ToLower Then
                                         previous = (Dgdrow.Cells(1).Value.ToString)
-                                        If previous.ToLower <> "none" Then ' yes we found linkage
+                                        If previous <> "" And previous.ToLower <> "none" Then ' yes we found linkage
 
                                             ' A null source value leaves the column as it is: the
                                             ' old value on update, empty on insert.
@@ -323,7 +326,7 @@ Partial Public Class frmSQLShapeImport
                         Case "polyline", "polygon"
                             pnt2ds = nt.ReadGeometry(dr("geometry"))
                             If GEtype = "polygon" Then
-                                geoList = ptlat.PointstoList2(pnt2ds, "polygon") : row.Item("geometry") = geoString
+                                geoList = ptlat.PointstoList2(pnt2ds, "polygon") : If DataTableColumnExists(dt, "geometry") Then row.Item("geometry") = geoString
                             ElseIf GEtype = "polyline" Then
                                 geoList = ptlat.PointstoList2(pnt2ds, "polyline")
                             End If
@@ -341,7 +344,8 @@ Partial Public Class frmSQLShapeImport
                             Catch ex2
                             End Try
                             ' it may not be guaranteed that the input shapefile and the JaldeLix table will have the same column list. Here we're trusting the shapefile to align
-                            row.Item("geometry") = dr("geometry") : row.Item("minx") = dr("minx") : row.Item("maxx") = dr("maxx") : row.Item("miny") = dr("miny") : row.Item("maxy") = dr("maxy")
+                            If DataTableColumnExists(dt, "geometry") Then row.Item("geometry") = dr("geometry")
+                            row.Item("minx") = dr("minx") : row.Item("maxx") = dr("maxx") : row.Item("miny") = dr("miny") : row.Item("maxy") = dr("maxy")
                     End Select
 
                 End If ' goto next
