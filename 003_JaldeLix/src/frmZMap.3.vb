@@ -444,8 +444,8 @@ Partial Public Class frmZMap
 
                         If myFrm.markerDelete = True Then
                             'remove route with ID
-                            RemoveRTbyID(m_GsOverlay, CType(myMarker.Tag, String))
-                            Me.m_GsOverlay.Markers.Remove(myMarker)
+                            RemoveRTbyID(m_DashOverlay, CType(myMarker.Tag, String))
+                            Me.m_DashOverlay.Markers.Remove(myMarker)
 
                         Else
                             If myFrm.CheckBox1.Checked Then
