@@ -134,7 +134,9 @@ Partial Public Class frmZMap
         m_GC = MainMap.CreateGraphics
         With m_GC
 
-            .DrawEllipse(New Pen(Brushes.Blue), New Rectangle(argX - 5, argy - 5, 10, 10))
+            Using circlePen As New Pen(Brushes.Blue)
+                .DrawEllipse(circlePen, New Rectangle(argX - 5, argy - 5, 10, 10))
+            End Using
         End With
 
 
