@@ -209,6 +209,8 @@ Partial Public Class frmZMap
             ElseIf geolist.ToLower.StartsWith("multilinestring") Then
                 ft = "multipolyline"
                 g_pts = GeoListtoPolygon(geolist)
+            Else
+                ft = ""
             End If
 
             Select Case ft
