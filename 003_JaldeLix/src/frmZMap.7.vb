@@ -208,12 +208,17 @@ Partial Public Class frmZMap
         URLNAIP &= strParams
 
         Dim localFIle As String = "c:\gsgo3d\output.tif"
-        Dim wcDEM As New WebClient
-        ' This setting applies to every later request in the process, not just this download.
-        ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
-        wcDEM.DownloadFile(URLNAIP, localFIle)
+        Using wcDEM As New WebClient
+            ' This setting applies to every later request in the process, not just this download.
+            ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
+            Try
+                wcDEM.DownloadFile(URLNAIP, localFIle)
+            Catch ex As Exception
+                MessageBox.Show(ex.Message)
+            End Try
+        End Using
 
-        System.Diagnostics.Debugger.Break()
+        If System.Diagnostics.Debugger.IsAttached Then System.Diagnostics.Debugger.Break()
 
     End Sub
 
@@ -336,6 +341,12 @@ Partial Public Class frmZMap
                 myNotesFrm.TextBox1.Text = item.ToolTipText
 
                 myNotesFrm.ShowDialog()
+                item.ToolTipText = myNotesFrm.TextBox1.Text
+                If myNotesFrm.CheckBox1.Checked Then
+                    item.ToolTipMode = MarkerTooltipMode.Always
+                ElseIf item.ToolTipMode = MarkerTooltipMode.Always Then
+                    item.ToolTipMode = MarkerTooltipMode.Never
+                End If
                 myNotesFrm.Dispose()
                 myNotesFrm = Nothing
 
@@ -378,10 +389,9 @@ Partial Public Class frmZMap
     ''' elevation 0, through file number 3.
     ''' </summary>
     Friend Sub SaveDXFFile(ByRef dxfFileName As String, argDS As DataSet)
-        ' With On Error Resume Next a failing statement is skipped and the next one runs, so
-        ' FileClose(3) is still reached and no error reaches the caller.
-        On Error Resume Next
+        ' Errors reach the caller; once the file is open, FileClose(3) runs in Finally.
         FileOpen(3, dxfFileName, OpenMode.Output)
+        Try
         Dim handleNo As Integer
         Dim dr As DataRow
         PrintLine(3, "0")
@@ -433,8 +443,12 @@ Partial Public Class frmZMap
         PrintLine(3, "ENDSEC")
         PrintLine(3, "0")
         PrintLine(3, "EOF")
-        FileClose(3)
+        Finally
+            FileClose(3)
+        End Try
     End Sub
+
+    Private Declare Function ReleaseWindowDC Lib "user32" Alias "ReleaseDC" (ByVal hWnd As IntPtr, ByVal hDC As IntPtr) As Integer
 
     ''' <summary>
     ''' Copies the map window's on-screen pixels, so anything covering the map is captured too.
@@ -458,6 +472,9 @@ Partial Public Class frmZMap
             BitBlt(hdcDest, 0, 0, MainMap.Width, MainMap.Height, hdcSrc, 0, 0, 13369376)
             gSrc.ReleaseHdc(hdcSrc)
             gDest.ReleaseHdc(hdcDest)
+            gSrc.Dispose()
+            gDest.Dispose()
+            ReleaseWindowDC(MainMap.Handle, hdcWindow)
             If Not argMeasure Then
                 g_Bitmap = mapBitmap
             Else
