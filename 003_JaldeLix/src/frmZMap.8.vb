@@ -186,10 +186,10 @@ Partial Public Class frmZMap
                   Or ReflayerDS.Tables(1).Rows(0)("geometrytype").ToString.ToLower = "polyline" Then
                     ' The converted copy is written before the .qgis.xml source is deleted. Later
                     ' dropdowns then load it through the plain ReadXml branch.
-                    ReflayerDS.WriteXml(foldernm & "\" & FileNm.Replace(".qgis.xml", ".shp.gse.xml"), XmlWriteMode.WriteSchema)
+                    ReflayerDS.WriteXml(foldernm & "\" & Microsoft.VisualBasic.Strings.Replace(FileNm, ".qgis.xml", ".shp.gse.xml", 1, -1, Microsoft.VisualBasic.CompareMethod.Text), XmlWriteMode.WriteSchema)
                     File.Delete(fpath)
                     QGISXML = Nothing
-                    cboReferenceLayer.Items.Add(FileNm.Replace(".qgis.xml", ".shp.gse.xml"))
+                    cboReferenceLayer.Items.Add(Microsoft.VisualBasic.Strings.Replace(FileNm, ".qgis.xml", ".shp.gse.xml", 1, -1, Microsoft.VisualBasic.CompareMethod.Text))
                 End If
             Else
                 Dim ReflayerDS As New DataSet
@@ -389,7 +389,9 @@ Partial Public Class frmZMap
                 If .Zoom - CInt(.Zoom) <> 0 Then
                     MainMap_OnMapZoomChanged()
                     MainMap.Refresh()
-                    m_GsOverlay.Render(MainMap.CreateGraphics)
+                    Using g As Graphics = MainMap.CreateGraphics
+                        m_GsOverlay.Render(g)
+                    End Using
                 End If
             End If
         End With
