@@ -22,12 +22,11 @@ Partial Public Class frmZMap
             Dim strData As String = ReadINI(g_ZTMapFolder & "\defaults.ini", "[LOCATION]")
             Dim Lat As String = MainMap.CurrentViewArea.LocationMiddle.Lat.ToString
             Dim lon As String = MainMap.CurrentViewArea.LocationMiddle.Lng.ToString
-            ' Both branches store a zoom of 19, so the saved location always carries zoom 19
-            ' whatever the current map zoom is.
+            ' A zoom above 19 is stored as 19; otherwise the current map zoom is stored.
             If MainMap.Zoom > Val(19) Then
                 strData = Lat & "," & lon & "," & 19
             Else
-                strData = Lat & "," & lon & "," & 19
+                strData = Lat & "," & lon & "," & MainMap.Zoom
 
             End If
             g_ProjectionDefault = modJaldeLix.g_KYSZProj4
@@ -41,11 +40,10 @@ Partial Public Class frmZMap
 
             output = output & "[LOCATION]" & vbCrLf & strData
             Try
-                ' A write failure is swallowed, and the user gets no sign that the location was
-                ' not saved.
+                ' A write failure is reported to the user.
                 File.WriteAllText(g_ZTMapFolder & "\defaults.ini", output)
             Catch ex As Exception
-
+                MessageBox.Show(ex.Message, "Save Location", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
         Catch ex As Exception
 
@@ -86,12 +84,19 @@ Partial Public Class frmZMap
         ' resolver, no external resources are fetched.
         xmlSettings.DtdProcessing = DtdProcessing.Prohibit
         xmlSettings.XmlResolver = Nothing
-        Using xmlRdr As XmlReader = XmlReader.Create(strfilenamewext, xmlSettings)
-            ' ReadSchema builds the tables from the file's inline schema. Table 0 holds one row
-            ' per feature with a "geometry" column, and table 1 row 0 holds "geometrytype".
-            ds.ReadXml(xmlRdr, XmlReadMode.ReadSchema)
-        End Using
-        ' This needs at least two tables and a row in table 1, otherwise it throws. The type is
+        Try
+            Using xmlRdr As XmlReader = XmlReader.Create(strfilenamewext, xmlSettings)
+                ' ReadSchema builds the tables from the file's inline schema. Table 0 holds one row
+                ' per feature with a "geometry" column, and table 1 row 0 holds "geometrytype".
+                ds.ReadXml(xmlRdr, XmlReadMode.ReadSchema)
+            End Using
+            Dim geomTypeCheck As Object = ds.Tables(1).Rows(0)("geometrytype")
+        Catch ex As Exception
+            g_Form.Cursor = Cursors.Default
+            MessageBox.Show(ex.Message, "Open XML", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End Try
+        ' The Try above has checked that table 1 has a row with a geometrytype. The type is
         ' compared in lower case.
         If ds.Tables(1).Rows(0)("geometrytype").ToString().ToLower = "polygon" Then
             Dim myXMLLine As DataRow
@@ -148,15 +153,15 @@ Partial Public Class frmZMap
                 DrawLine("")
 
                 ' Raw WKT replaces the list only when the file holds exactly one feature. The list
-                ' is cleared first, so if parsing throws, the list is left empty.
+                ' is cleared only after parsing, so if reading or parsing throws, the list is kept.
                 If ds.Tables(0).Rows.Count = 1 Then
                     If DataTableColumnExists(ds.Tables(0), "rawwkt") Then
-                        ListView1.Items.Clear()
                         Try
                             tmpraw = myXMLLine("rawwkt")
 
                             If tmpraw <> "" Then
                                 Dim mypl2d() As PNT2D = GeoListtoPolygon(tmpraw)
+                                ListView1.Items.Clear()
                                 Dim txc As Integer = 0
                                 For Each mp2d As PNT2D In mypl2d
                                     txc += 1
@@ -267,12 +272,12 @@ Partial Public Class frmZMap
 
                 If ds.Tables(0).Rows.Count = 1 Then
                     If DataTableColumnExists(ds.Tables(0), "rawwkt") Then
-                        ListView1.Items.Clear()
                         Try
                             tmpraw = myXMLLine("rawwkt")
 
                             If tmpraw <> "" Then
                                 Dim mypl2d() As PNT2D = GeoListtoPolygon(tmpraw)
+                                ListView1.Items.Clear()
                                 Dim txc As Integer = 0
                                 For Each mp2d As PNT2D In mypl2d
                                     txc += 1
@@ -537,8 +542,12 @@ Partial Public Class frmZMap
         MainMap.Bearing = Convert.ToSingle(NumericUpDown1.Value)
         ' The arrow turns opposite to the map. For example, a bearing of 30 rotates the arrow by
         ' 330 so it keeps pointing north.
-        Dim north2 As Bitmap = RotateImage(My.Resources.north2, New PointF(My.Resources.north2.Width / 2, My.Resources.north2.Height / 2), 360 - MainMap.Bearing)
+        Dim srcNorth As Bitmap = My.Resources.north2
+        Dim north2 As Bitmap = RotateImage(srcNorth, New PointF(srcNorth.Width / 2, srcNorth.Height / 2), 360 - MainMap.Bearing)
+        srcNorth.Dispose()
+        Dim oldImage As Image = PictureBox2.Image
         PictureBox2.Image = north2
+        If oldImage IsNot Nothing Then oldImage.Dispose()
         PictureBox2.SizeMode = PictureBoxSizeMode.Zoom
     End Sub
 
