@@ -243,6 +243,7 @@ Module modGeometry
     ' make sure we don't exceed the total length in case of rounding errors 
     For i As Integer = 0 To npts - 1
       sofar += argInterval
+      If sofar > TL Then sofar = TL
       Dim p As PNT2D = FindStationPoint(argPnts, sofar)
       ir.Add(p)
     Next i
@@ -1141,9 +1142,9 @@ Module modGeometry
     ' (1,1).
     Try
       '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''  if line is near vertical '''''''''''''''''''''''''''''''''''''
-      If Math.Abs(LinePt1.X - LinePt2.X) < 0.01 Then
-        ' X ends within 0.01 units of each other count as vertical, which avoids a near-infinite
-        ' slope. For longitudes that is a band 0.01 degree wide.
+      If LinePt1.X = LinePt2.X Then
+        ' Only exactly equal X values count as vertical, which avoids a division by zero in the
+        ' slope.
         RetX = LinePt1.X
         RetY = PickPt.Y
         Return True
@@ -1294,9 +1295,9 @@ Module modGeometry
       decdegrees *= -1
     End If
 
-    ' The sign is carried on the degrees only.
+    ' The sign is carried on the degrees, with a leading minus when the degrees are zero.
     Dim idegrees As Integer = decdegrees
-    Dim retStr As String = idegrees.ToString & Chr(176)
+    Dim retStr As String = If(bNegative And idegrees = 0, "-", "") & idegrees.ToString & Chr(176)
 
     retStr &= Format(CInt(decMinutes), "00") & "'"
     retStr &= Format(decSeconds, "0.000") & Chr(34)
@@ -1321,7 +1322,7 @@ Module modGeometry
     Dim decdegrees As Double = Int(dHours)
     Dim decMinutes As Double = (dHours - decdegrees) * 60
     Dim decSeconds As Double = ((decMinutes - Int(decMinutes)) * 60)
-    If Format(decSeconds, "0.000") = "60.000" Then
+    If Format(decSeconds, "00") = "60" Then
       decSeconds = 0
       decMinutes += 1
     End If
