@@ -60,6 +60,8 @@ Partial Module modJaldeLix
                     Catch ex As Exception
                         AddGsGOErr("modGalveRio", "UpdateODBCFieldOption2_1", ex.Message)
                         Debug.WriteLine(ex.Message)
+                    Finally
+                        cnU.Dispose()
                     End Try
                 Else ''No Existing data
                     ' The bracket quotes let the generated INSERT handle column names that need
@@ -154,13 +156,13 @@ Partial Module modJaldeLix
         Return False
     End Function
     Friend Function GetListofMDBTables(ByVal argMDB As String) As DataTable
+        Dim OleDbCon As New OleDb.OleDbConnection
         Try
             Dim dt As DataTable = Nothing
             ' Index 3 of the OLE DB Tables restriction is the table type. "Table" keeps user
             ' tables and drops views and system tables.
             Dim restrict(3) As String
             Dim mdbschema As DataTable
-            Dim OleDbCon As New OleDb.OleDbConnection
             OleDbCon.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & argMDB
             restrict(3) = "Table"
             OleDbCon.Open()
@@ -174,6 +176,8 @@ Partial Module modJaldeLix
             ' Any failure, such as a missing file or provider, returns Nothing instead of
             ' throwing.
             Return Nothing
+        Finally
+            OleDbCon.Dispose()
         End Try
     End Function
     Friend Sub AddWorkflowTemplateXML(ByVal argPath As String)
@@ -245,6 +249,7 @@ Partial Module modJaldeLix
 
                 End Try
                 With g_GoProject
+                    Try
                     goRoot = goDataRoot & .GoProjectID & "\GeoSearchLayers\" & sWFName & ".gse.xml"
                     ' The field list ends with a comma, so it is trimmed before splitting. "a,b,"
                     ' becomes {"a","b"}.
@@ -263,8 +268,10 @@ Partial Module modJaldeLix
                             WriteODBCtoXML(sFLIST.TrimEnd(",").Split(","), "dsn=gsgocmcloud", "lyr" & sWFName, 1, "MUID_G", goRoot, searchFLD, lstSExcl, sBig, sFldTitles, "", sWFName, liSetMode)
                         Next
                     End If
+                    Finally
                     g_AllowXMLEdit = oldEdit
                     g_AllowODBCEdit = oldODBCEdit
+                    End Try
                     Dim gpfs As List(Of JaldeLix.GalveRio.GoPFormEntity) = g_Blob.QueryGoPForms(g_GoProject.GoProjectID)
                     If gpfs Is Nothing = False Then
                         Dim dbGoL As New GoXMLHandler()
@@ -322,7 +329,7 @@ Partial Module modJaldeLix
             End If
             clsWF = Nothing
         Catch ex As Exception
-
+            AddGsGOErr("modGalveRio", "AddWorkflowTemplateXML_1", ex.Message)
         End Try
     End Sub
 End Module
