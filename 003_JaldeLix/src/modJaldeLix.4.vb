@@ -92,6 +92,7 @@ Partial Module modJaldeLix
                     lod = wfsettingsx(7)
                 Catch ex As Exception
                 End Try
+                Try
                 Dim goProject As GoProjectEntity = g_GoProject
                 destpath = rootData & goProject.GoProjectID() & "\GeoSearchLayers\" & WfName & ".gse.xml"
                 WriteODBCtoXML(cnt.TrimEnd(",").Split(","), "dsn=gsgocmcloud", "lyr" & WfName, _
@@ -106,8 +107,10 @@ Partial Module modJaldeLix
                         WriteODBCtoXML(cnt.TrimEnd(",").Split(","), "dsn=gsgocmcloud", "lyr" & WfName, 1, "MUID_G", destpath, TemplatesColumns, layernames, rtn2, filter, layerSp("where"), WfName, lod)
                     Next
                 End If
+                Finally
                 g_AllowXMLEdit = xedit
                 g_AllowODBCEdit = oedit
+                End Try
                 Dim fx As List(Of GoPFormEntity) = g_Blob.QueryGoPForms(g_GoProject.GoProjectID)
                 If fx Is Nothing = False Then
                     Dim xml As New GoXMLHandler
@@ -149,6 +152,7 @@ Partial Module modJaldeLix
             End If
             lx = Nothing
         Catch ex As Exception
+            AddGsGOErr("modGalveRio", "AddWorkflowTemplateXML2", ex.Message)
         End Try
     End Sub
 
@@ -195,7 +199,7 @@ Partial Module modJaldeLix
             Return Convert.ToBase64String(ms.ToArray)
         Catch ex As Exception
             AddGsGOErr("modGalveRio", "Encrypt", ex.Message)
-            Return ex.Message
+            Return String.Empty
         End Try
     End Function
     Friend Function Decrypt(strText As String, sDecrKey As String) As String
@@ -215,7 +219,7 @@ Partial Module modJaldeLix
             Return encoding.GetString(ms.ToArray)
         Catch ex As Exception
             AddGsGOErr("modGalveRio", "Decrypt", ex.Message)
-            Return ex.Message
+            Return String.Empty
         End Try
     End Function
     Friend Sub AddGsGOErr(argMod As String, argFunc As String, argMsg As String)
@@ -313,6 +317,7 @@ Partial Module modJaldeLix
             End With
             g_Blob.UpdateGoPost(goPost)
         Catch ex As Exception
+            AddGsGOErr("modGalveRio", "PostMessage", ex.Message)
         End Try
     End Sub
 
@@ -328,7 +333,7 @@ Partial Module modJaldeLix
                 Dim username As String = ReadINI(RootDatax & "notify.smtp.ini", "[username]")
                 Dim userpassword As String = ReadINI(RootDatax & "notify.smtp.ini", "[userpassword]")
                 Dim emails As String() = argTo.Split(",")
-                Dim message As New MailMessage()
+                Using message As New MailMessage()
                 With message
                     .IsBodyHtml = IsHTML
                     For Each x As String In emails
@@ -338,7 +343,7 @@ Partial Module modJaldeLix
                     .Body = argBody
                     .Subject = argSubject
                 End With
-                Dim client = New SmtpClient(smtpserver)
+                Using client As New SmtpClient(smtpserver)
                 client.Port = smtpport
                 client.DeliveryMethod = SmtpDeliveryMethod.Network
                 client.EnableSsl = True
@@ -346,6 +351,8 @@ Partial Module modJaldeLix
                 client.Credentials = New System.Net.NetworkCredential(username, userpassword)
 
                 client.Send(message)
+                End Using
+                End Using
             Catch ex As Exception
             End Try
         End If
