@@ -388,13 +388,15 @@ Partial Module modJaldeLix
         SQL = "select muid_g, count(muid_g) as cnt from " & g_DB & ".dbo.[" & argTable & "] group by muid_g"
         dSet = JaldeLix.GetODBCDataSet(g_CS, SQL, argTable)
 
-        For Each dRow In dSet.Tables(0).Rows
-            With dRow
-                If .Item("cnt") > 1 Then
-                    aList.Add(dRow.Item("muid_g"))
-                End If
-            End With
-        Next
+        If dSet IsNot Nothing Then
+            For Each dRow In dSet.Tables(0).Rows
+                With dRow
+                    If .Item("cnt") > 1 Then
+                        aList.Add(dRow.Item("muid_g"))
+                    End If
+                End With
+            Next
+        End If
 
         ' Within each duplicated value the first row returned keeps it and every later row gets a
         ' fresh GUID. There is no ORDER BY, so which row keeps the original is up to the server.
@@ -432,6 +434,8 @@ Partial Module modJaldeLix
 
         Catch ex As Exception
 
+        Finally
+            dbConn1.Dispose()
         End Try
     End Sub
 
@@ -461,6 +465,8 @@ Partial Module modJaldeLix
 
             Catch ex As Exception
 
+            Finally
+                sqlConnection1.Dispose()
             End Try
 
         Catch ex As Exception
