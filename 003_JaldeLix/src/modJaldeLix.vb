@@ -218,13 +218,14 @@ Partial Module modJaldeLix
                     Dim arrGeometry() As PNT2D
                     argDS.Tables(0).Columns.Add("_length", GetType(Double))
                     For Each drown As DataRow In argDS.Tables(0).Rows
+                        arrGeometry = Nothing
                         strGeoType = CStr(drown.Item("wkt_geometry"))
                         If strGeoType.ToLower.StartsWith("linestring") Then
                             arrGeometry = GeoListtoPolyline(strGeoType)
                         ElseIf strGeoType.ToLower.StartsWith("multilinestring") Then
                             arrGeometry = GeoListtoPolygon(strGeoType)
                         End If
-                        drown.Item("_length") = MeasureDistanceLL2(arrGeometry)
+                        If arrGeometry IsNot Nothing Then drown.Item("_length") = MeasureDistanceLL2(arrGeometry)
                     Next
                 End If
             Catch ex As Exception
@@ -524,6 +525,7 @@ Partial Module modJaldeLix
         ' The transforms must stay in translate, rotate, translate-back order. In any other order
         ' the image turns about the origin instead of offset.
         g.DrawImage(image, New PointF(0, 0))
+        g.Dispose()
 
         Return rotatedBmp
     End Function
