@@ -277,7 +277,7 @@ Partial Public Class frmGPS2GIS
 
             Dim bSplitAddress As Boolean = True
 
-            Dim dsWF As DataSet = modJaldeLix.GetODBCDataSet(modJaldeLix.GsGO_CS(False, "60"), "select * from " & cboWorkflowTables.Text, "source")
+            Dim dsWF As DataSet = modJaldeLix.GetODBCDataSet(modJaldeLix.GsGO_CS(False, "60"), "select * from [" & cboWorkflowTables.Text.Replace("]", "]]") & "]", "source")
             ListBox1.Items.Add("Data Reader Created")
 
             Dim bNewOnly As Boolean = False
