@@ -166,6 +166,27 @@ Public Class PublishJobsTests
         main.Close()
     End Sub
 
+    ''' <summary>The layer's geoid link (LinkLabel3), shown for a PostGIS target too, says it can't export instead of failing.</summary>
+    <Fact>
+    Public Sub GeoidLinkOnPostgisTargetSaysUnable()
+        Dim layers As String = NewFolder()
+        Run("bash", RepoPath("data", "postgis", "start.sh") & " " & layers)
+        Dim main As Form1 = StartForm1(layers)
+        main.cboConnection.SelectedItem = "POSTGIS"
+        Application.DoEvents()
+        Dim gps As frmGPS2GIS = Field(Of frmGPS2GIS)(main, "m_GPS2GIS")
+        ShowTabsOf(gps.Panel1)
+        CallPrivate(gps, "cboTargetFeature_DropDown", gps.cboTargetFeature, EventArgs.Empty)
+        gps.cboTargetFeature.SelectedIndex = 0
+        Assert.True(gps.LinkLabel3.Visible)
+        Dim said As New List(Of String)
+        Dim answer As Timer = AnswerMessages(said)
+        CallPrivate(gps, "LinkLabel1_LinkClicked", gps.LinkLabel3, New LinkLabelLinkClickedEventArgs(Nothing))
+        answer.Stop()
+        Assert.Equal({"Unable to export Geoid File."}, said)
+        main.Close()
+    End Sub
+
     ''' <summary>A local tile cache published to the account's public container, listed and counted there, then deleted.</summary>
     <Fact>
     Public Sub MapTilesPublishListAndDelete()
