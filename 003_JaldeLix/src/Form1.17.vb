@@ -170,8 +170,6 @@ Partial Public Class Form1
     Private Function BuildDSIndex(argDS As DataSet) As DataSet
         Dim sx As String
         Dim sy As String
-        ' The form is created only to reach its map provider's projection.
-        Dim fm As New frmQMAP
 
         Dim dt As DataTable = argDS.Tables(0)
         'add x/y cols for GLIDE index
@@ -205,38 +203,38 @@ Partial Public Class Form1
             ' A null coordinate cannot be converted to Double and stops the indexing.
             x1 = dr(sx)
             y1 = dr(sy)
-            With fm.MainMap
+            ' frmQMAP's map projection, without making a frmQMAP (its New clears the saved view polygon).
+            With GMap.NET.MapProviders.OpenStreetMapProvider.Instance
                 'x8
-                gP8 = .MapProvider.Projection.FromLatLngToPixel(New GMap.NET.PointLatLng(y1, x1), 8)
-                gPx = .MapProvider.Projection.FromPixelToTileXY(gP8)
+                gP8 = .Projection.FromLatLngToPixel(New GMap.NET.PointLatLng(y1, x1), 8)
+                gPx = .Projection.FromPixelToTileXY(gP8)
                 ' Each key is the tile X and Y joined by a dash, for example tile 123, 456 gives
                 ' "123-456".
                 dr("_index8") = gPx.X.ToString & "-" & gPx.Y.ToString
                 'x10
-                gP10 = .MapProvider.Projection.FromLatLngToPixel(New GMap.NET.PointLatLng(y1, x1), 10)
-                gPx = .MapProvider.Projection.FromPixelToTileXY(gP10)
+                gP10 = .Projection.FromLatLngToPixel(New GMap.NET.PointLatLng(y1, x1), 10)
+                gPx = .Projection.FromPixelToTileXY(gP10)
                 dr("_index10") = gPx.X.ToString & "-" & gPx.Y.ToString
                 'x12
-                gP12 = .MapProvider.Projection.FromLatLngToPixel(New GMap.NET.PointLatLng(y1, x1), 12)
-                gPx = .MapProvider.Projection.FromPixelToTileXY(gP12)
+                gP12 = .Projection.FromLatLngToPixel(New GMap.NET.PointLatLng(y1, x1), 12)
+                gPx = .Projection.FromPixelToTileXY(gP12)
                 dr("_index12") = gPx.X.ToString & "-" & gPx.Y.ToString
                 'x14
-                gP14 = .MapProvider.Projection.FromLatLngToPixel(New GMap.NET.PointLatLng(y1, x1), 14)
-                gPx = .MapProvider.Projection.FromPixelToTileXY(gP14)
+                gP14 = .Projection.FromLatLngToPixel(New GMap.NET.PointLatLng(y1, x1), 14)
+                gPx = .Projection.FromPixelToTileXY(gP14)
                 dr("_index14") = gPx.X.ToString & "-" & gPx.Y.ToString
                 'x16
-                gP16 = .MapProvider.Projection.FromLatLngToPixel(New GMap.NET.PointLatLng(y1, x1), 16)
-                gPx = .MapProvider.Projection.FromPixelToTileXY(gP16)
+                gP16 = .Projection.FromLatLngToPixel(New GMap.NET.PointLatLng(y1, x1), 16)
+                gPx = .Projection.FromPixelToTileXY(gP16)
                 dr("_index16") = gPx.X.ToString & "-" & gPx.Y.ToString
                 'x18
-                gP18 = .MapProvider.Projection.FromLatLngToPixel(New GMap.NET.PointLatLng(y1, x1), 18)
-                gPx = .MapProvider.Projection.FromPixelToTileXY(gP18)
+                gP18 = .Projection.FromLatLngToPixel(New GMap.NET.PointLatLng(y1, x1), 18)
+                gPx = .Projection.FromPixelToTileXY(gP18)
                 dr("_index18") = gPx.X.ToString & "-" & gPx.Y.ToString
             End With
         Next
         ' Marks the new index values as unchanged so they are not treated as pending edits.
         dt.AcceptChanges()
-        fm.Dispose()
 
         Return argDS
     End Function
