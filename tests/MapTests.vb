@@ -126,6 +126,28 @@ Public Class MapTests
         Assert.Equal(1, drawn)
         Assert.Equal(Drawing.Color.Magenta, ref.Routes.Single().Stroke.Color)
         Assert.Equal({New PointLatLng(38.0, -84.5), New PointLatLng(38.001, -84.498)}, ref.Routes.Single().Points)
+
+        ' A QGIS export named in capitals (.QGIS.xml) is listed as its converted layer, which is kept on disk
+        IO.File.WriteAllLines((g_ZTMapFolder & "\xml\lane.QGIS.xml").Replace("\", "/"), {"<element name: Name>", "<type: String>", "<length: 50>",
+            "<GsLayer>", "<geometrytype>polyline</geometrytype><name>l1</name><xy>LINESTRING (-84.5 38, -84.498 38.001)</xy>", "</GsLayer>"})
+        CallPrivate(map.cboReferenceLayer, "OnDropDown", EventArgs.Empty)
+        Assert.Contains("lane.shp.gse.xml", map.cboReferenceLayer.Items.Cast(Of String))
+        Dim lane As New DataSet
+        lane.ReadXml((g_ZTMapFolder & "\xml\lane.shp.gse.xml").Replace("\", "/"), XmlReadMode.ReadSchema)
+        Assert.Equal("polyline", lane.Tables(1).Rows(0)("geometrytype"))
+        CType(g_Form, Form).Close()
+    End Sub
+
+    <Fact>
+    Public Sub SavesTheMapLocationWithItsZoom()
+        Dim map As frmZMap = OpenMap()
+        map.MainMap.Position = New PointLatLng(38.0, -84.5)
+        map.MainMap.Zoom = 15
+        map.butSaveLocation.PerformClick()
+        Dim saved() As String = ReadINI(g_ZTMapFolder & "\defaults.ini", "[LOCATION]").Split(","c)
+        Assert.Equal(38.0, Val(saved(0)), 3)
+        Assert.Equal(-84.5, Val(saved(1)), 3)
+        Assert.Equal("15", saved(2))
         CType(g_Form, Form).Close()
     End Sub
 
