@@ -33,8 +33,9 @@ Public Class NetworkTests
     End Function
 
     ''' <summary>Form1 on the layers folder with a project picked (as MapTests), the network built from the line layer (and node layer) picked in the Build tab.</summary>
-    Private Shared Function Build(folder As String, withValves As Boolean) As Form1
+    Private Shared Function Build(folder As String, withValves As Boolean, Optional fidBase As Integer = 0) As Form1
         Layer(folder, "mains", Mains)
+        If fidBase > 0 Then Sqlite(IO.Path.Combine(folder, "mains.sqlite"), "update mains set ogc_fid = ogc_fid + " & fidBase)
         If withValves Then Layer(folder, "valves", {"POINT (-84 38.002)", "POINT (-83.999 38.001)"})
         Dim main As Form1 = StartForm1(folder)
         PickNewProject(main)
@@ -124,6 +125,22 @@ Public Class NetworkTests
             main.cboTargetNetwork.Text = ""
             main.butNetValves.PerformClick()
             Assert.Empty(main.ListView7.Items)
+        End Using
+    End Sub
+
+    ''' <summary>Mains whose ogc_fid lie above 100000: the map's Results after a trace from main 1 draws the traced mains.</summary>
+    <Fact>
+    Public Sub ResultsDrawTracedMainsWithLargeFids()
+        Dim folder As String = NewFolder()
+        Using main As Form1 = Build(folder, False, 100000)
+            ShowTabsOf(main.butNetTrace)
+            main.butNetwork.PerformClick()
+            main.DataGridView10.CurrentCell = main.DataGridView10.Rows(0).Cells(1)
+            main.butNetTrace.PerformClick()
+            Dim map As frmNetMap = NetMap(main)
+            ShowTabsOf(map.butResults)
+            map.butResults.PerformClick()
+            Assert.Equal({"100001", "100002", "100003", "100004"}, map.MainMap.Overlays.First(Function(o) o.Id = "reference").Routes.Select(Function(r) r.Name))
         End Using
     End Sub
 
