@@ -16,7 +16,8 @@ Partial Public Class frmGPS2GIS
         Dim sWKT As String
 
         Dim conn As String
-        Dim adp As SQLiteDataAdapter
+        Dim adp As SQLiteDataAdapter = Nothing
+        Dim cmdBld As SQLiteCommandBuilder = Nothing
 
         Dim dtPolyTable As DataTable
         Dim ds As DataSet
@@ -28,8 +29,6 @@ Partial Public Class frmGPS2GIS
 
             Dim ptCNT As Integer
 
-            Dim cmdBld As SQLiteCommandBuilder
-
             conn = asFName
             Dim sqlSelect As String = ""
             sqLite = "select * from [" & targetlayer & "]"
@@ -40,7 +39,7 @@ Partial Public Class frmGPS2GIS
             For Each myCol In ds.Tables(0).Columns
                 ' geom is left out of the select, so the command builder generates INSERT and
                 ' UPDATE statements that never touch that column.
-                If myCol.Caption.ToLower <> "geom" Then sqlSelect = sqlSelect & myCol.Caption & ", "
+                If myCol.Caption.ToLower <> "geom" Then sqlSelect = sqlSelect & "[" & myCol.Caption & "], "
             Next
             sqlSelect = sqlSelect.Trim
             ' Removes the trailing comma left by the loop, e.g. "select a, b, " becomes "select a,
@@ -351,7 +350,7 @@ Partial Public Class frmGPS2GIS
 
                                                         End If
 
-                                                    Case "double", "integer", "int16", "int32"
+                                                    Case "double", "integer", "int16", "int32", "int64"
                                                         drLocal(myColLocal.Caption) = Val(mapRow.Cells(2).Value.ToString)
 
                                                     Case Else
@@ -377,6 +376,7 @@ Partial Public Class frmGPS2GIS
                     End If
                     Dim geoTest As String
                     geoTest = geomType.ToLower
+                    sWKT = Nothing
                     Select Case geoTest
                         Case "point"
                             Dim xVal, yVal As Double
@@ -452,7 +452,7 @@ Partial Public Class frmGPS2GIS
                             If geomType.ToLower = "point" Then
                                 drLocal.Item("wkt_geometry") = sWKT
                             Else
-                                If Not argUpdate Then
+                                If Not argUpdate AndAlso sWKT IsNot Nothing Then
                                     Select Case GeoType.ToLower
                                         Case "linestring"
                                             drLocal.Item("wkt_geometry") = sWKT
@@ -485,6 +485,12 @@ Partial Public Class frmGPS2GIS
             ListBox1.Items.Add("Error: " & CStr(GSID) & "-" & ex.Message)
             ListBox1.Items.Add("FAILED")
             m_ErrorOccurred = True
+        Finally
+            If cmdBld IsNot Nothing Then cmdBld.Dispose()
+            If adp IsNot Nothing Then
+                If adp.SelectCommand IsNot Nothing AndAlso adp.SelectCommand.Connection IsNot Nothing Then adp.SelectCommand.Connection.Dispose()
+                adp.Dispose()
+            End If
         End Try
     End Sub
 
