@@ -250,8 +250,8 @@ Partial Public Class frmGPS2GIS
                 If newRecord Then
                     If matchid >= 0 Then
                         If matchid >= 0 Then
-                            ' The stored row position picks the matching row in dtb.
-                            newRow = dtb.Rows(gpsrecnum.Item(matchid))
+                            ' The row in dtb whose muid_g equals the matched key is used.
+                            newRow = dtb.Rows.Cast(Of DataRow)().First(Function(r) Not IsDBNull(r.Item("muid_g")) AndAlso r.Item("muid_g").ToString = mediafile)
                         Else
                             newRow = dtb.Rows.Add()
                             If DataTableColumnExists(dtb, "costfactor") Then
@@ -359,15 +359,16 @@ Partial Public Class frmGPS2GIS
                         End If
                     Next
                     newRow.Item("muid_g") = mediafile
+                    List1 = ""
                     Select Case gpsGeometryType.ToLower
                         Case "point"
                             ' Point text is built in x-then-y order, e.g. "point (500 600)".
-                            List1 = "point" & " (" & reader.Item("x1").ToString & " " & reader.Item("y1").ToString & ")"
+                            List1 = "point" & " (" & Convert.ToString(reader.Item("x1"), System.Globalization.CultureInfo.InvariantCulture) & " " & Convert.ToString(reader.Item("y1"), System.Globalization.CultureInfo.InvariantCulture) & ")"
                         Case "polyline", "polygon"
                             gpsgeom = ReadGeometry(reader.Item("geometry"))
-                            If gpsGeometryType = "polygon" Then
+                            If gpsGeometryType.ToLower = "polygon" Then
                                 List1 = utm2gis.PointstoList2(gpsgeom, "polygon")
-                            ElseIf gpsGeometryType = "polyline" Then
+                            ElseIf gpsGeometryType.ToLower = "polyline" Then
                                 List1 = utm2gis.PointstoList2(gpsgeom, "polyline")
                             End If
                     End Select
@@ -375,7 +376,7 @@ Partial Public Class frmGPS2GIS
 
                     ' A failure to set geolist is ignored, so the row is still saved.
                     Try
-                        If DataTableColumnExists(newRow.Table, "geolist") Then newRow.Item("geolist") = List1
+                        If List1 <> "" AndAlso DataTableColumnExists(newRow.Table, "geolist") Then newRow.Item("geolist") = List1
                     Catch ex_setgeolist As Exception
 
                     End Try
@@ -385,7 +386,7 @@ Partial Public Class frmGPS2GIS
             ' line saves nothing.
             adp.Update(dst, "import")
             'get the geom - have to use the current table data for the Geometry Objects
-            If gpsGeometryType = "polyline" Or gpsGeometryType = "polygon" Or gpsGeometryType = "point" Then
+            If LCase(gpsGeometryType) = "polyline" Or LCase(gpsGeometryType) = "polygon" Or LCase(gpsGeometryType) = "point" Then
                 'update the geom function
                 Dim cfd1 As New clsSQLTools
                 Dim sql_sssp As String
