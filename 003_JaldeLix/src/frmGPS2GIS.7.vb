@@ -28,6 +28,8 @@ Partial Public Class frmGPS2GIS
         Dim blBboolean As Boolean
         Dim lngMaxRecordCount As Integer
         Dim xmlIntersect As BinaryReader
+        Dim daQuery As SQLiteDataAdapter = Nothing
+        Dim objCmd2 As SQLiteCommandBuilder = Nothing
 
         Try
             Dim strFile As String = sqLITELocation
@@ -39,7 +41,7 @@ Partial Public Class frmGPS2GIS
             strSelect = "select " 'clear the select statement
             For Each dc1 As DataColumn In ds1.Tables(0).Columns
                 If dc1.Caption.ToLower <> "geom" Then
-                    strSelect = strSelect & dc1.Caption & ", " 'now add the field name and comma
+                    strSelect = strSelect & "[" & dc1.Caption & "], " 'now add the field name and comma
                 End If
             Next
             strSelect = strSelect.Trim.Trim(",") 'trim the trailing space and comma
@@ -60,14 +62,14 @@ Partial Public Class frmGPS2GIS
             ds1 = Nothing
             ' With synchronous writes and the rollback journal switched off, an interruption
             ' during Update can leave the database file partly written.
-            Dim daQuery As New SQLiteDataAdapter(strSelect, New SQLiteConnection("Data Source=" & sqLITELocation & ";Version=3;Synchronous = Off;Journal Mode = Off"))
+            daQuery = New SQLiteDataAdapter(strSelect, New SQLiteConnection("Data Source=" & sqLITELocation & ";Version=3;Synchronous = Off;Journal Mode = Off"))
 
             changedSet = New DataSet
             daQuery.Fill(changedSet, "import")
             ' UPDATE commands generated from the select need a primary key column among the
             ' selected columns. Bracket quoting lets field names with spaces or reserved words
             ' through.
-            Dim objCmd2 As New SQLiteCommandBuilder(daQuery)
+            objCmd2 = New SQLiteCommandBuilder(daQuery)
             objCmd2.QuotePrefix = "["
             objCmd2.QuoteSuffix = "]"
             Dim dtInsert As DataTable = changedSet.Tables(0)
@@ -297,7 +299,7 @@ Partial Public Class frmGPS2GIS
                                                             'this is not a datetime field and no year exists
                                                         End If
                                                     End If
-                                                Case "double", "integer", "int16", "int32"
+                                                Case "double", "integer", "int16", "int32", "int64"
                                                     newRow(dcMatch.Caption) = Val(dr.Cells(2).Value.ToString)
                                                 Case Else
                                                     newRow(dcMatch.Caption) = dr.Cells(2).Value.ToString
@@ -312,6 +314,7 @@ Partial Public Class frmGPS2GIS
                     Dim strText As String = geomType.ToLower
                     Dim dblX As Double
                     Dim dblY As Double
+                    strFileOut = Nothing
                     Select Case strText
                         Case "point"
                             dblX = drExp.Item("x1")
@@ -352,9 +355,9 @@ Partial Public Class frmGPS2GIS
                             End If
                         Case "polyline", "polygon"
                             Dim mypntarray() As PNT2D = modJaldeLix.ReadGeometry(drExp("geometry"))
-                            If geomType = "polygon" Then
+                            If strText = "polygon" Then
                                 strFileOut = obj.PointstoList2(mypntarray, "polygon")
-                            ElseIf geomType = "polyline" Then
+                            ElseIf strText = "polyline" Then
                                 strFileOut = obj.PointstoList2(mypntarray, "polyline")
                             End If
                     End Select
@@ -362,7 +365,7 @@ Partial Public Class frmGPS2GIS
                     Try
                         ' The WKT is stored only when the table has a wkt_geometry column, and
                         ' errors while setting it are ignored.
-                        If DataTableColumnExists(newRow.Table, "wkt_geometry") Then
+                        If strFileOut IsNot Nothing AndAlso DataTableColumnExists(newRow.Table, "wkt_geometry") Then
                             newRow("wkt_geometry") = strFileOut
                         End If
                     Catch ex As Exception
@@ -420,6 +423,12 @@ Partial Public Class frmGPS2GIS
         Catch ex As Exception
             ListBox1.Items.Add("Error: " & k.ToString & "-" & ex.Message)
             ListBox1.Items.Add("FAILED")
+        Finally
+            If objCmd2 IsNot Nothing Then objCmd2.Dispose()
+            If daQuery IsNot Nothing Then
+                If daQuery.SelectCommand IsNot Nothing AndAlso daQuery.SelectCommand.Connection IsNot Nothing Then daQuery.SelectCommand.Connection.Dispose()
+                daQuery.Dispose()
+            End If
         End Try
 
     End Sub
