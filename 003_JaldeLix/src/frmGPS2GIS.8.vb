@@ -52,7 +52,7 @@ Partial Public Class frmGPS2GIS
             Catch ex As Exception
                 gtype = "point"
             End Try
-            Dim musid_g As String = rtable("muid_g")
+            Dim musid_g As String = If(DataTableColumnExists(rdataset.Tables(0), "muid_g"), rtable("muid_g").ToString, "")
             Dim linkid As String = ""
             If (hasLinkid) Then
                 linkid = rtable("linkid").ToString
@@ -85,6 +85,7 @@ Partial Public Class frmGPS2GIS
                 End If
             End If
             If procID Then
+                gt = ""
                 Select Case gtype.ToLower
                     Case "point"
                         dx = rtable("xlong")
@@ -118,10 +119,10 @@ Partial Public Class frmGPS2GIS
                             gt = "POINT (" & dx.ToString(System.Globalization.CultureInfo.InvariantCulture) & " " & dy.ToString(System.Globalization.CultureInfo.InvariantCulture) & ")"
                         End If
                     Case "polyline", "polygon"
-
+                        gt = rtable("geolist").ToString
                 End Select
-                ' A failing statement is swallowed, so its id is left out of the returned list and
-                ' gets no attributes in UpdateTableWFPOST.
+                ' A failing statement is reported in ListBox1, and its id is left out of the
+                ' returned list, so it gets no attributes in UpdateTableWFPOST.
                 Try
                     If m_TargetLink.ToLower = "linkid" And hasLinkid And linkid <> "" Then
                         If (argUpdate) Then
@@ -130,29 +131,25 @@ Partial Public Class frmGPS2GIS
                             ' the source linkid, and that linkid is what gets reported.
                             qry = "update """ & pgis & """ set geom = ST_Transform(ST_GeomFromEWKT('SRID=4269;" & gt & "')," & g_PostSRID.ToString & ") where muid_g = '" & linkid.Replace("'", "''") & "'"
                             Dim pc As New clsWorkFlows
-                            pc.UpdatePOSTGISTable2(g_PostGIS, pgis, qry)
-                            updatelist.Add(linkid)
+                            If pc.UpdatePOSTGISTable2(g_PostGIS, pgis, qry) Then updatelist.Add(linkid) Else ListBox1.Items.Add("Error: " & linkid & "-" & g_GsGoErrList(g_GsGoErrList.Count - 1).errMessage)
                         Else
                             qry = "insert into """ & pgis & """ (muid_g, geom) values ('" & musid_g.Replace("'", "''") & "', ST_Transform(ST_GeomFromEWKT('SRID=4269;" & gt & "')," & g_PostSRID.ToString & "))"
                             Dim pc As New clsWorkFlows
-                            pc.UpdatePOSTGISTable2(g_PostGIS, pgis, qry)
-                            updatelist.Add(musid_g)
+                            If pc.UpdatePOSTGISTable2(g_PostGIS, pgis, qry) Then updatelist.Add(musid_g) Else ListBox1.Items.Add("Error: " & musid_g & "-" & g_GsGoErrList(g_GsGoErrList.Count - 1).errMessage)
                         End If
                     Else
                         If (argUpdate) Then
                             qry = "update """ & pgis & """ set geom = ST_Transform(ST_GeomFromEWKT('SRID=4269;" & gt & "')," & g_PostSRID.ToString & ") where muid_g = '" & musid_g.Replace("'", "''") & "'"
                             Dim pc As New clsWorkFlows
-                            pc.UpdatePOSTGISTable2(g_PostGIS, pgis, qry)
-                            updatelist.Add(musid_g)
+                            If pc.UpdatePOSTGISTable2(g_PostGIS, pgis, qry) Then updatelist.Add(musid_g) Else ListBox1.Items.Add("Error: " & musid_g & "-" & g_GsGoErrList(g_GsGoErrList.Count - 1).errMessage)
                         Else
                             qry = "insert into """ & pgis & """ (muid_g, geom) values ('" & musid_g.Replace("'", "''") & "', ST_Transform(ST_GeomFromEWKT('SRID=4269;" & gt & "')," & g_PostSRID.ToString & "))"
                             Dim pc As New clsWorkFlows
-                            pc.UpdatePOSTGISTable2(g_PostGIS, pgis, qry)
-                            updatelist.Add(musid_g)
+                            If pc.UpdatePOSTGISTable2(g_PostGIS, pgis, qry) Then updatelist.Add(musid_g) Else ListBox1.Items.Add("Error: " & musid_g & "-" & g_GsGoErrList(g_GsGoErrList.Count - 1).errMessage)
                         End If
                     End If
                 Catch ex As Exception
-
+                    ListBox1.Items.Add("Error: " & ex.Message)
                 End Try
             End If
         End While
@@ -179,12 +176,12 @@ Partial Public Class frmGPS2GIS
             target = "select "
             For Each r As DataColumn In pdataset.Tables(0).Columns
                 If r.Caption.ToLower <> "geom" Then
-                    target = target & r.Caption & ", "
+                    target = target & """" & r.Caption & """, "
                 End If
             Next
             ' "select a, b, " becomes "select a, b".
             target = target.Trim.Trim(","c)
-            target = target & " from " & pgis & ""
+            target = target & " from """ & pgis & """"
             Dim musidlistp As List(Of String) = New List(Of String)
             Dim idListp As List(Of Integer) = New List(Of Integer)
             Dim cntp As Integer = 0
@@ -199,12 +196,14 @@ Partial Public Class frmGPS2GIS
                 cntp += 1
             Next
             pdataset = Nothing
-            Dim ad As New Odbc.OdbcDataAdapter(target, New OdbcConnection(g_PostGIS))
+            Using odbcConn As New OdbcConnection(g_PostGIS), ad As New Odbc.OdbcDataAdapter(target, odbcConn)
             Dim d_set As New DataSet
             ad.Fill(d_set, "import")
             ' The command builder generates the update command for ad.Update from the adapter's
             ' select.
             Dim builder As New Odbc.OdbcCommandBuilder(ad)
+            builder.QuotePrefix = """"
+            builder.QuoteSuffix = """"
             Dim dt As DataTable = d_set.Tables(0)
             If Not (dt Is Nothing) Then
                 ListBox1.Items.Add(cboTargetFeature.Text & " Opened for update")
@@ -390,7 +389,7 @@ Partial Public Class frmGPS2GIS
                                                                 End If
                                                             End If
                                                         End If
-                                                    Case "double", "integer", "int16", "int32"
+                                                    Case "double", "integer", "int16", "int32", "int64"
                                                         rw(c.Caption) = Val(gRow.Cells(2).Value.ToString)
                                                     Case Else
                                                         rw(c.Caption) = gRow.Cells(2).Value.ToString
@@ -415,6 +414,7 @@ Partial Public Class frmGPS2GIS
             ' All attribute changes go out in this one call. An exception anywhere earlier means
             ' none are written.
             ad.Update(d_set, "import")
+            End Using
         Catch ex As Exception
             ' cnt is the number of rows that had attributes filled before the failure.
             ListBox1.Items.Add("Error: " & cnt.ToString & "-" & ex.Message)
