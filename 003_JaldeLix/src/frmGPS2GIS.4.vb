@@ -17,7 +17,7 @@ Partial Public Class frmGPS2GIS
             ' are built from it. For example, roads.shp gives roads.prj and roads.dbf.
             Dim strFullLayerNamenoExt As String = modJaldeLix.CheckforSlash(txtSHPFolder.Text) & cboSHPfiles.Text
 
-            Dim strPRJFile As String = strFullLayerNamenoExt.Replace(".shp", ".prj")
+            Dim strPRJFile As String = System.IO.Path.ChangeExtension(strFullLayerNamenoExt, ".prj")
 
             Dim strProjection As String = ""
 
