@@ -244,8 +244,8 @@ Partial Public Class frmGPS2GIS
             Dim lstIndex As New List(Of Integer)
             Dim x As Integer = 0
             ' x counts every row, including those with a null muid_g, so lstIndex holds row
-            ' positions. These positions are applied to dtMain, which a separate query loads, so
-            ' both queries must return rows in the same order.
+            ' positions. dtMain is loaded by a separate query, so a matched row is found in it by
+            ' its muid_g rather than by these positions.
             For Each drI As DataRow In dsTF.Tables(0).Rows
                 If Not IsDBNull(drI("muid_g")) Then
                     lstMuid_g.Add(drI("muid_g"))
@@ -380,7 +380,7 @@ Partial Public Class frmGPS2GIS
 
                     If iRowCnt >= 0 Then
                         If iRowCnt >= 0 Then
-                            drNEW = dtMain.Rows(lstIndex.Item(iRowCnt))
+                            drNEW = dtMain.Rows.Cast(Of DataRow)().First(Function(r) Not IsDBNull(r.Item("muid_g")) AndAlso r.Item("muid_g").ToString = sWFMUID_G)
                         Else
                             drNEW = dtMain.Rows.Add()
                             If modJaldeLix.DataTableColumnExists(dtMain, "costfactor") Then
@@ -493,7 +493,7 @@ Partial Public Class frmGPS2GIS
                     drNEW("muid_g") = sWFMUID_G
 
                     'handle geom update for upload to sql
-                    Dim sGeomString As String
+                    Dim sGeomString As String = ""
                     Select Case sGeomType.ToLower
                         Case "point"
                             ' WKT puts longitude first, for example "point (-93.2 44.9)".
@@ -503,9 +503,9 @@ Partial Public Class frmGPS2GIS
                             'need to rebuild geometry
                             Dim pnt2DS() As modJaldeLix.PNT2D
                             pnt2DS = modJaldeLix.ReadGeometry(drWFX("geometry"))
-                            If sGeomType = "polygon" Then
+                            If sGeomType.ToLower = "polygon" Then
                                 sGeomString = geomFromWKT.PointstoList2(pnt2DS, "polygon")
-                            ElseIf sGeomType = "polyline" Then
+                            ElseIf sGeomType.ToLower = "polyline" Then
                                 sGeomString = geomFromWKT.PointstoList2(pnt2DS, "polyline")
                             End If
                         Case Else
@@ -514,7 +514,7 @@ Partial Public Class frmGPS2GIS
 
                     'if geolist exists in target, update it with the geometry string from the workflow
                     Try
-                        If modJaldeLix.DataTableColumnExists(drNEW.Table, "geolist") Then
+                        If sGeomString <> "" AndAlso modJaldeLix.DataTableColumnExists(drNEW.Table, "geolist") Then
                             drNEW("geolist") = sGeomString
                         End If
                     Catch ex As Exception
@@ -530,7 +530,7 @@ Partial Public Class frmGPS2GIS
             rdWF.Update(dsImportFile, "import")
 
             'Now we can insert spatial object into Target.
-            If sGeomType = "polyline" Or sGeomType = "polygon" Or sGeomType = "point" Then
+            If LCase(sGeomType) = "polyline" Or LCase(sGeomType) = "polygon" Or LCase(sGeomType) = "point" Then
                 Dim cTools As New clsSQLTools
                 Dim strSQL As String
                 ' Rebuilds geom from the geolist text with SRID 4269 for every row in the table,
