@@ -42,6 +42,8 @@ Partial Public Class frmGPS2GIS
         Dim strGeom As String = m_sqLITE(2)
 
         Dim shpReader As System.IO.BinaryReader = Nothing
+        Dim da As SQLiteDataAdapter = Nothing
+        Dim cb As SQLiteCommandBuilder = Nothing
 
         Try
             Dim sqlDS As DataSet
@@ -85,11 +87,11 @@ Partial Public Class frmGPS2GIS
 
             ' With synchronous writes and the journal off, writes skip SQLite's crash protection
             ' in exchange for speed.
-            Dim da As New SQLiteDataAdapter(strSelectList, New SQLiteConnection("Data Source=" & strImportFileName & ";Version=3;Synchronous = Off;Journal Mode = Off"))
+            da = New SQLiteDataAdapter(strSelectList, New SQLiteConnection("Data Source=" & strImportFileName & ";Version=3;Synchronous = Off;Journal Mode = Off"))
             Dim ds As New DataSet
             da.Fill(ds, "import")
 
-            Dim cb As New SQLiteCommandBuilder(da)
+            cb = New SQLiteCommandBuilder(da)
             cb.QuotePrefix = "["
             cb.QuoteSuffix = "]"
 
@@ -669,6 +671,11 @@ Partial Public Class frmGPS2GIS
             ListBox1.Items.Add("FAILED")
         Finally
             If shpReader IsNot Nothing Then shpReader.Close()
+            If cb IsNot Nothing Then cb.Dispose()
+            If da IsNot Nothing Then
+                If da.SelectCommand IsNot Nothing AndAlso da.SelectCommand.Connection IsNot Nothing Then da.SelectCommand.Connection.Dispose()
+                da.Dispose()
+            End If
         End Try
 
     End Sub
