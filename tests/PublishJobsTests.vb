@@ -84,6 +84,34 @@ Public Class PublishJobsTests
     End Sub
 
     ''' <summary>
+    ''' Lines into a SQLite line layer with a space in a column name: each line keeps its own
+    ''' geometry whatever the case of its type, and a default with a unit fills an integer column.
+    ''' </summary>
+    <Fact>
+    Public Sub FieldXmlExportLinesIntoSqliteLineLayer()
+        Dim layers As String = NewFolder(), exports As String = NewFolder()
+        Dim file As String = IO.Path.Combine(layers, "mains.sqlite")
+        Sqlite(file, "create table mains (ogc_fid integer primary key, muid_g text, [pipe size] text, diameter integer, wkt_geometry text)")
+        Sqlite(file, "insert into mains (muid_g, [pipe size], diameter, wkt_geometry) values ('old-1', '6 in', 6, 'LINESTRING (-84.4 38.1, -84.41 38.11)')")
+        Dim ds As New DataSet("export")
+        Dim t As DataTable = ds.Tables.Add("lines")
+        t.Columns.Add("muid_g") : t.Columns.Add("pipe size") : t.Columns.Add("geometrytype") : t.Columns.Add("geometry")
+        t.Rows.Add("l-1", "8 in", "polyline", "<g><X>-84.5</X><Y>38.2</Y><X>-84.51</X><Y>38.21</Y></g>")
+        t.Rows.Add("l-2", "10 in", "Polyline", "<g><X>-84.6</X><Y>38.3</Y><X>-84.61</X><Y>38.31</Y></g>")
+        ds.WriteXml(IO.Path.Combine(exports, "lines.gse.xml"), XmlWriteMode.WriteSchema)
+        Dim main As Form1 = StartForm1(layers)
+        Dim gps As frmGPS2GIS = Gps2GisOnExport(main, exports, "lines.gse.xml")
+        gps.butConnect.PerformClick()
+        gps.butAutoMatch.PerformClick()
+        gps.DataGridView3.Rows.Cast(Of DataGridViewRow).Single(Function(r) "diameter".Equals(r.Cells(0).Value)).Cells(2).Value = "8 in"
+        gps.butRun.PerformClick()
+        Dim rows As DataTable = Sqlite(file, "select muid_g, [pipe size], diameter, wkt_geometry from mains order by ogc_fid")
+        Assert.Equal({"old-1|6 in|6|LINESTRING (-84.4 38.1, -84.41 38.11)", "l-1|8 in|8|LINESTRING (-84.5 38.2, -84.51 38.21)", "l-2|10 in|8|LINESTRING (-84.6 38.3, -84.61 38.31)"},
+                     rows.Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)))
+        main.Close()
+    End Sub
+
+    ''' <summary>
     ''' Into PostGIS the geometry goes in first and the attributes then go to the row of the same
     ''' muid_g; a rerun adds nothing. A shapefile can't go to PostGIS, and Connect says so.
     ''' </summary>
