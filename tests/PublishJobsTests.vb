@@ -144,6 +144,48 @@ Public Class PublishJobsTests
         main.Close()
     End Sub
 
+    ''' <summary>
+    ''' Into a PostGIS point layer with a capitalised column: the point's attribute reaches its row,
+    ''' and a line the layer refuses is reported and left out without losing the other attributes.
+    ''' </summary>
+    <Fact>
+    Public Sub FieldXmlExportIntoPostgisLayerWithACapitalisedColumn()
+        Dim layers As String = NewFolder(), exports As String = NewFolder()
+        Run("bash", RepoPath("data", "postgis", "start.sh") & " " & layers)
+        Dim cfg As String = IO.Path.Combine(layers, "_postgis", "gsgo-postgis.cfg")
+        IO.File.WriteAllText(cfg, IO.File.ReadAllText(cfg).Replace("public:hydrants:POINT:id", "public:valves_pg:POINT:id"))
+        ' The program reads the PostGIS file once; it is read again here from this folder.
+        Dim postConnection As Reflection.FieldInfo = GetType(frmMessage).Assembly.GetType("JaldeLix.modJaldeLix").GetField("m_PostConnection", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic)
+        postConnection.SetValue(Nothing, "")
+        Try
+            Dim main As Form1 = StartForm1(layers)
+            Using cn As New Odbc.OdbcConnection(g_PostGIS)
+                cn.Open()
+                Dim cmd As New Odbc.OdbcCommand("drop table if exists valves_pg; create table valves_pg (id serial primary key, muid_g varchar(50), ""ValveType"" varchar(50), geom geometry(Point, 4326)); " &
+                                                "insert into valves_pg (muid_g, ""ValveType"", geom) values ('v-0', 'Gate', ST_SetSRID(ST_MakePoint(-84.8, 38.1), 4326))", cn)
+                cmd.ExecuteNonQuery()
+                main.cboConnection.SelectedItem = "POSTGIS"
+                Application.DoEvents()
+                Dim ds As New DataSet("export")
+                Dim t As DataTable = ds.Tables.Add("valves")
+                t.Columns.Add("muid_g") : t.Columns.Add("ValveType") : t.Columns.Add("geometrytype") : t.Columns.Add("geometry")
+                t.Columns.Add("x1", GetType(Double)) : t.Columns.Add("y1", GetType(Double))
+                t.Rows.Add("v-1", "Butterfly", "point", Nothing, -84.5, 38.2)
+                t.Rows.Add("v-2", "Ball", "polyline", "<g><X>-84.6</X><Y>38.3</Y><X>-84.61</X><Y>38.31</Y></g>", -84.6, 38.3)
+                ds.WriteXml(IO.Path.Combine(exports, "valves.gse.xml"), XmlWriteMode.WriteSchema)
+                Dim gps As frmGPS2GIS = Gps2GisOnExport(main, exports, "valves.gse.xml")
+                ConnectMatchRun(gps)
+                Dim rows As New DataTable
+                rows.Load(New Odbc.OdbcCommand("select muid_g, ""ValveType"", ST_AsText(geom) from valves_pg order by id", cn).ExecuteReader())
+                Assert.Equal({"v-0|Gate|POINT(-84.8 38.1)", "v-1|Butterfly|POINT(-84.5 38.2)"}, rows.Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)))
+                Assert.Contains(gps.ListBox1.Items.Cast(Of String), Function(line) line.StartsWith("Error: v-2-"))
+            End Using
+            main.Close()
+        Finally
+            postConnection.SetValue(Nothing, "")
+        End Try
+    End Sub
+
     ''' <summary>.dbf attributes are read through Jet OLE DB, which Mono lacks: Connect says so and nothing crashes later.</summary>
     <Fact>
     Public Sub ShapefileConnectSaysJetIsMissing()
