@@ -70,8 +70,8 @@ Module modWebGS
         ' Return the point on the given line where the
         ' perpendicular from the picked point intersects
         Try
-            ' Near-vertical lines use a 0.01 tolerance, but horizontal ones need exact equality.
-            If Math.Abs(LinePt1.X - LinePt2.X) < 0.01 Then
+            ' Only exactly vertical or horizontal lines are taken apart, which avoids a division by zero in the slope.
+            If LinePt1.X = LinePt2.X Then
 
                 RetX = LinePt1.X
                 RetY = PickPt.Y
