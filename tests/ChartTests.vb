@@ -55,4 +55,32 @@ Public Class ChartTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Rows copied with an id column first and a line break at the end, as a layer's grid copies
+    ''' them, pasted into the profile's grid: each row is kept as copied. Profile pressed before
+    ''' anything is pasted does nothing.
+    ''' </summary>
+    <Fact>
+    Public Sub PasteOfRowsEndingInALineBreakFillsTheProfileGrid()
+        g_RootWebIDPath = NewFolder()
+        g_GoProject = New GoProjectEntity("uid", "p1") With {.MapSyncType = "gs"}
+        Dim main As Form1 = StartForm1()
+        Dim profile As frmProfile = Field(Of frmProfile)(main, "m_Profile")
+        ShowTabsOf(profile.Panel1)
+        Try
+            profile.butProfile.PerformClick()
+            Assert.Equal(Cursors.Default, main.Cursor)
+
+            Clipboard.SetText("ogc_fid" & vbTab & "wkt_geometry" & vbTab & "name" & vbCrLf &
+                              "1" & vbTab & "LINESTRING(-84.5 38.0,-84.5 38.0027)" & vbTab & "A" & vbCrLf &
+                              "2" & vbTab & "LINESTRING(-84.4 38.0,-84.4 38.0027)" & vbTab & "B" & vbCrLf)
+            profile.butNetPaste.PerformClick()
+            Dim pasted As System.Data.DataTable = profile.DataGridView10.DataSource
+            Dim rows = pasted.Rows.Cast(Of System.Data.DataRow).Select(Function(r) String.Join("|", r.ItemArray))
+            Assert.Equal({"1|LINESTRING(-84.5 38.0,-84.5 38.0027)|A", "2|LINESTRING(-84.4 38.0,-84.4 38.0027)|B"}, rows)
+        Finally
+            main.Close()
+        End Try
+    End Sub
+
 End Class
