@@ -425,16 +425,19 @@ Public Class PublishJobsTests
 
     ''' <summary>
     ''' A feature's location field filled from the location picker its button opens: the XY tab gives
-    ''' the feature's own position in degrees and minutes.
+    ''' the feature's own position in degrees and minutes, or in degrees, minutes and seconds, where a
+    ''' longitude just west of Greenwich keeps its minus although its whole degrees are zero.
     ''' </summary>
-    <Fact>
-    Public Sub LocationFieldTakesTheFeaturePositionFromThePicker()
+    <Theory>
+    <InlineData(-84.25, 38.5, False, "38°30.000', -84°15.000'")>
+    <InlineData(-0.25, 51.5, True, "51°30'0.000"", -0°15'0.000""")>
+    Public Sub LocationFieldTakesTheFeaturePositionFromThePicker(argX As Double, argY As Double, argDMS As Boolean, argExpected As String)
         Dim main As Form1 = StartForm1(NewFolder())
         Dim demo As String = RepoPath("data", "db", "demoL")
         Dim id As String = Guid.NewGuid().ToString("N").Substring(0, 8)
         Dim table As String = "pick" & id, location As String = "Loc" & id
         Sqlite(demo, "create table " & table & " (GsID integer primary key, MUID_G nvarchar(50), XLong float, YLat float, " & location & " nvarchar(50))")
-        Sqlite(demo, "insert into " & table & " (MUID_G, XLong, YLat) values ('p-1', -84.25, 38.5)")
+        Sqlite(demo, "insert into " & table & " (MUID_G, XLong, YLat) values ('p-1', " & argX.ToString(Globalization.CultureInfo.InvariantCulture) & ", " & argY.ToString(Globalization.CultureInfo.InvariantCulture) & ")")
         Sqlite(demo, "insert into GsGoFieldOptions (GsFieldName, GsFieldOption) values ('" & location & "', '<getlocation>')")
         g_Blob.GoUser.MapSyncType = "gs"
         main.cboSource.Text = "Workflows"
@@ -442,7 +445,7 @@ Public Class PublishJobsTests
         Dim picked As String = Nothing
         Dim pick As Timer = EachShown(Of frmPickAddress)(Sub(p)
                                                              p.TabControl1.SelectedIndex = 4
-                                                             p.radDM.Checked = True
+                                                             If argDMS Then p.radDMS.Checked = True Else p.radDM.Checked = True
                                                              p.Button2.PerformClick()
                                                          End Sub)
         Dim edit As Timer = EachShown(Of frmEditFeature)(Sub(f)
@@ -460,7 +463,7 @@ Public Class PublishJobsTests
         edit.Stop() : pick.Stop()
         Sqlite(demo, "drop table " & table)
         Sqlite(demo, "delete from GsGoFieldOptions where GsFieldName = '" & location & "'")
-        Assert.Equal("38°30.000', -84°15.000'", picked)
+        Assert.Equal(argExpected, picked)
         main.Close()
     End Sub
 
