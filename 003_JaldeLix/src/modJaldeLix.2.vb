@@ -77,7 +77,7 @@ Partial Module modJaldeLix
 
     ''' <summary>
     ''' Sets up a workflow from the template at argPath and its companion files argPath.table.txt
-    ''' and argPath.forms. Any exception ends the setup without a report and leaves the earlier
+    ''' and argPath.forms. Any exception ends the setup, is logged and leaves the earlier
     ''' steps in place.
     ''' </summary>
     Friend Sub AddWorkflowTemplate(ByVal argPath As String)
@@ -178,9 +178,9 @@ Partial Module modJaldeLix
                         oForm = g_Blob.QueryGoForm(g_Blob.GoUser.WebID, o.ID)
                         If oForm IsNot Nothing Then g_Blob.DeleteGoForm(oForm)
                         If g_Blob.AddGoForm(g_Blob.GoUser.WebID, o.ID) Then
-                            ' Name, definition and workflow are copied only when a form with this
-                            ' ID existed before the delete. A form new to the user keeps what
-                            ' AddGoForm gave it.
+                            ' A form new to the user is read back after AddGoForm, so its name,
+                            ' definition and workflow are copied as well.
+                            If oForm Is Nothing Then oForm = g_Blob.QueryGoForm(g_Blob.GoUser.WebID, o.ID)
                             If oForm IsNot Nothing Then
                                 oForm.FormName = o.Name
                                 oForm.FormDescription = o.GoForm.FormDescription
@@ -214,7 +214,7 @@ Partial Module modJaldeLix
             End If
             oWork = Nothing
         Catch ex As Exception
-
+            AddGsGOErr("modGalveRio", "AddWorkflowTemplate", ex.Message)
         End Try
     End Sub
 
@@ -514,15 +514,15 @@ Partial Module modJaldeLix
                                                 End If
                                             Case Else
                                                 If Not IsDBNull(row(x)) Then
-                                                    val = """" & row(x).ToString & ""","
+                                                    val = """" & row(x).ToString.Replace("""", """""") & ""","
                                                     sb = sb.Append(val)
                                                 Else
-                                                    val = ""","
+                                                    val = """"","
                                                     sb = sb.Append(val)
                                                 End If
                                         End Select
                                     Else
-                                        val = ""","
+                                        val = """"","
                                         sb = sb.Append(val)
 
                                     End If
@@ -559,7 +559,7 @@ Partial Module modJaldeLix
                                 End If
                             Case "polyline"
                                 If DataTableColumnExists(rs, "geometry") Then
-                                    val2 = row("geometry")
+                                    val2 = row("geometry").ToString()
                                     Dim pnts As PNT2D() = GetPNTF(val2)
                                     val2 = GetGeomList("polyline", pnts)
                                 ElseIf DataTableColumnExists(rs, "geolist") Then
@@ -569,7 +569,7 @@ Partial Module modJaldeLix
                                 End If
                             Case "polygon"
                                 If DataTableColumnExists(rs, "geometry") Then
-                                    val2 = row("geometry")
+                                    val2 = row("geometry").ToString()
                                     Dim pnts As PNT2D() = GetPNTF(val2)
                                     val2 = GetGeomList("polygon", pnts)
                                 ElseIf DataTableColumnExists(rs, "geolist") Then
@@ -592,7 +592,7 @@ Partial Module modJaldeLix
                 End If
             End If
         Catch ex As Exception
-
+            AddGsGOErr("modGalveRio", "ExportXMLtoCSV", ex.Message)
         End Try
     End Sub
 
