@@ -33,6 +33,8 @@ Partial Module modJaldeLix
             oResponse = oRequest.GetResponse
             Dim sr As StreamReader = New StreamReader(oResponse.GetResponseStream())
             Dim sReceived As String = sr.ReadToEnd()
+            sr.Close()
+            oResponse.Close()
             Dim split As String() = sReceived.Split(New Char() {","c})
             Debug.WriteLine(sReceived)
 
@@ -83,6 +85,8 @@ Partial Module modJaldeLix
             oResponse = oRequest.GetResponse
             Dim sr As StreamReader = New StreamReader(oResponse.GetResponseStream())
             Dim sReceived As String = sr.ReadToEnd()
+            sr.Close()
+            oResponse.Close()
             Dim split As String() = sReceived.Split(New Char() {","c})
             Debug.WriteLine(sReceived)
 
@@ -127,6 +131,8 @@ Partial Module modJaldeLix
             oResponse = oRequest.GetResponse
             Dim sr As StreamReader = New StreamReader(oResponse.GetResponseStream())
             Dim sReceived As String = sr.ReadToEnd()
+            sr.Close()
+            oResponse.Close()
             Dim split As String() = sReceived.Split(New Char() {","c})
             Debug.WriteLine(sReceived)
 
@@ -199,7 +205,8 @@ Partial Module modJaldeLix
                 Try
                     oAdapter.SelectCommand = New Odbc.OdbcCommand(argSQL, New Odbc.OdbcConnection(sConnectionString))
                     oAdapter.Fill(ds, argTableName)
-                    ds.Dispose()
+                    oAdapter.SelectCommand.Connection.Dispose()
+                    oAdapter.Dispose()
                 Catch ex As Exception
                     ds = Nothing
                 End Try
