@@ -257,17 +257,19 @@ Public Class clsToByteArray
      ''' </summary>
      Friend Function ReadFiletoByteArray(argFile As String) As Byte()   'converts a file to a byte array
         Try
-            Dim fs As New System.IO.FileStream(argFile, IO.FileMode.Open, IO.FileAccess.Read)
-            Dim br As New System.IO.BinaryReader(fs)
+            Using fs As New System.IO.FileStream(argFile, IO.FileMode.Open, IO.FileAccess.Read)
+                Using br As New System.IO.BinaryReader(fs)
 
-            ' CInt limits this to files under 2 GB. A larger length throws, and the function
-            ' returns Nothing.
-            Dim fb() As Byte = br.ReadBytes(CInt(fs.Length))
-            br.Close()
-            fs.Close()
-            fs.Dispose()
+                    ' CInt limits this to files under 2 GB. A larger length throws, and the function
+                    ' returns Nothing.
+                    Dim fb() As Byte = br.ReadBytes(CInt(fs.Length))
+                    br.Close()
+                    fs.Close()
+                    fs.Dispose()
 
-            Return fb
+                    Return fb
+                End Using
+            End Using
         Catch ex As Exception
             Return Nothing
         End Try
@@ -287,12 +289,14 @@ Public Class clsToByteArray
             ' If the delete did not take effect, for example because the file is locked, nothing
             ' is written and no error is raised.
             If Not System.IO.File.Exists(argFile) Then
-                Dim fs As New System.IO.FileStream(argFile, IO.FileMode.Create)
-                Dim bw As New System.IO.BinaryWriter(fs)
-                bw.Write(argBytes)
-                bw.Close()
-                fs.Close()
-                fs.Dispose()
+                Using fs As New System.IO.FileStream(argFile, IO.FileMode.Create)
+                    Using bw As New System.IO.BinaryWriter(fs)
+                        bw.Write(argBytes)
+                        bw.Close()
+                        fs.Close()
+                        fs.Dispose()
+                    End Using
+                End Using
             End If
         Catch ex As Exception
             Throw
