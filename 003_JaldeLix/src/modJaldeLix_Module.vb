@@ -647,6 +647,8 @@ Partial Module modJaldeLix
 
             Dim sr As New StreamReader(resp.GetResponseStream())
             Dim responseText As String = sr.ReadToEnd()
+            sr.Close()
+            resp.Close()
             Dim l_Parts() As String = responseText.Split(",")
 
 
@@ -698,6 +700,8 @@ Partial Module modJaldeLix
 
             Dim sr As New StreamReader(resp.GetResponseStream())
             Dim responseText As String = sr.ReadToEnd()
+            sr.Close()
+            resp.Close()
             Dim l_Parts() As String = responseText.Split(",")
 
             Debug.WriteLine(responseText)
