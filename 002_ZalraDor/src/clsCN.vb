@@ -421,7 +421,7 @@ SkipFill:
             Dim encoding As System.Text.Encoding = System.Text.Encoding.UTF8
             Return encoding.GetString(ms.ToArray())
         Catch e As Exception
-            Return e.Message
+            Return ""
         End Try
     End Function
 
