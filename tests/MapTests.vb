@@ -281,6 +281,48 @@ Public Class MapTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The dashboard view's Send To Map (Form1.34) writes the view as zmapbnd.csv: a name holding
+    ''' double quotes keeps them, doubled inside its quoted field, and an empty name is an empty quoted
+    ''' field, so every row keeps its columns. The converter (ogr2ogr) is missing here and says so.
+    ''' </summary>
+    <Fact>
+    Public Sub SendToMapWritesQuotesAndEmptyNamesAsCsvFields()
+        Using main As Form1 = StartForm1()
+            ViewLayer(main, NewDb("create table hydrant (muid_g text, name text, xlong real, ylat real, geolist text)",
+                                  "insert into hydrant values ('m1', 'the ""big"" one', -84.5, 38.25, 'POINT (-84.5 38.25)'), ('m2', null, -84.25, 38.5, 'POINT (-84.25 38.5)')"), "hydrant")
+            Dim answer As Timer = Answering(Sub(f) f.Close())
+            main.SendToMapToolStripMenuItem.PerformClick()
+            answer.Stop()
+            Dim csv As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "DalneRex GO", "Export", "zmapbnd", "zmapbnd.csv")
+            Assert.Equal({"muid_g,name,xlong,ylat,wkt",
+                          """m1"",""the """"big"""" one"",-84.5,38.25,""POINT (-84.5 38.25)""",
+                          """m2"","""",-84.25,38.5,""POINT (-84.25 38.5)"""}, IO.File.ReadAllLines(csv))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A SQLite line layer in the dashboard view ("GIS Layers" on "SQLite Layers") gets each line's
+    ''' length in _length (0.001 degree north: 365 ft); a point among the lines gets none, not the
+    ''' length of the line before it.
+    ''' </summary>
+    <Fact>
+    Public Sub SqliteLayerViewMeasuresTheLinesOnly()
+        Dim folder As String = NewFolder()
+        Dim file As String = IO.Path.Combine(folder, "mains.sqlite")
+        Sqlite(file, "create table mains (ogc_fid integer primary key, muid_g text, wkt_geometry text)")
+        Sqlite(file, "insert into mains (muid_g, wkt_geometry) values ('a', 'LINESTRING (-84 38,-84 38.001)'), ('b', 'POINT (-84 38.002)'), ('c', 'LINESTRING (-84 38.002,-84 38.003)')")
+        Using main As Form1 = StartForm1(folder)
+            main.cboConnection.Text = "SQLite Layers"
+            ShowTabsOf(main.TreeView2)
+            main.cboSource.Text = "GIS Layers"
+            main.butRefreshDashboardTree.PerformClick()
+            main.TreeView2.SelectedNode = main.TreeView2.Nodes.Cast(Of TreeNode).Single()
+            Dim lengths = main.DataGridView1.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) r.Cells("_length").Value)
+            Assert.Equal({"365", "", "365"}, lengths.Select(Function(v) If(IsDBNull(v), "", CInt(v).ToString)))
+        End Using
+    End Sub
+
     ''' <summary>Shows a SQLite table in Form1's dashboard view as its Cloud Layers tree lists it.</summary>
     Private Shared Sub ViewLayer(main As Form1, cs As String, table As String)
         g_GoContainer.ConnectionString = cs
