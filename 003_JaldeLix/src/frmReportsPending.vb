@@ -105,13 +105,16 @@ Public Class frmReportsPending
                 dr("xml") = System.Web.HttpUtility.UrlDecode(itm.ReportXML, System.Text.Encoding.GetEncoding("windows-1252"))
                 Dim st As New StringReader(dr("xml"))
                 Dim tmpds As New DataSet
-                ' Here a report that fails to parse aborts the whole list through the outer Catch,
-                ' leaving the grid unbound. GetFormReports skips only the bad report.
-                tmpds.ReadXml(st)
-                Dim t As New GoXMLHandler
-                Dim testzone As String = t.GetXMLValue2(tmpds.Tables(0), "lastupdated")
-                ' ReportDateUTC stays DBNull when lastupdated is missing or is not a date.
-                If IsDate(testzone) Then dr("reportdateutc") = testzone
+                ' As in GetFormReports, a report that fails to parse only leaves its own
+                ' ReportDateUTC empty.
+                Try
+                    tmpds.ReadXml(st)
+                    Dim t As New GoXMLHandler
+                    Dim testzone As String = t.GetXMLValue2(tmpds.Tables(0), "lastupdated")
+                    ' ReportDateUTC stays DBNull when lastupdated is missing or is not a date.
+                    If IsDate(testzone) Then dr("reportdateutc") = testzone
+                Catch ex As Exception
+                End Try
             Next
             DataGridView1.DataSource = Nothing
             DataGridView1.DataSource = dt
@@ -260,7 +263,7 @@ Public Class frmReportsPending
             End If
             Dim dg As DataGridView = Nothing
             dg = DataGridView1
-            If dg.SelectedRows Is Nothing Then
+            If dg.SelectedRows.Count = 0 Then
                 If Not bolSilent Then ShowMessageGo(False, "Nothing Selected")
                 bolProceed = False
             End If
@@ -276,7 +279,7 @@ Public Class frmReportsPending
                 If System.IO.Directory.Exists(strPath) Then
                     For Each itm As DataGridViewRow In dg.Rows
                         If itm.Selected Then
-                            RepName = itm.Cells("FormName").Value & "-" & itm.Cells("formid").Value & ".goreport.xml"
+                            RepName = itm.Cells("FormName").Value & "-" & itm.Cells("formid").Value & "-" & itm.Cells("reportid").Value & ".goreport.xml"
                             RepName = RepName.Replace("<", "")
                             RepName = RepName.Replace(">", "")
                             RepName = ToFileName(RepName)
@@ -509,8 +512,8 @@ Public Class frmReportsPending
                     sb.Replace(",", vbCrLf, sb.Length - 1, 1)
                 Next
                 If Not bolExists Then
-                    ' Encoding.ASCII writes any non-ASCII character as a question mark.
-                    My.Computer.FileSystem.WriteAllText(argPath & "\" & argNm & ".csv", sb.ToString, False, System.Text.Encoding.ASCII)
+                    ' Encoding.UTF8 keeps non-ASCII characters intact.
+                    My.Computer.FileSystem.WriteAllText(argPath & "\" & argNm & ".csv", sb.ToString, False, System.Text.Encoding.UTF8)
                     If ShowMsg Then ShowMessageGo(False, "File exported." & vbCrLf & argPath & "\" & argNm & ".csv")
                 End If
             End If
@@ -552,7 +555,7 @@ Public Class frmReportsPending
                 Dim filesavename As String = saveFileDialog1.FileName
                 ' The extension is removed because ExportCSV appends it again after joining the
                 ' folder and name with a backslash.
-                If filesavename.ToLower.EndsWith(".csv") Then filesavename = filesavename.Replace(".csv", "")
+                If filesavename.ToLower.EndsWith(".csv") Then filesavename = filesavename.Substring(0, filesavename.Length - 4)
                 Dim p As String = ""
                 Dim f As String = ""
                 GetFileName(filesavename, f, p)
@@ -695,6 +698,7 @@ Public Class frmReportsPending
             cn.Dispose()
         Catch ex As Exception
             ' Any failure returns False, including a failed open.
+            cn.Dispose()
             Return False
         End Try
         Return True
@@ -976,7 +980,7 @@ Public Class frmReportsPending
                     End If
                 Next
 
-                drex = dsex.Tables(1).Rows.Add 'adding the row for the layer
+                If drex Is Nothing Then drex = dsex.Tables(1).Rows.Add 'adding the row for the layer
 
                 drex("searchprompt") = ""
                 drex("description") = ""
