@@ -115,6 +115,7 @@ Public Class frmShowMedia
         End If
         ' Any result other than Cancel copies the picked files.
         If ofd.ShowDialog <> Windows.Forms.DialogResult.Cancel Then
+            Try
             Dim FilenameArray() As String
             FilenameArray = ofd.FileNames
             Dim sFname As String
@@ -127,6 +128,9 @@ Public Class frmShowMedia
             ' sPath comes from the last picked file; a drive root such as "C:\" keeps its slash.
             If sPath.Length <> 3 Then sPath = sPath.TrimEnd("\")
             SaveSetting("GalveRio", "Linked Media", "FileSource", sPath)
+            Catch ex As Exception
+                MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            End Try
         End If
 
         ofd.Dispose()
