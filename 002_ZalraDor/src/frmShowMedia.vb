@@ -107,6 +107,7 @@ Public Class frmShowMedia
             ofd.InitialDirectory = "C:\"
         End If
         If ofd.ShowDialog <> Windows.Forms.DialogResult.Cancel Then
+            Try
             Dim sFileName As String
             Dim sPath As String
 
@@ -123,6 +124,9 @@ Public Class frmShowMedia
                 sPath = sPath.TrimEnd("\"c)
             End If
             SaveSetting("GalveRio", "Linked Media", "FileSource", sPath)
+            Catch ex As Exception
+                MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            End Try
         End If
 
         ofd.Dispose()
