@@ -337,7 +337,7 @@ Public Class frmLinkMedia
                 If RenameFile(li.Name, sPath + li.Text) Then
                 End If
             Next
-            GetMediaFiles(m_MUIDG)
+            GetMediaFiles2(m_MUIDG)
         Catch ex As Exception
 
         End Try
