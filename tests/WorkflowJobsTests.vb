@@ -252,6 +252,46 @@ Public Class WorkflowJobsTests
         Dim layer As New DataSet
         layer.ReadXml(IO.Directory.GetFiles(IO.Path.Combine(g_RootWebIDPath, "GeoSearchLayers"), "Hydrant Check-2-*.gse.xml").Single(), XmlReadMode.ReadSchema)
         Assert.Equal({"Dry barrel|-84.49|38.05", "Wet barrel|-84.48|38.06"}, layer.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) r("HydrantType") & "|" & r("x1") & "|" & r("y1")).OrderBy(Function(x) x))
+        ' One layer row, whose extent holds every report
+        Assert.Equal({"-84.49|-84.48|38.05|38.06"}, layer.Tables("Settings").Rows.Cast(Of DataRow).Select(Function(r) r("minx") & "|" & r("maxx") & "|" & r("miny") & "|" & r("maxy")))
+    End Sub
+
+    ''' <summary>
+    ''' Two pending reports of one form, selected in Pending Reports, are backed up and deleted: each
+    ''' report leaves its own backup file in ReportBackup and leaves the cloud.
+    ''' </summary>
+    <Fact>
+    Public Sub PendingReportsOfOneFormAreEachBackedUpBeforeDelete()
+        Dim main As Form1 = OpenForm1()
+        Dim formID As String = HydrantForm("HydrantType")
+        Dim ids As New List(Of String)
+        For Each v As String In {"Dry barrel", "Wet barrel"}
+            Dim id As String = Guid.NewGuid().ToString()
+            g_Blob.AddGoReport(g_GoProject.GoProjectID, id)
+            Dim report As GoReportEntity = g_Blob.QueryGoReport(g_GoProject.GoProjectID, id)
+            report.FormID = formID : report.DeviceID = "dev1"
+            report.ReportXML = "<NewDataSet><formdef><field>HydrantType</field><prompt>Type</prompt><type>Text</type><list /><key>col1</key><value>" & v & "</value></formdef></NewDataSet>"
+            g_Blob.UpdateGoReport(report)
+            ids.Add(id)
+        Next
+        Dim reports As New frmReportsPending
+        reports.SetProjects(Field(Of List(Of GoProjectEntity))(main, "m_Projects"))
+        reports.GetSummary()
+        reports.Show()
+        Application.DoEvents()
+        reports.TreeView1.SelectedNode = reports.TreeView1.Nodes(g_GoProject.GoProjectID).Nodes(formID)
+        reports.DataGridView1.SelectAll()
+        Dim texts As New List(Of String)
+        Dim answers As Timer = AnswerMessages(texts)
+        reports.butDeleteReport.PerformClick()
+        answers.Stop()
+        reports.Close()
+        main.Close()
+
+        Assert.Equal("Backup and delete process was successfully completed.", texts.Last())
+        Dim backups As String() = IO.Directory.GetFiles(IO.Path.Combine(g_RootWebIDPath, "ReportBackup"), "Hydrant Check-" & formID & "*.goreport.xml")
+        Assert.Equal({"Dry barrel", "Wet barrel"}, backups.Select(Function(f) If(IO.File.ReadAllText(f).Contains("Dry barrel"), "Dry barrel", "Wet barrel")).OrderBy(Function(x) x))
+        Assert.All(ids, Sub(id) Assert.Null(g_Blob.QueryGoReport(g_GoProject.GoProjectID, id)))
     End Sub
 
     ''' <summary>
