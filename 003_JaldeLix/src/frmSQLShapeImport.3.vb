@@ -86,7 +86,7 @@ Partial Public Class frmSQLShapeImport
                         ' Only the first row is sampled. The text before the first "(" names the
                         ' type, so "MULTIPOINT((1 2))" gives "multipoint", which maps to "point".
                         Dim wktParts() As String = gWkt.Split("(")
-                        Select Case wktParts(0).ToLower.Trim
+                        Select Case wktParts(0).ToLower.Trim.Replace(" ", "")
                             Case "point", "pointz", "multipoint", "multipointz"
                                 sgeomtype = "point"
                             Case "linestring", "linestringz", "multilinestring", "multilinestringz"
@@ -194,7 +194,7 @@ Partial Public Class frmSQLShapeImport
                     If DataTableColumnExists(ds.Tables(0), "wkt_geometry") = True Then
                         Dim gWkt As String = ds.Tables(0).Rows(0).Item("wkt_geometry")
                         Dim wktParts() As String = gWkt.Split("(")
-                        Select Case wktParts(0).ToLower.Trim
+                        Select Case wktParts(0).ToLower.Trim.Replace(" ", "")
                             Case "point", "pointz", "multipoint", "multipointz"
                                 layername = "point"
                             Case "linestring", "linestringz", "multilinestring", "multilinestringz"
