@@ -141,15 +141,18 @@ Public Class ModuleGapsTests
 
     ''' <summary>
     ''' The shapefile import: Test Connection reads the .shp and its .dbf, the field grid maps NAME,
-    ''' and Import writes the points into the workflow table (new keys added, known keys updated).
+    ''' and Import writes the points into the workflow table (new keys added, known keys updated), also
+    ''' from a shapefile of 3D points, whose WKT reads "POINT Z(...)".
     ''' </summary>
-    <Fact>
-    Public Sub ShapefileImportWritesItsFeatures()
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub ShapefileImportWritesItsFeatures(argZ As Boolean)
         g_RootData = NewFolder()
         Dim shpFolder As String = NewFolder()
         Dim features As New List(Of IFeature) From {
-            New Feature(New Point(-84.5, 38.1), New AttributesTable From {{"NAME", "North"}, {"MUID_G", "k1"}}),
-            New Feature(New Point(-84.4, 38.2), New AttributesTable From {{"NAME", "South"}, {"MUID_G", "k2"}})}
+            New Feature(If(argZ, New Point(New CoordinateZ(-84.5, 38.1, 250)), New Point(-84.5, 38.1)), New AttributesTable From {{"NAME", "North"}, {"MUID_G", "k1"}}),
+            New Feature(If(argZ, New Point(New CoordinateZ(-84.4, 38.2, 260)), New Point(-84.4, 38.2)), New AttributesTable From {{"NAME", "South"}, {"MUID_G", "k2"}})}
         NetTopologySuite.IO.Esri.Shapefile.WriteAllFeatures(features, IO.Path.Combine(shpFolder, "poles.shp"))
         Dim cs As String = NewDb("create table Poles (gsid integer primary key, muid_g text, NAME text, created datetime, lastupdated datetime, flagdelete integer, flagactive integer, xlong real, ylat real, minx real, maxx real, miny real, maxy real)",
                                  "insert into Poles (muid_g, NAME, xlong, ylat) values ('k1', 'old', 1, 1)")
@@ -168,6 +171,95 @@ Public Class ModuleGapsTests
         Assert.Equal(2, rows.Rows.Count)
         Assert.Equal({"k1", "North", "-84.5", "38.1", "1"}, rows.Rows(0).ItemArray.Select(Function(v) v.ToString).ToArray)
         Assert.Equal({"k2", "South", "-84.4", "38.2", "1"}, rows.Rows(1).ItemArray.Select(Function(v) v.ToString).ToArray)
+    End Sub
+
+    ''' <summary>
+    ''' The GSE XML import of a polygon layer: a record whose key is in the table updates that row,
+    ''' its name, position and the geolist made from its geometry, whatever the case of its
+    ''' geometrytype.
+    ''' </summary>
+    <Theory>
+    <InlineData("polygon")>
+    <InlineData("Polygon")>
+    Public Sub XmlImportUpdatesPolygonRecords(argType As String)
+        Dim xmlFolder As String = NewFolder()
+        Dim ring() As PNT2D = {New PNT2D With {.X = -84.5, .Y = 38}, New PNT2D With {.X = -84.4, .Y = 38}, New PNT2D With {.X = -84.4, .Y = 38.1}, New PNT2D With {.X = -84.5, .Y = 38}}
+        Dim layer As New DataSet("GsLayer")
+        Dim table As DataTable = layer.Tables.Add("Lots")
+        For Each c As String In {"muid_g", "NAME", "geometry", "geometrytype"}
+            table.Columns.Add(c)
+        Next
+        For Each c As String In {"x1", "y1", "minx", "maxx", "miny", "maxy"}
+            table.Columns.Add(c, GetType(Double))
+        Next
+        table.Rows.Add("k1", "Lot A", New clsToByteArray().PointstoXML2(ring, "polygon"), argType, -84.45, 38.05, -84.5, -84.4, 38, 38.1)
+        layer.WriteXml(IO.Path.Combine(xmlFolder, "lots.gse.xml"), XmlWriteMode.WriteSchema)
+        Dim cs As String = NewDb("create table Lots (gsid integer primary key, muid_g text, NAME text, created datetime, lastupdated datetime, flagdelete integer, flagactive integer, xlong real, ylat real, minx real, maxx real, miny real, maxy real, geometry text, geolist text, gslength real, gsarea real)",
+                                 "insert into Lots (muid_g, NAME, xlong, ylat) values ('k1', 'old', 1, 1)")
+        SignedIn()
+        Using imp As New frmSQLShapeImport
+            imp.SetODBC(New ODBCConnectionInfo With {.CS = cs})
+            imp.txtShpPath.Text = xmlFolder
+            imp.cboShp.Text = "lots.gse.xml"
+            imp.cboSQL.Text = "Lots"
+            CallPrivate(imp, "Button1_Click", Nothing, EventArgs.Empty)
+            Assert.Contains("Connection successful...", imp.ListBox1.Items.Cast(Of String))
+            imp.DataGridView3.Rows.Cast(Of Windows.Forms.DataGridViewRow).First(Function(r) r.Cells(0).Value = "NAME").Cells(1).Value = "NAME"
+            CallPrivate(imp, "Button2_Click", Nothing, EventArgs.Empty)
+        End Using
+        Dim rows As DataTable = Query(cs, "select muid_g, NAME, xlong, ylat, geolist from Lots")
+        Assert.Equal(1, rows.Rows.Count)
+        Assert.Equal({"k1", "Lot A", "-84.45", "38.05", "POLYGON ((-84.5 38, -84.4 38, -84.4 38.1, -84.5 38))"}, rows.Rows(0).ItemArray.Select(Function(v) v.ToString).ToArray)
+    End Sub
+
+    ''' <summary>
+    ''' The PostGIS layer import of a 3D point layer (its WKT reads "POINT Z (...)") adds the
+    ''' layer's new keys only, each at its position: a feature whose key the table already holds
+    ''' leaves that row as it was, also when a new feature comes before it.
+    ''' </summary>
+    <Fact>
+    Public Sub PostgisImportAddsOnlyNewKeys()
+        Dim postCS As String = Run("bash", RepoPath("data", "postgis", "start.sh")).Split({vbLf}, StringSplitOptions.None)(1)
+        Dim layer As String = "lots" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim postSQL = Sub(argSQL As String)
+                          Using cn As New Odbc.OdbcConnection(postCS), cmd As New Odbc.OdbcCommand(argSQL, cn)
+                              cn.Open()
+                              cmd.ExecuteNonQuery()
+                          End Using
+                      End Sub
+        postSQL("create table " & layer & " (id serial primary key, muid_g varchar(50), name varchar(50), geom geometry(PointZ, 4326))")
+        postSQL("insert into " & layer & " (muid_g, name, geom) values ('k2', 'New', ST_SetSRID(ST_MakePoint(-84.4, 38.2, 250), 4326)), ('k1', 'Changed', ST_SetSRID(ST_MakePoint(-84.5, 38.1, 260), 4326))")
+        Dim cs As String = NewDb("create table gsworkflows (gsid integer primary key, wfname text, wffeature text)", "insert into gsworkflows (wfname, wffeature) values ('Lots', 'lyrPoint')",
+                                 "create table Lots (gsid integer primary key, muid_g text, NAME text, created datetime, lastupdated datetime, flagdelete integer, flagactive integer, xlong real, ylat real, minx real, maxx real, miny real, maxy real)",
+                                 "insert into Lots (muid_g, NAME, xlong, ylat) values ('k1', 'old', 1, 1)")
+        Dim postConnection As FieldInfo = GetType(frmSQLShapeImport).Assembly.GetType("JaldeLix.modJaldeLix").GetField("m_PostConnection", BindingFlags.Static Or BindingFlags.NonPublic)
+        postConnection.SetValue(Nothing, postCS)
+        g_PostLayers.Clear()
+        g_PostLayers.Add("public:" & layer)
+        SignedIn()
+        Try
+            Using imp As New frmSQLShapeImport
+                imp.SetODBC(New ODBCConnectionInfo With {.CS = cs})
+                imp.cboSQL.Text = "Lots"
+                imp.chkPostGIS.Checked = True
+                WhenShown(Of ZalraDor.frmPickTable)(Sub(f)
+                                                        f.ListBox1.SelectedIndex = 0
+                                                        f.Button2.PerformClick()
+                                                    End Sub)
+                CallPrivate(imp, "Button1_Click", Nothing, EventArgs.Empty)
+                Assert.Contains("Connection successful...", imp.ListBox1.Items.Cast(Of String))
+                imp.DataGridView3.Rows.Cast(Of Windows.Forms.DataGridViewRow).First(Function(r) r.Cells(0).Value = "NAME").Cells(1).Value = "name"
+                CallPrivate(imp, "Button2_Click", Nothing, EventArgs.Empty)
+            End Using
+        Finally
+            postConnection.SetValue(Nothing, "")
+            g_PostLayers.Clear()
+            postSQL("drop table " & layer)
+        End Try
+        Dim rows As DataTable = Query(cs, "select muid_g, NAME, xlong, ylat from Lots order by muid_g")
+        Assert.Equal(2, rows.Rows.Count)
+        Assert.Equal({"k1", "old", "1", "1"}, rows.Rows(0).ItemArray.Select(Function(v) v.ToString).ToArray)
+        Assert.Equal({"k2", "New", "-84.4", "38.2"}, rows.Rows(1).ItemArray.Select(Function(v) v.ToString).ToArray)
     End Sub
 
     ''' <summary>
