@@ -689,10 +689,10 @@ Partial Public Class WorkflowWizard
         ' Index 0 loads the feature table columns and index 1 loads the inspection table columns.
         ' Button4 is available only for the feature table.
         Select Case cboMapLayerType.SelectedIndex
-            Case 0 'feature
+            Case MapLayerType.Feature
                 GetColumnsMapLayer(txtWFTable.Text, ListView3, False)
 
-            Case 1 'inspection
+            Case MapLayerType.Inspection
                 GetColumnsMapLayer(txtWFTable.Text & "inspection", ListView3, False)
                 Button4.Enabled = False
 
