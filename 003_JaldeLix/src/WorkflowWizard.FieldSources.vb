@@ -67,10 +67,8 @@ Partial Public Class WorkflowWizard
                                 Dim CName As String = CType(G, String)
                                 ' Columns already in the grid are skipped, so importing the same
                                 ' table twice adds no duplicate rows.
-                                Dim TESTExists = CheckUserFieldExists(CName)
-                                If TESTExists = False Then
-                                    Dim test = UserDef.Rows.Add()
-                                    Dim MyRow As DataGridViewRow = UserDef.Rows(test)
+                                If CheckUserFieldExists(CName) = False Then
+                                    Dim MyRow As DataGridViewRow = UserDef.Rows(UserDef.Rows.Add())
                                     MyRow.Cells(0).Style.BackColor = Color.White
                                     MyRow.Cells(1).Style.BackColor = Color.White
                                     MyRow.Cells(2).Style.BackColor = Color.White
@@ -430,10 +428,8 @@ Partial Public Class WorkflowWizard
                                 Dim bTime As Boolean
                                 For Each G In fPickCols.ListBox1.SelectedItems
                                     Dim CName As String = CType(G, String)
-                                    Dim TESTExists = CheckUserFieldExists(CName)
-                                    If TESTExists = False Then
-                                        Dim test = UserDef.Rows.Add()
-                                        Dim MyRow As DataGridViewRow = UserDef.Rows(test)
+                                    If CheckUserFieldExists(CName) = False Then
+                                        Dim MyRow As DataGridViewRow = UserDef.Rows(UserDef.Rows.Add())
                                         MyRow.Cells(0).Style.BackColor = Color.White
                                         MyRow.Cells(1).Style.BackColor = Color.White
                                         MyRow.Cells(2).Style.BackColor = Color.White

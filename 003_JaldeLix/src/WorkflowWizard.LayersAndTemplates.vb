@@ -582,8 +582,7 @@ Partial Public Class WorkflowWizard
 
         Dim m_Path As String = ListBox1.Tag
         Dim m_Template As String = ListBox1.SelectedItem
-        Dim m_tname As String = m_Template
-        Dim strTemplate As String = CheckforSlash(m_Path) + m_tname
+        Dim strTemplate As String = CheckforSlash(m_Path) + m_Template
         DeleteFile2(strTemplate)
         ListBox1.Items.RemoveAt(ListBox1.SelectedIndex)
 
@@ -607,8 +606,7 @@ Partial Public Class WorkflowWizard
 
         Dim m_Path As String = ListBox1.Tag
         Dim m_Template As String = ListBox1.SelectedItem
-        Dim m_tname As String = m_Template
-        Dim strTemplate As String = CheckforSlash(m_Path) + m_tname
+        Dim strTemplate As String = CheckforSlash(m_Path) + m_Template
         Dim frmBuildTemplate As New frmBuildTemplate
         frmBuildTemplate.Setpath(m_Path.TrimEnd("\"))
         Dim ds As System.Data.DataSet
