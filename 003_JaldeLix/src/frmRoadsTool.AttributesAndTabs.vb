@@ -375,14 +375,12 @@ Partial Public Class frmRoadsTool
         Dim daMDBRanges As OdbcDataAdapter
         Dim dSMDBRanges As DataSet
         Dim tcb As OdbcCommandBuilder
-        Dim tSQL As String
         Dim dtMDBRanges As DataTable
         Dim dr As DataRow
         Try
             dSMDBRanges = New DataSet
             daMDBRanges = New OdbcDataAdapter
-            tSQL = argSQL
-            daMDBRanges.SelectCommand = New OdbcCommand(tSQL, New OdbcConnection(g_CS))
+            daMDBRanges.SelectCommand = New OdbcCommand(argSQL, New OdbcConnection(g_CS))
             daMDBRanges.Fill(dSMDBRanges, "roadslayer")
             tcb = New OdbcCommandBuilder(daMDBRanges)
             dtMDBRanges = dSMDBRanges.Tables(0)
