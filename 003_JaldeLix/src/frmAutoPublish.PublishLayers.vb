@@ -116,9 +116,9 @@ Partial Public Class frmAutoPublish
                             StoreString = StoreString & aTable.Rows(0)("maxdrawfeatures") & ","
                             StoreString = StoreString & aTable.Rows(0)("group") & ","
 
-                            Dim RealtedJunk As String = ""
+                            Dim ODBC_Relates As String = ""
                             If IsDBNull(aTable.Rows(0)("relates")) = False Then
-                                RealtedJunk = aTable.Rows(0)("relates")
+                                ODBC_Relates = aTable.Rows(0)("relates")
                             End If
 
                             ' Reset before reading this layer's values, so a layer that leaves
@@ -172,7 +172,7 @@ Partial Public Class frmAutoPublish
                                     LatLon(1) = ODBC_Ycol
                                     Dim results As New List(Of String)
 
-                                    WriteODBCtoXML(FieldDefs, ConnString, ODBC_Table, 1, "MUID_G", aProjectsFolder & "\" & aName, LatLon, results, StoreString, RealtedJunk, ODBC_Filter, "", 0)
+                                    WriteODBCtoXML(FieldDefs, ConnString, ODBC_Table, 1, "MUID_G", aProjectsFolder & "\" & aName, LatLon, results, StoreString, ODBC_Relates, ODBC_Filter, "", 0)
                                     ' Upload only if the export actually produced the file.
                                     If File.Exists(aProjectsFolder & "\" & aName) Then
                                         g_Blob.UploadTo(aURL, aProjectsFolder & "\" & aName, "", "")

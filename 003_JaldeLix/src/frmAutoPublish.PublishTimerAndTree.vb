@@ -201,44 +201,44 @@ Partial Public Class frmAutoPublish
             ' Project and root checks are rebuilt from the layers: a project is checked if any of
             ' its layers is, and a root if any of its projects is.
             Try
-                Dim n1 As TreeNode = TreeView1.Nodes(0)
-                Dim n2 As TreeNode = TreeView1.Nodes(1)
-                Dim icount2 As Integer = 0
+                Dim nBasicRoot As TreeNode = TreeView1.Nodes(0)
+                Dim nWorkflowRoot As TreeNode = TreeView1.Nodes(1)
+                Dim iCheckedLayers As Integer = 0
 
-                n1.Checked = False
-                n2.Checked = False
+                nBasicRoot.Checked = False
+                nWorkflowRoot.Checked = False
 
                 'this checks the top nodes 
-                For Each mytreenode In n1.Nodes
-                    icount2 = 0
+                For Each mytreenode In nBasicRoot.Nodes
+                    iCheckedLayers = 0
                     For Each myvar In mytreenode.Nodes
                         If myvar.Checked Then
-                            icount2 = icount2 + 1
+                            iCheckedLayers = iCheckedLayers + 1
                         End If
                     Next
-                    If icount2 = 0 Then
+                    If iCheckedLayers = 0 Then
                         mytreenode.Checked = False
                     Else
                         mytreenode.Checked = True
-                        n1.Checked = True
+                        nBasicRoot.Checked = True
                     End If
                 Next
-                icount2 = 0
+                iCheckedLayers = 0
 
 
                 'this checks the top nodes 
-                For Each mytreenode In n2.Nodes
-                    icount2 = 0
+                For Each mytreenode In nWorkflowRoot.Nodes
+                    iCheckedLayers = 0
                     For Each myvar In mytreenode.Nodes
                         If myvar.Checked Then
-                            icount2 = icount2 + 1
+                            iCheckedLayers = iCheckedLayers + 1
                         End If
                     Next
-                    If icount2 = 0 Then
+                    If iCheckedLayers = 0 Then
                         mytreenode.Checked = False
                     Else
                         mytreenode.Checked = True
-                        n2.Checked = True
+                        nWorkflowRoot.Checked = True
                     End If
                 Next
 
@@ -270,43 +270,43 @@ Partial Public Class frmAutoPublish
                 myNode.Checked = e.Node.Checked
             Next
 
-            Dim n1 As TreeNode = TreeView1.Nodes(0)
-            Dim n2 As TreeNode = TreeView1.Nodes(1)
-            Dim icount2 As Integer = 0
+            Dim nBasicRoot As TreeNode = TreeView1.Nodes(0)
+            Dim nWorkflowRoot As TreeNode = TreeView1.Nodes(1)
+            Dim iCheckedLayers As Integer = 0
 
-            n1.Checked = False
-            n2.Checked = False
+            nBasicRoot.Checked = False
+            nWorkflowRoot.Checked = False
 
             'this checks the top nodes 
-            For Each mytreenode In n1.Nodes
-                icount2 = 0
+            For Each mytreenode In nBasicRoot.Nodes
+                iCheckedLayers = 0
                 For Each myvar In mytreenode.Nodes
                     If myvar.Checked Then
-                        icount2 = icount2 + 1
+                        iCheckedLayers = iCheckedLayers + 1
                     End If
                 Next
-                If icount2 = 0 Then
+                If iCheckedLayers = 0 Then
                     mytreenode.Checked = False
                 Else
                     mytreenode.Checked = True
-                    n1.Checked = True
+                    nBasicRoot.Checked = True
                 End If
             Next
-            icount2 = 0
+            iCheckedLayers = 0
 
 
-            For Each mytreenode In n2.Nodes
-                icount2 = 0
+            For Each mytreenode In nWorkflowRoot.Nodes
+                iCheckedLayers = 0
                 For Each myvar In mytreenode.Nodes
                     If myvar.Checked Then
-                        icount2 = icount2 + 1
+                        iCheckedLayers = iCheckedLayers + 1
                     End If
                 Next
-                If icount2 = 0 Then
+                If iCheckedLayers = 0 Then
                     mytreenode.Checked = False
                 Else
                     mytreenode.Checked = True
-                    n2.Checked = True
+                    nWorkflowRoot.Checked = True
                 End If
             Next
 

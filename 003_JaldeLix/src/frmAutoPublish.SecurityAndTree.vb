@@ -153,10 +153,10 @@ Partial Public Class frmAutoPublish
         End Try
         Try
             Dim bPublishing As Boolean = False
-            Dim nL1 As TreeNode
-            Dim nL2 As TreeNode
-            Dim nL11 As TreeNode
-            Dim nL22 As TreeNode
+            Dim nWorkflowLayer As TreeNode
+            Dim nWorkflowProject As TreeNode
+            Dim nBasicLayer As TreeNode
+            Dim nBasicProject As TreeNode
             Dim oProject As GoProjectEntity
             ' Rebuilding clears the layer detail list and disables publishing until a layer is
             ' picked again.
@@ -176,22 +176,22 @@ Partial Public Class frmAutoPublish
                 ' Projects without a GeoSearchLayers folder get no node at all.
                 Dim sGeoSearchLayers As String = CheckforSlash(g_RootData) & "GsGo\" & sUID & "\" & oProject.GoProjectID & "\GeoSearchLayers"
                 If Directory.Exists(sGeoSearchLayers) = True Then
-                    nL2 = nGeoSearchWorkflows.Nodes.Add(oProject.Description)
+                    nWorkflowProject = nGeoSearchWorkflows.Nodes.Add(oProject.Description)
                     ' Each project node's Name holds its layer folder and its Tag holds the
                     ' project entity.
-                    nL2.Name = sGeoSearchLayers
-                    nL2.Tag = oProject
-                    nL22 = nGeoSearchBasic.Nodes.Add(oProject.Description)
-                    nL22.Name = sGeoSearchLayers
-                    nL22.Tag = oProject
+                    nWorkflowProject.Name = sGeoSearchLayers
+                    nWorkflowProject.Tag = oProject
+                    nBasicProject = nGeoSearchBasic.Nodes.Add(oProject.Description)
+                    nBasicProject.Name = sGeoSearchLayers
+                    nBasicProject.Tag = oProject
                     For Each sFile As String In Directory.GetFiles(sGeoSearchLayers)
                         Dim oInfo As New System.IO.FileInfo(sFile)
                         Dim sName As String
                         Dim sExt As String
                         Call GetFileName(sFile, sName, sExt)
                         ' Reset per file so a node from the previous file is never reused.
-                        nL1 = Nothing
-                        nL11 = Nothing
+                        nWorkflowLayer = Nothing
+                        nBasicLayer = Nothing
                         If sName.ToLower.EndsWith(".gse.xml") Then
                             Dim dsTemp As New DataSet
                             dsTemp.ReadXml(sFile, XmlReadMode.ReadSchema)
@@ -201,24 +201,24 @@ Partial Public Class frmAutoPublish
                                     If DataTableColumnExists(dsTemp.Tables(1), "Workflowid") Then
                                         sWorkflowID = dsTemp.Tables(1).Rows(0).Item("workflowid")
                                     End If
-                                    nL1 = nL2.Nodes.Add(sName & "(" & sWorkflowID & ", " & Format(oInfo.Length / 1000000, "0.00 MB") & " )")
-                                    nL1.Name = sFile
+                                    nWorkflowLayer = nWorkflowProject.Nodes.Add(sName & "(" & sWorkflowID & ", " & Format(oInfo.Length / 1000000, "0.00 MB") & " )")
+                                    nWorkflowLayer.Name = sFile
                                     sCheck = oProject.GoProjectID.ToLower & "|" & sFile
                                     If sL1.ToLower.Contains(sCheck.ToLower) Then
-                                        nL1.Checked = True
+                                        nWorkflowLayer.Checked = True
                                     Else
                                         sFile = sFile.ToLower.Replace(Environment.GetFolderPath(Environment.SpecialFolder.Personal).ToLower, "...")
                                         sCheck = oProject.GoProjectID.ToLower & "|" & sFile
                                         If sL1.ToLower.Contains(sCheck.ToLower) Then
-                                            nL1.Checked = True
+                                            nWorkflowLayer.Checked = True
                                         End If
                                     End If
-                                    If nL1.Checked = False Then
+                                    If nWorkflowLayer.Checked = False Then
                                         If DataTableColumnExists(dsTemp.Tables(1), "AutoPublish") Then
                                             If dsTemp.Tables(1).Rows(0).Item("AutoPublish") = 1 Then
-                                                nL1.Checked = True
+                                                nWorkflowLayer.Checked = True
                                             Else
-                                                nL1.Checked = False
+                                                nWorkflowLayer.Checked = False
                                             End If
                                         End If
                                     End If
@@ -230,11 +230,11 @@ Partial Public Class frmAutoPublish
                                         Case Else
                                             ' Size is bytes divided by 1,000,000, so 2,345,678
                                             ' bytes shows as "2.35 MB".
-                                            nL11 = nL22.Nodes.Add(sName & "(" & Format(oInfo.Length / 1000000, "0.00 MB") & " )")
-                                            nL11.Name = sFile
+                                            nBasicLayer = nBasicProject.Nodes.Add(sName & "(" & Format(oInfo.Length / 1000000, "0.00 MB") & " )")
+                                            nBasicLayer.Name = sFile
                                             sCheck = oProject.GoProjectID.ToLower & "|" & sFile
                                             If sL2.ToLower.Contains(sCheck.ToLower) Then
-                                                nL11.Checked = True
+                                                nBasicLayer.Checked = True
                                             Else
                                                 ' A second try with the Documents folder path
                                                 ' replaced by "...", so entries saved in that
@@ -243,7 +243,7 @@ Partial Public Class frmAutoPublish
                                                 sFile = sFile.ToLower.Replace(Environment.GetFolderPath(Environment.SpecialFolder.Personal).ToLower, "...")
                                                 sCheck = oProject.GoProjectID.ToLower & "|" & sFile
                                                 If sL2.ToLower.Contains(sCheck.ToLower) Then
-                                                    nL11.Checked = True
+                                                    nBasicLayer.Checked = True
                                                 End If
                                             End If
                                     End Select
@@ -253,19 +253,19 @@ Partial Public Class frmAutoPublish
                         ' AddressGeoSearch files and *search.xml files are listed as basic layers
                         ' without reading their contents.
                         If sName.ToLower.EndsWith("addressgeosearch.gse") Then
-                            nL11 = nL22.Nodes.Add(sName)
-                            nL11.Name = sFile
+                            nBasicLayer = nBasicProject.Nodes.Add(sName)
+                            nBasicLayer.Name = sFile
                             sCheck = oProject.GoProjectID.ToLower & "|" & sFile
                             If sL2.ToLower.Contains(sCheck.ToLower) Then
-                                nL11.Checked = True
+                                nBasicLayer.Checked = True
                             End If
                         End If
                         If sName.ToLower.EndsWith("search.xml") Then
-                            nL11 = nL22.Nodes.Add(sName)
-                            nL11.Name = sFile
+                            nBasicLayer = nBasicProject.Nodes.Add(sName)
+                            nBasicLayer.Name = sFile
                             sCheck = oProject.GoProjectID.ToLower & "|" & sFile
                             If sL2.ToLower.Contains(sCheck.ToLower) Then
-                                nL11.Checked = True
+                                nBasicLayer.Checked = True
                             End If
                         End If
                     Next
@@ -276,32 +276,32 @@ Partial Public Class frmAutoPublish
             Dim iC As Integer = 0
             nGeoSearchWorkflows.Checked = False
             nGeoSearchBasic.Checked = False
-            For Each nL2 In nGeoSearchWorkflows.Nodes
+            For Each nWorkflowProject In nGeoSearchWorkflows.Nodes
                 iC = 0
-                For Each nL1 In nL2.Nodes
-                    If nL1.Checked Then
+                For Each nWorkflowLayer In nWorkflowProject.Nodes
+                    If nWorkflowLayer.Checked Then
                         iC += 1
                     End If
                 Next
                 If iC = 0 Then
-                    nL2.Checked = False
+                    nWorkflowProject.Checked = False
                 Else
-                    nL2.Checked = True
+                    nWorkflowProject.Checked = True
                     nGeoSearchWorkflows.Checked = True
                 End If
             Next
             iC = 0
-            For Each nL22 In nGeoSearchBasic.Nodes
+            For Each nBasicProject In nGeoSearchBasic.Nodes
                 iC = 0
-                For Each nL11 In nL22.Nodes
-                    If nL11.Checked Then
+                For Each nBasicLayer In nBasicProject.Nodes
+                    If nBasicLayer.Checked Then
                         iC += 1
                     End If
                 Next
                 If iC = 0 Then
-                    nL22.Checked = False
+                    nBasicProject.Checked = False
                 Else
-                    nL22.Checked = True
+                    nBasicProject.Checked = True
                     nGeoSearchBasic.Checked = True
                 End If
             Next
