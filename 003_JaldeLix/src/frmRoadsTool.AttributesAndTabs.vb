@@ -14,8 +14,8 @@ Partial Public Class frmRoadsTool
 #Region "Functions"
 
     Private Sub PopulateAttributes(ByVal argRowIndex As Integer)
-        Dim tempstring As String
-        Dim tempstring2 As String
+        Dim fieldKind As String
+        Dim fieldName As String
         Dim i As Integer
         Dim tempLabel As TextBox
         Dim tCombobox As ComboBox
@@ -35,26 +35,26 @@ Partial Public Class frmRoadsTool
                     ' A plain Object column gets a kind that no case below matches. Its text box
                     ' shows "object", and a flag_1 combo box stays blank.
                     If m_DS.Tables(0).Columns(i).DataType Is GetType(String) Then
-                        tempstring = "text"
+                        fieldKind = "text"
                     ElseIf m_DS.Tables(0).Columns(i).DataType Is GetType(Date) Then
-                        tempstring = "date"
+                        fieldKind = "date"
                     ElseIf m_DS.Tables(0).Columns(i).DataType Is GetType(Object) Then
-                        tempstring = "object'"
+                        fieldKind = "object'"
                     Else
-                        tempstring = "number"
+                        fieldKind = "number"
                     End If
-                    tempstring2 = m_DS.Tables(0).Columns(i).Caption
+                    fieldName = m_DS.Tables(0).Columns(i).Caption
                     .RowCount = .RowCount + 1
                     ' The match ignores case because the caption is lowered. Only flag_1 gets a
                     ' fixed OK/REVIEW choice; every other column gets an uppercase text box.
-                    Select Case tempstring2.ToLower
+                    Select Case fieldName.ToLower
                         Case "flag_1"
                             tCombobox = New ComboBox
                             tCombobox.Items.Add("OK")
                             tCombobox.Items.Add("REVIEW")
                             If Not IsDBNull(dr(i)) Then
                                 If dr(i) IsNot Nothing Then
-                                    Select Case tempstring
+                                    Select Case fieldKind
                                         Case "text"
                                             tCombobox.Text = dr(i).ToString
                                         Case "number"
@@ -67,7 +67,7 @@ Partial Public Class frmRoadsTool
                             tCombobox.Dock = DockStyle.Top
                             tCombobox.Visible = True
                             ' Protected fields stay visible but greyed out and cannot be edited.
-                            If FieldNameisProtected(tempstring2) Then
+                            If FieldNameisProtected(fieldName) Then
                                 tCombobox.Enabled = False
                                 tCombobox.BackColor = Color.DarkGray
                             End If
@@ -78,7 +78,7 @@ Partial Public Class frmRoadsTool
                             temptextbox.CharacterCasing = CharacterCasing.Upper
                             If Not IsDBNull(dr(i)) Then
                                 If dr(i) IsNot Nothing Then
-                                    Select Case tempstring
+                                    Select Case fieldKind
                                         Case "text"
                                             temptextbox.Text = dr(i).ToString
                                         Case "number"
@@ -92,7 +92,7 @@ Partial Public Class frmRoadsTool
                             End If
                             temptextbox.Dock = DockStyle.Top
                             temptextbox.Visible = True
-                            If FieldNameisProtected(tempstring2) Then
+                            If FieldNameisProtected(fieldName) Then
                                 temptextbox.ReadOnly = True
                                 temptextbox.BackColor = Color.DarkGray
                             End If
@@ -100,7 +100,7 @@ Partial Public Class frmRoadsTool
                     End Select
                     tempLabel = New TextBox
                     tempLabel.ReadOnly = True
-                    tempLabel.Text = tempstring2
+                    tempLabel.Text = fieldName
 
                     tempLabel.BackColor = Color.LightGray
                     tempLabel.Visible = True

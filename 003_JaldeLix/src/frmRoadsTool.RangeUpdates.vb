@@ -55,11 +55,11 @@ Partial Public Class frmRoadsTool
             ' Assigning Val's Double to Integer rounds rather than truncates.
             Dim CL_LF As Integer = Val(txtLF.Text)
             Dim CL_RF As Integer = Val(txtRF.Text)
-            Dim CL_LT As Integer = CL_LF
-            Dim CL_RT As Integer = CL_RF
+            Dim CL_LStart As Integer = CL_LF
+            Dim CL_RStart As Integer = CL_RF
 
-            Dim lfrom As Integer
-            Dim rFrom As Integer
+            Dim lEnd As Integer
+            Dim rEnd As Integer
 
             Dim lTo As Integer
             Dim rTo As Integer
@@ -76,16 +76,16 @@ Partial Public Class frmRoadsTool
                 ' but nothing is written.
                 row = table.Rows.Find(drv.Item("gsid"))
                 cL_LengthA += MeasureDistanceLL2(GeoListtoPolyline(drv.Item("sgeo")))
-                ' Cumulative length is measured from the start of the run and CL_LT never moves
+                ' Cumulative length is measured from the start of the run and CL_LStart never moves
                 ' off the starting LF, so rounding does not build up from segment to segment.
                 ' Example: LF 101, LT 199, TxtLength 500 gives a unit of about 5.102. A first
                 ' segment of 255 gives 101 + 49.98, which is stored as 151. When TxtLength equals
                 ' the summed lengths, the last segment ends at 199.
-                lfrom = CL_LT + cL_LengthA / LF_Unit
-                rFrom = CL_RT + cL_LengthA / RF_Unit
+                lEnd = CL_LStart + cL_LengthA / LF_Unit
+                rEnd = CL_RStart + cL_LengthA / RF_Unit
 
-                lTo = lfrom
-                rTo = rFrom
+                lTo = lEnd
+                rTo = rEnd
                 ' The to-number is pulled down by one to match the parity of this segment's
                 ' from-number. Example: from 101 with 152 computed gives 151; from 100 with 151
                 ' computed gives 150.
@@ -409,7 +409,7 @@ Partial Public Class frmRoadsTool
             Dim lTo As Double = CInt(Val(txtLF.Text))
 
             Dim intLen As Integer
-            Dim LF_Unit As Double
+            Dim LF_Count As Double
 
             ' A blank, zero or negative length-per-number falls back to 5.28 and is written back
             ' to the box.
@@ -417,8 +417,8 @@ Partial Public Class frmRoadsTool
 
             ' In this handler the value is a count of house numbers, not length per number.
             ' Example: length 528 at 5.28 gives 100, so from 101 suggests 201.
-            LF_Unit = CInt(Val(TxtLength.Text) / Val(TextBox8.Text))
-            lTo += LF_Unit
+            LF_Count = CInt(Val(TxtLength.Text) / Val(TextBox8.Text))
+            lTo += LF_Count
 
             ' Checked means odd numbers on the left. The right-hand handler applies the opposite
             ' parity.
@@ -458,11 +458,11 @@ Partial Public Class frmRoadsTool
         Try
             Dim rTo As Double = CInt(Val(txtRF.Text))
             Dim intLen As Integer
-            Dim Rf_Unit As Double
+            Dim RF_Count As Double
 
             If Val(TextBox8.Text) <= 0 Then TextBox8.Text = 5.28
-            Rf_Unit = CInt(Val(TxtLength.Text) / Val(TextBox8.Text))
-            rTo += Rf_Unit
+            RF_Count = CInt(Val(TxtLength.Text) / Val(TextBox8.Text))
+            rTo += RF_Count
 
             ' The right side takes the opposite parity to the left: odd when CheckBox1 is
             ' unchecked.

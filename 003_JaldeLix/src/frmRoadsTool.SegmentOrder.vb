@@ -156,7 +156,7 @@ Partial Public Class frmRoadsTool
 
     Friend Function ReadGeometry(ByVal argGeometry As String) As System.Drawing.PointF()
         Try
-            Dim c As String
+            Dim x As String
             Dim y As String
             Dim xTR As XmlTextReader = New XmlTextReader(New MemoryStream(StrToByteArray(argGeometry)))
             ' Setting the resolver to Nothing stops the reader from loading external DTDs or
@@ -165,13 +165,13 @@ Partial Public Class frmRoadsTool
             Dim r As List(Of PointF) = New List(Of PointF)
             While xTR.Read()
                 If xTR.Name = "X" Then
-                    c = xTR.ReadString
+                    x = xTR.ReadString
                 ElseIf xTR.Name = "Y" Then
                     y = xTR.ReadString
                     ' Each Y closes a point using the X read before it. An X with no following Y
                     ' is dropped.
-                    r.Add(New PointF(CDbl(c), CDbl(y)))
-                    c = 0
+                    r.Add(New PointF(CDbl(x), CDbl(y)))
+                    x = 0
                     y = 0
                 End If
             End While

@@ -8,7 +8,7 @@ Imports Microsoft.SqlServer.Dac
 Partial Public Class frmRoadsTool
     Inherits System.Windows.Forms.Form
 
-    Friend Delegate Sub ProcessRunningEventHandler(ByVal argTrue As Boolean)
+    Friend Delegate Sub ProcessRunningEventHandler(ByVal argRunning As Boolean)
 
 #Region "Declarations"
 
