@@ -23,31 +23,31 @@ Partial Public Class frm3dTools
     ''' filled in, to Addto3dData.
     ''' </summary>
     Private Sub RefreshLocal()
-        Dim lJpgFolder, lFileName, lName As String
+        Dim lLocalFolder, lFileName, lName As String
 
         ' Per-folder conversion output lives under the data root in _temp\pointclouds, in a
         ' subfolder named after the project folder.
         Dim sTempDir As String = CheckforSlash(g_RootData) & "_temp\pointclouds"
 
-        lJpgFolder = txtLocalPath.Text
-        Dim lJpgDirs() As String = Directory.GetDirectories(lJpgFolder)
+        lLocalFolder = txtLocalPath.Text
+        Dim lProjectDirs() As String = Directory.GetDirectories(lLocalFolder)
         Dim lPoint As String = ""
 
         ListView1.Items.Clear()
         treeGroup.Nodes.Clear()
-        For Each fileName As String In lJpgDirs
+        For Each lProjectDir As String In lProjectDirs
 
             lPoint = ""
-            GetFileName(fileName, lFileName, lName)
+            GetFileName(lProjectDir, lFileName, lName)
             Dim lPointFile As Boolean = False
-            If Directory.Exists(fileName & "\3dviewer") = True Then
+            If Directory.Exists(lProjectDir & "\3dviewer") = True Then
                 If Directory.Exists(sTempDir & "\" & lFileName) = True Then
                     Try
                         ' All three copies share one Try and overwrite the target. If one copy
                         ' fails, the copies after it are skipped, and listing goes on.
-                        IO.File.Copy(sTempDir & "\" & lFileName & "\3d_annotations.xml", fileName & "\3dviewer\xml\" & lFileName & "\3d_annotations.xml", True)
-                        IO.File.Copy(sTempDir & "\" & lFileName & "\3d_settings.xml", fileName & "\3dviewer\xml\" & lFileName & "\3d_settings.xml", True)
-                        IO.File.Copy(sTempDir & "\" & lFileName & "\3d_data.xml", fileName & "\3dviewer\xml\" & lFileName & "\3d_data.xml", True)
+                        IO.File.Copy(sTempDir & "\" & lFileName & "\3d_annotations.xml", lProjectDir & "\3dviewer\xml\" & lFileName & "\3d_annotations.xml", True)
+                        IO.File.Copy(sTempDir & "\" & lFileName & "\3d_settings.xml", lProjectDir & "\3dviewer\xml\" & lFileName & "\3d_settings.xml", True)
+                        IO.File.Copy(sTempDir & "\" & lFileName & "\3d_data.xml", lProjectDir & "\3dviewer\xml\" & lFileName & "\3d_data.xml", True)
                     Catch ex As Exception
                     End Try
 
@@ -72,10 +72,10 @@ Partial Public Class frm3dTools
                     End If
 
 
-                    If Not File.Exists(fileName & "\3dviewer\xml\" & lFileName & "\3d_data.xml") Then
-                        Create3d_DataXML(fileName & "\3dviewer\xml\" & lFileName, lFileName)
+                    If Not File.Exists(lProjectDir & "\3dviewer\xml\" & lFileName & "\3d_data.xml") Then
+                        Create3d_DataXML(lProjectDir & "\3dviewer\xml\" & lFileName, lFileName)
                         Dim lDS As New DataSet
-                        lDS.ReadXml(fileName & "\3dviewer\xml\" & lFileName & "\3d_data.xml", XmlReadMode.ReadSchema)
+                        lDS.ReadXml(lProjectDir & "\3dviewer\xml\" & lFileName & "\3d_data.xml", XmlReadMode.ReadSchema)
                         lDS.Tables(0).Rows(0).Item("count") = lPoint.ToString
                         Addto3dData(lDS)
                     Else
@@ -83,10 +83,10 @@ Partial Public Class frm3dTools
                         ' An unreadable 3d_data.xml is rebuilt and read again. The second read is
                         ' not guarded.
                         Try
-                            lDS.ReadXml(fileName & "\3dviewer\xml\" & lFileName & "\3d_data.xml", XmlReadMode.ReadSchema)
+                            lDS.ReadXml(lProjectDir & "\3dviewer\xml\" & lFileName & "\3d_data.xml", XmlReadMode.ReadSchema)
                         Catch ex As Exception
-                            Create3d_DataXML(fileName & "\3dviewer\xml\" & lFileName, lFileName)
-                            lDS.ReadXml(fileName & "\3dviewer\xml\" & lFileName & "\3d_data.xml", XmlReadMode.ReadSchema)
+                            Create3d_DataXML(lProjectDir & "\3dviewer\xml\" & lFileName, lFileName)
+                            lDS.ReadXml(lProjectDir & "\3dviewer\xml\" & lFileName & "\3d_data.xml", XmlReadMode.ReadSchema)
                         End Try
 
                         lDS.Tables(0).Rows(0).Item("count") = lPoint.ToString
@@ -95,20 +95,20 @@ Partial Public Class frm3dTools
                     End If
 
                 Else
-                    If Not File.Exists(fileName & "\3dviewer\xml\" & lFileName & "\3d_data.xml") Then
-                        Create3d_DataXML(fileName & "\3dviewer\xml\" & lFileName, lFileName)
+                    If Not File.Exists(lProjectDir & "\3dviewer\xml\" & lFileName & "\3d_data.xml") Then
+                        Create3d_DataXML(lProjectDir & "\3dviewer\xml\" & lFileName, lFileName)
                         Dim lDS As New DataSet
-                        lDS.ReadXml(fileName & "\3dviewer\xml\" & lFileName & "\3d_data.xml", XmlReadMode.ReadSchema)
+                        lDS.ReadXml(lProjectDir & "\3dviewer\xml\" & lFileName & "\3d_data.xml", XmlReadMode.ReadSchema)
                         ' There is no temp output for this folder, so no point count is known.
                         lDS.Tables(0).Rows(0).Item("count") = ""
                         Addto3dData(lDS)
                     Else
                         Dim lDS As New DataSet
                         Try
-                            lDS.ReadXml(fileName & "\3dviewer\xml\" & lFileName & "\3d_data.xml", XmlReadMode.ReadSchema)
+                            lDS.ReadXml(lProjectDir & "\3dviewer\xml\" & lFileName & "\3d_data.xml", XmlReadMode.ReadSchema)
                         Catch ex As Exception
-                            Create3d_DataXML(fileName & "\3dviewer\xml\" & lFileName, lFileName)
-                            lDS.ReadXml(fileName & "\3dviewer\xml\" & lFileName & "\3d_data.xml", XmlReadMode.ReadSchema)
+                            Create3d_DataXML(lProjectDir & "\3dviewer\xml\" & lFileName, lFileName)
+                            lDS.ReadXml(lProjectDir & "\3dviewer\xml\" & lFileName & "\3d_data.xml", XmlReadMode.ReadSchema)
                         End Try
 
                         lDS.Tables(0).Rows(0).Item("count") = lPoint.ToString
@@ -118,7 +118,7 @@ Partial Public Class frm3dTools
                 End If
 
 
-                Dim lHtm() As String = Directory.GetFiles(fileName & "\3dviewer", "*.html")
+                Dim lHtm() As String = Directory.GetFiles(lProjectDir & "\3dviewer", "*.html")
                 If lHtm.Length > 0 Then
                     'Something has already been completed
                 Else
@@ -126,13 +126,13 @@ Partial Public Class frm3dTools
                 End If
 
 
-                If Directory.Exists(fileName & "\3dviewer\pointclouds") = True Then
-                    Dim lFolders() As String = Directory.GetDirectories(fileName & "\3dviewer\pointclouds")
+                If Directory.Exists(lProjectDir & "\3dviewer\pointclouds") = True Then
+                    Dim lFolders() As String = Directory.GetDirectories(lProjectDir & "\3dviewer\pointclouds")
                     If lFolders.Length > 0 Then
                         ' A folder counts as converted only when its own cloud.js and data\r
                         ' folder both exist under 3dviewer\pointclouds.
-                        If File.Exists(fileName & "\3dviewer\pointclouds\" & lFileName & "\cloud.js") = True Then
-                            If Directory.Exists(fileName & "\3dviewer\pointclouds\" & lFileName & "\data\r") = True Then
+                        If File.Exists(lProjectDir & "\3dviewer\pointclouds\" & lFileName & "\cloud.js") = True Then
+                            If Directory.Exists(lProjectDir & "\3dviewer\pointclouds\" & lFileName & "\data\r") = True Then
                                 lPointFile = True
                             End If
                         End If
@@ -163,7 +163,7 @@ Partial Public Class frm3dTools
     ''' </summary>
     Private Function ReadLASHeader(argLAS As String) As String
         'lasinfo.exe "lidar.las" -no_check  -o lidar_info.txt
-        Dim lPath As String = ""
+        Dim lReport As String = ""
 
 
         Dim lPathFile As String = CheckforSlash(g_RootData) & "_temp\lidar_info.txt"
@@ -191,9 +191,9 @@ Partial Public Class frm3dTools
         lProc.Dispose()
         lProc = Nothing
 
-        If File.Exists(lPathFile) Then lPath = File.ReadAllText(lPathFile)
+        If File.Exists(lPathFile) Then lReport = File.ReadAllText(lPathFile)
 
-        Return lPath
+        Return lReport
     End Function
 
     ''' <summary>
@@ -240,8 +240,8 @@ Partial Public Class frm3dTools
             drFile("source_name") = lFileName
             drFile("source_path") = m_LASFile
         Else
-            Dim lJpgDirs() As String = Directory.GetFiles(m_LASFile)
-            For Each lSourceFile As String In lJpgDirs
+            Dim lSourceFiles() As String = Directory.GetFiles(m_LASFile)
+            For Each lSourceFile As String In lSourceFiles
                 Dim lFilePath As String
                 Dim lFileName As String
 
@@ -298,12 +298,12 @@ Partial Public Class frm3dTools
     Private Sub cboLasFiles_DropDown(sender As Object, e As EventArgs) Handles cboLasFiles.DropDown
         cboLasFiles.Items.Clear()
         ListBox1.Items.Clear()
-        Dim lJpgFolder As String = txtLocalLASPath.Text
+        Dim lLasFolder As String = txtLocalLASPath.Text
         ' In file mode the list shows .las, .laz and .ply files. In folder mode it shows subfolder
         ' names.
         If chkFolder.Checked = False Then
-            Dim lJpgDirs() As String = Directory.GetFiles(lJpgFolder)
-            For Each lFileName As String In lJpgDirs
+            Dim lLasEntries() As String = Directory.GetFiles(lLasFolder)
+            For Each lFileName As String In lLasEntries
                 If lFileName.ToLower.EndsWith(".las") Or lFileName.ToLower.EndsWith(".laz") Or lFileName.ToLower.EndsWith(".ply") Then
                     Dim lFile As String
                     Dim lName As String
@@ -313,8 +313,8 @@ Partial Public Class frm3dTools
                 End If
             Next
         Else
-            Dim lJpgDirs() As String = Directory.GetDirectories(lJpgFolder)
-            For Each lFileName As String In lJpgDirs
+            Dim lLasEntries() As String = Directory.GetDirectories(lLasFolder)
+            For Each lFileName As String In lLasEntries
                 Dim lFile As String
                 Dim lName As String
 
@@ -356,16 +356,16 @@ Partial Public Class frm3dTools
             End If
         Else
             Dim lFileName As String = txtLocalLASPath.Text & "\" & cboLasFiles.Text
-            Dim lJpgDirs() As String = {}
-            If Directory.Exists(lFileName) Then lJpgDirs = Directory.GetFiles(lFileName)
-            For Each lFile As String In lJpgDirs
+            Dim lLasFiles() As String = {}
+            If Directory.Exists(lFileName) Then lLasFiles = Directory.GetFiles(lFileName)
+            For Each lFile As String In lLasFiles
                 ' In folder mode only .las and .laz files are listed.
                 If lFile.ToLower.EndsWith(".las") Or lFile.ToLower.EndsWith(".laz") Then
-                    Dim lFolder As String
                     Dim lName As String
+                    Dim lFolder As String
 
-                    GetFileName(lFile, lFolder, lName)
-                    ListBox1.Items.Add(lFolder)
+                    GetFileName(lFile, lName, lFolder)
+                    ListBox1.Items.Add(lName)
                 End If
             Next
 

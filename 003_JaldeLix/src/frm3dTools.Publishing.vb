@@ -161,47 +161,47 @@ Partial Public Class frm3dTools
         Call pRoot.SearchDirs(pPath)
         Dim pok As Boolean = True
         Dim pName As String
-        Dim pfolder1 As String
+        Dim pFileFolder As String
         Dim poptions As Boolean = False
         Dim pClouds As Boolean = True
         Dim pshapes As Boolean = False
-        Dim pfolder2 As String
+        Dim pTargetFolder As String
 
 
         ' The three flags are fixed, so paths containing "\shapes" or "\lib" are always skipped
         ' and "\pointclouds" is always allowed. Contains is a case-sensitive substring test on the
         ' full path, so any segment that starts with "lib" or "shapes" is excluded too.
-        For Each pFolder In pRoot.DirList
+        For Each pFile In pRoot.DirList
             pok = True
-            If pFolder.Contains("\shapes") And pshapes = False Then
+            If pFile.Contains("\shapes") And pshapes = False Then
                 'shapes
                 pok = False
             End If
 
-            If pFolder.Contains("\pointclouds") And pClouds = False Then
+            If pFile.Contains("\pointclouds") And pClouds = False Then
                 pok = False
             End If
 
-            If pFolder.Contains("\lib") And poptions = False Then
+            If pFile.Contains("\lib") And poptions = False Then
                 pok = False
             End If
 
             If pok Then
-                Call GetFileName(pFolder.ToLower, pName, pfolder1)
-                ' pfolder1 comes from the lowercased path, so pPath is lowercased too, because
+                Call GetFileName(pFile.ToLower, pName, pFileFolder)
+                ' pFileFolder comes from the lowercased path, so pPath is lowercased too, because
                 ' String.Replace is case-sensitive and the root would not be stripped otherwise.
                 ' For example, root "C:\Conv\Site1" and folder "c:\conv\site1\pointclouds\site1"
                 ' give "\pointclouds\site1", which the trim turns into "pointclouds\site1".
-                pfolder2 = pfolder1.Replace(pPath.ToLower, "")
-                pfolder2 = pfolder2.Trim("\"c)
+                pTargetFolder = pFileFolder.Replace(pPath.ToLower, "")
+                pTargetFolder = pTargetFolder.Trim("\"c)
                 ' .css, .svg and .html files are never uploaded. These tests run on the
                 ' original-case path, not the lowercased one.
-                If pFolder.EndsWith(".css") Then
+                If pFile.EndsWith(".css") Then
 
                 Else
-                    If pFolder.EndsWith(".svg") Then Continue For
-                    If pFolder.EndsWith(".html") Then Continue For
-                    Me.UploadFiletoLocal3dContainer(pfolder2, pFolder)
+                    If pFile.EndsWith(".svg") Then Continue For
+                    If pFile.EndsWith(".html") Then Continue For
+                    Me.UploadFiletoLocal3dContainer(pTargetFolder, pFile)
                 End If
 
 
@@ -225,43 +225,43 @@ Partial Public Class frm3dTools
             Call pRoot.SearchDirs(pPath)
             Dim pok As Boolean = True
             Dim pName As String
-            Dim pfolder1 As String
+            Dim pFileFolder As String
             Dim poptions As Boolean = False
             Dim pClouds As Boolean = True
             Dim pshapes As Boolean = False
-            Dim pfolder2 As String
+            Dim pTargetFolder As String
 
 
-            For Each pFolder In pRoot.DirList
+            For Each pFile In pRoot.DirList
                 pok = True
-                If pFolder.Contains("\shapes") And pshapes = False Then
+                If pFile.Contains("\shapes") And pshapes = False Then
                     'shapes
                     pok = False
                 End If
 
-                If pFolder.Contains("\pointclouds") And pClouds = False Then
+                If pFile.Contains("\pointclouds") And pClouds = False Then
                     pok = False
                 End If
 
-                If pFolder.Contains("\lib") And poptions = False Then
+                If pFile.Contains("\lib") And poptions = False Then
                     pok = False
                 End If
 
                 If pok Then
-                    Call GetFileName(pFolder.ToLower, pName, pfolder1)
+                    Call GetFileName(pFile.ToLower, pName, pFileFolder)
                     ' This strips the root the same way as the local publish. Both sides are
                     ' lowercased because Replace is case-sensitive.
-                    pfolder2 = pfolder1.Replace(pPath.ToLower, "")
-                    pfolder2 = pfolder2.Trim("\"c)
+                    pTargetFolder = pFileFolder.Replace(pPath.ToLower, "")
+                    pTargetFolder = pTargetFolder.Trim("\"c)
                     ' Blob names use forward slashes, so "pointclouds\site1" becomes
                     ' "pointclouds/site1". The local-server copy keeps backslashes.
-                    pfolder2 = pfolder2.Replace("\", "/")
-                    If pFolder.EndsWith(".css") Then
+                    pTargetFolder = pTargetFolder.Replace("\", "/")
+                    If pFile.EndsWith(".css") Then
 
                     Else
-                        If pFolder.EndsWith(".svg") Then Continue For
-                        If pFolder.EndsWith(".html") Then Continue For
-                        If Not g_Blob.UploadTo3d(pfolder2, pFolder, "", "") Then Throw New IOException("Upload failed: " & pFolder)
+                        If pFile.EndsWith(".svg") Then Continue For
+                        If pFile.EndsWith(".html") Then Continue For
+                        If Not g_Blob.UploadTo3d(pTargetFolder, pFile, "", "") Then Throw New IOException("Upload failed: " & pFile)
                     End If
 
 
@@ -349,10 +349,10 @@ Partial Public Class frm3dTools
 
 
         Dim pfolders() As String = Directory.GetDirectories(Me.m_LocalWebServerPath & "\3dviewer\pointclouds")
-        Dim pfolders3() As String
-        Dim pfolders2() As String = Directory.GetDirectories(Me.m_LocalWebServerPath & "\3dviewer\xml")
-        pfolders3 = Directory.GetDirectories(Me.m_LocalWebServerPath & "\3dviewer")
-        Dim pfiles3() As String
+        Dim pViewerFolders() As String
+        Dim pXmlFolders() As String = Directory.GetDirectories(Me.m_LocalWebServerPath & "\3dviewer\xml")
+        pViewerFolders = Directory.GetDirectories(Me.m_LocalWebServerPath & "\3dviewer")
+        Dim pViewerFiles() As String
 
         Dim pout As String = CheckforSlash(g_RootData) & "_temp"
         CreateFolder(pout)
@@ -414,7 +414,7 @@ Partial Public Class frm3dTools
         m_TotalPC = pcount
         m_TotalPTs = ptotalpoints
 
-        For Each pFolder In pfolders2
+        For Each pFolder In pXmlFolders
             pFolder = Path.GetFileName(pFolder)
             Try
                 File.Copy(Me.m_LocalWebServerPath & "\3dviewer\xml\" & pFolder & "\3d_annotations.xml", pout & "\" & pFolder & "\3d_annotations.xml")
@@ -430,8 +430,8 @@ Partial Public Class frm3dTools
             End Try
         Next
 
-        pfiles3 = Directory.GetFiles(Me.m_LocalWebServerPath & "\3dviewer")
-        For Each pHtml In pfiles3
+        pViewerFiles = Directory.GetFiles(Me.m_LocalWebServerPath & "\3dviewer")
+        For Each pHtml In pViewerFiles
             If pHtml.EndsWith(".html") Then
                 Dim pitems() As String = pHtml.Split("\"c)
                 Try
@@ -450,9 +450,9 @@ Partial Public Class frm3dTools
         g_Blob.Create3dContainer()
 
         Dim pfolders As List(Of String) = g_Blob.QueryBlobsFolders3d("3dviewer/pointclouds")
-        Dim pfolders3 As List(Of String)
-        Dim pfolders2 As List(Of String) = g_Blob.QueryBlobsFolders3d("3dviewer/xml")
-        pfolders3 = g_Blob.QueryBlobsFolders3d("3dviewer")
+        Dim pViewerFolders As List(Of String)
+        Dim pXmlFolders As List(Of String) = g_Blob.QueryBlobsFolders3d("3dviewer/xml")
+        pViewerFolders = g_Blob.QueryBlobsFolders3d("3dviewer")
         Dim pBlobs As List(Of GoCloudBlob)
         Dim pout As String = CheckforSlash(g_RootData) & "_temp"
         CreateFolder(pout)
@@ -490,7 +490,7 @@ Partial Public Class frm3dTools
         m_TotalPC = pcount
         m_TotalPTs = ptotalpoints
 
-        For Each pFolder In pfolders2
+        For Each pFolder In pXmlFolders
             g_Blob.Download3DTo("3dviewer/xml/" & pFolder, "3d_annotations.xml", pout & "\" & pFolder, "")
             g_Blob.Download3DTo("3dviewer/xml/" & pFolder, "3d_settings.xml", pout & "\" & pFolder, "")
             g_Blob.Download3DTo("3dviewer/xml/" & pFolder, "3d_data.xml", pout & "\" & pFolder, "")
@@ -516,13 +516,13 @@ Partial Public Class frm3dTools
         pProcess.StartInfo.FileName = "c:\lastools\bin\lascolor.exe"
 
         Dim pFiles() As String = Directory.GetFiles(inFolder, "*.laz")
-        Dim pfile, pfolder, plaz, pfile1, ptif As String
+        Dim pfile, pName, plaz, pPath, ptif As String
         For Each pfile In pFiles
-            Call GetFileName(pfile, pfolder, pfile1)
+            Call GetFileName(pfile, pName, pPath)
             plaz = pfile
-            ' pfolder is lowercased before Replace, so an upper-case ".LAZ" extension is also
+            ' pName is lowercased before Replace, so an upper-case ".LAZ" extension is also
             ' swapped for ".tif". The image must sit in inFolder.
-            ptif = inFolder & "\" & pfolder.ToLower.Replace(".laz", ".tif")
+            ptif = inFolder & "\" & pName.ToLower.Replace(".laz", ".tif")
 
             ' The paths are quoted so names with spaces stay single arguments.
             pProcess.StartInfo.Arguments = "-i """ & pfile & """ -image """ & ptif & """ -odix _rgb -olaz"

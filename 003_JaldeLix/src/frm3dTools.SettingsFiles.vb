@@ -6,18 +6,18 @@ Partial Public Class frm3dTools
     Inherits System.Windows.Forms.Form
 
     Private Function CreateAnnotation(ByVal argXYZ As String, ByVal argTitle As String, ByVal argDesc As String, ByVal argPosition As String, ByVal argTarget As String) As String
-        Dim library As String
-        library = "viewer.scene.addAnnotation([" & argXYZ & "], {"
+        Dim annotation As String
+        annotation = "viewer.scene.addAnnotation([" & argXYZ & "], {"
         ' Camera position and target are emitted only when a position is given. The target is
         ' written whenever the position is, even if the target is empty.
         If argPosition <> "" Then
-            library = library & """cameraPosition"": [" & argPosition & "], "
-            library = library & """cameraTarget"": [" & argTarget & "], "
+            annotation = annotation & """cameraPosition"": [" & argPosition & "], "
+            annotation = annotation & """cameraTarget"": [" & argTarget & "], "
         End If
         ' Title and description are escaped and placed between double quotes.
-        library = library & """title"": """ & EscapeScriptString(argTitle) & """, "
-        library = library & """description"": """ & EscapeScriptString(argDesc) & """});"
-        Return library
+        annotation = annotation & """title"": """ & EscapeScriptString(argTitle) & """, "
+        annotation = annotation & """description"": """ & EscapeScriptString(argDesc) & """});"
+        Return annotation
     End Function
 
     Private Function EscapeScriptString(ByVal argText As String) As String
