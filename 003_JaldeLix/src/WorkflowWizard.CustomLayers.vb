@@ -33,12 +33,12 @@ Partial Public Class WorkflowWizard
                     'only select if pr has a project
                     Dim oP As GalveRio.GoProjectEntity = pr.Tag
                     oGeoSearchFolders = sProjectFolder & oP.GoProjectID & "\GeoSearchLayers"
-                    Dim tFolders() As String = IO.Directory.GetFiles(oGeoSearchFolders)
-                    For Each tFolder As String In tFolders
-                        If tFolder.ToLower.EndsWith(".gse.xml") = True Then
-                            GetFileName(tFolder, sLayer, sPath)
+                    Dim tFiles() As String = IO.Directory.GetFiles(oGeoSearchFolders)
+                    For Each tFile As String In tFiles
+                        If tFile.ToLower.EndsWith(".gse.xml") = True Then
+                            GetFileName(tFile, sLayer, sPath)
                             Dim LayerSet As New DataSet
-                            LayerSet.ReadXml(tFolder, XmlReadMode.ReadSchema)
+                            LayerSet.ReadXml(tFile, XmlReadMode.ReadSchema)
                             'show all layers that are part of this workflow
                             Dim lt As DataTable
                             lt = LayerSet.Tables(1)
@@ -241,20 +241,20 @@ Partial Public Class WorkflowWizard
                 sTable = txtWFTable.Text & "Inspection"
         End Select
 
-        Dim sSql1 As String = "Select * from maplayer" & sTable
-        ds = GetODBCDataSet(m_ODBC.CS, sSql1, "wf")
+        Dim sSql As String = "Select * from maplayer" & sTable
+        ds = GetODBCDataSet(m_ODBC.CS, sSql, "wf")
         If ds Is Nothing = False Then
-            sSql1 = "select "
+            sSql = "select "
             For Each dc As DataColumn In ds.Tables(0).Columns
-                sSql1 = sSql1 & dc.Caption & ","
+                sSql = sSql & dc.Caption & ","
             Next
-            sSql1 = sSql1.TrimEnd(",")
-            sSql1 = sSql1 & " from lyr" & sTable
+            sSql = sSql.TrimEnd(",")
+            sSql = sSql & " from lyr" & sTable
             If m_ActiveLayer Is Nothing = False Then
                 If m_ActiveLayer.SubItems(1).Text <> "" Then
-                    ds = GetODBCDataSet(m_ODBC.CS, sSql1 & " where " & m_ActiveLayer.SubItems(1).Text, "wf")
+                    ds = GetODBCDataSet(m_ODBC.CS, sSql & " where " & m_ActiveLayer.SubItems(1).Text, "wf")
                 Else
-                    ds = GetODBCDataSet(m_ODBC.CS, sSql1, "wf")
+                    ds = GetODBCDataSet(m_ODBC.CS, sSql, "wf")
                 End If
                 Try
                     DataGridView3.DataSource = ds.Tables(0)

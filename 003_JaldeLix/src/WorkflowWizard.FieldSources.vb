@@ -183,10 +183,10 @@ Partial Public Class WorkflowWizard
                 ' middle, so "NotifyGroup.Crew1.xml" adds "Crew1". The prefix test ignores case,
                 ' and names with more or fewer dots are skipped.
                 If sFile.ToLower.StartsWith("notifygroup") Then
-                    Dim TESTSPL = sFile.Split(".")
+                    Dim nameParts = sFile.Split(".")
 
-                    If TESTSPL.Length = 3 Then
-                        cboGroup.Items.Add(TESTSPL(1))
+                    If nameParts.Length = 3 Then
+                        cboGroup.Items.Add(nameParts(1))
                     End If
 
 
@@ -362,9 +362,9 @@ Partial Public Class WorkflowWizard
                 .Items.Clear()
                 .Items.Add("User")
             End With
-            Dim X As modJaldeLix.ODBCConnectionInfo
-            For Each X In g_ODBCList
-                ofrm.ComboBox2.Items.Add(X.Name)
+            Dim odbcInfo As modJaldeLix.ODBCConnectionInfo
+            For Each odbcInfo In g_ODBCList
+                ofrm.ComboBox2.Items.Add(odbcInfo.Name)
             Next
             ofrm.ComboBox2.SelectedIndex = 0
 
@@ -372,14 +372,14 @@ Partial Public Class WorkflowWizard
             ofrm.ShowDialog()
             If ofrm.Cancel = False Then
                 With ofrm
-                    X.Name = .ComboBox2.Text
-                    X.DSN = .txtDSN.Text
-                    X.UID = .TextBox1.Text
-                    X.PWD = .TextBox2.Text
+                    odbcInfo.Name = .ComboBox2.Text
+                    odbcInfo.DSN = .txtDSN.Text
+                    odbcInfo.UID = .TextBox1.Text
+                    odbcInfo.PWD = .TextBox2.Text
                     ' The DSN, user and password from the dialog are combined into an ODBC
                     ' connection string used for every call below.
-                    X.CS = "DSN=" & X.DSN & ";UID=" & X.UID & ";PWD=" & X.PWD & ";"
-                    CS = X.CS
+                    odbcInfo.CS = "DSN=" & odbcInfo.DSN & ";UID=" & odbcInfo.UID & ";PWD=" & odbcInfo.PWD & ";"
+                    CS = odbcInfo.CS
 
                     Select Case .ComboBox1.Text
                         Case "Views"
@@ -439,15 +439,15 @@ Partial Public Class WorkflowWizard
                                         ' "<comment>" gives a Text field; any other non-empty
                                         ' result is a pick list whose text goes into the options
                                         ' cell as it stands.
-                                        Dim TestData As String = GetODBCFieldOption(CS, CName, bDate, bTime)
-                                        If TestData.Length > 0 Then
-                                            If TestData.StartsWith("<") = False Then
+                                        Dim sOption As String = GetODBCFieldOption(CS, CName, bDate, bTime)
+                                        If sOption.Length > 0 Then
+                                            If sOption.StartsWith("<") = False Then
                                                 MyRow.Cells(0).Value = CName
                                                 MyRow.Cells(1).Value = CName
                                                 MyRow.Cells(2).Value = "List"
-                                                MyRow.Cells(3).Value = TestData
+                                                MyRow.Cells(3).Value = sOption
                                             Else
-                                                If TestData.ToLower = "<comment>" Then
+                                                If sOption.ToLower = "<comment>" Then
                                                     MyRow.Cells(0).Value = CName
                                                     MyRow.Cells(1).Value = CName
                                                     MyRow.Cells(2).Value = "Comment"
@@ -510,9 +510,9 @@ Partial Public Class WorkflowWizard
                 .Items.Clear()
                 .Items.Add("User")
             End With
-            Dim X As modJaldeLix.ODBCConnectionInfo
-            For Each X In g_ODBCList
-                ofrm.ComboBox2.Items.Add(X.Name)
+            Dim odbcInfo As modJaldeLix.ODBCConnectionInfo
+            For Each odbcInfo In g_ODBCList
+                ofrm.ComboBox2.Items.Add(odbcInfo.Name)
             Next
             ofrm.ComboBox2.SelectedIndex = 0
 
@@ -520,12 +520,12 @@ Partial Public Class WorkflowWizard
             ofrm.ShowDialog()
             If ofrm.Cancel = False Then
                 With ofrm
-                    X.Name = .ComboBox2.Text
-                    X.DSN = .txtDSN.Text
-                    X.UID = .TextBox1.Text
-                    X.PWD = .TextBox2.Text
-                    X.CS = "DSN=" & X.DSN & ";UID=" & X.UID & ";PWD=" & X.PWD & ";"
-                    CS = X.CS
+                    odbcInfo.Name = .ComboBox2.Text
+                    odbcInfo.DSN = .txtDSN.Text
+                    odbcInfo.UID = .TextBox1.Text
+                    odbcInfo.PWD = .TextBox2.Text
+                    odbcInfo.CS = "DSN=" & odbcInfo.DSN & ";UID=" & odbcInfo.UID & ";PWD=" & odbcInfo.PWD & ";"
+                    CS = odbcInfo.CS
                 End With
 
                 For Each G As DataGridViewRow In UserDef.Rows
@@ -567,9 +567,9 @@ Partial Public Class WorkflowWizard
                 .Items.Clear()
                 .Items.Add("User")
             End With
-            Dim X As modJaldeLix.ODBCConnectionInfo
-            For Each X In g_ODBCList
-                ofrm.ComboBox2.Items.Add(X.Name)
+            Dim odbcInfo As modJaldeLix.ODBCConnectionInfo
+            For Each odbcInfo In g_ODBCList
+                ofrm.ComboBox2.Items.Add(odbcInfo.Name)
             Next
             ofrm.ComboBox2.SelectedIndex = 0
 
@@ -577,12 +577,12 @@ Partial Public Class WorkflowWizard
             ofrm.ShowDialog()
             If ofrm.Cancel = False Then
                 With ofrm
-                    X.Name = .ComboBox2.Text
-                    X.DSN = .txtDSN.Text
-                    X.UID = .TextBox1.Text
-                    X.PWD = .TextBox2.Text
-                    X.CS = "DSN=" & X.DSN & ";UID=" & X.UID & ";PWD=" & X.PWD & ";"
-                    CS = X.CS
+                    odbcInfo.Name = .ComboBox2.Text
+                    odbcInfo.DSN = .txtDSN.Text
+                    odbcInfo.UID = .TextBox1.Text
+                    odbcInfo.PWD = .TextBox2.Text
+                    odbcInfo.CS = "DSN=" & odbcInfo.DSN & ";UID=" & odbcInfo.UID & ";PWD=" & odbcInfo.PWD & ";"
+                    CS = odbcInfo.CS
 
                 End With
                 Dim bDate As Boolean

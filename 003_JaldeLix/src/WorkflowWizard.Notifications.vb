@@ -62,14 +62,14 @@ Partial Public Class WorkflowWizard
 
         Dim aflow As New clsWorkFlows
         Dim anotify As Integer = 0
-        Dim aAction As String
+        Dim aDays As String
 
         ' Pads and truncates the day flags to exactly seven characters. For example, "101" becomes
         ' "1010000", empty input becomes "0000000", and anything past the seventh character is
         ' dropped.
-        aAction = txtNDays.Text
-        aAction += "0000000"
-        aAction = Mid(aAction, 1, 7)
+        aDays = txtNDays.Text
+        aDays += "0000000"
+        aDays = Mid(aDays, 1, 7)
 
         If Me.chkNotifications.Checked = True Then
             anotify = 1
@@ -81,10 +81,10 @@ Partial Public Class WorkflowWizard
             ' dataset, it is added anyway.
             If Not ds Is Nothing Then
                 If ds.Tables(0).Rows.Count = 0 Then
-                    aflow.AddTrigger(Me.m_ODBC.CS, Me.txtWFName.Text, Me.txtWFName.Text, "", Me.txtNField1.Text, Me.txtNField2.Text, Me.txtNMap.Text, Me.txtNGroup.Text, UpDown1.Value, UpDown2.Value, aAction)
+                    aflow.AddTrigger(Me.m_ODBC.CS, Me.txtWFName.Text, Me.txtWFName.Text, "", Me.txtNField1.Text, Me.txtNField2.Text, Me.txtNMap.Text, Me.txtNGroup.Text, UpDown1.Value, UpDown2.Value, aDays)
                 End If
             Else
-                aflow.AddTrigger(Me.m_ODBC.CS, Me.txtWFName.Text, Me.txtWFName.Text, "", Me.txtNField1.Text, Me.txtNField2.Text, Me.txtNMap.Text, Me.txtNGroup.Text, UpDown1.Value, UpDown2.Value, aAction)
+                aflow.AddTrigger(Me.m_ODBC.CS, Me.txtWFName.Text, Me.txtWFName.Text, "", Me.txtNField1.Text, Me.txtNField2.Text, Me.txtNMap.Text, Me.txtNGroup.Text, UpDown1.Value, UpDown2.Value, aDays)
             End If
         Else
             aflow.DropNTrigger(Me.m_ODBC.CS, Me.txtWFName.Text)
@@ -92,7 +92,7 @@ Partial Public Class WorkflowWizard
 
         ' The notification options are stored whether notifications are on or off. anotify records
         ' which one.
-        aflow.UpdateWFNotifications(Me.m_ODBC.CS, Me.txtWFName.Text, anotify, Me.txtNField1.Text, Me.txtNField2.Text, Me.txtNMap.Text, Me.txtNGroup.Text, UpDown1.Value, UpDown2.Value, aAction)
+        aflow.UpdateWFNotifications(Me.m_ODBC.CS, Me.txtWFName.Text, anotify, Me.txtNField1.Text, Me.txtNField2.Text, Me.txtNMap.Text, Me.txtNGroup.Text, UpDown1.Value, UpDown2.Value, aDays)
         Me.FillWorkflows()
         aflow = Nothing
     End Sub
@@ -195,14 +195,14 @@ Partial Public Class WorkflowWizard
             anotify = 2
 
         End If
-        Dim aAction As String
+        Dim aDays As String
 
         ' Same seven-character padding as the notification days. For example, "11" becomes
         ' "1100000".
-        aAction = txtNDays2.Text
-        aAction += "0000000"
-        aAction = Mid(aAction, 1, 7)
-        aflow.UpdateReminders(Me.m_ODBC.CS, aitem.Name, Me.txtWFTable.Text, Me.cboReminderTable.Text, Me.txtReminderWhere.Text, Me.cboRecurrence.Text, anotify, Me.dtSeedDate.Value.ToString, UpDownRHour1.Value, UpDownRHour2.Value, Me.txtReminder.Text, Me.txtRMap.Text, cboGroup.Text, aAction)
+        aDays = txtNDays2.Text
+        aDays += "0000000"
+        aDays = Mid(aDays, 1, 7)
+        aflow.UpdateReminders(Me.m_ODBC.CS, aitem.Name, Me.txtWFTable.Text, Me.cboReminderTable.Text, Me.txtReminderWhere.Text, Me.cboRecurrence.Text, anotify, Me.dtSeedDate.Value.ToString, UpDownRHour1.Value, UpDownRHour2.Value, Me.txtReminder.Text, Me.txtRMap.Text, cboGroup.Text, aDays)
         aflow = Nothing
         Me.FillRemindersList()
     End Sub

@@ -119,18 +119,18 @@ Partial Public Class WorkflowWizard
     Private Sub ExportForms(Optional ByVal argOverridePath As String = "")
         Dim frmEnt As GoFormEntity
         Try
-            Dim Path2 As String
+            Dim exportFolder As String
             ' The default target is Documents\DalneRex Go\Forms\<workflow name>. It is created one
             ' level at a time.
-            Path2 = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
-            Path2 &= "\DalneRex Go"
-            CreateFolder(Path2)
-            Path2 &= "\Forms"
-            CreateFolder(Path2)
-            Path2 &= "\" & txtWFName.Text
-            CreateFolder(Path2)
+            exportFolder = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
+            exportFolder &= "\DalneRex Go"
+            CreateFolder(exportFolder)
+            exportFolder &= "\Forms"
+            CreateFolder(exportFolder)
+            exportFolder &= "\" & txtWFName.Text
+            CreateFolder(exportFolder)
             ' The default folders are created even when an override path replaces them.
-            If argOverridePath <> "" Then Path2 = argOverridePath
+            If argOverridePath <> "" Then exportFolder = argOverridePath
             For Each lsvItem As ListViewItem In lsvForms.Items
                 frmEnt = lsvItem.Tag
                 CreateFolder(CheckforSlash(g_RootWebIDPath) & "Forms")
@@ -155,7 +155,7 @@ Partial Public Class WorkflowWizard
                 dr.AcceptChanges()
                 ' The schema is written so that column types survive a reload. The file name has
                 ' the form "<FormName>-<FormID>.goform.xml", for example "Pole-12.goform.xml".
-                ds.WriteXml(CheckforSlash(Path2) & frmEnt.FormName & "-" & frmEnt.FormID & ".goform.xml", XmlWriteMode.WriteSchema)
+                ds.WriteXml(CheckforSlash(exportFolder) & frmEnt.FormName & "-" & frmEnt.FormID & ".goform.xml", XmlWriteMode.WriteSchema)
                 ds.Dispose()
                 ds = Nothing
 
