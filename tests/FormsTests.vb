@@ -3,7 +3,7 @@ Imports System.Text.RegularExpressions
 Imports Xunit
 
 ''' <summary>
-''' Issue 3: every form of the three parts is built and shown with its resources, and the
+''' Every form of the three parts is built and shown with its resources, and the
 ''' My.Resources members (and the embedded zone file) the code reads hold content.
 ''' </summary>
 Public Class FormsTests

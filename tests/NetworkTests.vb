@@ -5,7 +5,7 @@ Imports Xunit
 Imports JaldeLix
 
 ''' <summary>
-''' The network jobs (issue 14) from Form1's Network tab as the program joins them: a network built
+''' The network jobs from Form1's Network tab as the program joins them: a network built
 ''' from a SQLite line layer (and valve layer), shown in frmNetMap inside panNetMap, and the trace
 ''' and valve isolation that flag the layers' _nfnd fields.
 ''' </summary>

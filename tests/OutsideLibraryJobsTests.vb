@@ -1,7 +1,7 @@
 Imports Xunit
 
 ''' <summary>
-''' Issue 6: one job through each stand-in for an outside library, run through the program's own
+''' One job through each stand-in for an outside library, run through the program's own
 ''' code that calls it (Form1 and the forms it hosts), checked against values worked out elsewhere
 ''' (PROJ's cs2cs and vgridshift on the same EGM96 grid). The print template's (Razor) job is
 ''' in WorkflowJobsTests, the deed shapefile's (VB6 compatibility) in DeedRunnerTests.

@@ -4,7 +4,7 @@ Imports JaldeLix
 Imports JaldeLix.GalveRio
 
 ''' <summary>
-''' The GPS-to-GIS, publishing, backup, project and view jobs (issue 15), run from Form1
+''' The GPS-to-GIS, publishing, backup, project and view jobs, run from Form1
 ''' as the program joins them: signed in, the form opened by its menu item or button, its controls
 ''' used as the user would, and the layer rows, files and cloud blobs they leave checked.
 ''' </summary>

@@ -5,7 +5,7 @@ Imports JaldeLix
 Imports JaldeLix.GalveRio
 
 ''' <summary>
-''' The workflow, report, media, editing and print jobs (issue 16), run from Form1 as the program
+''' The workflow, report, media, editing and print jobs, run from Form1 as the program
 ''' joins them: signed in, a project picked, the form opened by its button or menu item, its controls
 ''' used as the user would, and the cloud rows, database rows and files they leave checked.
 ''' </summary>
