@@ -235,7 +235,7 @@ Public Class DialogsFromForm1Tests
             Dim label As New GMapMarkerGoogleGreen(center) With {.Tag = "line_1", .ToolTipText = "Length (FT) 10"}
             ref.Markers.Add(label)
             Dim p As Drawing.Point = map.MainMap.FromLatLngToLocal(center)
-            Dim click As New MouseEventArgs(MouseButtons.Left, 1, CInt(p.X), CInt(p.Y), 0)
+            Dim click As New MouseEventArgs(MouseButtons.Left, 1, p.X, p.Y, 0)
 
             Dim shown As String = ""
             WhenShown(Of frmEditNotes)(Sub(f)

@@ -190,7 +190,7 @@ Public Class frmEditFeature
                     frmSet.Dispose()
                     frmSet = Nothing
 
-                Case CStr("<pickstreet>"), CStr("<pickintersection>"), CStr("<pickaddress>"), CStr("<getlocation>")
+                Case "<pickstreet>", "<pickintersection>", "<pickaddress>", "<getlocation>"
 
                     Form4 = New frmPickAddress
                     Form4.SetLatLng(m_Latitude, m_Longitude)
@@ -827,7 +827,7 @@ Public Class frmEditFeature
                     newR = dt.Rows.Add()
                     newR(0) = col.Caption
                     If Not IsDBNull(dr(col.Caption)) Then
-                        newR(1) = CStr(dr(col.Caption).ToString)
+                        newR(1) = dr(col.Caption).ToString
                     Else
                         newR(1) = ""
                     End If

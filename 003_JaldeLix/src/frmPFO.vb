@@ -200,7 +200,7 @@ Public Class frmPFO
                             If FI.Exists Then
                                 Dim itm As ListViewItem = ListView1.Items.Add(FI.Name)
                                 ' Bytes are divided by 1000, so 2500 bytes shows as "2.5 KB".
-                                itm.SubItems.Add(CDbl(FI.Length / 1000).ToString & " KB")
+                                itm.SubItems.Add((FI.Length / 1000).ToString & " KB")
                                 itm.SubItems.Add(FI.LastWriteTime.ToString)
                             End If
                         Next

@@ -1030,7 +1030,7 @@ Module modGeometry
     Dim cross_product As Double = CrossProductLength(Ax, Ay, Bx, By, Cx, Cy)
 
     ' Calculate the angle.
-    Return CDbl(Math.Atan2(cross_product, dot_product))
+    Return Math.Atan2(cross_product, dot_product)
   End Function
 
   ' Find an "ear" to remove. 
