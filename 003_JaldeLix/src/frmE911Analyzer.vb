@@ -77,35 +77,28 @@ Friend Class frmE911Analyzer
         Return rdTable
     End Function
     Private Function repAddUniqueRoads() As DataSet
-        Dim ds As DataSet = GetODBCDataSet(g_CS, "select Street from " & m_AddTable & " group by street", "AddTable")
-        Return ds
+        Return GetODBCDataSet(g_CS, "select Street from " & m_AddTable & " group by street", "AddTable")
     End Function
 
     Private Function repAddZeroAddresses() As DataSet
         ' A NULL, zero, negative or empty house number counts as a zero address.
-        Dim ds As DataSet = GetODBCDataSet(g_CS, "select GsID, STNum, Street from " & m_AddTable & " where STNUM is NULL or STNUM = '0' or STNUM < 0 or STNUM = ''", "AddTable")
-        Return ds
+        Return GetODBCDataSet(g_CS, "select GsID, STNum, Street from " & m_AddTable & " where STNUM is NULL or STNUM = '0' or STNUM < 0 or STNUM = ''", "AddTable")
     End Function
     Private Function repAddMissingESN() As DataSet
-        Dim ds As DataSet = GetODBCDataSet(g_CS, "select GsID, FULLADDRESS, ESN from " & m_AddTable & " where ESN is NULL or ESN = '0' or ESN = ''", "AddTable")
-        Return ds
+        Return GetODBCDataSet(g_CS, "select GsID, FULLADDRESS, ESN from " & m_AddTable & " where ESN is NULL or ESN = '0' or ESN = ''", "AddTable")
     End Function
     Private Function repViewAddressPoints() As DataSet
-        Dim ds As DataSet = GetODBCDataSet(g_CS, "select * from " & m_AddTable, "AddTable")
-        Return ds
+        Return GetODBCDataSet(g_CS, "select * from " & m_AddTable, "AddTable")
     End Function
     Private Function repViewRoads() As DataSet
-        Dim ds As DataSet = GetODBCDataSet(g_CS, "select * from " & m_RoadTable, "RoadTable")
-        Return ds
+        Return GetODBCDataSet(g_CS, "select * from " & m_RoadTable, "RoadTable")
     End Function
     Private Function queryRoadsByName(ByVal argFullName As String) As DataSet
         ' Single quotes are doubled to keep the name a valid SQL literal.
-        Dim ds As DataSet = GetODBCDataSet(g_CS, "select * from " & m_RoadTable & " where fullname = '" & Replace(argFullName, "'", "''") & "'", "RoadTable")
-        Return ds
+        Return GetODBCDataSet(g_CS, "select * from " & m_RoadTable & " where fullname = '" & Replace(argFullName, "'", "''") & "'", "RoadTable")
     End Function
     Private Function repRoadUniqueNames() As DataSet
-        Dim ds As DataSet = GetODBCDataSet(g_CS, "select Fullname from " & m_RoadTable & " group by fullname", "RoadTable")
-        Return ds
+        Return GetODBCDataSet(g_CS, "select Fullname from " & m_RoadTable & " group by fullname", "RoadTable")
     End Function
     Private Function repCompareMastertoName() As DataSet
         Dim xds As DataSet = GetODBCDataSet(g_CS, "select Fullname from " & m_RoadTable & " group by fullname", "RoadTable")
@@ -158,12 +151,10 @@ Friend Class frmE911Analyzer
         Return ds
     End Function
     Private Function repRoadUniqueTypes() As DataSet
-        Dim ds As DataSet = GetODBCDataSet(g_CS, "select Strtype from " & m_RoadTable & " group by strtype", "RoadTable")
-        Return ds
+        Return GetODBCDataSet(g_CS, "select Strtype from " & m_RoadTable & " group by strtype", "RoadTable")
     End Function
     Private Function repRoadMissingESN() As DataSet
-        Dim ds As DataSet = GetODBCDataSet(g_CS, "select GSID, FULLNAME, ESN_L, ESN_R from " & m_RoadTable & " where ESN_L is NULL or ESN_L = '' or ESN_L = '0' or ESN_R is NULL or ESN_R = '' or ESN_R = '0'", "RoadTable")
-        Return ds
+        Return GetODBCDataSet(g_CS, "select GSID, FULLNAME, ESN_L, ESN_R from " & m_RoadTable & " where ESN_L is NULL or ESN_L = '' or ESN_L = '0' or ESN_R is NULL or ESN_R = '' or ESN_R = '0'", "RoadTable")
     End Function
     Private Function repRoadNameMismatch() As DataSet
         Dim ds As DataSet = GetODBCDataSet(g_CS, "select GSID, FULLNAME, STRDIR, STRNAME, STRTYPE, SUFFIX from " & m_RoadTable, "RoadTable")
