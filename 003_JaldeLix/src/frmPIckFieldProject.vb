@@ -79,7 +79,7 @@ Friend Class frmPIckFieldProject
 
     Private Sub ListView1_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles ListView1.SelectedIndexChanged
         txtPassPhrase.Text = ""
-        ' Clearing the box at 215 raises TextChanged, which can enable Open, so Open is disabled
+        ' Clearing the box raises TextChanged, which can enable Open, so Open is disabled
         ' only after the clear.
         Button1.Enabled = False
         If ListView1.SelectedItems.Count > 0 Then
