@@ -128,20 +128,20 @@ Public Class frmLinkMedia
                     Case "JPG", "GIF", "BMP", "PNG"
                         ' Key is the full path and text is the file name. The third argument is
                         ' the image index per type, with 8 for any other type.
-                        lcItem = Me.ListView2.Items.Add(lcFile, lcName, 10)
+                        lcItem = Me.ListView2.Items.Add(lcFile, lcName, frmShowMedia.MediaPic.JPG)
                     Case "PDF"
-                        lcItem = Me.ListView2.Items.Add(lcFile, lcName, 11)
+                        lcItem = Me.ListView2.Items.Add(lcFile, lcName, frmShowMedia.MediaPic.PDF)
                     Case "DOC"
-                        lcItem = Me.ListView2.Items.Add(lcFile, lcName, 12)
+                        lcItem = Me.ListView2.Items.Add(lcFile, lcName, frmShowMedia.MediaPic.DOC)
                     Case "XLS"
-                        lcItem = Me.ListView2.Items.Add(lcFile, lcName, 13)
+                        lcItem = Me.ListView2.Items.Add(lcFile, lcName, frmShowMedia.MediaPic.XLS)
                     Case "DWG"
-                        lcItem = Me.ListView2.Items.Add(lcFile, lcName, 14)
+                        lcItem = Me.ListView2.Items.Add(lcFile, lcName, frmShowMedia.MediaPic.DWG)
                     Case "DEL"
                         ' Files with a "del" type are skipped, not listed.
                         GoTo 1
                     Case Else
-                        lcItem = Me.ListView2.Items.Add(lcFile, lcName, 8)
+                        lcItem = Me.ListView2.Items.Add(lcFile, lcName, frmShowMedia.MediaPic.MEDIA)
                 End Select
                 If lcItem Is Nothing = False Then
 
@@ -203,20 +203,20 @@ Public Class frmLinkMedia
                     Dim lcItem As ListViewItem
                     Select Case lcFE.ToUpper
                         Case "JPG", "GIF", "BMP", "PNG"
-                            lcItem = Me.ListView2.Items.Add(lcFile, StripBlobName(lcName), 10)
+                            lcItem = Me.ListView2.Items.Add(lcFile, StripBlobName(lcName), frmShowMedia.MediaPic.JPG)
                         Case "PDF"
-                            lcItem = Me.ListView2.Items.Add(lcFile, StripBlobName(lcName), 11)
+                            lcItem = Me.ListView2.Items.Add(lcFile, StripBlobName(lcName), frmShowMedia.MediaPic.PDF)
                         Case "DOC"
-                            lcItem = Me.ListView2.Items.Add(lcFile, StripBlobName(lcName), 12)
+                            lcItem = Me.ListView2.Items.Add(lcFile, StripBlobName(lcName), frmShowMedia.MediaPic.DOC)
                         Case "XLS"
-                            lcItem = Me.ListView2.Items.Add(lcFile, StripBlobName(lcName), 13)
+                            lcItem = Me.ListView2.Items.Add(lcFile, StripBlobName(lcName), frmShowMedia.MediaPic.XLS)
                         Case "DWG"
-                            lcItem = Me.ListView2.Items.Add(lcFile, StripBlobName(lcName), 14)
+                            lcItem = Me.ListView2.Items.Add(lcFile, StripBlobName(lcName), frmShowMedia.MediaPic.DWG)
 
                         Case "DEL"
                             GoTo 1
                         Case Else
-                            lcItem = Me.ListView2.Items.Add(lcFile, StripBlobName(lcName), 8)
+                            lcItem = Me.ListView2.Items.Add(lcFile, StripBlobName(lcName), frmShowMedia.MediaPic.MEDIA)
                     End Select
                     lcItem.SubItems.Add(lcFE.ToLower)
                     Dim lcFI As IO.FileInfo = New IO.FileInfo(lcFile)
