@@ -29,8 +29,8 @@ Public Class frmCIS2GIS
             ' A failed drop, as when the table is absent, is only logged, so the rebuild still
             ' runs.
             Try
-                Using ds As New OdbcCommand("drop table usmappingexport", dbConn)
-                    ds.ExecuteNonQuery()
+                Using dropCmd As New OdbcCommand("drop table usmappingexport", dbConn)
+                    dropCmd.ExecuteNonQuery()
                 End Using
                 TextBox1.Text &= "usmappingexport - dropped" & vbCrLf
             Catch ex As Exception
@@ -42,8 +42,8 @@ Public Class frmCIS2GIS
             Try
                 ' SELECT INTO fails if the target exists, hence the drop first. GISID is the first
                 ' 10 characters of FormattedAccountNumber.
-                Using ds1 As New OdbcCommand("select *, LEFT(FormattedAccountNumber, 10) AS GISID into usmappingexport from um60.dbo.view_mappingexportsql", dbConn)
-                    ds1.ExecuteNonQuery()
+                Using selectIntoCmd As New OdbcCommand("select *, LEFT(FormattedAccountNumber, 10) AS GISID into usmappingexport from um60.dbo.view_mappingexportsql", dbConn)
+                    selectIntoCmd.ExecuteNonQuery()
                 End Using
                 TextBox1.Text &= "usmappingexport - new table created" & vbCrLf
                 TextBox1.Text &= "Process successful" & vbCrLf

@@ -70,8 +70,8 @@ Public Class frmCreateViews
                     Call butGetText_Click(butGetText, New System.EventArgs())
                     If TextBox1.Text = "" Or TextBox1.Text.Trim.ToLower = "select * from " & ComboBox1.Text.ToLower Then
                         Dim sSQL As String = "select " & vbCrLf
-                        For Each dr As DataColumn In ds.Tables(0).Columns
-                            sSQL &= "[" & dr.Caption & "], "
+                        For Each col As DataColumn In ds.Tables(0).Columns
+                            sSQL &= "[" & col.Caption & "], "
                         Next
                         sSQL = sSQL.Trim
                         sSQL = sSQL.TrimEnd(","c)

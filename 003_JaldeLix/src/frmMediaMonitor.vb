@@ -32,8 +32,8 @@ Public Class frmMediaMonitor
     Friend Sub RefreshCloudList()
         Me.Cursor = Cursors.WaitCursor
         Try
-            Dim DataTable1 As DataSet = New DataSet
-            Dim Table1 As DataTable = DataTable1.Tables.Add("cloud")
+            Dim dsCloud As DataSet = New DataSet
+            Dim Table1 As DataTable = dsCloud.Tables.Add("cloud")
             Table1.Columns.Add("FileDate", GetType(DateTime))
             Table1.Columns.Add("Local", GetType(Boolean))
             Table1.Columns.Add("Folder", GetType(String))
@@ -101,23 +101,23 @@ Public Class frmMediaMonitor
     End Sub
 
     Private Function ShowMessageGo(argYesNo As Boolean, argMsg As String) As Boolean
-        Dim BuildVersionForm As frmMessage
+        Dim frmMsg As frmMessage
         Dim Good As Boolean = False
-        BuildVersionForm = New frmMessage
-        BuildVersionForm.label1.Text = argMsg
+        frmMsg = New frmMessage
+        frmMsg.label1.Text = argMsg
         If argYesNo = True Then
-            BuildVersionForm.Button2.Text = "Yes"
-            BuildVersionForm.Button1.Text = "No"
+            frmMsg.Button2.Text = "Yes"
+            frmMsg.Button1.Text = "No"
         End If
-        BuildVersionForm.ShowDialog()
+        frmMsg.ShowDialog()
         ' Only Cancel = True gives False; every other way of closing counts as yes.
-        If BuildVersionForm.Cancel = True Then
+        If frmMsg.Cancel = True Then
             Good = False
         Else
             Good = True
         End If
-        BuildVersionForm.Dispose()
-        BuildVersionForm = Nothing
+        frmMsg.Dispose()
+        frmMsg = Nothing
         ShowMessageGo = Good
     End Function
 

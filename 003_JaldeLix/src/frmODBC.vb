@@ -24,10 +24,10 @@ Public Class frmODBC
     Private Sub ComboBox2_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox2.SelectedIndexChanged
         If ComboBox2.SelectedIndex <= 0 Then Exit Sub
         If ComboBox2.SelectedIndex > g_ODBCList.Count Then Exit Sub
-        Dim X As ODBCConnectionInfo = g_ODBCList(ComboBox2.SelectedIndex - 1)
-        txtDSN.Text = X.DSN
-        TextBox1.Text = X.UID
-        TextBox2.Text = X.PWD
+        Dim odbcInfo As ODBCConnectionInfo = g_ODBCList(ComboBox2.SelectedIndex - 1)
+        txtDSN.Text = odbcInfo.DSN
+        TextBox1.Text = odbcInfo.UID
+        TextBox2.Text = odbcInfo.PWD
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
