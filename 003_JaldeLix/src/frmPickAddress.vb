@@ -104,8 +104,8 @@ Public Class frmPickAddress
                 For Each item As String In Results
                     Dim qStr As String = ""
                     Dim qStr2 As String = ""
-                    Dim [cStr] As String = "0"
-                    Dim cStr2 As String = "0"
+                    Dim latText As String = "0"
+                    Dim lngText As String = "0"
                     ' With quotes and braces removed, a nested pair such as latLng:{lat:38.8 reads
                     ' as latLng:lat:38.8. This is why keys are read from the second-to-last piece
                     ' and values from the last piece.
@@ -166,7 +166,7 @@ Public Class frmPickAddress
                         Dim sStr() As String = item2.Split(":")
                         If sStr.Length > 1 Then
                             If sStr(sStr.Length - 2) = "lat" Then
-                                [cStr] = sStr(sStr.Length - 1)
+                                latText = sStr(sStr.Length - 1)
                             End If
                         End If
                     Next
@@ -174,7 +174,7 @@ Public Class frmPickAddress
                         Dim sStr() As String = item2.Split(":")
                         If sStr.Length > 1 Then
                             If sStr(sStr.Length - 2) = "lng" Then
-                                cStr2 = sStr(sStr.Length - 1)
+                                lngText = sStr(sStr.Length - 1)
                             End If
                         End If
                     Next
@@ -363,16 +363,16 @@ Public Class frmPickAddress
 
     End Sub
     ''' <summary>
-    ''' dSeconds first holds the minutes and dMinutes holds the seconds. Example: 38.8977 gives 38,
+    ''' Example: 38.8977 gives 38,
     ''' then 53.862 minutes, then 51.72 seconds, shown as 38°53'51.720". For a negative angle only
     ''' the degrees carry the sign, with a leading minus when the degrees are zero.
     ''' </summary>
     Friend Function DegtoDMS(ByVal dAngle As Double) As String
         On Error Resume Next
 
-        Dim dSeconds As Double
-        Dim dDegrees As Double
         Dim dMinutes As Double
+        Dim dDegrees As Double
+        Dim dSeconds As Double
         Dim dShift As Double = Math.PI
         Dim bIsNegative As Boolean
 
@@ -389,11 +389,11 @@ Public Class frmPickAddress
         ' Get the degree as an integer value
         dDegrees = Int(dAngle)
         ' Get the decimal portion of the degree
-        dSeconds = (dAngle - dDegrees) * 60
+        dMinutes = (dAngle - dDegrees) * 60
 
-        dMinutes = (dSeconds - Int(dSeconds)) * 60
+        dSeconds = (dMinutes - Int(dMinutes)) * 60
 
-        dSeconds = Int(dSeconds)
+        dMinutes = Int(dMinutes)
 
         ' Re-add negative if necessary
         If bIsNegative Then
@@ -403,8 +403,8 @@ Public Class frmPickAddress
         ' Create the result
         Dim answerStr As String
         answerStr = If(bIsNegative And CInt(dDegrees) = 0, "-", "") + CInt(dDegrees).ToString + Chr(176)
-        answerStr += Format(CInt(dSeconds), "00") + "'"
-        answerStr += Format(dMinutes, "0.000") + """"
+        answerStr += Format(CInt(dMinutes), "00") + "'"
+        answerStr += Format(dSeconds, "0.000") + """"
 
         Return answerStr
 
