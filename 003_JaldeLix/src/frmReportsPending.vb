@@ -270,7 +270,7 @@ Public Class frmReportsPending
 
             Dim bolCompleted As Boolean = False
             Dim RepName As String = ""
-            Dim FailCnt As Integer = 0
+            Dim DeletedCnt As Integer = 0
             SelCnt = 0
             If dg IsNot Nothing And bolProceed = True Then
                 SelCnt = dg.SelectedRows.Count
@@ -297,7 +297,7 @@ Public Class frmReportsPending
                                 If System.IO.File.Exists(strPath & "\" & RepName) Then
                                     If ro IsNot Nothing Then
                                         If g_Blob.DeleteGoReport(ro) Then
-                                            FailCnt += 1
+                                            DeletedCnt += 1
                                         End If
                                     End If
                                 End If
@@ -306,7 +306,7 @@ Public Class frmReportsPending
                                 ' report then has no backup.
                                 If ShowMessageGo(True, "Backup process failed. Do you want to delete anyway?") Then
                                     g_Blob.DeleteGoReport(ro)
-                                    FailCnt += 1
+                                    DeletedCnt += 1
                                 End If
                             End Try
 
@@ -314,10 +314,10 @@ Public Class frmReportsPending
                     Next
                 End If
 
-                ' FailCnt goes up once for each report actually deleted, and success needs it to
+                ' DeletedCnt goes up once for each report actually deleted, and success needs it to
                 ' equal the number of selected rows. For example, three selected and two deleted
                 ' reports a failure and leaves the list unrefreshed.
-                If FailCnt = SelCnt Then bolCompleted = True
+                If DeletedCnt = SelCnt Then bolCompleted = True
                 If bolCompleted = False Then
                     If Not bolSilent Then ShowMessageGo(False, "Backup and delete process failed.")
                 Else
@@ -939,10 +939,10 @@ Public Class frmReportsPending
             ' The extent starts from sentinels far outside any coordinate, so the first point sets
             ' both bounds. For example, longitudes -80.1 and -79.9 give minx -80.1 and maxx -79.9.
             ' With no x1 or y1 column the sentinels themselves are written out.
-            Dim mix As Double = 99999999999
-            Dim max As Double = -999999999999
-            Dim miy As Double = 99999999999
-            Dim may As Double = -999999999999
+            Dim minX As Double = 99999999999
+            Dim maxX As Double = -999999999999
+            Dim minY As Double = 99999999999
+            Dim maxY As Double = -999999999999
             For Each dr As DataRow In dtse.Rows
                 Dim drx As DataRow = dsex.Tables(0).Rows.Add
                 For Each col As DataColumn In dsex.Tables(0).Columns
@@ -961,14 +961,14 @@ Public Class frmReportsPending
                                 drx("x1") = dr("longitude")
                                 drx("minx") = dr("longitude")
                                 drx("maxx") = dr("longitude")
-                                If drx("x1") > max Then max = drx("x1")
-                                If drx("x1") < mix Then mix = drx("x1")
+                                If drx("x1") > maxX Then maxX = drx("x1")
+                                If drx("x1") < minX Then minX = drx("x1")
                             Case "y1"
                                 drx("y1") = dr("latitude")
                                 drx("miny") = dr("latitude")
                                 drx("maxy") = dr("latitude")
-                                If drx("y1") > may Then may = drx("y1")
-                                If drx("y1") < miy Then miy = drx("y1")
+                                If drx("y1") > maxY Then maxY = drx("y1")
+                                If drx("y1") < minY Then minY = drx("y1")
                             Case "geometrytype"
                                 drx("geometrytype") = "point"
                             Case "gslength", "gsarea"
@@ -1006,10 +1006,10 @@ Public Class frmReportsPending
                 drex("autopublish") = 0
 
 
-                drex("minx") = mix
-                drex("maxx") = max
-                drex("miny") = miy
-                drex("maxy") = may
+                drex("minx") = minX
+                drex("maxx") = maxX
+                drex("miny") = minY
+                drex("maxy") = maxY
             Next
             dsex.AcceptChanges()
             Dim pth As String = g_RootWebIDPath
