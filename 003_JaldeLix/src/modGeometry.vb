@@ -495,21 +495,21 @@ Module modGeometry
   ''' <summary>
   ''' Smallest distance in feet from (x, y) to the polyline, taken over the vertices and over the
   ''' perpendicular feet that land inside a segment. Feet are found by treating longitude/latitude
-  ''' as planar; only the final length is great-circle. maxDist holds the running minimum. Returns
+  ''' as planar; only the final length is great-circle. Returns
   ''' 99999999 for an empty array and -1 on an exception.
   ''' </summary>
   Public Function DistancetoPLineLL(ByVal points() As PNT2D, ByVal x As Double, ByVal y As Double) As Double
     Try
       Dim ret As Double = 0
       Dim tDist As Double = 0
-      Dim maxDist As Double = 9999999999.0
+      Dim minDist As Double = 9999999999.0
       For Each p As PNT2D In points
         ' GreatCircleDistance takes latitude first, hence Y before X. Multiplying the miles result
         ' by 5280 gives feet.
         tDist = GreatCircleDistance(p.Y, p.X, y, x, True, True)
         tDist *= 5280
-        If tDist < maxDist Then
-          maxDist = tDist
+        If tDist < minDist Then
+          minDist = tDist
         End If
       Next
       For i As Integer = 0 To points.Length - 2
@@ -535,16 +535,16 @@ Module modGeometry
             '+ Test lower and upper bounds 
             tDist = GreatCircleDistance(y, x, retY, retX, True, True)
             tDist = tDist * 5280
-            If tDist < maxDist Then
-              maxDist = tDist
+            If tDist < minDist Then
+              minDist = tDist
             End If
           End If
         End If
       Next
-      If maxDist = 9999999999.0 Then
-        maxDist = 99999999
+      If minDist = 9999999999.0 Then
+        minDist = 99999999
       End If
-      ret = maxDist
+      ret = minDist
       Return ret
     Catch ex As Exception
     End Try
@@ -559,11 +559,11 @@ Module modGeometry
     Try
       Dim ret As Double = 0
       Dim tDist As Double = 0
-      Dim maxDist As Double = 9999999999.0
+      Dim minDist As Double = 9999999999.0
       For Each p As PointF In points
         tDist = GetDistance(p, New PointF(x, y))
-        If tDist < maxDist Then
-          maxDist = tDist
+        If tDist < minDist Then
+          minDist = tDist
         End If
       Next
       For i As Integer = 0 To points.Length - 2
@@ -575,16 +575,16 @@ Module modGeometry
           If PointisBetween(p1, p2, New PointF(retX, retY)) Then
             tDist = GetDistance(New PointF(x, y), New PointF(retX, retY))
             '+ Test lower and upper bounds 
-            If tDist < maxDist Then
-              maxDist = tDist
+            If tDist < minDist Then
+              minDist = tDist
             End If
           End If
         End If
       Next
-      If maxDist = 9999999999.0 Then
-        maxDist = 99999999
+      If minDist = 9999999999.0 Then
+        minDist = 99999999
       End If
-      ret = maxDist
+      ret = minDist
       Return ret
     Catch ex As Exception
     End Try
@@ -716,7 +716,7 @@ Module modGeometry
     Try
       Dim iret As Integer = -1  '++ refers to line segment and can also be the first vertice
       Dim P1 As PointF, P2 As PointF
-      Dim mecheck As Double = 9999999999.0
+      Dim minDist As Double = 9999999999.0
       Dim ret As New PointF(0, 0)
       '++ find closest perp point
       For i As Integer = 0 To argPTS.Length - 2
@@ -725,8 +725,8 @@ Module modGeometry
         GetPerp(ret.X, ret.Y, P1, P2, argPick)
         If PointisBetween(P1, P2, ret) Then
           '++ test to see if ret is closest point 
-          If GetDistance(argPick, ret) < mecheck Then
-            mecheck = GetDistance(argPick, ret)
+          If GetDistance(argPick, ret) < minDist Then
+            minDist = GetDistance(argPick, ret)
             iret = i
           End If
         End If
