@@ -649,10 +649,10 @@ Public Class frmQMAP
         Dim bDoMark As Boolean
 
         Dim rctF As New Drawing.RectangleF
-        Dim ptx As PNT2D
+        Dim ptMax As PNT2D
         Dim mInx8 As New PNT2D
         Dim mIndex As IndexPoints
-        Dim ptmax As PNT2D
+        Dim ptMin As PNT2D
         Dim ptF As RectangleF
         Dim ptA As PNT2D
         Dim sIndex As String
@@ -678,9 +678,9 @@ Public Class frmQMAP
 
                 ptF = New RectangleF(ptA.X, ptA.Y, 0, 0)
                 If mIndex.Points.Count = 1 Then
-                    ptmax = mIndex.GetMinfromIndex(0)
-                    ptx = mIndex.GetMaxfromIndex(0)
-                    ptF = New RectangleF(ptmax.X, ptmax.Y, ptx.X - ptmax.X, ptx.Y - ptmax.Y)
+                    ptMin = mIndex.GetMinfromIndex(0)
+                    ptMax = mIndex.GetMaxfromIndex(0)
+                    ptF = New RectangleF(ptMin.X, ptMin.Y, ptMax.X - ptMin.X, ptMax.Y - ptMin.Y)
                 End If
                 If ptF.IntersectsWith(rctF) = True Then
 
@@ -1311,7 +1311,7 @@ Public Class frmQMAP
         Me.Cursor = Cursors.WaitCursor
         m_PickPnt.IsVisible = False
         m_FindList.Clear()
-        Dim sNameszReally As String = TextBox1.Text
+        Dim searchText As String = TextBox1.Text
         bOK = (m_DSSearch IsNot Nothing)
         ListBox1.Items.Clear()
         Dim iCnt As Integer = 0
@@ -1320,10 +1320,10 @@ Public Class frmQMAP
             For Each r As DataRow In m_DSSearch.Tables(0).Rows
 
                 Dim bAdd As Boolean = False
-                If sNameszReally = "" Then
+                If searchText = "" Then
                     bAdd = True
                 End If
-                If r.Item(cboSearchFields.Text).ToString.ToLower.Contains(sNameszReally.ToLower) Then
+                If r.Item(cboSearchFields.Text).ToString.ToLower.Contains(searchText.ToLower) Then
                     bAdd = True
                 End If
                 If bAdd = True Then
@@ -1398,7 +1398,7 @@ Public Class frmQMAP
         m_FeatureList.Clear()
         Dim b1 As Boolean = False
         If DataTableColumnExists(m_FDT, "x1") = True Then b1 = True
-        Dim sNameszReally As String = txtSearchFeature.Text
+        Dim searchText As String = txtSearchFeature.Text
         bOK = True
         ListBox3.Items.Clear()
         If bOK = True Then
@@ -1406,10 +1406,10 @@ Public Class frmQMAP
             For Each r As DataRow In m_FDT.Rows
 
                 Dim bAdd As Boolean = False
-                If sNameszReally = "" Then
+                If searchText = "" Then
                     bAdd = True
                 End If
-                If r.Item(cboFeatureField.Text).ToString.ToLower.Contains(sNameszReally.ToLower) Then
+                If r.Item(cboFeatureField.Text).ToString.ToLower.Contains(searchText.ToLower) Then
                     bAdd = True
                 End If
                 If bAdd = True Then
