@@ -154,7 +154,7 @@ Public Class frmEditFeature
 
         Try
 
-            Dim Form4 As frmPickAddress = Nothing
+            Dim frmAddress As frmPickAddress = Nothing
             Dim FolderBrowserDialog1 As System.Windows.Forms.FolderBrowserDialog = Nothing
             Dim openFileDialog1 As System.Windows.Forms.OpenFileDialog = Nothing
 
@@ -192,34 +192,34 @@ Public Class frmEditFeature
 
                 Case "<pickstreet>", "<pickintersection>", "<pickaddress>", "<getlocation>"
 
-                    Form4 = New frmPickAddress
-                    Form4.SetLatLng(m_Latitude, m_Longitude)
+                    frmAddress = New frmPickAddress
+                    frmAddress.SetLatLng(m_Latitude, m_Longitude)
 
                     Select Case sender.tag.ToString.ToLower
                         Case "<pickstreet>"
-                            Form4.FillStreets()
-                            Form4.TabControl1.SelectedIndex = 0
+                            frmAddress.FillStreets()
+                            frmAddress.TabControl1.SelectedIndex = 0
                         Case "<pickintersection>"
-                            Form4.FillIntersection()
-                            Form4.TabControl1.SelectedIndex = 1
+                            frmAddress.FillIntersection()
+                            frmAddress.TabControl1.SelectedIndex = 1
                         Case "<pickaddress>"
-                            Form4.FillAddress()
-                            Form4.TabControl1.SelectedIndex = 2
+                            frmAddress.FillAddress()
+                            frmAddress.TabControl1.SelectedIndex = 2
 
                         Case "<getlocation>"
-                            Form4.radAddress.Checked = True
-                            Form4.txtAdd.Text = sender.parent.text
-                            Form4.TabControl1.SelectedIndex = 3
+                            frmAddress.radAddress.Checked = True
+                            frmAddress.txtAdd.Text = sender.parent.text
+                            frmAddress.TabControl1.SelectedIndex = 3
 
 
                     End Select
-                    Form4.ShowDialog()
+                    frmAddress.ShowDialog()
 
-                    If Not Form4.Cancel Then
-                        sender.parent.text = Form4.ReturnValue
+                    If Not frmAddress.Cancel Then
+                        sender.parent.text = frmAddress.ReturnValue
                     End If
-                    Form4.Dispose()
-                    Form4 = Nothing
+                    frmAddress.Dispose()
+                    frmAddress = Nothing
 
                 Case "<pickfolder>"
 
@@ -859,26 +859,26 @@ Public Class frmEditFeature
                 Catch ex As Exception
                 End Try
 
-                Dim Form4 As New frmPickTable
+                Dim frmPick As New frmPickTable
 
-                Form4.Button2.Enabled = True
-                Form4.Text = "Pick Feature Report..."
-                Form4.ListBox1.Items.Add("Generic Report")
+                frmPick.Button2.Enabled = True
+                frmPick.Text = "Pick Feature Report..."
+                frmPick.ListBox1.Items.Add("Generic Report")
                 Dim prtArray() As String = System.IO.Directory.GetFiles(reporttemp, "*.goprint.exe")
                 For Each prtname As String In prtArray
                     Dim fileName As String
                     Dim fileEXT As String
                     GetFileName(prtname, fileName, fileEXT)
-                    Form4.ListBox1.Items.Add(fileName)
-                    Form4.Button2.Enabled = True
+                    frmPick.ListBox1.Items.Add(fileName)
+                    frmPick.Button2.Enabled = True
                 Next
-                If Form4.ListBox1.Items.Count > 0 Then Form4.ListBox1.SelectedIndex = 0
+                If frmPick.ListBox1.Items.Count > 0 Then frmPick.ListBox1.SelectedIndex = 0
 
-                Form4.ShowDialog()
+                frmPick.ShowDialog()
 
-                If Not Form4.Cancel Then
+                If Not frmPick.Cancel Then
                     Try
-                        If Form4.ListBox1.SelectedItem = "Generic Report" Then
+                        If frmPick.ListBox1.SelectedItem = "Generic Report" Then
                             Dim pForm As New GsGoGenericPrint.Form1
                             pForm.ReportPath = CheckforSlash((g_RootData)) & "_Temp\printing"
                             pForm.ShowDialog()
@@ -886,15 +886,15 @@ Public Class frmEditFeature
                             pForm = Nothing
                         Else
                             Dim pr As System.Diagnostics.Process
-                            pr = Process.Start(reporttemp & "\" & Form4.ListBox1.SelectedItem, CheckforSlash((g_RootData)) & "_Temp\printing")
+                            pr = Process.Start(reporttemp & "\" & frmPick.ListBox1.SelectedItem, CheckforSlash((g_RootData)) & "_Temp\printing")
                             pr.WaitForExit()
                         End If
                     Catch ex As Exception
 
                     End Try
                 End If
-                Form4.Dispose()
-                Form4 = Nothing
+                frmPick.Dispose()
+                frmPick = Nothing
             End If
         Catch ex As Exception
         End Try
@@ -1345,23 +1345,23 @@ Public Class frmEditFeature
 
     End Sub
     Private Function ShowMessageGo(ByVal argYesNo As Boolean, ByVal argMsg As String) As Boolean
-        Dim Form4 As New frmMessage
+        Dim frmMsg As New frmMessage
         Dim sendback As Boolean = False
-        Form4.label1.Text = argMsg
+        frmMsg.label1.Text = argMsg
         If argYesNo Then
-            Form4.Button2.Text = "Yes"
-            Form4.Button1.Text = "No"
+            frmMsg.Button2.Text = "Yes"
+            frmMsg.Button1.Text = "No"
         End If
 
-        Form4.ShowDialog()
-        If Form4.Cancel Then
+        frmMsg.ShowDialog()
+        If frmMsg.Cancel Then
             sendback = False
         Else
             sendback = True
         End If
 
-        Form4.Dispose()
-        Form4 = Nothing
+        frmMsg.Dispose()
+        frmMsg = Nothing
         Return sendback
     End Function
 
