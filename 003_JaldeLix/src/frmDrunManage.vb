@@ -13,7 +13,7 @@ Public Class frmDrunManage
     Dim m_SelCall As Integer = -1
 
     Private WithEvents m_importWorker As New System.ComponentModel.BackgroundWorker()
-    Private m_tmpList2 As List(Of ListViewItem)
+    Private m_ImportItems As List(Of ListViewItem)
     Private m_TableName As String = ""
     Private m_SqlTableName As String = ""
 
@@ -148,7 +148,7 @@ Public Class frmDrunManage
 
             ' This loop works on clones made on the UI thread, so the worker thread never reads
             ' the ListView.
-            For Each lstItem As ListViewItem In m_tmpList2
+            For Each lstItem As ListViewItem In m_ImportItems
 
                 Dim DR As New DeedRunDLL
                 Dim Deeds As New Deeds
@@ -289,7 +289,7 @@ Public Class frmDrunManage
             Dim tmpFile As String
             Call GetFileName(strFile, tmpKey, tmpFile)
 
-            Dim MUID_G As Boolean = False
+            Dim hasMUID_G As Boolean = False
             Dim Grantor As String = ""
             Dim Grantee As String = ""
 
@@ -309,7 +309,7 @@ Public Class frmDrunManage
                         ' A MUID_G counts as present only when it is longer than five characters
                         ' after trimming.
                         If tmpLine(1).Trim.Length > 5 Then
-                            MUID_G = True
+                            hasMUID_G = True
                         End If
                 End Select
 
@@ -320,9 +320,9 @@ Public Class frmDrunManage
             Select Case cboFilter.Text
                 Case "All"
                 Case "Imported to GIS"
-                    blnAdd = MUID_G
+                    blnAdd = hasMUID_G
                 Case "Not Imported to GIS"
-                    blnAdd = Not MUID_G
+                    blnAdd = Not hasMUID_G
             End Select
 
             If blnAdd Then
@@ -331,7 +331,7 @@ Public Class frmDrunManage
                 ' Name holds the full path. It is used to open the deed and is stored as
                 ' file_link.
                 lstItem.Name = strFile
-                lstItem.SubItems.Add(MUID_G.ToString)
+                lstItem.SubItems.Add(hasMUID_G.ToString)
                 lstItem.SubItems.Add(Grantor)
                 lstItem.SubItems.Add(Grantee)
 
@@ -726,7 +726,7 @@ Public Class frmDrunManage
             tmpLst.Add(tmpItem)
         Next
 
-        m_tmpList2 = tmpLst
+        m_ImportItems = tmpLst
 
         m_importWorker.RunWorkerAsync()
 
