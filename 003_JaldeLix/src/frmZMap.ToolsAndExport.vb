@@ -90,12 +90,12 @@ Partial Public Class frmZMap
 
     Private Sub linkNationalMap_Click(sender As Object, e As EventArgs) Handles linkNationalMap.Click
 
-        Dim viewTopLat As String = Me.MainMap.CurrentViewArea.LocationRightBottom.Lat
-        Dim viewRightLon As String = Me.MainMap.CurrentViewArea.LocationTopLeft.Lat
-        Dim viewBottomLat As String = Me.MainMap.CurrentViewArea.LocationRightBottom.Lng
+        Dim viewBottomLat As String = Me.MainMap.CurrentViewArea.LocationRightBottom.Lat
+        Dim viewTopLat As String = Me.MainMap.CurrentViewArea.LocationTopLeft.Lat
+        Dim viewRightLon As String = Me.MainMap.CurrentViewArea.LocationRightBottom.Lng
         Dim viewLeftLon As String = Me.MainMap.CurrentViewArea.LocationTopLeft.Lng
 
-        Dim browserStr As String = "https://viewer.nationalmap.gov/basic/?basemap=b1&category=naip,ned,nedsrc&q=&zoom=" + Me.MainMap.Zoom.ToString + "&bbox=" + viewLeftLon + "," + viewTopLat + "," + viewBottomLat + "," + viewRightLon + "&preview=&avail=&refpoly="
+        Dim browserStr As String = "https://viewer.nationalmap.gov/basic/?basemap=b1&category=naip,ned,nedsrc&q=&zoom=" + Me.MainMap.Zoom.ToString + "&bbox=" + viewLeftLon + "," + viewBottomLat + "," + viewRightLon + "," + viewTopLat + "&preview=&avail=&refpoly="
 
         Dim p As New Process()
         ' When a bundled gsviewer.exe is present, it gets the URL as its argument; otherwise the
@@ -124,10 +124,10 @@ Partial Public Class frmZMap
 
         ClearLineMarkers(m_GsOverlay, "")
 
-        Dim currencyCoord As GPS.Coordinate = New GPS.Coordinate(Me.MainMap.Position.Lat, GPS.CoordinateType.Latitude)
-        Dim currencyCoord2 As GPS.Coordinate = New GPS.Coordinate(Me.MainMap.Position.Lng, GPS.CoordinateType.Longitude)
+        Dim centerLat As GPS.Coordinate = New GPS.Coordinate(Me.MainMap.Position.Lat, GPS.CoordinateType.Latitude)
+        Dim centerLng As GPS.Coordinate = New GPS.Coordinate(Me.MainMap.Position.Lng, GPS.CoordinateType.Longitude)
 
-        Dim myUtm As GPS.UTM = New GPS.UTM(currencyCoord, currencyCoord2)
+        Dim myUtm As GPS.UTM = New GPS.UTM(centerLat, centerLng)
         ' The UTM zone is taken from the map centre, not from the points.
         m_UTMZone = myUtm.Zone
 
