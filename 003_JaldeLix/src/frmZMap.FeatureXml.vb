@@ -18,8 +18,8 @@ Partial Public Class frmZMap
         Dim pllist As List(Of PointLatLng)
         Dim route As GMap.NET.WindowsForms.GMapRoute
         Dim lineid As String
-        Dim coordUL As GPS.Coordinate
-        Dim coordUR As GPS.Coordinate
+        Dim centerLat As GPS.Coordinate
+        Dim centerLng As GPS.Coordinate
         Dim utm As GPS.UTM
 
         Dim pnt As PNT2D
@@ -41,7 +41,7 @@ Partial Public Class frmZMap
         Dim zpoly As GMap.NET.WindowsForms.GMapPolygon
         Dim zpolyPnts As List(Of PNT2D)
         Dim proj4string As String
-        Dim aa As Integer
+        Dim pointIndex As Integer
         Dim myPnts() As PNT2D
 
         'Clear the previous line
@@ -54,9 +54,9 @@ Partial Public Class frmZMap
         If Me.ListView1.CheckedItems.Count < 2 Then Exit Sub
 
         'Get the utm zone (account for long lat)
-        coordUL = New GPS.Coordinate(Me.MainMap.Position.Lat, GPS.CoordinateType.Latitude)
-        coordUR = New GPS.Coordinate(Me.MainMap.Position.Lng, GPS.CoordinateType.Longitude)
-        utm = New GPS.UTM(coordUL, coordUR)
+        centerLat = New GPS.Coordinate(Me.MainMap.Position.Lat, GPS.CoordinateType.Latitude)
+        centerLng = New GPS.Coordinate(Me.MainMap.Position.Lng, GPS.CoordinateType.Longitude)
+        utm = New GPS.UTM(centerLat, centerLng)
         m_UTMZone = utm.Zone
 
         'Create the dialog and route arrays
@@ -65,7 +65,7 @@ Partial Public Class frmZMap
         pllist = New List(Of PointLatLng)
 
         'Load PNT2D array
-        aa = 0
+        pointIndex = 0
         For Each listitem In Me.ListView1.CheckedItems
             ' Subitem 1 is latitude and subitem 2 is longitude, as written by Button2_Click.
             ' PointLatLng takes (lat, lng), while PNT2D keeps X = longitude and Y = latitude, so
@@ -73,9 +73,9 @@ Partial Public Class frmZMap
             pllist.Add(New PointLatLng(listitem.SubItems.Item(1).Text, listitem.SubItems.Item(2).Text))
             pnt.X = listitem.SubItems.Item(2).Text
             pnt.Y = listitem.SubItems.Item(1).Text
-            myPnts(aa) = pnt
-            AllPnts(aa) = ProjectLLtoUTM2(pnt, m_UTMZone) 'dotspatial projection
-            aa += 1
+            myPnts(pointIndex) = pnt
+            AllPnts(pointIndex) = ProjectLLtoUTM2(pnt, m_UTMZone) 'dotspatial projection
+            pointIndex += 1
         Next
 
         'Create the route
@@ -605,7 +605,7 @@ Partial Public Class frmZMap
         'Initialize
         Dim attstring As String
         Dim tstring As String
-        Dim koll As GMapMarker
+        Dim pickMarker As GMapMarker
         Dim lItm As ListViewItem
 
         'Make sure polygon gs is active
@@ -615,12 +615,12 @@ Partial Public Class frmZMap
         attstring = ""
         tstring = ""
         '
-        koll = Me.m_PickPnt
+        pickMarker = Me.m_PickPnt
         lItm = Me.ListView1.Items.Add((Me.ListView1.Items.Count + 1).ToString)
         ' Six decimals of latitude is about 0.11 m per last digit. DrawLine reads these strings
         ' back as numbers.
-        lItm.SubItems.Add(Format(koll.Position.Lat, "0.000000"))
-        lItm.SubItems.Add(Format(koll.Position.Lng, "0.000000"))
+        lItm.SubItems.Add(Format(pickMarker.Position.Lat, "0.000000"))
+        lItm.SubItems.Add(Format(pickMarker.Position.Lng, "0.000000"))
         'LISTVIEW VALUE
         If Me.chkDemActive.Checked Then
             tstring = m_PickPnt.ToolTipText
@@ -637,7 +637,7 @@ Partial Public Class frmZMap
         DrawLine("")
 
         'Clean up
-        koll = Nothing
+        pickMarker = Nothing
         Return
 
     End Sub
