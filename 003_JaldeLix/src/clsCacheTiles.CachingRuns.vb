@@ -76,7 +76,7 @@ Partial Public Class clsCacheTiles
                     End If
                 End If
 
-                Dim pct As Integer = CInt((i + 1) * 100 \ tiles.Count)
+                Dim pct As Integer = (i + 1) * 100 \ tiles.Count
                 If pct <> lastPct Then
                     lastPct = pct
                     pworker.ReportProgress(pct)
