@@ -44,9 +44,9 @@ Partial Friend Class GsGoBlobService
 
             ' Keys are lowercased here because every query in this class lowercases its argument
             ' before matching.
-            Dim project As GoLineEntity = New GoLineEntity(argProjectID.ToLower, argMessageID.ToLower)
-            project.MessageDate = DateTime.Now.ToUniversalTime
-            tableServiceContext.AddObject("golines", project)
+            Dim goLine As GoLineEntity = New GoLineEntity(argProjectID.ToLower, argMessageID.ToLower)
+            goLine.MessageDate = DateTime.Now.ToUniversalTime
+            tableServiceContext.AddObject("golines", goLine)
             ' Saving a row whose keys already exist fails, and the call returns False.
             tableServiceContext.SaveChangesWithRetries()
             Return True
@@ -199,9 +199,9 @@ Partial Friend Class GsGoBlobService
             Dim cloudTableClient As CloudTableClient = cloudaccount.CreateCloudTableClient()
             Dim tableServiceContext As TableServiceContext = cloudTableClient.GetDataServiceContext()
 
-            Dim project As GoPostEntity = New GoPostEntity(argProjectID.ToLower, argMessageID.ToLower)
-            project.MessageDate = DateTime.Now.ToUniversalTime
-            tableServiceContext.AddObject("goposts", project)
+            Dim goPost As GoPostEntity = New GoPostEntity(argProjectID.ToLower, argMessageID.ToLower)
+            goPost.MessageDate = DateTime.Now.ToUniversalTime
+            tableServiceContext.AddObject("goposts", goPost)
             tableServiceContext.SaveChangesWithRetries()
             Return True
         Catch ex As Exception
