@@ -22,10 +22,9 @@ Namespace GalveRio
                 Dim tableContext = tableClient.GetDataServiceContext()
                 ' PartitionKey and RowKey together identify one entity, so at most one row
                 ' matches. Nothing is returned both when no row matches and on error.
-                Dim DeviceQuery = (From t As GoDeviceLog In tableContext.CreateQuery(Of GoDeviceLog)("godevicelog")
+                Return (From t As GoDeviceLog In tableContext.CreateQuery(Of GoDeviceLog)("godevicelog")
                                            Where t.PartitionKey = ProjectID AndAlso t.RowKey = LogID
                                            Select t).FirstOrDefault
-                Return DeviceQuery
             Catch ex As Exception
                 m_LastErrorEx = ex
                 Return Nothing
@@ -40,10 +39,9 @@ Namespace GalveRio
                 Dim tableClient = cloudaccount.CreateCloudTableClient()
                 'Get a data service context
                 Dim tableContext = tableClient.GetDataServiceContext()
-                Dim UsageQuery = (From t As GoUsageLog In tableContext.CreateQuery(Of GoUsageLog)("gousagelog")
+                Return (From t As GoUsageLog In tableContext.CreateQuery(Of GoUsageLog)("gousagelog")
                                            Where t.PartitionKey = WebID AndAlso t.RowKey = LogID
                                            Select t).FirstOrDefault
-                Return UsageQuery
             Catch ex As Exception
                 m_LastErrorEx = ex
                 Return Nothing

@@ -66,8 +66,7 @@ Partial Friend Class GsGoBlobService
             ' Sums Properties.Length of every blob, in bytes, as a Double. Any error, including a
             ' blob that is not a block blob failing the DirectCast, returns 0 and sets
             ' m_LastErrorEx, so check m_LastErrorEx to tell an empty container from a failure.
-            Dim _result As Double = _blobbytes.Sum(Function(x) x.Properties.Length)
-            Return _result
+            Return _blobbytes.Sum(Function(x) x.Properties.Length)
         Catch ex As Exception
             m_LastErrorEx = ex
             Return 0
@@ -87,12 +86,11 @@ Partial Friend Class GsGoBlobService
             Dim _tablecontext As TableServiceContext = _tableclient.GetDataServiceContext()
             ' FirstOrDefault returns Nothing when no row matches, and an error also returns
             ' Nothing, so only m_LastErrorEx tells the two apart.
-            Dim _table = (From t In _tablecontext.CreateQuery(Of Go3DShare)("go3dshare")
+            Return (From t In _tablecontext.CreateQuery(Of Go3DShare)("go3dshare")
                        Where t.PartitionKey = PubFolder AndAlso
                        t.RowKey = GOUID
                        Select t).FirstOrDefault()
 
-            Return _table
         Catch ex As Exception
             m_LastErrorEx = ex
             Return Nothing
@@ -110,12 +108,11 @@ Partial Friend Class GsGoBlobService
             Dim _tablecontext As TableServiceContext = _tableclient.GetDataServiceContext()
             ' Returns Nothing both for a missing device row and on error; check m_LastErrorEx to
             ' tell which.
-            Dim _table = (From t In _tablecontext.CreateQuery(Of GoPDeviceEntity)("godevices")
+            Return (From t In _tablecontext.CreateQuery(Of GoPDeviceEntity)("godevices")
                        Where t.PartitionKey = DeviceID AndAlso
                        t.RowKey = ProjectID
                        Select t).FirstOrDefault()
 
-            Return _table
         Catch ex As Exception
             m_LastErrorEx = ex
             Return Nothing

@@ -118,10 +118,9 @@ Partial Class GsGoBlobService
             Dim cloudtableclient As CloudTableClient = cloudaccount.CreateCloudTableClient
             Dim cloudtablectx As TableServiceContext = cloudtableclient.GetDataServiceContext()
 
-            Dim query = (From t In cloudtablectx.CreateQuery(Of GoMessageEntity)("goinbox")
+            Return (From t In cloudtablectx.CreateQuery(Of GoMessageEntity)("goinbox")
                          Where t.PartitionKey = WebID.ToLower AndAlso t.RowKey = MessageID.ToLower Select t).FirstOrDefault
 
-            Return query
 
         Catch ex As Exception
             m_LastErrorEx = ex

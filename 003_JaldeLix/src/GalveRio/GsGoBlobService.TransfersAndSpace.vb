@@ -50,8 +50,7 @@ Namespace GalveRio
 
                 ' Both keys are lowercased here. Returns Nothing when no row matches or on any
                 ' error, which is kept in m_LastErrorEx.
-                Dim queryGego = (From t In context.CreateQuery(Of GoLineEntity)("golines") Where t.PartitionKey = ProjectID.ToLower AndAlso t.RowKey = MessageID.ToLower Select t).FirstOrDefault
-                Return queryGego
+                Return (From t In context.CreateQuery(Of GoLineEntity)("golines") Where t.PartitionKey = ProjectID.ToLower AndAlso t.RowKey = MessageID.ToLower Select t).FirstOrDefault
             Catch ex As Exception
                 m_LastErrorEx = ex
                 Return Nothing

@@ -178,11 +178,10 @@ Partial Friend Class GsGoBlobService
             Dim ctx = cloudTableClient.GetDataServiceContext()
 
             ' A published web map is found only when both keys equal the lowercased name.
-            Dim prj = (From t In ctx.CreateQuery(Of GoProjectWeb)("goprojectweb")
+            Return (From t In ctx.CreateQuery(Of GoProjectWeb)("goprojectweb")
                          Where t.PartitionKey = argWebMap.ToLower AndAlso t.RowKey = argWebMap.ToLower
                          Select t).FirstOrDefault
 
-            Return prj
 
         Catch ex As Exception
             m_LastErrorEx = ex
