@@ -38,37 +38,37 @@ Partial Module modJaldeLix
             Dim junk1 As String
             Dim urlpath As String
             GetFileName(argPath, junk1, urlpath)
-            Dim lx As New clsWorkFlows
+            Dim clsWF As New clsWorkFlows
 
-            If lx.WorkflowExists("dsn=gsgocmcloud", WfName) = False Then
-                lx.UpdateWFTable(GsGO_CS(False, "60"), WfName, WfDescription, WfName, WfSettings, "lyrPoint", False, False, "")
-                lx.CreateWorkFlow(GsGO_CS(False, "60"), WfName, "lyrpoint")
-                Dim cnt As String = ""
+            If clsWF.WorkflowExists("dsn=gsgocmcloud", WfName) = False Then
+                clsWF.UpdateWFTable(GsGO_CS(False, "60"), WfName, WfDescription, WfName, WfSettings, "lyrPoint", False, False, "")
+                clsWF.CreateWorkFlow(GsGO_CS(False, "60"), WfName, "lyrpoint")
+                Dim fieldList As String = ""
                 For Each row As DataRow In lds.Tables(1).Rows
                     Dim rowName As String = row.Item(0).ToString.ToLower
                     If rowName = "projectid" Then
 
                     Else
-                        lx.AddField(GsGO_CS(False, "60"), WfName, row.Item(0), row.Item(1), row.Item(2))
-                        lx.AddField(GsGO_CS(False, "60"), WfName & "Inspection", row.Item(0), row.Item(1), row.Item(2))
+                        clsWF.AddField(GsGO_CS(False, "60"), WfName, row.Item(0), row.Item(1), row.Item(2))
+                        clsWF.AddField(GsGO_CS(False, "60"), WfName & "Inspection", row.Item(0), row.Item(1), row.Item(2))
 
                     End If
                 Next
-                cnt = ""
+                fieldList = ""
                 For Each row As DataRow In lds.Tables(5).Rows
-                    cnt = cnt & row.Item(0) & ","
+                    fieldList = fieldList & row.Item(0) & ","
                 Next
-                lx.CreateMapLayerView(GsGO_CS(False, "60"), WfName, cnt)
-                cnt = ""
+                clsWF.CreateMapLayerView(GsGO_CS(False, "60"), WfName, fieldList)
+                fieldList = ""
                 For Each row As DataRow In lds.Tables(3).Rows
-                    cnt = cnt & row.Item(0) & ","
+                    fieldList = fieldList & row.Item(0) & ","
                 Next
-                lx.CreateViews(GsGO_CS(False, "60"), WfName, cnt, "Feature", "lyrPoint")
-                cnt = ""
+                clsWF.CreateViews(GsGO_CS(False, "60"), WfName, fieldList, "Feature", "lyrPoint")
+                fieldList = ""
                 For Each row As DataRow In lds.Tables(4).Rows
-                    cnt = cnt & row.Item(0) & ","
+                    fieldList = fieldList & row.Item(0) & ","
                 Next
-                lx.CreateViews(GsGO_CS(False, "60"), WfName & "Inspection", cnt, "Inspection", "")
+                clsWF.CreateViews(GsGO_CS(False, "60"), WfName & "Inspection", fieldList, "Inspection", "")
                 Dim rootData As String
                 rootData = g_RootData & "\GsGo\" & g_Blob.GoUser.GoUID & "\"
                 Dim destpath As String = ""
@@ -77,10 +77,10 @@ Partial Module modJaldeLix
                 Dim layernames As New List(Of String)
 
 
-                Dim rtn2 As String = WfSettings
+                Dim layerSettings As String = WfSettings
                 Dim wfsettingsx() As String = WfSettings.Split(",")
-                Dim lod As Integer = 0
-                Dim filter As String = ""
+                Dim setMode As Integer = 0
+                Dim relates As String = ""
                 Dim xedit As Boolean = g_AllowXMLEdit
                 Dim oedit As Boolean = g_AllowODBCEdit
                 g_AllowXMLEdit = True
@@ -88,69 +88,69 @@ Partial Module modJaldeLix
                 Try
                     g_AllowXMLEdit = wfsettingsx(4)
                     g_AllowODBCEdit = wfsettingsx(5)
-                    filter = wfsettingsx(6).Replace(";", ",")
-                    lod = wfsettingsx(7)
+                    relates = wfsettingsx(6).Replace(";", ",")
+                    setMode = wfsettingsx(7)
                 Catch ex As Exception
                 End Try
                 Try
                 Dim goProject As GoProjectEntity = g_GoProject
                 destpath = rootData & goProject.GoProjectID() & "\GeoSearchLayers\" & WfName & ".gse.xml"
-                WriteODBCtoXML(cnt.TrimEnd(",").Split(","), "dsn=gsgocmcloud", "lyr" & WfName, _
+                WriteODBCtoXML(fieldList.TrimEnd(",").Split(","), "dsn=gsgocmcloud", "lyr" & WfName, _
                                1, "MUID_G", destpath, _
                                TemplatesColumns, layernames, _
-                               rtn2, filter, "", WfName, lod)
+                               layerSettings, relates, "", WfName, setMode)
                 If lds.Tables.Count > 2 Then
                     For Each layerSp As Object In lds.Tables(2).Rows
                         destpath = rootData & goProject.GoProjectID & "\GeoSearchLayers\" & layerSp(0)
                         If layerSp("edit") = 1 Then g_AllowODBCEdit = True Else g_AllowODBCEdit = False
-                        lod = layerSp("publish")
-                        WriteODBCtoXML(cnt.TrimEnd(",").Split(","), "dsn=gsgocmcloud", "lyr" & WfName, 1, "MUID_G", destpath, TemplatesColumns, layernames, rtn2, filter, layerSp("where"), WfName, lod)
+                        setMode = layerSp("publish")
+                        WriteODBCtoXML(fieldList.TrimEnd(",").Split(","), "dsn=gsgocmcloud", "lyr" & WfName, 1, "MUID_G", destpath, TemplatesColumns, layernames, layerSettings, relates, layerSp("where"), WfName, setMode)
                     Next
                 End If
                 Finally
                 g_AllowXMLEdit = xedit
                 g_AllowODBCEdit = oedit
                 End Try
-                Dim fx As List(Of GoPFormEntity) = g_Blob.QueryGoPForms(g_GoProject.GoProjectID)
-                If fx Is Nothing = False Then
+                Dim projectForms As List(Of GoPFormEntity) = g_Blob.QueryGoPForms(g_GoProject.GoProjectID)
+                If projectForms Is Nothing = False Then
                     Dim xml As New GoXMLHandler
-                    Dim xf As List(Of GoXMLHandler.objForm) = xml.GetListofForms(argPath & ".forms")
-                    For Each fp As GoXMLHandler.objForm In xf
-                        Dim fu As GoFormEntity = g_Blob.QueryGoForm(g_Blob.GoUser.WebID, fp.ID)
-                        If fu Is Nothing = False Then
-                            g_Blob.DeleteGoForm(fu)
+                    Dim xmlForms As List(Of GoXMLHandler.objForm) = xml.GetListofForms(argPath & ".forms")
+                    For Each xmlForm As GoXMLHandler.objForm In xmlForms
+                        Dim userForm As GoFormEntity = g_Blob.QueryGoForm(g_Blob.GoUser.WebID, xmlForm.ID)
+                        If userForm Is Nothing = False Then
+                            g_Blob.DeleteGoForm(userForm)
                         End If
-                        If g_Blob.AddGoForm(g_Blob.GoUser.WebID, fp.ID) = True Then
-                            fu = g_Blob.QueryGoForm(g_Blob.GoUser.WebID, fp.ID)
-                            If fu Is Nothing = False Then
-                                fu.FormName = fp.Name
-                                fu.FormDescription = fp.GoForm.FormDescription
-                                fu.FormDefinition = fp.GoForm.FormDefinition
-                                fu.WorkflowID = g_Blob.GoUser.WebID & "." & WfName
-                                fu.OfficeProcess = fp.OfficeProcess
-                                fu.InUse = 0
-                                If g_Blob.UpdateGoForm(fu) = True Then
-                                    Dim fy As GoPFormEntity = g_Blob.QueryGoPForm(g_GoProject.GoProjectID, fp.ID)
-                                    If fy Is Nothing = False Then
-                                        g_Blob.DeleteGoPForm(fy)
+                        If g_Blob.AddGoForm(g_Blob.GoUser.WebID, xmlForm.ID) = True Then
+                            userForm = g_Blob.QueryGoForm(g_Blob.GoUser.WebID, xmlForm.ID)
+                            If userForm Is Nothing = False Then
+                                userForm.FormName = xmlForm.Name
+                                userForm.FormDescription = xmlForm.GoForm.FormDescription
+                                userForm.FormDefinition = xmlForm.GoForm.FormDefinition
+                                userForm.WorkflowID = g_Blob.GoUser.WebID & "." & WfName
+                                userForm.OfficeProcess = xmlForm.OfficeProcess
+                                userForm.InUse = 0
+                                If g_Blob.UpdateGoForm(userForm) = True Then
+                                    Dim projectForm As GoPFormEntity = g_Blob.QueryGoPForm(g_GoProject.GoProjectID, xmlForm.ID)
+                                    If projectForm Is Nothing = False Then
+                                        g_Blob.DeleteGoPForm(projectForm)
                                     End If
-                                    fy = New GoPFormEntity(g_GoProject.GoProjectID, fp.ID)
-                                    With fy
-                                        .FormDefinition = fp.GoForm.FormDefinition
-                                        .FormDescription = fp.GoForm.FormDescription
-                                        .FormName = fp.GoForm.FormName
-                                        .WorkflowID = fu.WorkflowID
-                                        .OfficeProcess = fu.OfficeProcess
+                                    projectForm = New GoPFormEntity(g_GoProject.GoProjectID, xmlForm.ID)
+                                    With projectForm
+                                        .FormDefinition = xmlForm.GoForm.FormDefinition
+                                        .FormDescription = xmlForm.GoForm.FormDescription
+                                        .FormName = xmlForm.GoForm.FormName
+                                        .WorkflowID = userForm.WorkflowID
+                                        .OfficeProcess = userForm.OfficeProcess
                                     End With
-                                    g_Blob.AddGoPForm(g_GoProject.GoProjectID, fp.ID)
-                                    g_Blob.UpdateGoPForm(fy)
+                                    g_Blob.AddGoPForm(g_GoProject.GoProjectID, xmlForm.ID)
+                                    g_Blob.UpdateGoPForm(projectForm)
                                 End If
                             End If
                         End If
                     Next
                 End If
             End If
-            lx = Nothing
+            clsWF = Nothing
         Catch ex As Exception
             AddGsGOErr("modGalveRio", "AddWorkflowTemplateXML2", ex.Message)
         End Try
