@@ -140,7 +140,7 @@ Partial Public Class Form1
 
                             For Each colds2 As DataColumn In ds2.Tables(0).Columns
 
-                                Select Case CType(colds2, DataColumn).Caption.ToLower
+                                Select Case colds2.Caption.ToLower
                                     ' These columns are not copied from the file. The geojson case
                                     ' fills geolist, geometrytype, xlong and ylat, and the
                                     ' polyline branch fills _dist.
