@@ -110,7 +110,7 @@ Partial Public Class Form1
     Dim lcMsg As String
     Dim lnKYAPED As Integer
     Dim lcGS As String
-    Dim lgHaveData, llKYAPEDfound As Boolean
+    Dim llMUIDMissing, llKYAPEDfound As Boolean
     Dim lcIGT As String
     Dim lcDateSamp As String
     Dim lgPurpose As String
@@ -131,7 +131,7 @@ Partial Public Class Form1
     Dim lcKYAPEDFile As String
     Dim lnLY As Integer
     Dim lrForm As frmMessage
-    Dim lnFeedback As Integer
+    Dim lnRowFID As Integer
 
     Const GIS_LAYER = 0
     Const GIS_VALUES = 1
@@ -341,21 +341,21 @@ Partial Public Class Form1
                   lnArrayCount = 0
 
                   lcWorkFlows = New clsWorkFlows
-                  lnFeedback = 0
+                  lnRowFID = 0
                   lnBinary = New clsToByteArray
                   For Each lrRow In lds.Tables(0).Rows
-                    lnFeedback = lrRow("ogc_fid")
+                    lnRowFID = lrRow("ogc_fid")
 
                     ' A created value that is missing or not parseable as a date is replaced in
                     ' the file with the current time, in the current culture's format. The row in
                     ' memory is not updated.
                     If llHASDATAC Then
                       If IsDBNull(lrRow("created")) Then
-                        lcSQLUpdate2 = "update [" & lcNativeName.ToLower.Replace(".sqlite", "") & "] set created = '" & Date.Now.ToString & "' where ogc_fid = '" & lnFeedback & "'"
+                        lcSQLUpdate2 = "update [" & lcNativeName.ToLower.Replace(".sqlite", "") & "] set created = '" & Date.Now.ToString & "' where ogc_fid = '" & lnRowFID & "'"
                         lcWorkFlows.UpdateSQLITETable2(lcSQLiteFile, lcNativeName.ToLower.Replace(".sqlite", ""), lcSQLUpdate2)
                       Else
                         If Not IsDate(lrRow("created")) Then
-                          lcSQLUpdate2 = "update [" & lcNativeName.ToLower.Replace(".sqlite", "") & "] set created = '" & Date.Now.ToString & "' where ogc_fid = '" & lnFeedback & "'"
+                          lcSQLUpdate2 = "update [" & lcNativeName.ToLower.Replace(".sqlite", "") & "] set created = '" & Date.Now.ToString & "' where ogc_fid = '" & lnRowFID & "'"
                           lcWorkFlows.UpdateSQLITETable2(lcSQLiteFile, lcNativeName.ToLower.Replace(".sqlite", ""), lcSQLUpdate2)
                         End If
                       End If
@@ -381,7 +381,7 @@ Partial Public Class Form1
                       If llMUIDProb Then
                         lcGuid = System.Guid.NewGuid()
                         lcMUIDG2 = lcGuid.ToString
-                        lcSQLUpdate2 = "update [" & lcNativeName.ToLower.Replace(".sqlite", "") & "] set muid_g = '" & lcMUIDG2 & "' where ogc_fid = '" & lnFeedback & "'"
+                        lcSQLUpdate2 = "update [" & lcNativeName.ToLower.Replace(".sqlite", "") & "] set muid_g = '" & lcMUIDG2 & "' where ogc_fid = '" & lnRowFID & "'"
                         lcWorkFlows.UpdateSQLITETable2(lcSQLiteFile, lcNativeName.ToLower.Replace(".sqlite", ""), lcSQLUpdate2)
                       End If
                     End If
@@ -393,12 +393,12 @@ Partial Public Class Form1
                       Select Case lcColType
                         Case "integer", "int32", "int16", "int64"
                           If IsDBNull(lrRow(luColumn.Caption)) Then
-                            lcSQLUpdate2 = "update [" & lcNativeName.ToLower.Replace(".sqlite", "") & "] set [" & luColumn.Caption & "]  = '" & "0" & "' where ogc_fid = '" & lnFeedback & "'"
+                            lcSQLUpdate2 = "update [" & lcNativeName.ToLower.Replace(".sqlite", "") & "] set [" & luColumn.Caption & "]  = '" & "0" & "' where ogc_fid = '" & lnRowFID & "'"
                             lcWorkFlows.UpdateSQLITETable2(lcSQLiteFile, lcNativeName.ToLower.Replace(".sqlite", ""), lcSQLUpdate2)
                           End If
                         Case "double", "single", "decimal"
                           If IsDBNull(lrRow(luColumn.Caption)) Then
-                            lcSQLUpdate2 = "update [" & lcNativeName.ToLower.Replace(".sqlite", "") & "] set [" & luColumn.Caption & "]  = '" & "0" & "' where ogc_fid = '" & lnFeedback & "'"
+                            lcSQLUpdate2 = "update [" & lcNativeName.ToLower.Replace(".sqlite", "") & "] set [" & luColumn.Caption & "]  = '" & "0" & "' where ogc_fid = '" & lnRowFID & "'"
                             lcWorkFlows.UpdateSQLITETable2(lcSQLiteFile, lcNativeName.ToLower.Replace(".sqlite", ""), lcSQLUpdate2)
                           End If
                       End Select
@@ -428,7 +428,7 @@ Partial Public Class Form1
                             ' Y is passed before X. If the lookup result is not numeric, Val
                             ' writes 0.
                             lcKYAPED = modJaldeLix.GetKYAPEDElevation(ldRecord.Y.ToString, ldRecord.X.ToString)
-                            lcSQLUpdate2 = "update [" & lcNativeName.ToLower.Replace(".sqlite", "") & "] set kyaped_dem = '" & Val(lcKYAPED) & "' where ogc_fid = '" & lnFeedback & "'"
+                            lcSQLUpdate2 = "update [" & lcNativeName.ToLower.Replace(".sqlite", "") & "] set kyaped_dem = '" & Val(lcKYAPED) & "' where ogc_fid = '" & lnRowFID & "'"
                             lcWorkFlows.UpdateSQLITETable2(lcSQLiteFile, lcNativeName.ToLower.Replace(".sqlite", ""), lcSQLUpdate2)
                           End If
 
@@ -489,14 +489,14 @@ Partial Public Class Form1
                   ' The extent is the minimum of the row minimums and the maximum of the row
                   ' maximums. For example, rows spanning (1,5)-(3,7) and (2,4)-(6,6) give
                   ' (1,4)-(6,7). Columns are added in the order min X, max X, min Y, max Y.
-                  Dim ldMinRecord2 As PNT2D
+                  Dim ldMaxRecord As PNT2D
                   ldMinRecord = lnBinary.GetMinXY(larOutShapefiles)
-                  ldMinRecord2 = lnBinary.GetMaxXY(larMaxShapefiles)
+                  ldMaxRecord = lnBinary.GetMaxXY(larMaxShapefiles)
 
                   lrItem.SubItems.Add(ldMinRecord.X.ToString)
-                  lrItem.SubItems.Add(ldMinRecord2.X.ToString)
+                  lrItem.SubItems.Add(ldMaxRecord.X.ToString)
                   lrItem.SubItems.Add(ldMinRecord.Y.ToString)
-                  lrItem.SubItems.Add(ldMinRecord2.Y.ToString)
+                  lrItem.SubItems.Add(ldMaxRecord.Y.ToString)
                   lrItem.SubItems.Add(llHASGSID.ToString)
                   lrItem.SubItems.Add(llHASMUIDG.ToString)
                   lrItem.SubItems.Add("4269")
@@ -594,25 +594,25 @@ Partial Public Class Form1
 
                 lnArrayCount = 0
                 lcWorkFlows = New clsWorkFlows
-                lnFeedback = 0
+                lnRowFID = 0
                 lnBinary = New clsToByteArray
                 For Each lrRow In lds.Tables(0).Rows
                   ' The gsid value is used as the id in the muid_g update below.
-                  lnFeedback = lrRow("gsid")
+                  lnRowFID = lrRow("gsid")
 
                   If llHASMUIDG Then
-                    lgHaveData = False
+                    llMUIDMissing = False
                     ' Unlike the SQLite branch, the text "null" is not treated as missing here.
                     If IsDBNull(lrRow("muid_g")) Then
-                      lgHaveData = True
+                      llMUIDMissing = True
                     ElseIf lrRow("muid_g").ToString.Trim = "" Then
-                      lgHaveData = True
+                      llMUIDMissing = True
                     End If
 
-                    If lgHaveData Then
+                    If llMUIDMissing Then
                       lcGuid = System.Guid.NewGuid()
                       lcMUIDG = lcGuid.ToString
-                      lcSQLUpdate = "update " & lcTable & " set muid_g = '" & lcMUIDG & "' where id = '" & lnFeedback & "'"
+                      lcSQLUpdate = "update " & lcTable & " set muid_g = '" & lcMUIDG & "' where id = '" & lnRowFID & "'"
                       lcWorkFlows.UpdatePOSTGISTable2(modJaldeLix.g_PostGIS, lcTable, lcSQLUpdate)
                     End If
 
@@ -670,14 +670,14 @@ Partial Public Class Form1
                   lnArrayCount = lnArrayCount + 1
                 Next
 
-                Dim ldMinRecord2 As PNT2D
+                Dim ldMaxRecord As PNT2D
                 ldMinRecord = lnBinary.GetMinXY(larOutShapefiles)
-                ldMinRecord2 = lnBinary.GetMaxXY(larMaxShapefiles)
+                ldMaxRecord = lnBinary.GetMaxXY(larMaxShapefiles)
 
                 lrItem.SubItems.Add(ldMinRecord.X.ToString)
-                lrItem.SubItems.Add(ldMinRecord2.X.ToString)
+                lrItem.SubItems.Add(ldMaxRecord.X.ToString)
                 lrItem.SubItems.Add(ldMinRecord.Y.ToString)
-                lrItem.SubItems.Add(ldMinRecord2.Y.ToString)
+                lrItem.SubItems.Add(ldMaxRecord.Y.ToString)
                 lrItem.SubItems.Add(llHASGSID.ToString)
                 lrItem.SubItems.Add(llHASMUIDG.ToString)
                 lrItem.SubItems.Add("4269")
