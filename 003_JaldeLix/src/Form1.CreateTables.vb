@@ -20,14 +20,14 @@ Partial Public Class Form1
             Dim nfilename As String = ""
             Dim newname As String = ""
             If df.ShowDialog <> Windows.Forms.DialogResult.Cancel Then
-                Dim tmp() As String
+                Dim nameParts() As String
                 Dim retName As String
                 Dim retPath As String
                 modJaldeLix.GetFileName(df.FileName, retName, retPath)
                 ' The table name is the file name up to its first dot, so "pipes.gse.xml" becomes
                 ' "pipes".
-                tmp = retName.Split(".")
-                nfilename = tmp(0)
+                nameParts = retName.Split(".")
+                nfilename = nameParts(0)
                 For Each it As ListViewItem In Me.ListView1.Items
                     If it.Text.ToLower = nfilename.ToLower Then
                         ' The random fraction keeps the new table name distinct from one already
@@ -419,27 +419,27 @@ Partial Public Class Form1
     End Sub
 
     Private Sub butPasteIDs_Click(sender As Object, e As EventArgs) Handles butPasteIDs.Click
-        Dim tmp1 As String = Clipboard.GetText
-        Debug.WriteLine(tmp1)
+        Dim clipText As String = Clipboard.GetText
+        Debug.WriteLine(clipText)
         ' The clipboard is read as tab-separated rows with a header row. If no header is MUID_G,
         ' fldNum stays 0 and the first column is read.
-        Dim tmp() As String = tmp1.Replace(vbCrLf, vbCr).Split(Chr(13))
-        Dim t() As String
+        Dim lines() As String = clipText.Replace(vbCrLf, vbCr).Split(Chr(13))
+        Dim cells() As String
         Dim linenum As Integer = 0
         Dim fldNum As Integer = 0
-        For Each line As String In tmp
-            t = line.Split(Chr(9))
+        For Each line As String In lines
+            cells = line.Split(Chr(9))
             If linenum = 0 Then
-                For i As Integer = 0 To t.Length - 1
-                    If t(i).ToLower = "muid_g" Then
+                For i As Integer = 0 To cells.Length - 1
+                    If cells(i).ToLower = "muid_g" Then
                         fldNum = i
                     End If
                 Next
             Else
                 ' Rows too short to reach the MUID_G column are skipped, which also covers a
                 ' trailing empty line.
-                If t.Length > fldNum Then
-                    ListBox1.Items.Add(t(fldNum))
+                If cells.Length > fldNum Then
+                    ListBox1.Items.Add(cells(fldNum))
                 End If
             End If
             linenum += 1
