@@ -101,8 +101,8 @@ Partial Public Class Form1
         chkNoLocalSQL.Checked = False
         ' The setting is stored as text and converted to Boolean here. A stored value that is not
         ' boolean throws before any try block is reached.
-        Dim sensitive As Boolean = GetSetting("DalneRex GO", "AM Tools", "NoLocalSQL", False)
-        If sensitive = True Then
+        Dim noLocalSQL As Boolean = GetSetting("DalneRex GO", "AM Tools", "NoLocalSQL", False)
+        If noLocalSQL = True Then
             chkNoLocalSQL.Checked = True
             g_NoLocalSQL = True
         End If
@@ -243,8 +243,8 @@ Partial Public Class Form1
         chkIs64Bit.Checked = Is64Bit()
         chkCanElevate.Checked = CanElevate()
         chkNoLocalSQL.Checked = False
-        Dim sensitive As Boolean = GetSetting("DalneRex GO", "AM Tools", "NoLocalSQL", False)
-        If sensitive = True Then
+        Dim noLocalSQL As Boolean = GetSetting("DalneRex GO", "AM Tools", "NoLocalSQL", False)
+        If noLocalSQL = True Then
             chkNoLocalSQL.Checked = True
             g_NoLocalSQL = True
         End If
@@ -403,8 +403,8 @@ Partial Public Class Form1
         chkCanElevate.Checked = CanElevate()
 
         chkNoLocalSQL.Checked = False
-        Dim sensitive As Boolean = GetSetting("DalneRex GO", "AM Tools", "NoLocalSQL", False)
-        If sensitive = True Then
+        Dim noLocalSQL As Boolean = GetSetting("DalneRex GO", "AM Tools", "NoLocalSQL", False)
+        If noLocalSQL = True Then
             chkNoLocalSQL.Checked = True
             g_NoLocalSQL = True
         End If
