@@ -198,25 +198,25 @@ Partial Public Class Form1
                             Dim aline() As modJaldeLix.PNT2D
                             Dim pMid As modJaldeLix.PNT2D
                             Dim pCentre As modJaldeLix.PNT2D
-                            Dim cnn1 As String
+                            Dim geoListText As String
                             cxml = New clsToByteArray
                             For Each dr As DataRow In myds.Tables(0).Rows
                                 If IsDBNull(dr("geometry")) Then
                                     If IsDBNull(dr("geolist")) Then
                                         cList.Add(dr("muid_g"))
                                     Else
-                                        cnn1 = dr("geolist")
+                                        geoListText = dr("geolist")
                                         If DataTableColumnExists(myds.Tables(0), "geometrytype") Then
                                             geoType = dr("geometrytype")
                                             Select Case geoType.ToLower
                                                 Case "polyline"
-                                                    aline = GeoListtoPolyline(cnn1)
+                                                    aline = GeoListtoPolyline(geoListText)
                                                     dr("geometry") = cxml.PointstoXML2(aline, "polyline")
                                                     pMid = GetMidPointofPolyline2(aline)
                                                     dr("x1") = pMid.X
                                                     dr("y1") = pMid.Y
                                                 Case "polygon"
-                                                    aline = GeoListtoPolygon(cnn1)
+                                                    aline = GeoListtoPolygon(geoListText)
                                                     dr("geometry") = cxml.PointstoXML2(aline, "polygon")
                                                     pCentre = FindCentroid2(aline)
                                                     dr("x1") = pCentre.X
