@@ -147,8 +147,8 @@ Partial Public Class Form1
                                     Case "geom", "gsid", "_gslabel", "xlong", "ylat", "geometrytype", "xlong1", "ylat1", "geolist1", "geolist", "_dist"
                                     Case "geojson"
 
-                                        Dim ttt As String = ""
-                                        Dim gg As String = ""
+                                        Dim geojson As String = ""
+                                        Dim geometryText As String = ""
 
                                         Dim bj As New clsToByteArray
 
@@ -162,19 +162,19 @@ Partial Public Class Form1
                                                 ' x1=-81.5, y1=28.4 gives "point (-81.5 28.4)". It
                                                 ' feeds STGeomFromText later.
                                                 newrow("geolist") = "point (" & Convert.ToString(row("x1"), System.Globalization.CultureInfo.InvariantCulture) & " " & Convert.ToString(row("y1"), System.Globalization.CultureInfo.InvariantCulture) & ")"
-                                                ttt = GeoLib.Convert.PointToJson(pt.X, pt.Y)
+                                                geojson = GeoLib.Convert.PointToJson(pt.X, pt.Y)
                                                 newrow("geometrytype") = "point"
                                             Case "polyline", "linestring"
                                                 Try
-                                                    gg = row("geometry")
+                                                    geometryText = row("geometry")
                                                     Dim p2d As PNT2D()
-                                                    p2d = modJaldeLix.GetPNTF(gg)
+                                                    p2d = modJaldeLix.GetPNTF(geometryText)
 
                                                     newrow("geolist") = modJaldeLix.GetGeomList("polyline", p2d)
 
                                                     ' The line's midpoint becomes the row's xlong/ylat.
                                                     pt = GetMidPointofPolyline2(p2d)
-                                                    ttt = GeoLib.Convert.PolylineToJson(pt.X, pt.Y, gg)
+                                                    geojson = GeoLib.Convert.PolylineToJson(pt.X, pt.Y, geometryText)
                                                     newrow("geometrytype") = "polyline"
 
                                                     newrow("_dist") = MeasureDistanceLL2(p2d)
@@ -185,9 +185,9 @@ Partial Public Class Form1
 
                                             Case "polygon"
                                                 Try
-                                                    gg = row("geometry")
+                                                    geometryText = row("geometry")
                                                     Dim p2d As PNT2D()
-                                                    p2d = modJaldeLix.GetPNTF(gg)
+                                                    p2d = modJaldeLix.GetPNTF(geometryText)
 
                                                     ' A WKT polygon ring must be closed. When the first
                                                     ' and last vertices differ, the first is appended,
@@ -209,7 +209,7 @@ Partial Public Class Form1
                                                     newrow("geolist") = modJaldeLix.GetGeomList("polygon", p2d)
 
                                                     pt = FindCentroid2(p2d)
-                                                    ttt = GeoLib.Convert.PolygonToJson(pt.X, pt.Y, gg)
+                                                    geojson = GeoLib.Convert.PolygonToJson(pt.X, pt.Y, geometryText)
                                                     newrow("geometrytype") = "polygon"
 
                                                 Catch ex As Exception
@@ -219,7 +219,7 @@ Partial Public Class Form1
 
                                         newrow("xlong") = pt.X
                                         newrow("ylat") = pt.Y
-                                        newrow("geojson") = ttt
+                                        newrow("geojson") = geojson
                                     Case Else
 
                                         '8-18-2017
