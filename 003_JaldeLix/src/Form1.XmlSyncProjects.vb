@@ -19,17 +19,17 @@ Partial Public Class Form1
     Private Sub m_publishSyncXMLWorker_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles m_publishSyncXMLWorker.DoWork
         Dim GsGoTools As New clsSQLTools
         Dim sync_dset As Data.DataSet
-        Dim dsfdsf As Data.DataSet
-        Dim matchGSID As List(Of String) = New List(Of String)
+        Dim tableKeys As Data.DataSet
+        Dim tableMuids As List(Of String) = New List(Of String)
         Dim matchint As List(Of Integer) = New List(Of Integer)
         Dim matchString As List(Of String) = New List(Of String)
         Dim searchDeletes As List(Of String)
-        Dim g_MuidChanged As Boolean = False
+        Dim hasLastUpdated As Boolean = False
 
         'load all sync fles that are not muids
         For Each item As ListViewItem In m_tmpList3
             Dim tablename As String = "xmllayer" & item.Text
-            matchGSID.Clear()
+            tableMuids.Clear()
             matchint.Clear()
             matchString.Clear()
 
@@ -38,7 +38,7 @@ Partial Public Class Form1
 
             'add muids to list
             If Not sync_dset Is Nothing Then
-                g_MuidChanged = DataTableColumnExists(sync_dset.Tables(0), "lastupdated")
+                hasLastUpdated = DataTableColumnExists(sync_dset.Tables(0), "lastupdated")
 
                 '--------------------------------------------------------------------------
                 'check to see if table exists, if not create new table
@@ -54,16 +54,16 @@ Partial Public Class Form1
                     CreateTableGIS1(sync_dset, tablename, "")
 
                 Else
-                    dsfdsf = GetODBCDataSet(GsGo_CS(True, "60"), "select gsid, muid_g from " & tablename & " order by gsid", tablename)
-                    For Each ftrrow As DataRow In dsfdsf.Tables(0).Rows
+                    tableKeys = GetODBCDataSet(GsGo_CS(True, "60"), "select gsid, muid_g from " & tablename & " order by gsid", tablename)
+                    For Each ftrrow As DataRow In tableKeys.Tables(0).Rows
                         matchint.Add(ftrrow.Item(0))
-                        ' The placeholder keeps matchGSID one entry per database row, so later
+                        ' The placeholder keeps tableMuids one entry per database row, so later
                         ' positions still line up with the rows.
                         If IsDBNull(ftrrow.Item(1)) = False Then
-                            matchGSID.Add(ftrrow.Item(1))
+                            tableMuids.Add(ftrrow.Item(1))
                         Else
                             'should not hit this
-                            matchGSID.Add("")
+                            tableMuids.Add("")
                         End If
 
                     Next
@@ -109,18 +109,18 @@ Partial Public Class Form1
                     Dim rownone As Integer = 0
                     Dim go As Boolean = False
                     Dim ixn As Integer = -1
-                    For Each rowfrome As DataRow In sync_dset.Tables(0).Rows
-                        matchString.Add(rowfrome("muid_g"))
+                    For Each fileRow As DataRow In sync_dset.Tables(0).Rows
+                        matchString.Add(fileRow("muid_g"))
                         ixn = -1
 
                         'check muids, use GSID if NULL
                         Dim writeToDB As Boolean = True
-                        ' A match's position in matchGSID is used as the row position in the
+                        ' A match's position in tableMuids is used as the row position in the
                         ' filled "import" table. The list comes from the "order by gsid" query
                         ' and the table from queryString, so the two must list rows in the
                         ' same order.
-                        Dim muid_gx As Integer = matchGSID.IndexOf(rowfrome("muid_g"))
-                        If muid_gx >= 0 Then
+                        Dim muidIndex As Integer = tableMuids.IndexOf(fileRow("muid_g"))
+                        If muidIndex >= 0 Then
                             writeToDB = False
                         Else
                             writeToDB = True
@@ -133,14 +133,14 @@ Partial Public Class Form1
                             newrow = dataSet.Tables(0).Rows.Add()
                             go = True
                             'add to list to compare for deletes
-                            matchGSID.Add(rowfrome("muid_g"))
+                            tableMuids.Add(fileRow("muid_g"))
                         Else
-                            newrow = dataSet.Tables(0).Rows(muid_gx)
+                            newrow = dataSet.Tables(0).Rows(muidIndex)
                             ' An existing row is rewritten only when the file has a
                             ' lastupdated column and the file's value is later. Without that
                             ' column, matched rows are never changed, only new ones are added.
-                            If g_MuidChanged = True Then
-                                If newrow("lastupdated") < rowfrome("lastupdated") Then
+                            If hasLastUpdated = True Then
+                                If newrow("lastupdated") < fileRow("lastupdated") Then
                                     go = True
                                 End If
                             End If
@@ -166,7 +166,7 @@ Partial Public Class Form1
                                         Dim json_geometry As String = ""
 
                                         Dim XMLToJson As clsToByteArray = New clsToByteArray
-                                        Dim ppp As PNT2D
+                                        Dim labelPoint As PNT2D
                                         ' The layer type comes from the list item's second
                                         ' column, not from the file. Point rows must have x1
                                         ' and y1. Lines and polygons must have a geometry
@@ -174,21 +174,21 @@ Partial Public Class Form1
                                         Select Case item.SubItems(1).Text.ToLower
 
                                             Case "point"
-                                                ppp.X = rowfrome("x1")
-                                                ppp.Y = rowfrome("y1")
+                                                labelPoint.X = fileRow("x1")
+                                                labelPoint.Y = fileRow("y1")
 
                                                 ' For example, x1 = -80.1 and y1 = 25.7 give "point
                                                 ' (-80.1 25.7)".
-                                                newrow("geolist") = "point (" & Convert.ToString(rowfrome("x1"), System.Globalization.CultureInfo.InvariantCulture) & " " & Convert.ToString(rowfrome("y1"), System.Globalization.CultureInfo.InvariantCulture) & ")"
-                                                genjson = MapSync.GeoLib.Convert.PointToJson(ppp.X, ppp.Y)
+                                                newrow("geolist") = "point (" & Convert.ToString(fileRow("x1"), System.Globalization.CultureInfo.InvariantCulture) & " " & Convert.ToString(fileRow("y1"), System.Globalization.CultureInfo.InvariantCulture) & ")"
+                                                genjson = MapSync.GeoLib.Convert.PointToJson(labelPoint.X, labelPoint.Y)
                                                 newrow("geometrytype") = "point"
                                             Case "polyline", "linestring"
                                                 Try
-                                                    json_geometry = rowfrome("geometry")
-                                                    Dim pfx1() As PNT2D = GetPNTF(json_geometry)
-                                                    newrow("geolist") = GetGeomList("polyline", pfx1)
-                                                    ppp = GetMidPointofPolyline2(pfx1)
-                                                    genjson = MapSync.GeoLib.Convert.PolylineToJson(ppp.X, ppp.Y, json_geometry)
+                                                    json_geometry = fileRow("geometry")
+                                                    Dim points() As PNT2D = GetPNTF(json_geometry)
+                                                    newrow("geolist") = GetGeomList("polyline", points)
+                                                    labelPoint = GetMidPointofPolyline2(points)
+                                                    genjson = MapSync.GeoLib.Convert.PolylineToJson(labelPoint.X, labelPoint.Y, json_geometry)
                                                     newrow("geometrytype") = "polyline"
 
                                                 Catch ex As Exception
@@ -197,33 +197,33 @@ Partial Public Class Form1
 
                                             Case "polygon"
                                                 Try
-                                                    json_geometry = rowfrome("geometry")
-                                                    Dim pfx1() As PNT2D = GetPNTF(json_geometry)
-                                                    newrow("geolist") = GetGeomList("polygon", pfx1)
+                                                    json_geometry = fileRow("geometry")
+                                                    Dim points() As PNT2D = GetPNTF(json_geometry)
+                                                    newrow("geolist") = GetGeomList("polygon", points)
                                                     ' The centroid is computed before the conversion
                                                     ' because it is passed in as the label point.
-                                                    ppp = FindCentroid2(pfx1)
+                                                    labelPoint = FindCentroid2(points)
 
-                                                    genjson = MapSync.GeoLib.Convert.PolygonToJson(ppp.X, ppp.Y, json_geometry)
+                                                    genjson = MapSync.GeoLib.Convert.PolygonToJson(labelPoint.X, labelPoint.Y, json_geometry)
                                                     newrow("geometrytype") = "polygon"
                                                 Catch ex As Exception
                                                     geomFailed = True
                                                 End Try
                                         End Select
-                                        newrow.Item("xlong") = ppp.X
-                                        newrow.Item("ylat") = ppp.Y
+                                        newrow.Item("xlong") = labelPoint.X
+                                        newrow.Item("ylat") = labelPoint.Y
                                         newrow.Item("geojson") = genjson
 
 
                                     Case Else
-                                        newrow(colx.Caption) = rowfrome(colx.Caption)
+                                        newrow(colx.Caption) = fileRow(colx.Caption)
                                 End Select
 
                             Next
                             If geomFailed = True Then
                                 If newrow.RowState = Data.DataRowState.Added Then
                                     newrow.Delete()
-                                    matchGSID.RemoveAt(matchGSID.Count - 1)
+                                    tableMuids.RemoveAt(tableMuids.Count - 1)
                                 Else
                                     newrow.RejectChanges()
                                 End If
