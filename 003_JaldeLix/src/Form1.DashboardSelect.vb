@@ -107,8 +107,8 @@ Partial Public Class Form1
                                 ' when its caption occurs anywhere in the source part, and later
                                 ' matching lines win. With the line Site:site_id, a column
                                 ' captioned site becomes Site.
-                                Dim pp As String() = System.IO.File.ReadAllLines(file & lookup)
-                                m_INILookupList = pp
+                                Dim lookupLines As String() = System.IO.File.ReadAllLines(file & lookup)
+                                m_INILookupList = lookupLines
 
                                 If ds Is Nothing Then
                                     ds = modJaldeLix.GetODBCDataSet(TN.Tag, sqlstr2, "custom")
@@ -120,14 +120,14 @@ Partial Public Class Form1
                                     ' is 12 and the stored text is "select a,b ".
                                     Dim sindex As Integer = InStr(sqlstr2.ToLower, "from ")
 
-                                    For Each ds2 As DataColumn In ds.Tables(0).Columns
-                                        Dim otxt As String = ds2.Caption
-                                        For Each p As String In pp
+                                    For Each col As DataColumn In ds.Tables(0).Columns
+                                        Dim otxt As String = col.Caption
+                                        For Each p As String In lookupLines
                                             Dim f As String() = p.Split(":")
                                             If f.Length > 1 AndAlso f(1).ToLower.Contains(otxt.ToLower) Then
                                                 otxt = f(0)
-                                                ds2.ColumnName = otxt
-                                                ds2.Caption = otxt
+                                                col.ColumnName = otxt
+                                                col.Caption = otxt
                                             End If
                                         Next
                                     Next
@@ -154,7 +154,7 @@ Partial Public Class Form1
 
                                         For Each dc As DataColumn In dr.Table.Columns
                                             Dim otxt As String = dc.Caption
-                                            For Each p As String In pp
+                                            For Each p As String In lookupLines
                                                 Dim f As String() = p.Split(":")
 
                                                 If f.Length > 1 AndAlso f(1).ToLower.Contains(otxt.ToLower) Then
@@ -250,15 +250,15 @@ Partial Public Class Form1
                     ds = modJaldeLix.AddSQLiteAgeField(ds, sAge)
                     ds = modJaldeLix.AddSQLiteLengthField(ds)
 
-                    Dim str1 As String = ""
+                    Dim layerFields As String = ""
                     For Each sl As clsSQLiteLySettings In modJaldeLix.g_SQLiteLySettings
                         ' The last matching layer setting wins. With no match the field list is
                         ' empty.
                         If sl.Name.Trim.ToLower = TN.Name.ToLower Then
-                            str1 = sl.LayerFields
+                            layerFields = sl.LayerFields
                         End If
                     Next
-                    ds = modJaldeLix.FilterSQLiteFields(ds, str1)
+                    ds = modJaldeLix.FilterSQLiteFields(ds, layerFields)
                 Else
                     If cboConnection.Text.ToLower = "postgis" Then
                         ds = modJaldeLix.GetODBCDataSet(modJaldeLix.g_PostGIS, "select  * from """ & TN.Name & """", TN.Name)
@@ -442,16 +442,16 @@ Partial Public Class Form1
         modJaldeLix.CreateFolder(System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Export")
         modJaldeLix.CreateFolder(System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Export\CSV")
         ' The folder suffix is year-month-day-millisecond without zero padding.
-        Dim dt2 As String = System.DateTime.Now.Year.ToString + "-" + System.DateTime.Now.Month.ToString + "-" + System.DateTime.Now.Day.ToString + "-" + System.DateTime.Now.Millisecond.ToString
+        Dim stamp As String = System.DateTime.Now.Year.ToString + "-" + System.DateTime.Now.Month.ToString + "-" + System.DateTime.Now.Day.ToString + "-" + System.DateTime.Now.Millisecond.ToString
 
-        If IO.Directory.Exists(System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Export\csv\exp-" & dt2) = True Then
-            Do While IO.Directory.Exists(System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Export\csv\exp-" & dt2)
+        If IO.Directory.Exists(System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Export\csv\exp-" & stamp) = True Then
+            Do While IO.Directory.Exists(System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Export\csv\exp-" & stamp)
                 System.Threading.Thread.Sleep(1)
-                dt2 = System.DateTime.Now.Year.ToString + "-" + System.DateTime.Now.Month.ToString + "-" + System.DateTime.Now.Day.ToString + "-" + System.DateTime.Now.Millisecond.ToString
+                stamp = System.DateTime.Now.Year.ToString + "-" + System.DateTime.Now.Month.ToString + "-" + System.DateTime.Now.Day.ToString + "-" + System.DateTime.Now.Millisecond.ToString
             Loop
-            modJaldeLix.CreateFolder(System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Export\csv\exp-" & dt2)
+            modJaldeLix.CreateFolder(System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Export\csv\exp-" & stamp)
         Else
-            modJaldeLix.CreateFolder(System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Export\csv\exp-" & dt2)
+            modJaldeLix.CreateFolder(System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Export\csv\exp-" & stamp)
         End If
         ' This is the same table bound to the grid, so removing columns here also removes them
         ' from the view.
@@ -467,8 +467,8 @@ Partial Public Class Form1
             DT.Columns.Remove("wkt")
         End If
         Dim exp As New clsExportShapeFile
-        exp.ExportCSV(System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Export\csv\exp-" & dt2, TreeView2.SelectedNode.Text & "-" & dt2, DT, False)
-        DT.WriteXml(System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Export\csv\exp-" & dt2 & "\dt_" & TreeView2.SelectedNode.Text & "-" & dt2 & ".xml")
+        exp.ExportCSV(System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Export\csv\exp-" & stamp, TreeView2.SelectedNode.Text & "-" & stamp, DT, False)
+        DT.WriteXml(System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Export\csv\exp-" & stamp & "\dt_" & TreeView2.SelectedNode.Text & "-" & stamp & ".xml")
 
         '
         ' Create dataset to export.
@@ -480,8 +480,8 @@ Partial Public Class Form1
         ' a copy is added.
         ds.Tables.Add(DT.Copy)
         ' WriteSchema lets the XML export source reload it with its column types.
-        ds.WriteXml(System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Export\csv\exp-" & dt2 & "\ds_" & TreeView2.SelectedNode.Text & "-" & dt2 & ".xml", XmlWriteMode.WriteSchema)
-        ShowExportComplete(System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Export\csv\exp-" & dt2, "Dashboard Export Complete.")
+        ds.WriteXml(System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Export\csv\exp-" & stamp & "\ds_" & TreeView2.SelectedNode.Text & "-" & stamp & ".xml", XmlWriteMode.WriteSchema)
+        ShowExportComplete(System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Export\csv\exp-" & stamp, "Dashboard Export Complete.")
         Me.Cursor = Cursors.Default
     End Sub
 
