@@ -252,13 +252,13 @@ Partial Public Class Form1
                     Next
                     'next check dataset exportmuids with muids, if dataset has more, delete those muids from the dataset,
                     ' then update datasource with db and run queries 
-                    Dim m_list As New List(Of String)
+                    Dim muidsToDelete As New List(Of String)
                     ' Removed muids are looked for only when the target has more rows than the
                     ' source. With equal counts, nothing is deleted.
                     If dstemp.Tables(0).Rows.Count < ds.Tables(0).Rows.Count Then
                         For Each dsr As Object In ds.Tables(0).Rows 'check every muid and find the muids we need to remove
                             If muidlist.IndexOf(dsr("muid_g")) < 0 Then
-                                m_list.Add(dsr("muid_g"))
+                                muidsToDelete.Add(dsr("muid_g"))
                             End If
                         Next
                     End If
@@ -268,9 +268,9 @@ Partial Public Class Form1
                         ' deleted in ds.
                         da.Update(ds, "import")
                         Dim sql As String
-                        For Each m_f As String In m_list
+                        For Each muid As String In muidsToDelete
                             ' Single quotes are doubled so the muid is a valid SQL string literal.
-                            sql = "delete from " + tableName + " where muid_g ='" + Replace(m_f, "'", "''") + "'"
+                            sql = "delete from " + tableName + " where muid_g ='" + Replace(muid, "'", "''") + "'"
                             RunDeleteQuery(GsGO_CS(True, "60"), sql, True)
                         Next
                         'update geoms
