@@ -114,14 +114,14 @@ Partial Public Class Form1
                                         ' The layer type in the second column decides how geolist
                                         ' is parsed; any other type leaves geolist unset on the
                                         ' new row.
-                                        Dim tmpval As String = lvi.SubItems(1).Text.ToLower
-                                        If tmpval = "point" Then
+                                        Dim layerType As String = lvi.SubItems(1).Text.ToLower
+                                        If layerType = "point" Then
                                             Dim pnt As PNT2D = GeoListtoPNT2d(record("geolist"))
                                             l_NewRow("geolist") = record("geolist")
-                                        ElseIf tmpval = "polyline" OrElse tmpval = "linestring" Then
+                                        ElseIf layerType = "polyline" OrElse layerType = "linestring" Then
                                             Dim pnt() As PNT2D = GeoListtoPolyline(record("geolist"))
                                             l_NewRow("geolist") = GetGeomList("polyline", pnt)
-                                        ElseIf tmpval = "polygon" Then
+                                        ElseIf layerType = "polygon" Then
                                             Dim pnt() As PNT2D = GeoListtoPolygon(record("geolist"))
                                             l_NewRow("geolist") = GetGeomList("polygon", pnt)
                                         End If
@@ -131,22 +131,22 @@ Partial Public Class Form1
                                         Dim json As String = ""
                                         Dim xmlpluginfo As String = ""
                                         Dim m_geom2Byte As New clsToByteArray
-                                        Dim tmpval As String = lvi.SubItems(1).Text.ToLower
+                                        Dim layerType As String = lvi.SubItems(1).Text.ToLower
                                         Dim pnt As PNT2D
                                         Dim pnts() As PNT2D
-                                        If tmpval = "point" Then
+                                        If layerType = "point" Then
                                             pnt = GeoListtoPNT2d(record("geolist"))
                                             ' The centre point is the point itself here, the
                                             ' midpoint for lines and the centroid for polygons.
                                             json = MapSync.GeoLib.Convert.PointToJson(pnt.X, pnt.Y)
                                             l_NewRow("geometrytype") = "point"
-                                        ElseIf tmpval = "polyline" OrElse tmpval = "linestring" Then
+                                        ElseIf layerType = "polyline" OrElse layerType = "linestring" Then
                                             pnts = GeoListtoPolyline(record("geolist"))
                                             xmlpluginfo = m_geom2Byte.PointstoXML2(pnts, "polyline")
                                             pnt = GetMidPointofPolyline2(pnts)
                                             json = MapSync.GeoLib.Convert.PolylineToJson(pnt.X, pnt.Y, xmlpluginfo)
                                             l_NewRow("geometrytype") = "polyline"
-                                        ElseIf tmpval = "polygon" Then
+                                        ElseIf layerType = "polygon" Then
                                             ' A polygon that fails to parse is not fatal: json
                                             ' stays empty and geometrytype unset, but the row is
                                             ' still written.
