@@ -41,7 +41,7 @@ Partial Public Class Form1
             If strCSVFullName.ToLower.EndsWith(".csvt") = False Then
 
                 GetFileName(strCSVFullName, strNoExt, strPath)
-                Dim strNoExt2() As String = CType(strNoExt, String).Split(CType(".", Char))
+                Dim strNoExt2() As String = strNoExt.Split(CType(".", Char))
                 Dim strOut As String = strNoExt2(0)
 
                 Dim strPathCSVIn As String = argCSVFile
@@ -106,7 +106,7 @@ Partial Public Class Form1
                     Dim strNoExt As String
                     Dim strPath As String
                     GetFileName(strCSVFullName, strNoExt, strPath)
-                    Dim strNoExt2() As String = CType(strNoExt, String).Split(CType(".", Char))
+                    Dim strNoExt2() As String = strNoExt.Split(CType(".", Char))
                     Dim strOut As String = strNoExt2(0)
 
                     ' Each CSV and its .csvt type sidecar are copied to fixed names, so ogr2ogr

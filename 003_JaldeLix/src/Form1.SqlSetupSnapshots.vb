@@ -130,7 +130,7 @@ Partial Public Class Form1
             With startInfo
                 '                 <Install the SQL Server feature>.exe /qs /ACTION=Install /FEATURES=SQL /INSTANCENAME=MSSQLSERVER /SECURITYMODE=SQL /SAPWD=<SAPassword> /IACCEPTSQLSERVERLICENSETERMS
                 .Arguments = "/qs /ACTION=Install /FEATURES=SQL /INSTANCENAME=" & Chr(34) & Replace(Me.txtSQLInstance.Text, Chr(34), "") & Chr(34) & " /SECURITYMODE=SQL /SAPWD=" & Chr(34) & "YOUR_SA_PASSWORD" & Chr(34) & " /IACCEPTSQLSERVERLICENSETERMS"
-                .FileName = CType(Me.txtSQLPackage.Text, String)
+                .FileName = Me.txtSQLPackage.Text
             End With
 
             ' Setup is started without waiting for it to finish.
@@ -157,7 +157,7 @@ Partial Public Class Form1
             With startInfo
                 ' Quotes are stripped as for install, so the name stays one argument.
                 .Arguments = "/ACTION=Uninstall /FEATURES=SQL /INSTANCENAME=" & Chr(34) & Replace(Me.txtSQLInstance.Text, Chr(34), "") & Chr(34)
-                .FileName = CType(Me.txtSQLPackage.Text, String)
+                .FileName = Me.txtSQLPackage.Text
             End With
 
             System.Diagnostics.Process.Start(startInfo)
@@ -453,7 +453,7 @@ Partial Public Class Form1
 
         ' The stamp is year-month-day-millisecond with no zero padding, so month 3 and millisecond
         ' 7 appear as "3" and "7". It says nothing of the hour, minute or second.
-        expstamp = CStr(Date.Now.Year.ToString & "-" & Date.Now.Month.ToString & "-" & Date.Now.Day.ToString & "-" & Date.Now.Millisecond.ToString)
+        expstamp = Date.Now.Year.ToString & "-" & Date.Now.Month.ToString & "-" & Date.Now.Day.ToString & "-" & Date.Now.Millisecond.ToString
 
         ' If a folder with this stamp already exists, a counter is appended until the name is
         ' free. The export folder always uses the latest stamp.
@@ -540,7 +540,7 @@ Partial Public Class Form1
                             Next
                             For Each drec In dnm
                                 For Each row As DataRow In ds.Tables(0).Rows
-                                    If CType(row, System.Data.DataRow)("muid_g").ToString.ToLower = drec.ToLower Then
+                                    If row("muid_g").ToString.ToLower = drec.ToLower Then
                                         ds.Tables(0).Rows.Remove(row)
                                         ds.AcceptChanges()
                                         ' Only one row is removed per collected key. A key that
