@@ -211,8 +211,7 @@ Partial Public Class Form1
     Dim m_Process As New Process
     ' Chr(34) wraps the projection in double quotes so the converter receives the whole
     ' space-separated definition as one argument.
-    Dim temp = "c:\potree_data\wildturkey_1.las  -o c:\potree_converted\wildturkey\3dviewer\pointclouds\wildturkey --overwrite --projection " + Chr(34) + "+proj=lcc +lat_1=37.08333333333334 +lat_2=38.66666666666666 +lat_0=36.33333333333334 +lon_0=-85.75 +x_0=1500000 +y_0=999999.9998983998 +ellps=GRS80 +datum=NAD83 +to_meter=0.3048006096012192 +no_defs" + Chr(34)
-    m_Process.StartInfo.Arguments = temp
+    m_Process.StartInfo.Arguments = "c:\potree_data\wildturkey_1.las  -o c:\potree_converted\wildturkey\3dviewer\pointclouds\wildturkey --overwrite --projection " + Chr(34) + "+proj=lcc +lat_1=37.08333333333334 +lat_2=38.66666666666666 +lat_0=36.33333333333334 +lon_0=-85.75 +x_0=1500000 +y_0=999999.9998983998 +ellps=GRS80 +datum=NAD83 +to_meter=0.3048006096012192 +no_defs" + Chr(34)
 
     m_Process.StartInfo.FileName = System.Windows.Forms.Application.StartupPath + "\potree\potreeconverter.exe"
     m_Process.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
