@@ -9,7 +9,7 @@ Partial Public Class Form1
     Friend WithEvents butExportShpSS As System.Windows.Forms.ToolStripButton
 
     Private Sub m_importSnapshot_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles m_importSnapshot.DoWork
-        Dim dx, dy, uq As Double
+        Dim dx, dy, dshift As Double
         Dim ODBCCon As New clsSQLTools
 
         For Each li In m_tmpList2
@@ -127,14 +127,14 @@ Partial Public Class Form1
                                         ' geolist, not x1/y1.
                                         Dim sPoint As PNT2D = modJaldeLix.GeoListtoPNT2d(r("geolist"))
 
-                                        Dim pp As PNT2D = modJaldeLix.WGS84toNAD83(sPoint, dx, dy, uq)
+                                        Dim pp As PNT2D = modJaldeLix.WGS84toNAD83(sPoint, dx, dy, dshift)
 
                                         rs("geolist") = "point (" & pp.X.ToString(System.Globalization.CultureInfo.InvariantCulture) & " " & pp.Y.ToString(System.Globalization.CultureInfo.InvariantCulture) & ")"
                                         ' The shifts are scaled by 1,000,000, so a shift of
                                         ' 0.0000012 is stored as 1.2.
                                         rs("dx") = dx * 1000000.0#
                                         rs("dy") = dy * 1000000.0#
-                                        rs("dshift") = uq
+                                        rs("dshift") = dshift
 
 
                                     Else
@@ -293,25 +293,25 @@ Partial Public Class Form1
     Private Sub butRunBuilder_Click(sender As System.Object, e As System.EventArgs) Handles butRunBuilder.Click
 
         Try
-            Dim eDir As String = "C:\Program Files (x86)\IxtaVik\DalneRex Go Pro911\GeoSearchBuilder.exe"
+            Dim builderExe As String = "C:\Program Files (x86)\IxtaVik\DalneRex Go Pro911\GeoSearchBuilder.exe"
             Dim projectFile As String = txtBuilderProject.Text
 
             ' The 32-bit install path is tried first, then the 64-bit one. If neither exists,
             ' nothing is launched and nothing is reported.
-            If Not IO.File.Exists(eDir) Then
-                eDir = "C:\Program Files\IxtaVik\DalneRex Go Pro911\GeoSearchBuilder.exe"
+            If Not IO.File.Exists(builderExe) Then
+                builderExe = "C:\Program Files\IxtaVik\DalneRex Go Pro911\GeoSearchBuilder.exe"
             End If
 
 
-            If IO.File.Exists(eDir) Then
+            If IO.File.Exists(builderExe) Then
                 Dim psInfo As System.Diagnostics.ProcessStartInfo
                 psInfo = New System.Diagnostics.ProcessStartInfo
 
                 psInfo.Arguments = projectFile
-                psInfo.FileName = eDir
+                psInfo.FileName = builderExe
 
-                Dim procScreenShot As System.Diagnostics.Process = System.Diagnostics.Process.Start(psInfo)
-                procScreenShot = Nothing
+                Dim procBuilder As System.Diagnostics.Process = System.Diagnostics.Process.Start(psInfo)
+                procBuilder = Nothing
             Else
 
             End If
