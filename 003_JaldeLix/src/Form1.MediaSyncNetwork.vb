@@ -405,8 +405,8 @@ Partial Public Class Form1
         dsNet.ReadXml(argNetwork, XmlReadMode.ReadSchema)
 
         Dim sStringPath As String()
-        Dim int1 As Integer = argFN
-        Dim Int2 As Integer = argTN
+        Dim fromNode As Integer = argFN
+        Dim toNode As Integer = argTN
 
         Dim sDistance As String = "500000"
         Dim sCSV As String = "NODEID,X,Y,DIST" & vbCrLf
@@ -415,8 +415,8 @@ Partial Public Class Form1
         Dim lstPoints As New List(Of PointF)
         Dim EmptyPoint As New PointF
         ' The search is given a distance limit of 500000.
-        Dim aBuffer As PNT2D() = dn.FindShortestPath(sStringPath, int1, Int2, Val(sDistance))
-        Dim aInt As Integer() = dn.GetDist
+        Dim aBuffer As PNT2D() = dn.FindShortestPath(sStringPath, fromNode, toNode, Val(sDistance))
+        Dim aDist As Integer() = dn.GetDist
         Dim aPoint As PointF() = dn.GetBuffer
 
         For idx As Integer = 0 To aPoint.Length - 1
@@ -448,14 +448,14 @@ Partial Public Class Form1
             Dim drNew As DataRow = dt.Rows.Add
             X = dn.GetNodeX(i + 1)
             Y = dn.GetNodeY(i + 1)
-            Dim i2 As Double = aInt(i + 1)
+            Dim distFeet As Double = aDist(i + 1)
             drNew("flagreview") = 0
             drNew("geometrytype") = "point"
             drNew("muid_g") = System.Guid.NewGuid().ToString
             drNew("nodeid") = i.ToString
-            drNew("distfeet") = i2
+            drNew("distfeet") = distFeet
             ' Distances are in feet and converted at 5280 per mile, e.g. 10560 feet gives 2 miles.
-            drNew("distmiles") = (i2 / 5280)
+            drNew("distmiles") = (distFeet / 5280)
 
             drNew("x1") = X
             drNew("y1") = Y
@@ -468,7 +468,7 @@ Partial Public Class Form1
             If Y < miny Then miny = Y
             If X > maxx Then maxx = X
             If Y > maxy Then maxy = Y
-            sCSV &= (i + 1).ToString & "," & dn.GetNodeX(i + 1).ToString & "," & dn.GetNodeY(i + 1).ToString & "," & Format((aInt(i + 1) / 5280), "") & vbCrLf
+            sCSV &= (i + 1).ToString & "," & dn.GetNodeX(i + 1).ToString & "," & dn.GetNodeY(i + 1).ToString & "," & Format((aDist(i + 1) / 5280), "") & vbCrLf
 
         Next
 
@@ -515,14 +515,14 @@ Partial Public Class Form1
         Dim sNetFileName As String
         GetFileName(argNetwork, sNetFileName, sFolder)
 
-        Dim sOutCSV As String = sFolder & "Node_Distance_Map" & ".shp.gse.xml"
+        Dim sOutXML As String = sFolder & "Node_Distance_Map" & ".shp.gse.xml"
         ' For from-node 3 and to-node 9, the name ends in "_Distance_Map3_9.csv".
-        Dim sFile As String = sFolder & sNetFileName & "_Distance_Map" & int1.ToString & "_" & Int2.ToString & ".csv"
+        Dim sFile As String = sFolder & sNetFileName & "_Distance_Map" & fromNode.ToString & "_" & toNode.ToString & ".csv"
 
-        If sOutCSV.ToLower.EndsWith(".shp.gse.xml") = False Then
-            sOutCSV &= ".shp.gse.xml"
+        If sOutXML.ToLower.EndsWith(".shp.gse.xml") = False Then
+            sOutXML &= ".shp.gse.xml"
         End If
-        dsGSE.WriteXml(sOutCSV, XmlWriteMode.WriteSchema)
+        dsGSE.WriteXml(sOutXML, XmlWriteMode.WriteSchema)
         File.WriteAllText(sFile, sCSV)
 
     End Sub
