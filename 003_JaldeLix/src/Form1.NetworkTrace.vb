@@ -24,7 +24,7 @@ Partial Public Class Form1
         Dim eptList As String
         Dim parts() As String
         Dim polyline, node, tName As String
-        Dim sNode As Integer
+        Dim TNode As Integer
         Dim nodeFID As Integer
         Dim wkFlow As clsWorkFlows
         AddtoTraceLog("")
@@ -63,7 +63,7 @@ Partial Public Class Form1
         nwDS = New DataSet
         nwDS.ReadXml(fileNetwork, XmlReadMode.ReadSchema)
         FNode = -1
-        sNode = -1
+        TNode = -1
         ' Column 1 is ogc_fid in the grid built by butNetwork_Click, so that column order must be
         ' kept.
         startFID = CInt(row.Cells(1).Value)
@@ -74,7 +74,7 @@ Partial Public Class Form1
             If rw("muid_g") = muid Then
                 If startFID = rw("ogc_fid") Then
                     FNode = rw("fromnode")
-                    sNode = rw("tonode")
+                    TNode = rw("tonode")
                     Exit For
                 End If
             End If
@@ -87,7 +87,7 @@ Partial Public Class Form1
         AddtoTraceLog("Feature found - " & muid)
         AddtoTraceLog("Isolation = FALSE")
         Me.Cursor = Cursors.WaitCursor
-        valvest = lineNetwork.TraceNetwork(FNode, sNode, False, eptList)
+        valvest = lineNetwork.TraceNetwork(FNode, TNode, False, eptList)
         lst = lineNetwork.FIDList
         AddtoTraceLog("Trace complete - " & lst.Count.ToString & " Features Returned")
         networkDS = New DataSet
