@@ -22,8 +22,8 @@ Partial Public Class Form1
     Private Sub m_publishWorkerPOSTGIS_DoWork(sender As Object, e As DoWorkEventArgs) Handles m_publishWorkerPOSTGIS.DoWork
 
         Dim sqlTools As New clsSQLTools
-        Dim gsGestorGeometryField As String
-        Dim gsGestorGeometryName As String
+        Dim keyField As String
+        Dim tableName As String
         Dim listFilterColumns As String = ""
 
 
@@ -35,17 +35,17 @@ Partial Public Class Form1
             ' The tag is split on colons and part 3 is the key column name. A tag with fewer than
             ' four parts throws here, outside any Try, which ends the whole run.
             Dim tagArray() As String = strTag.Split(":")
-            gsGestorGeometryField = tagArray(3)
+            keyField = tagArray(3)
 
             ' For example, layer "Road Lines" gives table "postgisRoad_Lines". Only spaces are
             ' replaced.
-            gsGestorGeometryName = "postgis" & listItem1.Name
-            gsGestorGeometryName = gsGestorGeometryName.Replace(" ", "_")
+            tableName = "postgis" & listItem1.Name
+            tableName = tableName.Replace(" ", "_")
 
             ' Errors are ignored so that publishing a layer for the first time, when the table
             ' does not exist yet, still goes ahead.
             Try
-                sqlTools.DropTable(GsGO_CS(True, "60"), gsGestorGeometryName)
+                sqlTools.DropTable(GsGO_CS(True, "60"), tableName)
             Catch ex As Exception
 
             End Try
@@ -53,7 +53,7 @@ Partial Public Class Form1
             ' The key column is aliased as GsID. The geometry is reprojected to SRID 4269 and
             ' returned as WKT in geolist. The double quotes keep the case of the PostGIS table
             ' name.
-            Dim strSQL = "select " & gsGestorGeometryField & " as GsID, *, ST_AsText(ST_Transform(geom,4269)) as geolist from """ & listItem1.Name & """"
+            Dim strSQL = "select " & keyField & " as GsID, *, ST_AsText(ST_Transform(geom,4269)) as geolist from """ & listItem1.Name & """"
 
             Dim result As System.Data.DataSet = GetODBCDataSet(g_PostGIS, strSQL, listItem1.Name)
 
@@ -64,7 +64,7 @@ Partial Public Class Form1
                 result.Tables(0).Columns.Remove("geom")
 
 
-                CreateTableGIS1(result, gsGestorGeometryName, listFilterColumns)
+                CreateTableGIS1(result, tableName, listFilterColumns)
 
                 Try
 
@@ -96,7 +96,7 @@ Partial Public Class Form1
                     ' [name],[geolist],[xlong],[ylat],[geometrytype],[geojson] from postgisRoads".
                     strFields = strFields.TrimEnd(",")
 
-                    strFields = strFields & " from " & gsGestorGeometryName
+                    strFields = strFields & " from " & tableName
 
                     Dim importAdapter As New Odbc.OdbcDataAdapter(strFields, New System.Data.Odbc.OdbcConnection(GsGO_CS(True, "60")))
                     Dim ds As New DataSet()
@@ -110,11 +110,11 @@ Partial Public Class Form1
                     cb.QuoteSuffix = "]"
 
                     Dim cntPnt As Integer = 0
-                    For Each objDRow7 As DataRow In result.Tables(0).Rows
+                    For Each sourceRow As DataRow In result.Tables(0).Rows
                         cntPnt += 1
                         ' Rows with a null or empty geolist are not copied at all.
-                        If IsDBNull(objDRow7.Item("geolist")) = False Then
-                            If objDRow7.Item("geolist") <> "" Then
+                        If IsDBNull(sourceRow.Item("geolist")) = False Then
+                            If sourceRow.Item("geolist") <> "" Then
                                 Dim drNewRow1 As System.Data.DataRow = ds.Tables(0).Rows.Add()
 
                                 For Each objColumn As DataColumn In ds.Tables(0).Columns
@@ -133,9 +133,9 @@ Partial Public Class Form1
 
                                                 Select Case tmpPropType
                                                     Case "point", "pointz", "multipoint"
-                                                        Dim geoPnt2D As PNT2D = GeoListtoPNT2d(objDRow7.Item("geolist"))
+                                                        Dim geoPnt2D As PNT2D = GeoListtoPNT2d(sourceRow.Item("geolist"))
 
-                                                        drNewRow1.Item("geolist") = objDRow7.Item("geolist")
+                                                        drNewRow1.Item("geolist") = sourceRow.Item("geolist")
 
                                                         Try
                                                             ' The whole WKT is lowercased and "multipoint"
@@ -148,17 +148,17 @@ Partial Public Class Form1
                                                         End Try
 
                                                     Case "polyline", "linestring", "linestringz"
-                                                        Dim arrPnts() As PNT2D = GeoListtoPolyline(objDRow7.Item("geolist"))
+                                                        Dim arrPnts() As PNT2D = GeoListtoPolyline(sourceRow.Item("geolist"))
                                                         drNewRow1.Item("geolist") = GetGeomList("polyline", arrPnts)
                                                     Case "multilinestring", "multilinestringz"
-                                                        Dim arrPNTBlock() As PNT2D = GeoListtoPolygon(objDRow7.Item("geolist"))
+                                                        Dim arrPNTBlock() As PNT2D = GeoListtoPolygon(sourceRow.Item("geolist"))
                                                         drNewRow1.Item("geolist") = GetGeomList("polyline", arrPNTBlock)
                                                     Case "polygon"
-                                                        Dim arrPNTBlock() As PNT2D = GeoListtoPolygon(objDRow7.Item("geolist"))
+                                                        Dim arrPNTBlock() As PNT2D = GeoListtoPolygon(sourceRow.Item("geolist"))
                                                         drNewRow1.Item("geolist") = GetGeomList("polygon", arrPNTBlock)
 
                                                     Case "multipolygon", "multipolygonz"
-                                                        Dim arrPNTBlock() As PNT2D = GeoListtoMultipolygon(objDRow7.Item("geolist"))
+                                                        Dim arrPNTBlock() As PNT2D = GeoListtoMultipolygon(sourceRow.Item("geolist"))
                                                         drNewRow1.Item("geolist") = GetGeomList("polygon", arrPNTBlock)
 
                                                 End Select
@@ -178,13 +178,13 @@ Partial Public Class Form1
 
                                                 Select Case tmpPropType
                                                     Case "point", "pointz", "multipoint"
-                                                        geoPnt2D = GeoListtoPNT2d(objDRow7.Item("geolist"))
+                                                        geoPnt2D = GeoListtoPNT2d(sourceRow.Item("geolist"))
 
                                                         jsonString = MapSync.GeoLib.Convert.PointToJson(geoPnt2D.X, geoPnt2D.Y)
                                                         drNewRow1.Item("geometrytype") = "point"
 
                                                     Case "polyline", "linestring", "linestringz"
-                                                        Dim arrPnts() As PNT2D = GeoListtoPolyline(objDRow7.Item("geolist"))
+                                                        Dim arrPnts() As PNT2D = GeoListtoPolyline(sourceRow.Item("geolist"))
                                                         xmlString = clsBytes.PointstoXML2(arrPnts, "polyline")
                                                         geoPnt2D = modGeometry.GetMidPointofPolyline2(arrPnts)
 
@@ -192,7 +192,7 @@ Partial Public Class Form1
                                                         drNewRow1.Item("geometrytype") = "polyline"
 
                                                     Case "multilinestring", "multilinestringz"
-                                                        Dim arrPNTBlock() As PNT2D = GeoListtoPolygon(objDRow7.Item("geolist"))
+                                                        Dim arrPNTBlock() As PNT2D = GeoListtoPolygon(sourceRow.Item("geolist"))
                                                         xmlString = clsBytes.PointstoXML2(arrPNTBlock, "polyline")
                                                         geoPnt2D = modGeometry.GetMidPointofPolyline2(arrPNTBlock)
                                                         jsonString = MapSync.GeoLib.Convert.PolylineToJson(geoPnt2D.X, geoPnt2D.Y, xmlString)
@@ -200,7 +200,7 @@ Partial Public Class Form1
 
                                                     Case "polygon"
                                                         Try
-                                                            Dim arrPNTBlock() As PNT2D = GeoListtoPolygon(objDRow7.Item("geolist"))
+                                                            Dim arrPNTBlock() As PNT2D = GeoListtoPolygon(sourceRow.Item("geolist"))
                                                             xmlString = clsBytes.PointstoXML2(arrPNTBlock, "polygon")
                                                             geoPnt2D = modGeometry.FindCentroid2(arrPNTBlock)
                                                             jsonString = MapSync.GeoLib.Convert.PolygonToJson(geoPnt2D.X, geoPnt2D.Y, xmlString)
@@ -210,7 +210,7 @@ Partial Public Class Form1
                                                         End Try
                                                     Case "multipolygon", "multipolygonz"
                                                         Try
-                                                            Dim arrPNTBlock() As PNT2D = GeoListtoMultipolygon(objDRow7.Item("geolist"))
+                                                            Dim arrPNTBlock() As PNT2D = GeoListtoMultipolygon(sourceRow.Item("geolist"))
                                                             xmlString = clsBytes.PointstoXML2(arrPNTBlock, "polygon")
                                                             geoPnt2D = modGeometry.FindCentroid2(arrPNTBlock)
                                                             jsonString = MapSync.GeoLib.Convert.PolygonToJson(geoPnt2D.X, geoPnt2D.Y, xmlString)
@@ -233,10 +233,10 @@ Partial Public Class Form1
                                             Else
                                                 ' Non-null values are stored as trimmed strings.
                                                 ' Nulls are copied as they are.
-                                                If IsDBNull(objDRow7.Item(objColumn.Caption)) = False Then
-                                                    drNewRow1.Item(objColumn.Caption) = objDRow7.Item(objColumn.Caption).ToString.Trim
+                                                If IsDBNull(sourceRow.Item(objColumn.Caption)) = False Then
+                                                    drNewRow1.Item(objColumn.Caption) = sourceRow.Item(objColumn.Caption).ToString.Trim
                                                 Else
-                                                    drNewRow1.Item(objColumn.Caption) = objDRow7.Item(objColumn.Caption)
+                                                    drNewRow1.Item(objColumn.Caption) = sourceRow.Item(objColumn.Caption)
                                                 End If
 
                                             End If
@@ -255,19 +255,19 @@ Partial Public Class Form1
 
                         Dim sqlUpdate As String = ""
 
-                        sqlUpdate = "update " & gsGestorGeometryName & " set geo = geometry::STGeomFromText(GEOLIST, 4326)"
+                        sqlUpdate = "update " & tableName & " set geo = geometry::STGeomFromText(GEOLIST, 4326)"
 
                         ' MakeValid and the index run only when the geo update succeeded.
-                        If sqlTools.UpdateODBCTable2(GsGO_CS(True, "60"), gsGestorGeometryName, sqlUpdate) = True Then
-                            sqlUpdate = "update " & gsGestorGeometryName & " set geo = geo.MakeValid()"
-                            sqlTools.UpdateODBCTable2(GsGO_CS(True, "60"), gsGestorGeometryName, sqlUpdate)
-                            CreateLayerIndex(GsGO_CS(True, "60"), listItem1, gsGestorGeometryName)
+                        If sqlTools.UpdateODBCTable2(GsGO_CS(True, "60"), tableName, sqlUpdate) = True Then
+                            sqlUpdate = "update " & tableName & " set geo = geo.MakeValid()"
+                            sqlTools.UpdateODBCTable2(GsGO_CS(True, "60"), tableName, sqlUpdate)
+                            CreateLayerIndex(GsGO_CS(True, "60"), listItem1, tableName)
                         End If
 
                         ' The cloud cache is cleared only when a source ID is set.
                         If m_gis1SourceID = "" Then
                         Else
-                            PostClearCloudCache(m_gis1SourceID, gsGestorGeometryName)
+                            PostClearCloudCache(m_gis1SourceID, tableName)
                         End If
 
 
@@ -286,15 +286,15 @@ Partial Public Class Form1
             ' to "point" and line types to "polyline". Other types are passed on lowercased.
             Select Case listItem1.SubItems(1).Text.ToLower
                 Case "point", "pointz", "multipoint"
-                    UpdateGsLayer(gsGestorGeometryName, "point", "NewWebLayer")
+                    UpdateGsLayer(tableName, "point", "NewWebLayer")
 
                 Case "linestring", "linestringz", "polyline", "multilinestring", "multilinestringz"
-                    UpdateGsLayer(gsGestorGeometryName, "polyline", "NewWebLayer")
+                    UpdateGsLayer(tableName, "polyline", "NewWebLayer")
 
                 Case "polygon"
-                    UpdateGsLayer(gsGestorGeometryName, listItem1.SubItems(1).Text.ToLower, "NewWebLayer")
+                    UpdateGsLayer(tableName, listItem1.SubItems(1).Text.ToLower, "NewWebLayer")
                 Case Else
-                    UpdateGsLayer(gsGestorGeometryName, listItem1.SubItems(1).Text.ToLower, "NewWebLayer")
+                    UpdateGsLayer(tableName, listItem1.SubItems(1).Text.ToLower, "NewWebLayer")
 
             End Select
 
