@@ -311,7 +311,7 @@ Partial Public Class Form1
 
         labelRunning.Visible() = False
 
-        Dim boolGCVW As Boolean = False
+        Dim boolExported As Boolean = False
         If ListView2.CheckedItems.Count = 0 Then Exit Sub
         Dim mySQL As New clsSQLTools
         pbar_wf.Visible = True
@@ -329,32 +329,32 @@ Partial Public Class Form1
             For Each lv As ListViewItem In ListView2.CheckedItems
                 ' geolist carries the geometry as text, and X1/Y1 copy the raw coordinates so they
                 ' survive the removal of xlong/ylat below.
-                Dim g_dsWF As DataSet = GetODBCDataSet(GsGO_CS(False, "60"), "select *, geo.ToString() as geolist, Xlong as X1, yLat as Y1 from " & lv.Name, lv.Name)
-                If Not g_dsWF Is Nothing Then
-                    Debug.WriteLine(g_dsWF.Tables(0).Rows.Count)
+                Dim dsWF As DataSet = GetODBCDataSet(GsGO_CS(False, "60"), "select *, geo.ToString() as geolist, Xlong as X1, yLat as Y1 from " & lv.Name, lv.Name)
+                If Not dsWF Is Nothing Then
+                    Debug.WriteLine(dsWF.Tables(0).Rows.Count)
                     ' This is a schema-only twin of the query above, and it gets the same column
                     ' removals and additions.
-                    Dim g_dsWF_RO = GetODBCDataSetSchema(GsGO_CS(False, "60"), "select *,  Xlong as X1, yLat as Y1 from " & lv.Name, lv.Name)
+                    Dim dsWFSchema = GetODBCDataSetSchema(GsGO_CS(False, "60"), "select *,  Xlong as X1, yLat as Y1 from " & lv.Name, lv.Name)
                     Try
 
                         ' These removals run in order inside one Try. The first column that does
                         ' not exist stops the remaining removals for both tables.
                         Try
-                            g_dsWF.Tables(0).Columns.Remove("xlong")
-                            g_dsWF.Tables(0).Columns.Remove("geo")
-                            g_dsWF.Tables(0).Columns.Remove("ylat")
-                            g_dsWF.Tables(0).Columns.Remove("flagdelete")
+                            dsWF.Tables(0).Columns.Remove("xlong")
+                            dsWF.Tables(0).Columns.Remove("geo")
+                            dsWF.Tables(0).Columns.Remove("ylat")
+                            dsWF.Tables(0).Columns.Remove("flagdelete")
 
-                            g_dsWF_RO.Tables(0).Columns.Remove("xlong")
-                            g_dsWF_RO.Tables(0).Columns.Remove("geo")
-                            g_dsWF_RO.Tables(0).Columns.Remove("ylat")
-                            g_dsWF_RO.Tables(0).Columns.Remove("flagdelete")
+                            dsWFSchema.Tables(0).Columns.Remove("xlong")
+                            dsWFSchema.Tables(0).Columns.Remove("geo")
+                            dsWFSchema.Tables(0).Columns.Remove("ylat")
+                            dsWFSchema.Tables(0).Columns.Remove("flagdelete")
 
                         Catch ex As Exception
 
                         End Try
 
-                        Debug.WriteLine(g_dsWF.Tables(0).Rows.Count)
+                        Debug.WriteLine(dsWF.Tables(0).Rows.Count)
 
 
                         Dim strGeometryType As String = ""
@@ -367,13 +367,13 @@ Partial Public Class Form1
                             Dim lstMissing As New List(Of String)
                             Dim xmlEvent As New clsToByteArray
 
-                            For Each dr As DataRow In g_dsWF.Tables(0).Rows
+                            For Each dr As DataRow In dsWF.Tables(0).Rows
 
                                 If IsDBNull(dr("geometry")) Then
                                     If Not IsDBNull(dr("geolist")) Then
                                         Dim strGeom As String = dr("geolist")
 
-                                        If DataTableColumnExists(g_dsWF.Tables(0), "geometrytype") = True Then
+                                        If DataTableColumnExists(dsWF.Tables(0), "geometrytype") = True Then
                                             strGeometryType = dr("geometrytype")
                                             Select Case strGeometryType.ToLower
                                                 Case "polyline"
@@ -413,15 +413,15 @@ Partial Public Class Form1
                             ' enginetype is "sbas".
                             If frmES.CheckBox1.Checked = True Then
                                 If frmES.ComboBox1.SelectedIndex = 1 Then
-                                    If DataTableColumnExists(g_dsWF.Tables(0), "enginetype") = True Then
-                                        g_dsWF.Tables(0).Columns.Add("DX", GetType(Double))
-                                        g_dsWF.Tables(0).Columns.Add("DY", GetType(Double))
-                                        g_dsWF.Tables(0).Columns.Add("DShift", GetType(Double))
-                                        g_dsWF_RO.Tables(0).Columns.Add("DX", GetType(Double))
-                                        g_dsWF_RO.Tables(0).Columns.Add("DY", GetType(Double))
-                                        g_dsWF_RO.Tables(0).Columns.Add("DShift", GetType(Double))
+                                    If DataTableColumnExists(dsWF.Tables(0), "enginetype") = True Then
+                                        dsWF.Tables(0).Columns.Add("DX", GetType(Double))
+                                        dsWF.Tables(0).Columns.Add("DY", GetType(Double))
+                                        dsWF.Tables(0).Columns.Add("DShift", GetType(Double))
+                                        dsWFSchema.Tables(0).Columns.Add("DX", GetType(Double))
+                                        dsWFSchema.Tables(0).Columns.Add("DY", GetType(Double))
+                                        dsWFSchema.Tables(0).Columns.Add("DShift", GetType(Double))
 
-                                        For Each dr As DataRow In g_dsWF.Tables(0).Rows
+                                        For Each dr As DataRow In dsWF.Tables(0).Rows
 
 
                                             Dim dblX As Double = dr("x1")
@@ -466,15 +466,15 @@ Partial Public Class Form1
                         End If
 
 
-                        g_dsWF.Tables(0).AcceptChanges()
+                        dsWF.Tables(0).AcceptChanges()
 
 
                         ' geolist only served to rebuild geometry and is dropped before export.
                         ' The file is named "<layer text>.shp.gse.xml".
-                        g_dsWF.Tables(0).Columns.Remove("geolist")
+                        dsWF.Tables(0).Columns.Remove("geolist")
 
                         ExportWFLayerXML(lv, strExportFolder & "\" & lv.Text & ".shp.gse.xml", "")
-                        boolGCVW = True
+                        boolExported = True
 
                     Catch ex As Exception
                         ShowFormMessage(lv.Text & ": " & ex.Message)
@@ -494,7 +494,7 @@ Partial Public Class Form1
 
             Me.Cursor = Cursors.Default
 
-            If boolGCVW = True Then
+            If boolExported = True Then
                 ShowExportComplete(strExportFolder, "")
             End If
 
