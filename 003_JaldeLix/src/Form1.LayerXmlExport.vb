@@ -25,7 +25,7 @@ Partial Public Class Form1
         Dim cTB As New clsToByteArray
         For Each dr2 As DataRow In ds2.Tables(0).Rows
             Dim drs As DataRow = dt.Rows.Add
-            Dim props As String
+            Dim envelope As String
             Dim vgeo As String
             If DataTableColumnExists(ds2.Tables(0), "muid_g") Then
                 drs("muid_g") = dr2("muid_g").ToString
@@ -53,7 +53,7 @@ Partial Public Class Form1
             Next
             drs("flagreview") = 0
             vgeo = dr2("geo2").ToString
-            props = dr2("genv").ToString
+            envelope = dr2("genv").ToString
 
             'insert gs shaded area
             Select Case argItem.SubItems(1).Text.ToLower
@@ -82,7 +82,7 @@ Partial Public Class Form1
                     Dim ptctr As PNT2D = GetMidPointofPolyline2(p)
                     drs("x1") = ptctr.X
                     drs("y1") = ptctr.Y
-                    p = GeoListtoPolygon(props)
+                    p = GeoListtoPolygon(envelope)
                     ' Reads the envelope as SQL Server writes STEnvelope: vertex 0 is the min
                     ' corner and vertex 2 the max corner. For example, POLYGON ((1 2, 5 2, 5 7, 1
                     ' 7, 1 2)) gives minx 1, miny 2, maxx 5, maxy 7.
@@ -105,7 +105,7 @@ Partial Public Class Form1
                     drs("x1") = ptctr.X
                     drs("y1") = ptctr.Y
 
-                    p = GeoListtoPolygon(props)
+                    p = GeoListtoPolygon(envelope)
                     drs("minx") = p(0).X
                     drs("miny") = p(0).Y
                     drs("maxx") = p(2).X
@@ -178,7 +178,7 @@ Partial Public Class Form1
         Dim cTB As New clsToByteArray
         For Each dr2 As DataRow In ds2.Tables(0).Rows
             Dim drs As DataRow = dt.Rows.Add
-            Dim props As String
+            Dim envelope As String
             Dim vgeo As String
             ' This needs a muid_g column in the source. Unlike the GIS1 export there is no
             ' fallback GUID.
@@ -200,7 +200,7 @@ Partial Public Class Form1
             Next
             drs("flagreview") = 0
             vgeo = dr2("geo2").ToString
-            props = dr2("genv").ToString
+            envelope = dr2("genv").ToString
 
             'insert gs shaded area
             Select Case argItem.SubItems(1).Text.ToLower
@@ -229,7 +229,7 @@ Partial Public Class Form1
                     Dim ptctr As PNT2D = GetMidPointofPolyline2(p)
                     drs("x1") = ptctr.X
                     drs("y1") = ptctr.Y
-                    p = GeoListtoPolygon(props)
+                    p = GeoListtoPolygon(envelope)
                     drs("minx") = p(0).X
                     drs("miny") = p(0).Y
                     drs("maxx") = p(2).X
@@ -250,7 +250,7 @@ Partial Public Class Form1
                     drs("x1") = ptctr.X
                     drs("y1") = ptctr.Y
 
-                    p = GeoListtoPolygon(props)
+                    p = GeoListtoPolygon(envelope)
                     drs("minx") = p(0).X
                     drs("miny") = p(0).Y
                     drs("maxx") = p(2).X
