@@ -309,26 +309,26 @@ Partial Public Class Form1
         bldImport.QuotePrefix = "["
         bldImport.QuoteSuffix = "]"
 
-        ' Indexes 0 to 4 stand for zones 1 to 5. m_track holds each zone's bottom and m_depth its
+        ' Indexes 0 to 4 stand for zones 1 to 5. zoneBottoms holds each zone's bottom and zoneTops its
         ' top; zone 1's top is fixed at "0" for every row.
-        Dim m_track(4) As String
-        Dim m_depth(4) As String
-        m_depth(0) = "0"
+        Dim zoneBottoms(4) As String
+        Dim zoneTops(4) As String
+        zoneTops(0) = "0"
         Dim i As Integer = 0
 
         For Each row As Object In ds.Tables(0).Rows
             For Each col As DataColumn In ds.Tables(0).Columns
                 Select Case col.Caption.ToLower
                     Case "z1_bottom"
-                        m_track(0) = row(col.Caption).ToString
+                        zoneBottoms(0) = row(col.Caption).ToString
                     Case "z2_bottom"
-                        m_track(1) = row(col.Caption).ToString
+                        zoneBottoms(1) = row(col.Caption).ToString
                     Case "z3_bottom"
-                        m_track(2) = row(col.Caption).ToString
+                        zoneBottoms(2) = row(col.Caption).ToString
                     Case "z4_bottom"
-                        m_track(3) = row(col.Caption).ToString
+                        zoneBottoms(3) = row(col.Caption).ToString
                     Case "z5_bottom"
-                        m_track(4) = row(col.Caption).ToString
+                        zoneBottoms(4) = row(col.Caption).ToString
                 End Select
 
                 i = i + 1
@@ -337,8 +337,8 @@ Partial Public Class Form1
             ' Each zone's top is the previous zone's bottom. For example, bottoms 20, 45, 70 give
             ' tops 0, 20, 45.
             For i = 1 To 4
-                If m_track(i) <> "" AndAlso m_track(i) >= 0 Then
-                    m_depth(i) = m_track(i - 1)
+                If zoneBottoms(i) <> "" AndAlso zoneBottoms(i) >= 0 Then
+                    zoneTops(i) = zoneBottoms(i - 1)
                 End If
             Next
 
@@ -349,24 +349,24 @@ Partial Public Class Form1
                         ' A top is written only when it is smaller than the zone's bottom. Empty
                         ' depths are skipped; others must parse as integers, because a failed
                         ' conversion here is not caught and stops the method before Update.
-                        If m_depth(0) <> "" AndAlso m_track(0) <> "" AndAlso CType(m_depth(0), Integer) < CType(m_track(0), Integer) Then
-                            row(col.Caption) = m_depth(0)
+                        If zoneTops(0) <> "" AndAlso zoneBottoms(0) <> "" AndAlso CType(zoneTops(0), Integer) < CType(zoneBottoms(0), Integer) Then
+                            row(col.Caption) = zoneTops(0)
                         End If
                     Case "z2_top"
-                        If m_depth(1) <> "" AndAlso m_track(1) <> "" AndAlso CType(m_depth(1), Integer) < CType(m_track(1), Integer) Then
-                            row(col.Caption) = m_depth(1)
+                        If zoneTops(1) <> "" AndAlso zoneBottoms(1) <> "" AndAlso CType(zoneTops(1), Integer) < CType(zoneBottoms(1), Integer) Then
+                            row(col.Caption) = zoneTops(1)
                         End If
                     Case "z3_top"
-                        If m_depth(2) <> "" AndAlso m_track(2) <> "" AndAlso CType(m_depth(2), Integer) < CType(m_track(2), Integer) Then
-                            row(col.Caption) = m_depth(2)
+                        If zoneTops(2) <> "" AndAlso zoneBottoms(2) <> "" AndAlso CType(zoneTops(2), Integer) < CType(zoneBottoms(2), Integer) Then
+                            row(col.Caption) = zoneTops(2)
                         End If
                     Case "z4_top"
-                        If m_depth(3) <> "" AndAlso m_track(3) <> "" AndAlso CType(m_depth(3), Integer) < CType(m_track(3), Integer) Then
-                            row(col.Caption) = m_depth(3)
+                        If zoneTops(3) <> "" AndAlso zoneBottoms(3) <> "" AndAlso CType(zoneTops(3), Integer) < CType(zoneBottoms(3), Integer) Then
+                            row(col.Caption) = zoneTops(3)
                         End If
                     Case "z5_top"
-                        If m_depth(4) <> "" AndAlso m_track(4) <> "" AndAlso CType(m_depth(4), Integer) < CType(m_track(4), Integer) Then
-                            row(col.Caption) = m_depth(4)
+                        If zoneTops(4) <> "" AndAlso zoneBottoms(4) <> "" AndAlso CType(zoneTops(4), Integer) < CType(zoneBottoms(4), Integer) Then
+                            row(col.Caption) = zoneTops(4)
                         End If
                 End Select
             Next
@@ -386,8 +386,8 @@ Partial Public Class Form1
                                 ' "-1" marks a top that has not been filled in. Only those rows
                                 ' receive the zone's top and bottom.
                                 If row("c1_top") = "-1" Then
-                                    row("c1_top") = m_depth(colindx - 1)
-                                    row("c1_bottom") = m_track(colindx - 1)
+                                    row("c1_top") = zoneTops(colindx - 1)
+                                    row("c1_bottom") = zoneBottoms(colindx - 1)
 
                                 End If
                             Catch ex As Exception
@@ -398,8 +398,8 @@ Partial Public Class Form1
                         Try
                             Dim colindx As Integer = TransRomanN(row(col.Caption))
                             If row("c2_top") = "-1" Then
-                                row("c2_top") = m_depth(colindx - 1)
-                                row("c2_bottom") = m_track(colindx - 1)
+                                row("c2_top") = zoneTops(colindx - 1)
+                                row("c2_bottom") = zoneBottoms(colindx - 1)
                             End If
                         Catch ex As Exception
 
@@ -408,8 +408,8 @@ Partial Public Class Form1
                         Try
                             Dim colindx As Integer = TransRomanN(row(col.Caption))
                             If row("c3_top") = "-1" Then
-                                row("c3_top") = m_depth(colindx - 1)
-                                row("c3_bottom") = m_track(colindx - 1)
+                                row("c3_top") = zoneTops(colindx - 1)
+                                row("c3_bottom") = zoneBottoms(colindx - 1)
                             End If
                         Catch ex As Exception
 
@@ -418,8 +418,8 @@ Partial Public Class Form1
                         Try
                             Dim colindx As Integer = TransRomanN(row(col.Caption))
                             If row("c4_top") = "-1" Then
-                                row("c4_top") = m_depth(colindx - 1)
-                                row("c4_bottom") = m_track(colindx - 1)
+                                row("c4_top") = zoneTops(colindx - 1)
+                                row("c4_bottom") = zoneBottoms(colindx - 1)
                             End If
                         Catch ex As Exception
 
@@ -428,8 +428,8 @@ Partial Public Class Form1
                         Try
                             Dim colindx As Integer = TransRomanN(row(col.Caption))
                             If row("c5_top") = "-1" Then
-                                row("c5_top") = m_depth(colindx - 1)
-                                row("c5_bottom") = m_track(colindx - 1)
+                                row("c5_top") = zoneTops(colindx - 1)
+                                row("c5_bottom") = zoneBottoms(colindx - 1)
                             End If
                         Catch ex As Exception
 
