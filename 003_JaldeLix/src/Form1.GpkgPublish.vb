@@ -242,19 +242,19 @@ Partial Public Class Form1
 
 
     Private Sub butGsBuild_Click(sender As Object, e As EventArgs) Handles butGsBuild.Click
-        Dim l_fname1 As String = txtExportFolder.Text
-        Dim l_fname2 As String
-        Dim l_fname3 As String
-        modJaldeLix.GetFileName(l_fname1, l_fname2, l_fname3)
+        Dim l_path As String = txtExportFolder.Text
+        Dim l_name As String
+        Dim l_parent As String
+        modJaldeLix.GetFileName(l_path, l_name, l_parent)
         ' Only the third output of GetFileName is kept, with "XGAPP_PRO911" appended. The text box
         ' value itself is not passed.
-        l_fname1 = l_fname3 & "XGAPP_PRO911"
+        l_path = l_parent & "XGAPP_PRO911"
         Dim l_gsg_exe As String = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFilesX86) & "\MapSync\GeoSearchBuilder\GeoSearchBuilder.exe"
         If IO.File.Exists(l_gsg_exe) = True Then
             Try
                 Dim p As New System.Diagnostics.Process()
                 p.StartInfo.FileName = l_gsg_exe
-                p.StartInfo.Arguments = l_fname1
+                p.StartInfo.Arguments = l_path
                 p.Start()
                 ' Dispose only releases this Process object. The started program keeps running.
                 p.Dispose()
