@@ -150,8 +150,8 @@ Partial Public Class Form1
 
         Dim dtFeature As DataTable = CType(DataGridView1.DataSource, DataTable)
         Dim frm As New frmQMAP
-        Dim drive As String
-        Dim folder As String
+        Dim searchPath As String
+        Dim searchName As String
         Dim files() As String
         files = System.IO.Directory.GetFiles(strProjFolder)
         frm.cboSearches.Tag = strProjFolder
@@ -160,8 +160,8 @@ Partial Public Class Form1
         frm.m_WF = TreeView2.SelectedNode.Name
 
         For Each f As String In files
-            GetFileName(f, folder, drive)
-            frm.cboSearches.Items.Add(folder)
+            GetFileName(f, searchName, searchPath)
+            frm.cboSearches.Items.Add(searchName)
         Next
         Dim d As DataColumn
         For Each d In dtFeature.Columns
@@ -215,20 +215,20 @@ Partial Public Class Form1
             If System.IO.Directory.Exists(subfolder) = True Then
                 lsvImage.Tag = subfolder
                 files = System.IO.Directory.GetFiles(subfolder)
-                Dim drive As String
-                Dim folder As String
+                Dim fileName As String
+                Dim filePath As String
                 For Each f As String In files
                     Dim ok As Boolean = True
-                    Call GetFileName(f, drive, folder)
+                    Call GetFileName(f, fileName, filePath)
 
                     ' Only .jpg, .png, .pdf, .jpeg, .rtf and .m4a files are listed. Comparison is
                     ' case-insensitive.
-                    If Not drive.ToLower.EndsWith(".jpg") Then
-                        If Not drive.ToLower.EndsWith(".png") Then
-                            If Not drive.ToLower.EndsWith(".pdf") Then
-                                If Not drive.ToLower.EndsWith(".jpeg") Then
-                                    If Not drive.ToLower.EndsWith(".rtf") Then
-                                        If Not drive.ToLower.EndsWith(".m4a") Then
+                    If Not fileName.ToLower.EndsWith(".jpg") Then
+                        If Not fileName.ToLower.EndsWith(".png") Then
+                            If Not fileName.ToLower.EndsWith(".pdf") Then
+                                If Not fileName.ToLower.EndsWith(".jpeg") Then
+                                    If Not fileName.ToLower.EndsWith(".rtf") Then
+                                        If Not fileName.ToLower.EndsWith(".m4a") Then
                                             ok = False
                                         End If
                                     End If
@@ -237,7 +237,7 @@ Partial Public Class Form1
                         End If
                     End If
                     If ok = True Then
-                        Dim lvi As System.Windows.Forms.ListViewItem = lsvImage.Items.Add(drive)
+                        Dim lvi As System.Windows.Forms.ListViewItem = lsvImage.Items.Add(fileName)
                         lvi.Name = f
                         Dim fi As New System.IO.FileInfo(f)
                         lvi.SubItems.Add(fi.Extension)
@@ -272,18 +272,18 @@ Partial Public Class Form1
             If System.IO.Directory.Exists(subfolder) = True Then
                 lsvImage.Tag = subfolder
                 files = System.IO.Directory.GetFiles(subfolder)
-                Dim drive As String
-                Dim folder As String
+                Dim fileName As String
+                Dim filePath As String
                 For Each f As String In files
                     Dim ok As Boolean = True
-                    Call GetFileName(f, drive, folder)
+                    Call GetFileName(f, fileName, filePath)
 
-                    If Not drive.ToLower.EndsWith(".jpg") Then
-                        If Not drive.ToLower.EndsWith(".png") Then
-                            If Not drive.ToLower.EndsWith(".pdf") Then
-                                If Not drive.ToLower.EndsWith(".jpeg") Then
-                                    If Not drive.ToLower.EndsWith(".rtf") Then
-                                        If Not drive.ToLower.EndsWith(".m4a") Then
+                    If Not fileName.ToLower.EndsWith(".jpg") Then
+                        If Not fileName.ToLower.EndsWith(".png") Then
+                            If Not fileName.ToLower.EndsWith(".pdf") Then
+                                If Not fileName.ToLower.EndsWith(".jpeg") Then
+                                    If Not fileName.ToLower.EndsWith(".rtf") Then
+                                        If Not fileName.ToLower.EndsWith(".m4a") Then
                                             ok = False
                                         End If
                                     End If
@@ -292,7 +292,7 @@ Partial Public Class Form1
                         End If
                     End If
                     If ok = True Then
-                        Dim lvi As System.Windows.Forms.ListViewItem = lsvImage.Items.Add(drive)
+                        Dim lvi As System.Windows.Forms.ListViewItem = lsvImage.Items.Add(fileName)
                         lvi.Name = f
                         Dim fi As New System.IO.FileInfo(f)
                         lvi.SubItems.Add(fi.Extension)
@@ -316,18 +316,18 @@ Partial Public Class Form1
                         lsvImage.Tag = subfolder
                         files = System.IO.Directory.GetFiles(subfolder)
 
-                        Dim drive As String
-                        Dim folder As String
+                        Dim fileName As String
+                        Dim filePath As String
                         For Each f As String In files
                             Dim ok As Boolean = True
-                            Call GetFileName(f, drive, folder)
+                            Call GetFileName(f, fileName, filePath)
 
                             ' The version list omits .rtf, unlike the two lists above.
-                            If Not drive.ToLower.EndsWith(".jpg") Then
-                                If Not drive.ToLower.EndsWith(".png") Then
-                                    If Not drive.ToLower.EndsWith(".pdf") Then
-                                        If Not drive.ToLower.EndsWith(".jpeg") Then
-                                            If Not drive.ToLower.EndsWith(".m4a") Then
+                            If Not fileName.ToLower.EndsWith(".jpg") Then
+                                If Not fileName.ToLower.EndsWith(".png") Then
+                                    If Not fileName.ToLower.EndsWith(".pdf") Then
+                                        If Not fileName.ToLower.EndsWith(".jpeg") Then
+                                            If Not fileName.ToLower.EndsWith(".m4a") Then
                                                 ok = False
                                             End If
                                         End If
@@ -335,7 +335,7 @@ Partial Public Class Form1
                                 End If
                             End If
                             If ok = True Then
-                                Dim lvi As System.Windows.Forms.ListViewItem = lsvImage.Items.Add(drive)
+                                Dim lvi As System.Windows.Forms.ListViewItem = lsvImage.Items.Add(fileName)
                                 lvi.Name = f
                                 Dim fi As New System.IO.FileInfo(f)
                                 lvi.SubItems.Add(fi.Extension)
