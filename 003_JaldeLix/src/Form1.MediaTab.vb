@@ -181,8 +181,8 @@ Partial Public Class Form1
                         Dim m_files As String() = IO.Directory.GetFiles(_folderReport)
                         For Each m_file As String In m_files
                             Dim filename As String
-                            Dim ext As String
-                            GetFileName(m_file, filename, ext)
+                            Dim parentPath As String
+                            GetFileName(m_file, filename, parentPath)
                             Try
                                 ' The copy comes before the delete, so a failed copy leaves the
                                 ' source in place. A file with the same name in the feature folder
@@ -219,8 +219,8 @@ Partial Public Class Form1
                 ' Each subfolder name is used as the cloud folder under "lm/".
                 If Not e.Cancel Then
                     m_folderExists = False
-                    Dim guid As String, ext As String
-                    GetFileName(dir, guid, ext)
+                    Dim guid As String, parentPath As String
+                    GetFileName(dir, guid, parentPath)
 
                     For Each File As String In IO.Directory.GetFiles(dir)
                         ' Among ".del" files, only "synclist.del" is acted on. It holds
@@ -229,8 +229,8 @@ Partial Public Class Form1
                         ' afterwards, whether or not every upload succeeded.
                         If File.ToLower.EndsWith(".del") Then
                             If File.ToLower.EndsWith("synclist.del") Then
-                                Dim m_XY = System.IO.File.ReadAllText(File)
-                                Dim FeatureSync As String() = m_XY.Split(New Char() {","c})
+                                Dim syncList = System.IO.File.ReadAllText(File)
+                                Dim FeatureSync As String() = syncList.Split(New Char() {","c})
                                 For Each txt In FeatureSync
                                     If txt <> "" Then
                                         If System.IO.File.Exists(dir & "\" & txt) Then
@@ -497,19 +497,19 @@ Partial Public Class Form1
             Dim m_files As String() = IO.Directory.GetFiles(argPath)
             For Each m_file As String In m_files
                 Dim add = True
-                Dim guid As String, ext As String
-                GetFileName(m_file, guid, ext)
+                Dim fileName As String, filePath As String
+                GetFileName(m_file, fileName, filePath)
                 ' Only .jpg, .png, .pdf and .m4a files are listed, so sync files such as ".del"
                 ' and ".gomedia.txt" stay hidden.
-                If guid.ToLower.EndsWith(".jpg") Then
-                ElseIf guid.ToLower.EndsWith(".png") Then
-                ElseIf guid.ToLower.EndsWith(".pdf") Then
-                ElseIf guid.ToLower.EndsWith(".m4a") Then
+                If fileName.ToLower.EndsWith(".jpg") Then
+                ElseIf fileName.ToLower.EndsWith(".png") Then
+                ElseIf fileName.ToLower.EndsWith(".pdf") Then
+                ElseIf fileName.ToLower.EndsWith(".m4a") Then
                 Else
                     add = False
                 End If
                 If add Then
-                    Dim lstItem = lsvImage.Items.Add(guid)
+                    Dim lstItem = lsvImage.Items.Add(fileName)
                     lstItem.Name = m_file
                     Dim fi As System.IO.FileInfo
                     fi = New System.IO.FileInfo(m_file)
