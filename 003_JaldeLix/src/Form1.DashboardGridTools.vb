@@ -262,26 +262,26 @@ Partial Public Class Form1
             dtNew.Columns.Add("ylat")
             For Each dr As DataRow In dtNew.Rows
                 Dim pnts() As PNT2D = Nothing
-                Dim ork As PNT2D = Nothing
+                Dim labelPoint As PNT2D = Nothing
                 Dim sGeolist As String = dr("geolist").ToString
                 If sGeolist.ToLower.StartsWith("point") Then
-                    ork = GeoListtoPNT2d(sGeolist)
+                    labelPoint = GeoListtoPNT2d(sGeolist)
                 ElseIf sGeolist.ToLower.StartsWith("linestring") Then
                     pnts = GeoListtoPolyline(sGeolist)
-                    ork = GetMidPointofPolyline2(pnts)
+                    labelPoint = GetMidPointofPolyline2(pnts)
                 ElseIf sGeolist.ToLower.StartsWith("multilinestring") Then
                     pnts = GeoListtoPolygon(sGeolist)
-                    ork = GetMidPointofPolyline2(pnts)
+                    labelPoint = GetMidPointofPolyline2(pnts)
                 ElseIf sGeolist.ToLower.StartsWith("polygon") Then
                     pnts = GeoListtoPolygon(sGeolist)
-                    ork = FindCentroid2(pnts)
+                    labelPoint = FindCentroid2(pnts)
                 ElseIf sGeolist.ToLower.StartsWith("multipolygon") Then
                     pnts = GeoListtoMultipolygon(sGeolist)
-                    ork = FindCentroid2(pnts)
+                    labelPoint = FindCentroid2(pnts)
                 End If
 
-                dr("xlong") = ork.X
-                dr("ylat") = ork.Y
+                dr("xlong") = labelPoint.X
+                dr("ylat") = labelPoint.Y
             Next
         End If
 
