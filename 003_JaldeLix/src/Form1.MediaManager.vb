@@ -270,9 +270,9 @@ Partial Public Class Form1
                     ' Each entry is split on "/", with the last part as the file name and the one
                     ' before it as muid_g, e.g. "lm/abc/photo.jpg" gives photo.jpg and abc; an
                     ' entry with no "/" throws.
-                    Dim strtest As String() = item.Split("/")
-                    Dim strName As String = strtest(strtest.Length - 1)
-                    Dim muid_g As String = strtest(strtest.Length - 2)
+                    Dim strParts As String() = item.Split("/")
+                    Dim strName As String = strParts(strParts.Length - 1)
+                    Dim muid_g As String = strParts(strParts.Length - 2)
                     Dim drNew As DataRow = dtnew.Rows.Add
                     drNew("name") = strName
                     drNew("muid_g") = muid_g
