@@ -316,15 +316,15 @@ Partial Public Class Form1
             i += 1
         Next
 
-        Dim strPath As String
-        Dim strpart As String
+        Dim strDbName As String
+        Dim strDbFolder As String
 
-        GetFileName(strSplit(4), strPath, strpart)
+        GetFileName(strSplit(4), strDbName, strDbFolder)
 
 
         ' WriteAllText replaces any existing file of the same name. The header is written even
         ' when no links were found.
-        System.IO.File.WriteAllText(strpart & "Lines_" & strPath & ".csv", strAnswer)
+        System.IO.File.WriteAllText(strDbFolder & "Lines_" & strDbName & ".csv", strAnswer)
 
         'end of build link file================================
 
