@@ -95,8 +95,8 @@ Partial Public Class Form1
     Dim blib As Boolean = True
     Dim bshapes As Boolean = False
     Dim bo As Boolean = True
-    Dim ofilename As String
-    Dim otempfilename, otempfileext As String
+    Dim ofolder As String
+    Dim oname, otempfileext As String
     For Each strfn As String In m_search.DirList
       bo = True
       ' Contains is case-sensitive and matches anywhere in the full path. With the current flags,
@@ -111,10 +111,10 @@ Partial Public Class Form1
         bo = False
       End If
       If bo Then
-        GetFileName(strfn.ToLower, otempfilename, ofilename)
+        GetFileName(strfn.ToLower, oname, ofolder)
         ' The root is lowercased because Replace is case-sensitive and the file name was
         ' lowercased first.
-        strPath = ofilename.Replace(strPathroot.ToLower, "")
+        strPath = ofolder.Replace(strPathroot.ToLower, "")
         ' For example, "\examples\a.html" becomes the blob name "examples/a.html".
         strPath = strPath.Trim("\"c).Replace("\", "/")
         ' EndsWith checks the original-case name, so ".CSS" gets the default content type.
@@ -171,16 +171,16 @@ Partial Public Class Form1
     Dim m_search As New clsSearchDirs
     m_search.SearchDirs(strPathroot)
     Dim bo As Boolean = True
-    Dim ofilename As String
+    Dim ofolder As String
 
-    Dim otempfilename As String
+    Dim oname As String
     For Each strfn As String In m_search.DirList
       bo = True
       If bo Then
-        GetFileName(strfn.ToLower, otempfilename, ofilename)
+        GetFileName(strfn.ToLower, oname, ofolder)
         ' Only the part matching the root plus "\bin" is removed, so files under bin land at the
         ' container root.
-        strPath = ofilename.Replace(strPathroot.ToLower & "\bin", "")
+        strPath = ofolder.Replace(strPathroot.ToLower & "\bin", "")
         strPath = strPath.Trim("\"c).Replace("\", "/")
         If strfn.EndsWith(".css") Then
           g_Blob.UploadTo3d(strPath, strfn, , "text/css")
