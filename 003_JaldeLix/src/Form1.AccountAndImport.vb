@@ -6,7 +6,7 @@ Imports Projection = DotSpatial.Projections
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Private m_tmpList2 As List(Of ListViewItem)
+    Private m_importItems As List(Of ListViewItem)
     Friend WithEvents pbar_wf As System.Windows.Forms.ToolStripProgressBar
     Friend WithEvents labelRunning As System.Windows.Forms.ToolStripLabel
     Friend WithEvents txtAcctZToolsCnt As System.Windows.Forms.TextBox
@@ -290,7 +290,7 @@ Partial Public Class Form1
         If Me.m_importWorker.IsBusy Then Exit Sub
 
         ' Both buttons are disabled because RunWorkerAsync throws if its worker is still busy, and
-        ' both workers take their input from m_tmpList2.
+        ' both workers take their input from m_importItems.
         Me.butSyncWF.Enabled = False
         Me.butImportWF.Enabled = False
         Me.labelRunning.Visible = True
@@ -314,7 +314,7 @@ Partial Public Class Form1
 
         ' RunWorkerAsync is called without an argument, so the work list is passed through this
         ' field. With nothing checked, the list is empty and the worker still starts.
-        m_tmpList2 = mGsGoItems
+        m_importItems = mGsGoItems
 
         Me.m_importWorker.RunWorkerAsync()
 
@@ -326,7 +326,7 @@ Partial Public Class Form1
         Dim mGsGoItems As New List(Of ListViewItem)
 
         ' Same guard as the import: no second run can start and no other run can replace
-        ' m_tmpList2 while this one is busy.
+        ' m_importItems while this one is busy.
         Me.butSyncWF.Enabled = False
         Me.butImportWF.Enabled = False
         Me.labelRunning.Visible = True
@@ -344,7 +344,7 @@ Partial Public Class Form1
 
         Next
 
-        m_tmpList2 = mGsGoItems
+        m_importItems = mGsGoItems
 
         Me.m_importSyncWorker.RunWorkerAsync()
     End Sub

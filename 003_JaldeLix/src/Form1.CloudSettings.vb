@@ -449,7 +449,7 @@ Partial Public Class Form1
                 lviCopy.Name = lvi.Name
                 tmpList.Add(lviCopy)
             Next
-            m_tmpList3 = tmpList
+            m_xmlPublishItems = tmpList
             m_publishXMLWorker.RunWorkerAsync()
         End If
     End Sub

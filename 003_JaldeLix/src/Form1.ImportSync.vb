@@ -28,7 +28,7 @@ Partial Public Class Form1
 
         ' item.Name is the field table and item.Text is the archive table; every query below
         ' depends on that pairing.
-        For Each item As ListViewItem In m_tmpList2
+        For Each item As ListViewItem In m_importItems
             ' select * from layer using the ODBC since this is a local file and handling the killed lastupdated column issue
             oFds = GetODBCDataSetSchema(GsGO_CS(False, "60"), "select *, geo.ToString() as geolist from " & item.Name, item.Name)
             If Not oFds Is Nothing Then

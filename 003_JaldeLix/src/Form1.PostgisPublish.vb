@@ -15,7 +15,7 @@ Partial Public Class Form1
 #Region "Publishing"
 
     ''' <summary>
-    ''' Runs on the background worker. Each item in m_tmpList is one layer: drop the target table,
+    ''' Runs on the background worker. Each item in m_publishItems is one layer: drop the target table,
     ''' read the source rows, copy them into a new table, build the geo column, index it, clear the
     ''' cache and register the layer.
     ''' </summary>
@@ -29,7 +29,7 @@ Partial Public Class Form1
 
         Dim oSettings As clsSQLiteLySettings
 
-        For Each listItem1 As ListViewItem In m_tmpList
+        For Each listItem1 As ListViewItem In m_publishItems
 
             Dim strTag As String = listItem1.Tag
             ' The tag is split on colons and part 3 is the key column name. A tag with fewer than

@@ -13,7 +13,7 @@ Partial Public Class Form1
     Private Sub m_publishWorker_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles m_publishWorker.DoWork
 
         Dim pSQLTools As New clsSQLTools
-        For Each lvi In m_tmpList
+        For Each lvi In m_publishItems
 
             Dim tablename As String = "amlayer" & lvi.Text
 
@@ -229,7 +229,7 @@ Partial Public Class Form1
         Dim dshift As Double
         Dim pSQLTools As New clsSQLTools
 
-        For Each Item In m_tmpList2
+        For Each Item In m_importItems
             Try
                 ' Item.Text names the local destination table and Item.Name names the source
                 ' table.

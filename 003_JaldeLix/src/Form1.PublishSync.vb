@@ -38,7 +38,7 @@ Partial Public Class Form1
         exportmuid = New List(Of String)
         tmplist_gsid = New List(Of Int32)
         muidlist = New List(Of String)
-        For Each myitem In m_tmpList
+        For Each myitem In m_publishItems
             tableName = "amlayer" + myitem.Text
             layerfailed = False
             exportmuid.Clear()
@@ -325,7 +325,7 @@ Partial Public Class Form1
             ' ListView on the UI thread.
             tmplist.Add(tmpitem.Clone)
         Next
-        m_tmpList = tmplist
+        m_publishItems = tmplist
         m_publishSyncWorker.RunWorkerAsync()
     End Sub
 

@@ -12,7 +12,7 @@ Partial Public Class Form1
         Dim dx, dy, dshift As Double
         Dim ODBCCon As New clsSQLTools
 
-        For Each li In m_tmpList2
+        For Each li In m_importItems
             ' The worker mutates only these clones. The text becomes the table name: "my file"
             ' becomes "ss_my_file", while Name still holds the snapshot file path.
             li.Text = "ss_" & Replace(li.Text, " ", "_")
@@ -217,7 +217,7 @@ Partial Public Class Form1
             lstTemp.Add(newItem)
         Next
 
-        m_tmpList2 = lstTemp
+        m_importItems = lstTemp
 
         ' This throws if the worker is still busy from a previous import.
         m_importSnapshot.RunWorkerAsync()

@@ -14,7 +14,7 @@ Partial Public Class Form1
     Dim theSQLTools As New clsSQLTools
     theFields2 = ""
 
-    For Each item As ListViewItem In m_tmpList
+    For Each item As ListViewItem In m_publishItems
 
       ' The item key is pipe-separated: field 4 is the file path and field 1 is the layer name.
       Dim tmp() As String = item.Name.ToString.Split("|")

@@ -22,7 +22,7 @@ Partial Public Class Form1
     Friend WithEvents txtWFSourceID As System.Windows.Forms.TextBox
     Friend WithEvents txtWFLinkOptions As System.Windows.Forms.TextBox
 
-    Private m_tmpList As List(Of ListViewItem)
+    Private m_publishItems As List(Of ListViewItem)
 
     ''' <summary>
     ''' Exports each checked ListView2 layer to shapefiles in a new exp-&lt;stamp&gt; folder under
@@ -410,7 +410,7 @@ Partial Public Class Form1
             lv2.Name = lvi.Name
             tList.Add(lv2)
         Next
-        m_tmpList = tList
+        m_publishItems = tList
 
         ' The exact combo text picks the worker. Any other text goes to the SQL worker.
         If Me.cboConnection.Text = "SQLite Layers" Then

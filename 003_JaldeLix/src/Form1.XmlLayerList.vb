@@ -8,7 +8,7 @@ Partial Public Class Form1
     Friend WithEvents butPublishSyncXML As System.Windows.Forms.ToolStripButton
     Friend WithEvents labelPublishingXML As System.Windows.Forms.ToolStripLabel
 
-    Private m_tmpList3 As List(Of ListViewItem)
+    Private m_xmlPublishItems As List(Of ListViewItem)
 
     '-------------------------------------
     Private Sub butRefreshXML_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butRefreshXML.Click
@@ -117,7 +117,7 @@ Partial Public Class Form1
             m_publishXMLWorker.WorkerReportsProgress = True
             m_publishXMLWorker.WorkerSupportsCancellation = True
 
-            ' This snapshots the checked rows on the UI thread. The worker reads m_tmpList3 and
+            ' This snapshots the checked rows on the UI thread. The worker reads m_xmlPublishItems and
             ' never touches ListView4 directly.
             Dim tmpList3 As New List(Of ListViewItem)
 
@@ -129,7 +129,7 @@ Partial Public Class Form1
                 tmpList3.Add(li2)
             Next
 
-            m_tmpList3 = tmpList3
+            m_xmlPublishItems = tmpList3
 
             m_publishXMLWorker.RunWorkerAsync()
 
@@ -157,7 +157,7 @@ Partial Public Class Form1
             tmpList3.Add(li2)
         Next
 
-        m_tmpList3 = tmpList3
+        m_xmlPublishItems = tmpList3
         m_publishSyncXMLWorker.RunWorkerAsync()
     End Sub
 

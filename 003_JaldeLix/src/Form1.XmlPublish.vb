@@ -20,7 +20,7 @@ Partial Public Class Form1
 
         Dim sql As New clsSQLTools
 
-        For Each lvit In m_tmpList3
+        For Each lvit In m_xmlPublishItems
 
             ' The table name comes from the display name. For example, "Main St-2.shp.gse.xml"
             ' becomes "xmllayerMainSt2".

@@ -27,7 +27,7 @@ Partial Public Class Form1
         Dim hasLastUpdated As Boolean = False
 
         'load all sync fles that are not muids
-        For Each item As ListViewItem In m_tmpList3
+        For Each item As ListViewItem In m_xmlPublishItems
             Dim tablename As String = "xmllayer" & item.Text
             tableMuids.Clear()
             matchint.Clear()
