@@ -511,7 +511,6 @@ Partial Public Class frmDashboard
                 If Not .DataSource Is Nothing Then
                     Dim temptable As DataTable = CType(.DataSource, DataTable)
                     If DataTableColumnExists(temptable, "muid_g") Then
-                        '3GEODM-666
                         Dim fsm As New frmShowMedia
                         ' The media list and any attachment use the current row's muid_g, so the
                         ' grid must have that column.
