@@ -363,7 +363,7 @@ Partial Public Class frmDashboard
         With DirectCast(sender, ToolStripButton)
             ' Orange-red marks this toolbar as filtered. Clearing a filter or FillGrids sets it
             ' back to dark gray.
-            DirectCast(.GetCurrentParent, ToolStrip).BackColor = Color.OrangeRed
+            .GetCurrentParent.BackColor = Color.OrangeRed
         End With
 
     End Sub

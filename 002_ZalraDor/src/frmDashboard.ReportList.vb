@@ -218,7 +218,7 @@ Partial Public Class frmDashboard
                         tNode = pRootNode.Nodes(pText)
                         If tNode Is Nothing Then tNode = pRootNode.Nodes.Add(pText, itm(2))
                         tNode.ImageIndex = 2
-                        pChildNode = tNode.Nodes.Add(CType(itm(0), String))
+                        pChildNode = tNode.Nodes.Add(itm(0))
                         pChildNode.ImageIndex = 0
                         Dim pPanel As New clsPanel
                         pPanel.CN = g_CN

@@ -16,7 +16,7 @@ Partial Public Class frmDashboard
         AddReportMenuItem1.Visible = False
         If g_LocalDashboard = True Then
             If e.Button = MouseButtons.Right Then
-                Dim currentMouseOverNode As TreeNode = CType(TreeView1.GetNodeAt(e.Location), TreeNode)
+                Dim currentMouseOverNode As TreeNode = TreeView1.GetNodeAt(e.Location)
                 If Not (currentMouseOverNode Is Nothing) Then
                     TreeView1.SelectedNode = currentMouseOverNode
                     ' Top-level nodes get no menu.

@@ -77,7 +77,7 @@ Public Class frmShowMedia
                         WebBrowser1.Visible = False
                         ' The item's Name is the full path, since GetMediaFiles adds each item
                         ' keyed by strFilename.
-                        PictureBox1.Image = ShowImage(CStr(lvItem.Name))
+                        PictureBox1.Image = ShowImage(lvItem.Name)
                         SplitContainer1.Panel2Collapsed = False
                         PictureBox1.Visible = True
 
