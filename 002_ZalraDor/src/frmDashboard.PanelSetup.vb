@@ -54,8 +54,7 @@ Partial Public Class frmDashboard
                             ' Val reads the leading number, so "123 Main St" gives AddressNum
                             ' "123". Text starting with "0" leaves both number and street empty.
                             If GeoClient.m_CalcAddress.StartsWith("0") = False Then
-                                Dim fromNum As Double = Val(GeoClient.m_CalcAddress)
-                                AddressNum = fromNum.ToString
+                                AddressNum = Val(GeoClient.m_CalcAddress).ToString
                                 AddressStreet = GeoClient.m_CalcAddress
                             End If
                             If GeoClient.m_CalcMP <> "" Then result &= "|" & GeoClient.m_CalcMP

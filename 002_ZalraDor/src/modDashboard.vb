@@ -127,8 +127,7 @@ Module modDashboard
     End Sub
     Friend Sub ClearFolder(ByVal argFolder As String)
         Try
-            Dim filestr As String = argFolder
-            Dim folders() As String = IO.Directory.GetFiles(filestr)
+            Dim folders() As String = IO.Directory.GetFiles(argFolder)
             For Each anItm In folders
                 DeleteFile2(anItm)
             Next
