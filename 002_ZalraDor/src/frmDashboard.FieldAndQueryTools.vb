@@ -23,8 +23,8 @@ Partial Public Class frmDashboard
 
             ' This runs once, adding only the Value1 column. DataRow lookups below use "field" and
             ' "value1", which match because column names are not case-sensitive when unique.
-            For x As Integer = 0 To (0 - 0)
-                ds.Tables(0).Columns.Add("Value" & (x + CDbl(1.ToString)), GetType(String))
+            For x As Integer = 0 To 0
+                ds.Tables(0).Columns.Add("Value" & (x + 1), GetType(String))
             Next
 
             Dim imagefolder As String = ""
