@@ -27,13 +27,13 @@ Partial Public Class frmDashboard
         Dim Y As Single = 200
         Y = Me.Top + Y
 
-        Dim bIsError As Boolean = True
+        Dim bIsValid As Boolean = True
         ' A saved statement must start with "select" and end with " msqry", so the user query is
         ' wrapped as a derived table named msqry. The check ignores case and surrounding spaces.
         ' If either condition fails, the template is shown and nothing is written.
-        If txtSQL.Text.ToLower.Trim.EndsWith(" msqry") = False Then bIsError = False
-        If txtSQL.Text.ToLower.Trim.StartsWith("select") = False Then bIsError = False
-        If bIsError = False Then
+        If txtSQL.Text.ToLower.Trim.EndsWith(" msqry") = False Then bIsValid = False
+        If txtSQL.Text.ToLower.Trim.StartsWith("select") = False Then bIsValid = False
+        If bIsValid = False Then
             ShowMessage("Statement is not formatted properly." & vbCrLf & vbCrLf & "Select * from (<User Select Statement>) msqry", False)
             Exit Sub
         End If
@@ -136,12 +136,12 @@ Partial Public Class frmDashboard
         Dim dtWork As DataTable = nObj.Grid.DataSource
         If dtWork Is Nothing Then Exit Sub
 
-        Dim bIsError As Boolean = True
+        Dim bIsValid As Boolean = True
         ' The update needs zipcode for the lookup and edittable for the target table. gsid is also
         ' read per row but is not checked here.
-        If DataTableColumnExists(dtWork, "zipcode") = False Then bIsError = False
-        If DataTableColumnExists(dtWork, "edittable") = False Then bIsError = False
-        If bIsError = False Then
+        If DataTableColumnExists(dtWork, "zipcode") = False Then bIsValid = False
+        If DataTableColumnExists(dtWork, "edittable") = False Then bIsValid = False
+        If bIsValid = False Then
             MsgBox("GeoCode columns missing", MsgBoxStyle.Critical, "DalneRex Go")
             Exit Sub
         End If
@@ -232,12 +232,12 @@ Partial Public Class frmDashboard
         If dtWork Is Nothing Then Exit Sub
 
         'need to check columns geo, gsid, geolist
-        Dim bIsError As Boolean = True
-        If DataTableColumnExists(dtWork, "geo") = False Then bIsError = False
-        If DataTableColumnExists(dtWork, "gsid") = False Then bIsError = False
-        If DataTableColumnExists(dtWork, "geolist") = False Then bIsError = False
-        If DataTableColumnExists(dtWork, "edittable") = False Then bIsError = False
-        If bIsError = False Then
+        Dim bIsValid As Boolean = True
+        If DataTableColumnExists(dtWork, "geo") = False Then bIsValid = False
+        If DataTableColumnExists(dtWork, "gsid") = False Then bIsValid = False
+        If DataTableColumnExists(dtWork, "geolist") = False Then bIsValid = False
+        If DataTableColumnExists(dtWork, "edittable") = False Then bIsValid = False
+        If bIsValid = False Then
             MsgBox("Geometry columns missing", MsgBoxStyle.Critical, "DalneRex Go")
             Exit Sub
         End If
