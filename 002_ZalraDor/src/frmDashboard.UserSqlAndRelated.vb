@@ -17,11 +17,11 @@ Partial Public Class frmDashboard
     Private Sub butSaveUserReport_Click(sender As System.Object, e As System.EventArgs) Handles butSaveUserReport.Click
         Dim FolderPath As String
         Dim FileName As String
-        Dim ListPath As String = ""
         Dim ListName As String = ""
+        Dim ListPath As String = ""
         Dim tmpViewName As String
 
-        Call GetFileName(g_RootWebIDPath.TrimEnd("\"), ListPath, ListName)
+        Call GetFileName(g_RootWebIDPath.TrimEnd("\"), ListName, ListPath)
         Dim X As Single = 200
         X += Me.Left
         Dim Y As Single = 200
@@ -47,9 +47,9 @@ Partial Public Class frmDashboard
         ' anything.
         If tmpViewName = "" Then Exit Sub
 
-        ' Uses the same ListName prefix as the open and drop-down handlers, and the ".sql.txt"
+        ' Uses the same ListPath prefix as the open and drop-down handlers, and the ".sql.txt"
         ' suffix that the drop-down filters on, so the saved file is listed there.
-        FileName = ListName & tmpViewName & ".sql.txt"
+        FileName = ListPath & tmpViewName & ".sql.txt"
         ' An existing file is replaced only after the user confirms. Declining leaves it
         ' untouched.
         If File.Exists(FileName) Then
@@ -89,34 +89,34 @@ Partial Public Class frmDashboard
     Private Sub butOpenUserSQL_Click(sender As System.Object, e As System.EventArgs) Handles butOpenUserSQL.Click
         Dim FolderPath As String
         Dim FileName As String
-        Dim ListPath As String = ""
         Dim ListName As String = ""
+        Dim ListPath As String = ""
         Dim tmpSQL As String
-        Call GetFileName(g_RootWebIDPath.TrimEnd("\"), ListPath, ListName)
+        Call GetFileName(g_RootWebIDPath.TrimEnd("\"), ListName, ListPath)
         ' cboUserSQL.Text holds a listed file name including ".sql.txt". A name with no matching
         ' file exits without changing txtSQL.
-        FileName = ListName & cboUserSQL.Text
+        FileName = ListPath & cboUserSQL.Text
         If File.Exists(FileName) = False Then Exit Sub
         txtSQL.Text = File.ReadAllText(FileName)
     End Sub
     Private Sub cboUserSQL_DropDown(sender As System.Object, e As System.EventArgs) Handles cboUserSQL.DropDown
         Dim FolderPath As String
         Dim FileName As String
-        Dim ListPath As String = ""
         Dim ListName As String = ""
+        Dim ListPath As String = ""
 
-        Call GetFileName(g_RootWebIDPath.TrimEnd("\"), ListPath, ListName)
+        Call GetFileName(g_RootWebIDPath.TrimEnd("\"), ListName, ListPath)
         cboUserSQL.Items.Clear()
         ' The list is rebuilt each time it opens, so files saved since the last open appear.
-        ' ListFiles is read before the loop, so GetFileName overwriting ListName inside the loop
+        ' ListFiles is read before the loop, so GetFileName overwriting ListPath inside the loop
         ' does not change what is enumerated.
-        Dim ListFiles() As String = Directory.GetFiles(ListName.TrimEnd("\"))
+        Dim ListFiles() As String = Directory.GetFiles(ListPath.TrimEnd("\"))
         For Each Filex In ListFiles
             ' Only files ending in .sql.txt, in any case, are listed. The entry added is what
-            ' GetFileName returns in ListPath for that file.
+            ' GetFileName returns in ListName for that file.
             If Filex.ToLower.EndsWith(".sql.txt") Then
-                Call GetFileName(Filex, ListPath, ListName)
-                cboUserSQL.Items.Add(ListPath)
+                Call GetFileName(Filex, ListName, ListPath)
+                cboUserSQL.Items.Add(ListName)
             End If
         Next
     End Sub
