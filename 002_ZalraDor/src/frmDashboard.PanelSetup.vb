@@ -46,16 +46,16 @@ Partial Public Class frmDashboard
                         Dim nLon As Double = row("x1")
                         Dim nLat As Double = row("y1")
                         Dim muid As String = row("muid_g")
-                        Dim AddressStreet As String = ""
+                        Dim AddressFull As String = ""
                         Dim AddressNum As String = ""
-                        Dim AddressMP As String = ""
+                        Dim StreetName As String = ""
                         If GeoClient.CalculateAddress(nLon, nLat, argWidth, True) = True Then
                             result = ""
                             ' Val reads the leading number, so "123 Main St" gives AddressNum
-                            ' "123". Text starting with "0" leaves both number and street empty.
+                            ' "123". Text starting with "0" leaves both number and address empty.
                             If GeoClient.m_CalcAddress.StartsWith("0") = False Then
                                 AddressNum = Val(GeoClient.m_CalcAddress).ToString
-                                AddressStreet = GeoClient.m_CalcAddress
+                                AddressFull = GeoClient.m_CalcAddress
                             End If
                             If GeoClient.m_CalcMP <> "" Then result &= "|" & GeoClient.m_CalcMP
                             ' Remove(0, 6) drops the first six characters; a place text shorter
@@ -63,12 +63,12 @@ Partial Public Class frmDashboard
                             If GeoClient.m_CalcPlace <> "" Then result &= "|" & GeoClient.m_CalcPlace.Remove(0, 6).Trim
                             If GeoClient.m_CalcStreet <> "" Then
                                 result &= "|" & GeoClient.m_CalcStreet
-                                AddressMP = GeoClient.m_CalcStreet
+                                StreetName = GeoClient.m_CalcStreet
                             End If
                         End If
                         ' A row is written for every input row, even when no address was found, so
                         ' the CSV has one data line per input row.
-                        resultText &= AddressNum & "," & AddressStreet & "," & AddressMP & "," & muid & "," & nLon.ToString & "," & nLat.ToString & vbNewLine
+                        resultText &= AddressNum & "," & AddressFull & "," & StreetName & "," & muid & "," & nLon.ToString & "," & nLat.ToString & vbNewLine
                     Next
                 End If
             End If
