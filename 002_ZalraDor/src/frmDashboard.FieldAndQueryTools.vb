@@ -109,8 +109,8 @@ Partial Public Class frmDashboard
                 Dim tValue As String = cboReference.Text
 
                 cboReference.Items.Clear()
-                For Each foo In e.Node.Parent.Nodes
-                    cboReference.Items.Add(foo.name)
+                For Each columnNode In e.Node.Parent.Nodes
+                    cboReference.Items.Add(columnNode.name)
                 Next
                 Try
                     cboReference.Text = tValue
@@ -203,8 +203,8 @@ Partial Public Class frmDashboard
                         ' Street". Without a "|", reading the second part throws, the outer Catch
                         ' ends the preview, and Button6 stays disabled.
                         Case "find and replace (findstring|replacestring)"
-                            Dim foo() As String = txtValue.Text.Split("|")
-                            dr.Item(2) = dr.Item(1).ToString.Replace(foo(0), foo(1))
+                            Dim findReplace() As String = txtValue.Text.Split("|")
+                            dr.Item(2) = dr.Item(1).ToString.Replace(findReplace(0), findReplace(1))
                     End Select
 
                 Next
