@@ -30,7 +30,7 @@ Public Class frmStreetMatch
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim newstreet As String
         Dim i As Integer
-        Dim aa As String
+        Dim itemText As String
         Dim nCmdStr As String
 
         Dim strarray As String()
@@ -45,8 +45,8 @@ Public Class frmStreetMatch
         Try
             ' Each selected record gets its own update and its own connection.
             For i = 0 To lstStreets.SelectedItems.Count - 1
-                aa = CType(lstStreets.SelectedItems(i), String)
-                strarray = aa.Split(CChar(":"))
+                itemText = CType(lstStreets.SelectedItems(i), String)
+                strarray = itemText.Split(CChar(":"))
                 ' Items read "value:gsid", so "MAIN ST:1042" gives id "1042". Taking the last part
                 ' keeps the id whole even when the value holds a colon.
                 gsid = strarray(strarray.Length - 1)
@@ -148,11 +148,11 @@ Public Class frmStreetMatch
     End Sub
 
     Private Sub lstStreets_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstStreets.SelectedIndexChanged
-        Dim aa As String
+        Dim itemText As String
         Dim strarray As String()
         If lstStreets.SelectedItem Is Nothing Then Exit Sub
-        aa = lstStreets.SelectedItem.ToString
-        strarray = aa.Split(CChar(":"))
+        itemText = lstStreets.SelectedItem.ToString
+        strarray = itemText.Split(CChar(":"))
         ' Starts the street box from the record's value, upper-cased.
         lstGs.Text = strarray(0).ToUpper
     End Sub
