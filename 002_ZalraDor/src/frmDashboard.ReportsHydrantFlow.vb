@@ -205,10 +205,10 @@ Partial Public Class frmDashboard
         FillReportList()
     End Sub
     Private Sub UpdateFlowGPMToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles UpdateFlowGPMToolStripMenuItem.Click
-        Dim xTable As String
+        Dim xSQL As String
         Dim dt As DataTable = Nothing
         Try
-            xTable = ""
+            xSQL = ""
             '** Get the column names
             dt = CType(nObj.Grid.DataSource, DataTable)
             If dt Is Nothing Then Return
@@ -256,8 +256,8 @@ Partial Public Class frmDashboard
                         Dim gRow As Integer = dr("gsid")
                         Dim tStr As String
                         tStr = "update " & dr("edittable") & " set fhflowgpm = " & xVal.ToString & ",  lastupdated = '" & DateTime.Now.ToString & "'"
-                        xTable = tStr & " where gsid = " & gRow.ToString
-                        UpdateODBCTable(nObj.CN, dr("edittable"), xTable)
+                        xSQL = tStr & " where gsid = " & gRow.ToString
+                        UpdateODBCTable(nObj.CN, dr("edittable"), xSQL)
                     End If
                 End If
             Next 'dr
@@ -280,7 +280,7 @@ Partial Public Class frmDashboard
         If nObj Is Nothing Then Return
         If nObj.Grid Is Nothing Then Return
         If nObj.Grid.DataSource Is Nothing Then Return
-        Dim xTable As String = ""
+        Dim xSQL As String = ""
         '** Get the column names
         Dim dt As DataTable = CType(nObj.Grid.DataSource, DataTable)
         If dt Is Nothing Then Return
@@ -317,8 +317,8 @@ Partial Public Class frmDashboard
                         Dim gRow As Integer = dr("gsid")
                         Dim tStr As String
                         tStr = "update " & dr("edittable") & " set flow20psi = " & xVal.ToString & ",  lastupdated = '" & DateTime.Now.ToString & "'"
-                        xTable = tStr & " where gsid = " & gRow.ToString
-                        UpdateODBCTable(nObj.CN, dr("edittable"), xTable)
+                        xSQL = tStr & " where gsid = " & gRow.ToString
+                        UpdateODBCTable(nObj.CN, dr("edittable"), xSQL)
                     End If
                 End If
             Next 'dr
@@ -335,8 +335,8 @@ Partial Public Class frmDashboard
         RaiseEvent ShowWorking("Updating Flow20PSI...", False)
     End Sub
     Private Sub GetRelateMedia(ByVal argFolder As String)
-        Dim f As String = ""
-        Dim f2 As String = ""
+        Dim fileName As String = ""
+        Dim fileFolder As String = ""
         Dim lv As ListView = lsvRelateMedia
         Try
 
@@ -353,12 +353,12 @@ Partial Public Class frmDashboard
                 Dim lResult() As String = Directory.GetFiles(lFolder)
                 Dim xStr As String
                 For Each xStr In lResult
-                    GetFileName(xStr, f, f2)
+                    GetFileName(xStr, fileName, fileFolder)
                     Dim flParts() As String
                     Dim flExt As String = ""
                     ' The extension is the text after the last dot. A name with no dot is used
                     ' whole and gets the default icon.
-                    flParts = f.Split(".")
+                    flParts = fileName.Split(".")
                     flExt = flParts(flParts.Length - 1).ToLower
                     Dim strCompare As String
                     Dim objItem As ListViewItem
@@ -367,17 +367,17 @@ Partial Public Class frmDashboard
                         ' Icon indexes point into the list view's image list: 10 to 14 for known
                         ' types, 8 for any other.
                         Case "JPG", "GIF", "BMP", "PNG"
-                            objItem = lv.Items.Add(xStr, f, 10)
+                            objItem = lv.Items.Add(xStr, fileName, 10)
                         Case "PDF"
-                            objItem = lv.Items.Add(xStr, f, 11)
+                            objItem = lv.Items.Add(xStr, fileName, 11)
                         Case "DOC"
-                            objItem = lv.Items.Add(xStr, f, 12)
+                            objItem = lv.Items.Add(xStr, fileName, 12)
                         Case "XLS"
-                            objItem = lv.Items.Add(xStr, f, 13)
+                            objItem = lv.Items.Add(xStr, fileName, 13)
                         Case "DWG"
-                            objItem = lv.Items.Add(xStr, f, 14)
+                            objItem = lv.Items.Add(xStr, fileName, 14)
                         Case Else
-                            objItem = lv.Items.Add(xStr, f, 8)
+                            objItem = lv.Items.Add(xStr, fileName, 8)
                     End Select
                     objItem.SubItems.Add(flExt.ToLower)
                     Dim objImageInfo As New FileInfo(xStr)
