@@ -12,14 +12,14 @@ Partial Public Class frmDashboard
         If dt Is Nothing Then Exit Sub
 
         'show column errors
-        Dim bred As Boolean = True
+        Dim bOk As Boolean = True
         ' All asset columns must be present even though only assetcondition is written. The same
         ' check guards every asset edit.
-        If Not DataTableColumnExists(dt, "assetcondition") Then bred = False
-        If Not DataTableColumnExists(dt, "lifecycle") Then bred = False
-        If Not DataTableColumnExists(dt, "installationdate") Then bred = False
-        If Not DataTableColumnExists(dt, "edittable") Then bred = False
-        If bred = False Then
+        If Not DataTableColumnExists(dt, "assetcondition") Then bOk = False
+        If Not DataTableColumnExists(dt, "lifecycle") Then bOk = False
+        If Not DataTableColumnExists(dt, "installationdate") Then bOk = False
+        If Not DataTableColumnExists(dt, "edittable") Then bOk = False
+        If bOk = False Then
             MsgBox("Asset columns missing", MsgBoxStyle.Critical, "DalneRex Go")
             Exit Sub
         End If
@@ -140,12 +140,12 @@ Partial Public Class frmDashboard
         If dt Is Nothing Then Exit Sub
 
         'show column errors
-        Dim bred As Boolean = True
-        If Not DataTableColumnExists(dt, "assetcondition") Then bred = False
-        If Not DataTableColumnExists(dt, "lifecycle") Then bred = False
-        If Not DataTableColumnExists(dt, "installationdate") Then bred = False
-        If Not DataTableColumnExists(dt, "edittable") Then bred = False
-        If bred = False Then
+        Dim bOk As Boolean = True
+        If Not DataTableColumnExists(dt, "assetcondition") Then bOk = False
+        If Not DataTableColumnExists(dt, "lifecycle") Then bOk = False
+        If Not DataTableColumnExists(dt, "installationdate") Then bOk = False
+        If Not DataTableColumnExists(dt, "edittable") Then bOk = False
+        If bOk = False Then
             MsgBox("Asset columns missing", MsgBoxStyle.Critical, "DalneRex Go")
             Exit Sub
         End If
@@ -202,12 +202,12 @@ Partial Public Class frmDashboard
         If dt Is Nothing Then Exit Sub
 
         'show column errors
-        Dim bred As Boolean = True
-        If Not DataTableColumnExists(dt, "assetcondition") Then bred = False
-        If Not DataTableColumnExists(dt, "lifecycle") Then bred = False
-        If Not DataTableColumnExists(dt, "installationdate") Then bred = False
-        If Not DataTableColumnExists(dt, "edittable") Then bred = False
-        If bred = False Then
+        Dim bOk As Boolean = True
+        If Not DataTableColumnExists(dt, "assetcondition") Then bOk = False
+        If Not DataTableColumnExists(dt, "lifecycle") Then bOk = False
+        If Not DataTableColumnExists(dt, "installationdate") Then bOk = False
+        If Not DataTableColumnExists(dt, "edittable") Then bOk = False
+        If bOk = False Then
             MsgBox("Asset columns missing", MsgBoxStyle.Critical, "DalneRex Go")
             Exit Sub
         End If
@@ -261,14 +261,14 @@ Partial Public Class frmDashboard
         If dt Is Nothing Then Exit Sub
 
         'show column errors
-        Dim bred As Boolean = True
-        If Not DataTableColumnExists(dt, "assetcondition") Then bred = False
-        If Not DataTableColumnExists(dt, "lifecycle") Then bred = False
-        If Not DataTableColumnExists(dt, "installationdate") Then bred = False
+        Dim bOk As Boolean = True
+        If Not DataTableColumnExists(dt, "assetcondition") Then bOk = False
+        If Not DataTableColumnExists(dt, "lifecycle") Then bOk = False
+        If Not DataTableColumnExists(dt, "installationdate") Then bOk = False
         ' Cost factor also requires the costfactor column on top of the shared asset columns.
-        If Not DataTableColumnExists(dt, "costfactor") Then bred = False
-        If Not DataTableColumnExists(dt, "edittable") Then bred = False
-        If bred = False Then
+        If Not DataTableColumnExists(dt, "costfactor") Then bOk = False
+        If Not DataTableColumnExists(dt, "edittable") Then bOk = False
+        If bOk = False Then
             MsgBox("Asset columns missing", MsgBoxStyle.Critical, "DalneRex Go")
             Exit Sub
         End If
@@ -321,12 +321,12 @@ Partial Public Class frmDashboard
         If dt Is Nothing Then Exit Sub
 
         'show column errors
-        Dim bred As Boolean = True
+        Dim bOk As Boolean = True
         ' Only flagreview and edittable are needed for the flag edits. The asset columns are not
         ' checked.
-        If Not DataTableColumnExists(dt, "flagreview") Then bred = False
-        If Not DataTableColumnExists(dt, "edittable") Then bred = False
-        If bred = False Then
+        If Not DataTableColumnExists(dt, "flagreview") Then bOk = False
+        If Not DataTableColumnExists(dt, "edittable") Then bOk = False
+        If bOk = False Then
             MsgBox("FlagReview column missing", MsgBoxStyle.Critical, "DalneRex Go")
             Exit Sub
         End If
@@ -376,10 +376,10 @@ Partial Public Class frmDashboard
 
 
         'show column errors
-        Dim bred As Boolean = True
-        If Not DataTableColumnExists(dt, "flagreview") Then bred = False
-        If Not DataTableColumnExists(dt, "edittable") Then bred = False
-        If bred = False Then
+        Dim bOk As Boolean = True
+        If Not DataTableColumnExists(dt, "flagreview") Then bOk = False
+        If Not DataTableColumnExists(dt, "edittable") Then bOk = False
+        If bOk = False Then
             MsgBox("FlagReview column missing", MsgBoxStyle.Critical, "DalneRex Go")
             Exit Sub
         End If
