@@ -124,7 +124,7 @@ Partial Public Class frmDashboard
             Dim MatchCount As Integer
             MatchCount = 0
             Dim sSearch As New clsXGGs
-            Dim result As Integer
+            Dim gsid As Integer
             Dim xvalue As Double
             Dim yvalue As Double
             Dim dsSearch As DataSet
@@ -162,7 +162,7 @@ Partial Public Class frmDashboard
 
                 ' Rows with no street are still written, with an empty match, a count of 0 and
                 ' coordinates 0, 0.
-                result = row("gsid")
+                gsid = row("gsid")
                 ' Single quotes are doubled so the text stays inside the SQL literal.
                 SQL = "update " & row("edittable") & " set gsmatch = '" & tAddress.Replace("'", "''") & "',  "
                 SQL = SQL & "lastupdated = '" & Date.Now.ToString & "', "
@@ -170,7 +170,7 @@ Partial Public Class frmDashboard
                 SQL = SQL & "xlong = '" & xvalue & "', "
                 SQL = SQL & "ylat = '" & yvalue & "'"
 
-                SQL = SQL & " where gsid = " & result.ToString
+                SQL = SQL & " where gsid = " & gsid.ToString
                 UpdateODBCTable(nObj.CN, row("edittable"), SQL)
             Next
         Catch ex As Exception
