@@ -127,8 +127,8 @@ Module modDashboard
     End Sub
     Friend Sub ClearFolder(ByVal argFolder As String)
         Try
-            Dim folders() As String = IO.Directory.GetFiles(argFolder)
-            For Each anItm In folders
+            Dim files() As String = IO.Directory.GetFiles(argFolder)
+            For Each anItm In files
                 DeleteFile2(anItm)
             Next
         Catch ex As Exception
