@@ -47,8 +47,8 @@ Public Class frmLinkMedia
     Friend Sub GetMediaFiles(ByVal argMUIDG As String)
 
         Dim tmpListItem As ListViewItem
-        Dim sTmp As String
         Dim sFilename As String
+        Dim sFolder As String
         Dim sPath As String
         Dim sFileExtension As String
         Dim sArray() As String
@@ -65,34 +65,34 @@ Public Class frmLinkMedia
             sPath = CheckforSlash(g_RootMediaMapFolder) + m_MUIDG
             CreateFolder(sPath)
             m_Folder = sPath
-            sTmp = ""
             sFilename = ""
+            sFolder = ""
             Dim sFiles() As String = System.IO.Directory.GetFiles(sPath)
             For Each sFilePath In sFiles
                 tmpListItem = Nothing
-                GetFileName(sFilePath, sTmp, sFilename)
+                GetFileName(sFilePath, sFilename, sFolder)
                 sFileExtension = ""
-                sArray = sTmp.Split(".")
+                sArray = sFilename.Split(".")
                 sFileExtension = sArray(sArray.Length - 1).ToLower
                 Select Case sFileExtension.ToUpper
                     ' The image list index is chosen by extension: 10 for pictures, 11 to 14 for
                     ' pdf, doc, xls and dwg, and 8 for anything else. A name without a dot falls
                     ' through to 8 with the whole name as its "extension".
                     Case "JPG", "GIF", "BMP", "PNG"
-                        tmpListItem = ListView2.Items.Add(sFilePath, sTmp, 10)
+                        tmpListItem = ListView2.Items.Add(sFilePath, sFilename, 10)
                     Case "PDF"
-                        tmpListItem = Me.ListView2.Items.Add(sFilePath, sTmp, 11)
+                        tmpListItem = Me.ListView2.Items.Add(sFilePath, sFilename, 11)
                     Case "DOC"
-                        tmpListItem = Me.ListView2.Items.Add(sFilePath, sTmp, 12)
+                        tmpListItem = Me.ListView2.Items.Add(sFilePath, sFilename, 12)
                     Case "XLS"
-                        tmpListItem = Me.ListView2.Items.Add(sFilePath, sTmp, 13)
+                        tmpListItem = Me.ListView2.Items.Add(sFilePath, sFilename, 13)
                     Case "DWG"
-                        tmpListItem = Me.ListView2.Items.Add(sFilePath, sTmp, 14)
+                        tmpListItem = Me.ListView2.Items.Add(sFilePath, sFilename, 14)
                     ' Files ending in .del get no row. tmpListItem stays Nothing, so the block
                     ' below skips them.
                     Case "DEL"
                     Case Else
-                        tmpListItem = Me.ListView2.Items.Add(sFilePath, sTmp, 8)
+                        tmpListItem = Me.ListView2.Items.Add(sFilePath, sFilename, 8)
                 End Select
                 With tmpListItem
                     If Not (tmpListItem Is Nothing) Then
@@ -251,10 +251,10 @@ Public Class frmLinkMedia
             ' + ")" + file name, goes too. The name is read before the row is removed, because
             ' removing it changes SelectedItems.
             DeleteFile2(ListView2.SelectedItems.Item(0).Name)
-            Dim sPath, sName As String
-            GetFileName(ListView2.SelectedItems.Item(0).Name, sPath, sName)
-            If IO.File.Exists(CheckforSlash(m_SendMediaFolder) + "(" + m_MUIDG + ")" + sPath) Then
-                DeleteFile2(CheckforSlash(m_SendMediaFolder) + "(" + m_MUIDG + ")" + sPath)
+            Dim sName, sPath As String
+            GetFileName(ListView2.SelectedItems.Item(0).Name, sName, sPath)
+            If IO.File.Exists(CheckforSlash(m_SendMediaFolder) + "(" + m_MUIDG + ")" + sName) Then
+                DeleteFile2(CheckforSlash(m_SendMediaFolder) + "(" + m_MUIDG + ")" + sName)
             End If
             ListView2.Items.Remove(ListView2.SelectedItems.Item(0))
         End If
