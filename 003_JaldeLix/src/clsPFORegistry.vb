@@ -89,7 +89,7 @@ Error_Handler:
     .LogErr(.Number, "clsPFORegistry.Error_in_SavePFORegistrySettings", 0)
     .SetLastError(.Number)
     End With
-    SavePFORegistrySettings = CInt(-1)
+    SavePFORegistrySettings = -1
     Exit Function
 
 End Function
