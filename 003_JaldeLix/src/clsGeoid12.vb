@@ -160,7 +160,7 @@ Class clsGeoid12
                 ' Val reads the leading number with "." as the decimal point in any culture and
                 ' gives 0 for text it cannot read, so a damaged entry counts as 0 instead of
                 ' failing. The result is the value at the cell centre.
-                ValAverageSum += CDbl(Val(sVal))
+                ValAverageSum += Val(sVal)
             Next
             Dim ValAverage As Double = ValAverageSum / 4
 
@@ -171,24 +171,24 @@ Class clsGeoid12
 
             ' Edge midpoints: Center_3 lies between (0) and (1), BottomEdge between (2) and (3),
             ' Left between (0) and (2), Right between (1) and (3).
-            RodAverageCenter_3 = (CDbl(Val(strSplit1(0))) + CDbl(Val(strSplit1(1)))) / 2
-            RodAverageBottomEdge = (CDbl(Val(strSplit1(2))) + CDbl(Val(strSplit1(3)))) / 2
-            RodAverageLeft = (CDbl(Val(strSplit1(0))) + CDbl(Val(strSplit1(2)))) / 2
-            RodAverageRight = (CDbl(Val(strSplit1(1))) + CDbl(Val(strSplit1(3)))) / 2
+            RodAverageCenter_3 = (Val(strSplit1(0)) + Val(strSplit1(1))) / 2
+            RodAverageBottomEdge = (Val(strSplit1(2)) + Val(strSplit1(3))) / 2
+            RodAverageLeft = (Val(strSplit1(0)) + Val(strSplit1(2))) / 2
+            RodAverageRight = (Val(strSplit1(1)) + Val(strSplit1(3))) / 2
 
             ' Quarter points halfway from a corner to an edge midpoint. _8 and _4 lie nearer (0),
             ' _2 nearer (2), _6 nearer (1).
-            RodAverageCenterTop_8 = (CDbl(Val(strSplit1(0))) + RodAverageCenter_3) / 2
-            RodAverageCenterLeft_4 = (CDbl(Val(strSplit1(0))) + RodAverageLeft) / 2
-            RodAverageCenterBottom_2 = (CDbl(Val(strSplit1(2))) + RodAverageBottomEdge) / 2
-            RodAverageCenterRight_6 = (CDbl(Val(strSplit1(1))) + RodAverageRight) / 2
+            RodAverageCenterTop_8 = (Val(strSplit1(0)) + RodAverageCenter_3) / 2
+            RodAverageCenterLeft_4 = (Val(strSplit1(0)) + RodAverageLeft) / 2
+            RodAverageCenterBottom_2 = (Val(strSplit1(2)) + RodAverageBottomEdge) / 2
+            RodAverageCenterRight_6 = (Val(strSplit1(1)) + RodAverageRight) / 2
 
             ' These quarter points lie nearer the other corners: _9 nearer (1), _1 nearer (2), _7
             ' and _5 nearer (3).
-            RodAverageCenterTop_9 = (CDbl(Val(strSplit1(1))) + RodAverageCenter_3) / 2
-            RodAverageCenterLeft_1 = (CDbl(Val(strSplit1(2))) + RodAverageLeft) / 2
-            RodAverageCenterBottom_7 = (CDbl(Val(strSplit1(3))) + RodAverageBottomEdge) / 2
-            RodAverageCenterRight_5 = (CDbl(Val(strSplit1(3))) + RodAverageRight) / 2
+            RodAverageCenterTop_9 = (Val(strSplit1(1)) + RodAverageCenter_3) / 2
+            RodAverageCenterLeft_1 = (Val(strSplit1(2)) + RodAverageLeft) / 2
+            RodAverageCenterBottom_7 = (Val(strSplit1(3)) + RodAverageBottomEdge) / 2
+            RodAverageCenterRight_5 = (Val(strSplit1(3)) + RodAverageRight) / 2
 
             ' Each case first replaces ValAverage with the centre of the half-cell quadrant
             ' holding the point, then averages the four corners of the quarter-cell square inside
@@ -200,7 +200,7 @@ Class clsGeoid12
                 Case 1
                     Dim RodAverage9 As Double
                     RodAverage9 = ValAverage
-                    ValAverage = (ValAverage + CDbl(Val(strSplit1(0))) + RodAverageCenter_3 + RodAverageLeft) / 4
+                    ValAverage = (ValAverage + Val(strSplit1(0)) + RodAverageCenter_3 + RodAverageLeft) / 4
 
                     ' Top, Bottom, MidLeft and MidRight lie halfway from the cell centre to each
                     ' edge midpoint. The sub-square averages below need them.
@@ -210,7 +210,7 @@ Class clsGeoid12
                     RodAverageMidRight = (RodAverage9 + RodAverageRight) / 2
 
                     If dblRodAngle <= 0.25 And dblPoleAngle <= 0.25 Then
-                        ValAverage = (ValAverage + CDbl(Val(strSplit1(0))) + RodAverageCenterTop_8 + RodAverageCenterLeft_4) / 4
+                        ValAverage = (ValAverage + Val(strSplit1(0)) + RodAverageCenterTop_8 + RodAverageCenterLeft_4) / 4
 
                     ElseIf dblRodAngle <= 0.25 And dblPoleAngle > 0.25 Then
                         ValAverage = (ValAverage + RodAverageCenter_3 + RodAverageCenterTop_8 + RodAverageTop) / 4
@@ -225,7 +225,7 @@ Class clsGeoid12
                 Case 2
                     Dim RodAverage7 As Double
                     RodAverage7 = ValAverage
-                    ValAverage = (ValAverage + CDbl(Val(strSplit1(2))) + RodAverageBottomEdge + RodAverageLeft) / 4
+                    ValAverage = (ValAverage + Val(strSplit1(2)) + RodAverageBottomEdge + RodAverageLeft) / 4
 
                     RodAverageTop = (RodAverageCenter_3 + RodAverage7) / 2
                     RodAverageBottom = (RodAverage7 + RodAverageBottomEdge) / 2
@@ -241,7 +241,7 @@ Class clsGeoid12
                         ValAverage = (ValAverage + RodAverage7 + RodAverageBottom + RodAverageMidLeft) / 4
 
                     ElseIf dblRodAngle > 0.75 And dblPoleAngle <= 0.25 Then
-                        ValAverage = (ValAverage + RodAverageCenterLeft_1 + RodAverageCenterBottom_2 + CDbl(Val(strSplit1(2)))) / 4
+                        ValAverage = (ValAverage + RodAverageCenterLeft_1 + RodAverageCenterBottom_2 + Val(strSplit1(2))) / 4
 
                     ElseIf dblRodAngle > 0.75 And dblPoleAngle > 0.25 Then
                         ValAverage = (ValAverage + RodAverageCenterBottom_2 + RodAverageBottomEdge + RodAverageBottom) / 4
@@ -250,7 +250,7 @@ Class clsGeoid12
                 Case 3
                     Dim RodAverage1 As Double
                     RodAverage1 = ValAverage
-                    ValAverage = (ValAverage + CDbl(Val(strSplit1(1))) + RodAverageCenter_3 + RodAverageRight) / 4
+                    ValAverage = (ValAverage + Val(strSplit1(1)) + RodAverageCenter_3 + RodAverageRight) / 4
 
                     RodAverageTop = (RodAverageCenter_3 + RodAverage1) / 2
                     RodAverageBottom = (RodAverage1 + RodAverageBottomEdge) / 2
@@ -260,7 +260,7 @@ Class clsGeoid12
                     If dblRodAngle <= 0.25 And dblPoleAngle <= 0.75 Then
                         ValAverage = (ValAverage + RodAverageCenter_3 + RodAverageTop + RodAverageCenterTop_9) / 4
                     ElseIf dblRodAngle <= 0.25 And dblPoleAngle > 0.75 Then
-                        ValAverage = (ValAverage + RodAverageCenterTop_9 + RodAverageCenterRight_6 + CDbl(Val(strSplit1(1)))) / 4
+                        ValAverage = (ValAverage + RodAverageCenterTop_9 + RodAverageCenterRight_6 + Val(strSplit1(1))) / 4
 
                     ElseIf dblRodAngle > 0.25 And dblPoleAngle <= 0.75 Then
                         ValAverage = (ValAverage + RodAverageTop + RodAverage1 + RodAverageMidRight) / 4
@@ -272,7 +272,7 @@ Class clsGeoid12
                 Case 4
                     Dim RodAverage3 As Double
                     RodAverage3 = ValAverage
-                    ValAverage = (ValAverage + CDbl(Val(strSplit1(3))) + RodAverageBottomEdge + RodAverageRight) / 4
+                    ValAverage = (ValAverage + Val(strSplit1(3)) + RodAverageBottomEdge + RodAverageRight) / 4
 
                     RodAverageTop = (RodAverageCenter_3 + RodAverage3) / 2
                     RodAverageBottom = (RodAverage3 + RodAverageBottomEdge) / 2
@@ -289,7 +289,7 @@ Class clsGeoid12
                         ValAverage = (ValAverage + RodAverageBottom + RodAverageBottomEdge + RodAverageCenterBottom_7) / 4
 
                     ElseIf dblRodAngle > 0.75 And dblPoleAngle > 0.75 Then
-                        ValAverage = (ValAverage + RodAverageCenterBottom_7 + RodAverageCenterRight_5 + CDbl(Val(strSplit1(3)))) / 4
+                        ValAverage = (ValAverage + RodAverageCenterBottom_7 + RodAverageCenterRight_5 + Val(strSplit1(3))) / 4
                     End If
 
             End Select
@@ -422,7 +422,7 @@ Class clsGeoid12
 
             Dim ValAverageSum As Double = 0
             For Each sVal As String In strSplit1
-                ValAverageSum += CDbl(Val(sVal))
+                ValAverageSum += Val(sVal)
             Next
             Dim ValAverage As Double = ValAverageSum / 4
 
@@ -431,27 +431,27 @@ Class clsGeoid12
             Dim RodAverageCenter_3, RodAverageCenterTop_9, RodAverageCenterBottom_7, RodAverageCenterLeft_1, RodAverageCenterRight_5 As Double
             Dim RodAverageCenterTop_8, RodAverageCenterBottom_2, RodAverageCenterLeft_4, RodAverageCenterRight_6 As Double
 
-            RodAverageCenter_3 = (CDbl(Val(strSplit1(0))) + CDbl(Val(strSplit1(1)))) / 2
-            RodAverageBottomEdge = (CDbl(Val(strSplit1(2))) + CDbl(Val(strSplit1(3)))) / 2
-            RodAverageLeft = (CDbl(Val(strSplit1(0))) + CDbl(Val(strSplit1(2)))) / 2
-            RodAverageRight = (CDbl(Val(strSplit1(1))) + CDbl(Val(strSplit1(3)))) / 2
+            RodAverageCenter_3 = (Val(strSplit1(0)) + Val(strSplit1(1))) / 2
+            RodAverageBottomEdge = (Val(strSplit1(2)) + Val(strSplit1(3))) / 2
+            RodAverageLeft = (Val(strSplit1(0)) + Val(strSplit1(2))) / 2
+            RodAverageRight = (Val(strSplit1(1)) + Val(strSplit1(3))) / 2
 
-            RodAverageCenterTop_8 = (CDbl(Val(strSplit1(0))) + RodAverageCenter_3) / 2
-            RodAverageCenterLeft_4 = (CDbl(Val(strSplit1(0))) + RodAverageLeft) / 2
-            RodAverageCenterBottom_2 = (CDbl(Val(strSplit1(2))) + RodAverageBottomEdge) / 2
-            RodAverageCenterRight_6 = (CDbl(Val(strSplit1(1))) + RodAverageRight) / 2
+            RodAverageCenterTop_8 = (Val(strSplit1(0)) + RodAverageCenter_3) / 2
+            RodAverageCenterLeft_4 = (Val(strSplit1(0)) + RodAverageLeft) / 2
+            RodAverageCenterBottom_2 = (Val(strSplit1(2)) + RodAverageBottomEdge) / 2
+            RodAverageCenterRight_6 = (Val(strSplit1(1)) + RodAverageRight) / 2
 
-            RodAverageCenterTop_9 = (CDbl(Val(strSplit1(1))) + RodAverageCenter_3) / 2
-            RodAverageCenterLeft_1 = (CDbl(Val(strSplit1(2))) + RodAverageLeft) / 2
-            RodAverageCenterBottom_7 = (CDbl(Val(strSplit1(3))) + RodAverageBottomEdge) / 2
-            RodAverageCenterRight_5 = (CDbl(Val(strSplit1(3))) + RodAverageRight) / 2
+            RodAverageCenterTop_9 = (Val(strSplit1(1)) + RodAverageCenter_3) / 2
+            RodAverageCenterLeft_1 = (Val(strSplit1(2)) + RodAverageLeft) / 2
+            RodAverageCenterBottom_7 = (Val(strSplit1(3)) + RodAverageBottomEdge) / 2
+            RodAverageCenterRight_5 = (Val(strSplit1(3)) + RodAverageRight) / 2
 
             ' Same quarter-cell averaging as GetGeoidHt_7, applied to the corners from this grid.
             Select Case iCorner
                 Case 1
                     Dim RodAverage9 As Double
                     RodAverage9 = ValAverage
-                    ValAverage = (ValAverage + CDbl(Val(strSplit1(0))) + RodAverageCenter_3 + RodAverageLeft) / 4
+                    ValAverage = (ValAverage + Val(strSplit1(0)) + RodAverageCenter_3 + RodAverageLeft) / 4
 
                     RodAverageTop = (RodAverageCenter_3 + RodAverage9) / 2
                     RodAverageBottom = (RodAverage9 + RodAverageBottomEdge) / 2
@@ -459,7 +459,7 @@ Class clsGeoid12
                     RodAverageMidRight = (RodAverage9 + RodAverageRight) / 2
 
                     If dblRodAngle <= 0.25 And dblPoleAngle <= 0.25 Then
-                        ValAverage = (ValAverage + CDbl(Val(strSplit1(0))) + RodAverageCenterTop_8 + RodAverageCenterLeft_4) / 4
+                        ValAverage = (ValAverage + Val(strSplit1(0)) + RodAverageCenterTop_8 + RodAverageCenterLeft_4) / 4
 
                     ElseIf dblRodAngle <= 0.25 And dblPoleAngle > 0.25 Then
                         ValAverage = (ValAverage + RodAverageCenter_3 + RodAverageCenterTop_8 + RodAverageTop) / 4
@@ -474,7 +474,7 @@ Class clsGeoid12
                 Case 2
                     Dim RodAverage7 As Double
                     RodAverage7 = ValAverage
-                    ValAverage = (ValAverage + CDbl(Val(strSplit1(2))) + RodAverageBottomEdge + RodAverageLeft) / 4
+                    ValAverage = (ValAverage + Val(strSplit1(2)) + RodAverageBottomEdge + RodAverageLeft) / 4
 
                     RodAverageTop = (RodAverageCenter_3 + RodAverage7) / 2
                     RodAverageBottom = (RodAverage7 + RodAverageBottomEdge) / 2
@@ -488,7 +488,7 @@ Class clsGeoid12
                         ValAverage = (ValAverage + RodAverage7 + RodAverageBottom + RodAverageMidLeft) / 4
 
                     ElseIf dblRodAngle > 0.75 And dblPoleAngle <= 0.25 Then
-                        ValAverage = (ValAverage + RodAverageCenterLeft_1 + RodAverageCenterBottom_2 + CDbl(Val(strSplit1(2)))) / 4
+                        ValAverage = (ValAverage + RodAverageCenterLeft_1 + RodAverageCenterBottom_2 + Val(strSplit1(2))) / 4
 
                     ElseIf dblRodAngle > 0.75 And dblPoleAngle > 0.25 Then
                         ValAverage = (ValAverage + RodAverageCenterBottom_2 + RodAverageBottomEdge + RodAverageBottom) / 4
@@ -497,7 +497,7 @@ Class clsGeoid12
                 Case 3
                     Dim RodAverage1 As Double
                     RodAverage1 = ValAverage
-                    ValAverage = (ValAverage + CDbl(Val(strSplit1(1))) + RodAverageCenter_3 + RodAverageRight) / 4
+                    ValAverage = (ValAverage + Val(strSplit1(1)) + RodAverageCenter_3 + RodAverageRight) / 4
 
                     RodAverageTop = (RodAverageCenter_3 + RodAverage1) / 2
                     RodAverageBottom = (RodAverage1 + RodAverageBottomEdge) / 2
@@ -507,7 +507,7 @@ Class clsGeoid12
                     If dblRodAngle <= 0.25 And dblPoleAngle <= 0.75 Then
                         ValAverage = (ValAverage + RodAverageCenter_3 + RodAverageTop + RodAverageCenterTop_9) / 4
                     ElseIf dblRodAngle <= 0.25 And dblPoleAngle > 0.75 Then
-                        ValAverage = (ValAverage + RodAverageCenterTop_9 + RodAverageCenterRight_6 + CDbl(Val(strSplit1(1)))) / 4
+                        ValAverage = (ValAverage + RodAverageCenterTop_9 + RodAverageCenterRight_6 + Val(strSplit1(1))) / 4
 
                     ElseIf dblRodAngle > 0.25 And dblPoleAngle <= 0.75 Then
                         ValAverage = (ValAverage + RodAverageTop + RodAverage1 + RodAverageMidRight) / 4
@@ -519,7 +519,7 @@ Class clsGeoid12
                 Case 4
                     Dim RodAverage3 As Double
                     RodAverage3 = ValAverage
-                    ValAverage = (ValAverage + CDbl(Val(strSplit1(3))) + RodAverageBottomEdge + RodAverageRight) / 4
+                    ValAverage = (ValAverage + Val(strSplit1(3)) + RodAverageBottomEdge + RodAverageRight) / 4
 
                     RodAverageTop = (RodAverageCenter_3 + RodAverage3) / 2
                     RodAverageBottom = (RodAverage3 + RodAverageBottomEdge) / 2
@@ -536,7 +536,7 @@ Class clsGeoid12
                         ValAverage = (ValAverage + RodAverageBottom + RodAverageBottomEdge + RodAverageCenterBottom_7) / 4
 
                     ElseIf dblRodAngle > 0.75 And dblPoleAngle > 0.75 Then
-                        ValAverage = (ValAverage + RodAverageCenterBottom_7 + RodAverageCenterRight_5 + CDbl(Val(strSplit1(3)))) / 4
+                        ValAverage = (ValAverage + RodAverageCenterBottom_7 + RodAverageCenterRight_5 + Val(strSplit1(3))) / 4
                     End If
 
             End Select
