@@ -412,8 +412,7 @@ Class clsAsciiDEM
                     lRowNum = Int((lX - lXcoord) / lddX)
 
                     If lRowNum >= 0 And lRowNum < lXCells Then
-                        Dim sValue As String = sModel(lRowNum)
-                        Return sValue
+                        Return sModel(lRowNum)
                     End If
 
                 End If
@@ -654,8 +653,7 @@ Class clsAsciiDEM
                         If ldX3 = lXCells Then
                             ldX3 = ldX3 - 1
                         End If
-                        Dim sValue As String = m_LDEM(lColNum - 1)(ldX3)
-                        Return sValue
+                        Return m_LDEM(lColNum - 1)(ldX3)
                     End If
                 End If
                 Return "NO DATA"
@@ -732,8 +730,7 @@ Class clsAsciiDEM
 
                     lRowNum = Int((lX - lXcoord) / lddX)
                     If lRowNum >= 0 And lRowNum < lXCells Then
-                        Dim sValue As String = sModel(lRowNum)
-                        Return sValue
+                        Return sModel(lRowNum)
                     End If
                 End If
                 Return "NO DATA"

@@ -166,9 +166,8 @@ Partial Public Class clsCacheTiles
             ' cache name.
             argCacheFolder = argCacheFolder.TrimEnd("\"c)
             GetFileName(argCacheFolder, sFilename, s)
-            Dim f As String = sFilename
             m_CacheFolder = s
-            m_CacheName = f
+            m_CacheName = sFilename
             m_LevelList = argLevelList
             m_CurSize = 0
             m_CurFile = ""

@@ -391,8 +391,7 @@ Class clsQGISXML
                     For i = 0 To PropList.Count - 1
                         'load into row
                         If PropList(i).ToLower = "timestamp" Then
-                            Dim tsr = CStr(GPSTimestampToDateTime(ValueList(i)))
-                            layerdef(PropList(i)) = tsr
+                            layerdef(PropList(i)) = CStr(GPSTimestampToDateTime(ValueList(i)))
                         Else
                             layerdef(PropList(i)) = ValueList(i)
                         End If

@@ -103,8 +103,7 @@ Class frmBuildTemplate
         SaveXML()
     End Sub
     Private Sub SaveXML()
-        Dim pth = m_Pth & "\" & m_Name
-        m_ds.WriteXml(pth, XmlWriteMode.WriteSchema)
+        m_ds.WriteXml(m_Pth & "\" & m_Name, XmlWriteMode.WriteSchema)
     End Sub
     Private Sub LoadHeaders()
         For Each rw In m_dt1.Rows
