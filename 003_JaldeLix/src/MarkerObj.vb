@@ -76,7 +76,7 @@ Class MarkerObj
         End Set
     End Property
 
-    Friend Property MuigG As String
+    Friend Property MuidG As String
         Get
             Return m_MuidG
         End Get

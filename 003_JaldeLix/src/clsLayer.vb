@@ -349,7 +349,7 @@ Public Class clsLayer
             ReDim Preserve m_AddDelList(cnt)
         End If
         Dim mo As New MarkerObj
-        mo.MuigG = argMuidg
+        mo.MuidG = argMuidg
         mo.Active = argActive
         m_AddDelList(cnt) = mo
         Return mo
@@ -367,7 +367,7 @@ Public Class clsLayer
             ReDim Preserve m_MarkerList(cnt)
         End If
         Dim mo As New MarkerObj
-        mo.MuigG = argMuidg
+        mo.MuidG = argMuidg
         mo.Active = True
         mo.ImageIndex = argImageIndex
         m_MarkerList(cnt) = mo
@@ -388,7 +388,7 @@ Public Class clsLayer
     Friend Function GetMarkerObjbyMUIDG(argMuidG As String) As MarkerObj
         Try
             For Each mo As MarkerObj In m_MarkerList
-                If mo.MuigG.ToUpper = argMuidG.ToUpper Then Return mo
+                If mo.MuidG.ToUpper = argMuidG.ToUpper Then Return mo
             Next
             Return Nothing
         Catch ex As Exception
@@ -402,7 +402,7 @@ Public Class clsLayer
     ''' </summary>
     Friend Sub SetMarkerObjActive(argMuidg As String, argActive As Boolean)
         For Each mo As MarkerObj In m_MarkerList
-            If mo.MuigG.ToUpper = argMuidg.ToUpper Then
+            If mo.MuidG.ToUpper = argMuidg.ToUpper Then
                 mo.Active = argActive
                 Exit Sub
             End If
