@@ -178,14 +178,14 @@ Public Class clsNetwork
         m_GValveList = Nothing
 
         Dim oneway As String
-        Dim nfrm As Boolean
-        Dim ntot As Boolean
+        Dim doOneWayfromto As Boolean
+        Dim tovalve As Boolean
         Dim geo() As PNT2D
         Dim pt0 As PNT2D
         Dim pt1 As PNT2D
         Dim fn As Integer
         Dim tn As Integer
-        Dim dist As Boolean
+        Dim doOneWaytoFrom As Boolean
         Dim onewayField As Boolean
         Dim dt As String
 
@@ -256,31 +256,31 @@ Public Class clsNetwork
                 End If
                 row("_tnid") = fnForVal
 
-                nfrm = False
-                ntot = False
+                doOneWayfromto = False
+                tovalve = False
                 'multigraph values
                 If m_NFilter = "none" Or m_NFilter = "ft" Then
-                    nfrm = True
+                    doOneWayfromto = True
                     If onewayField Then
                         Select Case oneway.ToUpper.Trim
                             Case "FT", "Y", "F"
-                                ntot = True
+                                tovalve = True
                             Case Else
-                                ntot = False
+                                tovalve = False
                         End Select
                     End If
                 End If
-                dist = False
-                Dim ntftDist As Boolean = False
+                doOneWaytoFrom = False
+                Dim fromvalve As Boolean = False
                 ' end node if os the staring node is set if the ontrace radio button is selected in the Mapper form
                 If m_NFilter = "none" Or m_NFilter = "tf" Then
-                    dist = True
+                    doOneWaytoFrom = True
                     If onewayField Then
                         Select Case oneway.ToUpper.Trim
                             Case "TF", "X", "T"
-                                ntftDist = True
+                                fromvalve = True
                             Case Else
-                                ntftDist = False
+                                fromvalve = False
                         End Select
                     End If
                 End If
@@ -288,7 +288,7 @@ Public Class clsNetwork
                 ' For example, filter "none", oneway "FT" and a length of 120 give fn to tn with
                 ' dist 120 and tn to fn with dist -1. Row ids run 1, 2, 3 across both directions,
                 ' and both rows carry the line's fid as gsid.
-                If nfrm Then
+                If doOneWayfromto Then
                     irow = m_DSNetwork.Tables("network").Rows.Add()
                     iTp += 1
                     irow("id") = iTp
@@ -312,7 +312,7 @@ Public Class clsNetwork
                         Catch ex As Exception
                         End Try
                     End If
-                    If ntftDist Then
+                    If fromvalve Then
                         ' -1 marks a blocked direction. The shortest path skips it, but
                         ' TraceNetwork still follows it.
                         irow("dist") = -1
@@ -321,7 +321,7 @@ Public Class clsNetwork
                     irow("gsid") = row("fid")
                 End If  'End If FRom to
 
-                If dist Then
+                If doOneWaytoFrom Then
                     irow = m_DSNetwork.Tables("network").Rows.Add()
                     iTp += 1
                     irow("id") = iTp
@@ -342,7 +342,7 @@ Public Class clsNetwork
                         Catch ex As Exception
                         End Try
                     End If
-                    If ntot Then
+                    If tovalve Then
                         irow("dist") = -1
                     End If
                     irow("geometry") = row("geometry")
