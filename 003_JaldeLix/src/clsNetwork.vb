@@ -932,10 +932,10 @@ Public Class clsNetwork
 
         Dim msfake As Boolean = False
         Dim BP_BIG_INFINITY As Integer = 999999999
-        Dim m_BufferScore As Integer
-        Dim m_ScoreNext As Integer
+        Dim mindist As Integer
+        Dim minnode As Integer
         Dim prevDesc As String
-        Dim m_PtsBuf As New Stopwatch
+        Dim dbugtimer As New Stopwatch
         Dim search As Boolean = True
         m_PointsF = Nothing
         Dim res As Boolean = False
@@ -971,7 +971,7 @@ Public Class clsNetwork
             Dim bdisty As Double
 
             Debug.WriteLine(m_Dist.Length)
-            m_PtsBuf.Start()  '(for check performance, purpose)
+            dbugtimer.Start()  '(for check performance, purpose)
             Do While search = True
                 If cur > 0 Then 'cur value has been changed to the smallest value
                 Else
@@ -983,8 +983,8 @@ Public Class clsNetwork
                 End If
                 m_Search(cur) = True
                 curdist = m_Dist(cur) ' calculates the distance
-                m_BufferScore = BP_BIG_INFINITY
-                m_ScoreNext = 0
+                mindist = BP_BIG_INFINITY
+                minnode = 0
                 ValveON = False
                 Dim bufSet As Boolean = False
                 For m = 1 To 5
@@ -1017,9 +1017,9 @@ Public Class clsNetwork
                                         m_PBufferDist(cur) = 0
                                     End If
                                 End If
-                                If m_Dist(m_LineArray(cur, m)) < m_BufferScore Then
-                                    m_BufferScore = m_Dist(m_LineArray(cur, m))
-                                    m_ScoreNext = m_LineArray(cur, m)
+                                If m_Dist(m_LineArray(cur, m)) < mindist Then
+                                    mindist = m_Dist(m_LineArray(cur, m))
+                                    minnode = m_LineArray(cur, m)
                                 End If
 
                             End If
@@ -1030,8 +1030,8 @@ Public Class clsNetwork
                 ReDim Preserve m_PrevNode(m_PrevNodeCnt - 1)
                 'update previous node
                 m_PrevNode(m_PrevNodeCnt - 1) = cur
-                cur = m_ScoreNext
-                ' When no neighbour improved, m_ScoreNext is 0. This then marks slot 0, and the
+                cur = minnode
+                ' When no neighbour improved, minnode is 0. This then marks slot 0, and the
                 ' next pass falls back to GetNextNode.
                 m_Search(cur) = True
                 If msfake = True Then Exit Do ' break
@@ -1127,8 +1127,8 @@ Public Class clsNetwork
                         Exit Do
                     End If
                 Loop
-                m_PtsBuf.Stop()  'for check performance, purpose
-                m_PtsBuf.Start()
+                dbugtimer.Stop()  'for check performance, purpose
+                dbugtimer.Start()
 
                 ' Create Points
                 ReDim m_PointsF(m_PathCnt - 1)
@@ -1140,7 +1140,7 @@ Public Class clsNetwork
                     m_PointsF(m) = p1
                 Next
             End If
-            m_PtsBuf.Stop()  'for check performance, purpose
+            dbugtimer.Stop()  'for check performance, purpose
 
         End If
         retPath = m_PathDesc
