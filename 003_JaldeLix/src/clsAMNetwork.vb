@@ -455,11 +455,11 @@ Public Class clsAMNetwork
         Dim fndf As Boolean
         Dim arr() As PNT2D
         Dim forder As String
-        Dim retuni As String
+        Dim retbuilding As String
         Dim retcampus As String
         Dim retfloor As String
         Dim dt As DataTable = argDsPLines.Tables(0)
-        Dim g, f, c, o, d As Boolean
+        Dim hasCampus, hasFloor, hasBuilding, hasOneway, hasDist As Boolean
         CreateDSNetwork()
         ' The inputs and settings of the build are kept in a sources row, so a saved network
         ' records how it was made.
@@ -472,16 +472,16 @@ Public Class clsAMNetwork
         rowsources("tolerance") = m_Tolerance.ToString
         m_GValveList = Nothing
         If argDsNodes IsNot Nothing Then BuildGValveList2(argDsNodes)
-        o = False
-        d = False
-        f = False
-        g = False
-        c = False
-        f = DataTableColumnExists(dt, "floor")
-        g = DataTableColumnExists(dt, "campus")
-        c = DataTableColumnExists(dt, "building")
-        o = DataTableColumnExists(dt, "oneway")
-        d = DataTableColumnExists(dt, "_dist")
+        hasOneway = False
+        hasDist = False
+        hasFloor = False
+        hasCampus = False
+        hasBuilding = False
+        hasFloor = DataTableColumnExists(dt, "floor")
+        hasCampus = DataTableColumnExists(dt, "campus")
+        hasBuilding = DataTableColumnExists(dt, "building")
+        hasOneway = DataTableColumnExists(dt, "oneway")
+        hasDist = DataTableColumnExists(dt, "_dist")
         If Not DataTableColumnExists(dt, "_fntype") Then
             dt.Columns.Add("_FNType", GetType(Integer))
         End If
@@ -507,7 +507,7 @@ Public Class clsAMNetwork
                     arr = GeoListtoPolyline(drw("wkt_geometry"))
                 End If
                 forder = ""
-                If o = True Then
+                If hasOneway = True Then
                     If Not IsDBNull(drw("oneway")) Then
                         forder = drw("oneway")
                         ' Unrecognised direction codes are blanked, so the line stays two-way.
@@ -523,17 +523,17 @@ Public Class clsAMNetwork
                 fndf = False
                 Dim nodeID As String = ""
                 Debug.WriteLine(drw("muid_g"))
-                If c = True Then
-                    retuni = drw("building").ToString
+                If hasBuilding = True Then
+                    retbuilding = drw("building").ToString
                 Else
-                    retuni = ""
+                    retbuilding = ""
                 End If
-                If f = True Then
+                If hasFloor = True Then
                     retfloor = drw("floor").ToString
                 Else
                     retfloor = ""
                 End If
-                If g = True Then
+                If hasCampus = True Then
                     retcampus = drw("campus").ToString
                 Else
                     retcampus = ""
@@ -541,7 +541,7 @@ Public Class clsAMNetwork
                 End If
                 ' The line's floor, building and campus are passed along, so an end near several
                 ' stacked nodes attaches to the one on the same level.
-                fnode = FindNodePoint(startP, fndf, nodeID, retfloor, retuni, retcampus)
+                fnode = FindNodePoint(startP, fndf, nodeID, retfloor, retbuilding, retcampus)
 
                 If fndf = True Then
                     drw("_fntype") = 1
@@ -549,7 +549,7 @@ Public Class clsAMNetwork
                     drw("_fntype") = 0
                 End If
                 drw("_fnid") = nodeID
-                tnode = FindNodePoint(endP, fndf, nodeID, retfloor, retuni, retcampus)
+                tnode = FindNodePoint(endP, fndf, nodeID, retfloor, retbuilding, retcampus)
                 If fndf = True Then
                     drw("_tntype") = 1
                 Else
@@ -567,7 +567,7 @@ Public Class clsAMNetwork
                 ' "tf" to-from only, anything else none.
                 If m_NFilter = "none" Or m_NFilter = "ft" Then
                     doOneWayfromto = True
-                    If o = True Then
+                    If hasOneway = True Then
                         Select Case forder.ToUpper.Trim()
                             ' Same direction codes as the file build; a closed direction gets dist
                             ' -1 and is skipped on load.
@@ -582,7 +582,7 @@ Public Class clsAMNetwork
                 Dim fromvalve As Boolean = False
                 If m_NFilter = "none" Or m_NFilter = "tf" Then
                     doOneWaytoFrom = True
-                    If o = True Then
+                    If hasOneway = True Then
                         Select Case forder.ToUpper.Trim()
                             Case "TF", "X", "T"
                                 fromvalve = True
@@ -601,7 +601,7 @@ Public Class clsAMNetwork
                     ' The measured length is the default. A positive _dist replaces it, while
                     ' zero, negative or null keeps the measured value.
                     newlinerow("dist") = MeasureDistanceLL2(arr)
-                    If d Then
+                    If hasDist Then
                         If Not IsDBNull(drw("_dist")) Then
                             If drw("_dist") > 0 Then newlinerow("dist") = drw("_dist")
                         End If
@@ -636,7 +636,7 @@ Public Class clsAMNetwork
                     newlinerow("tonode") = fnode
                     newlinerow("dist") = 0
                     newlinerow("dist") = MeasureDistanceLL2(arr)
-                    If d = True Then
+                    If hasDist = True Then
                         If Not IsDBNull(drw("_dist")) Then
                             If drw("_dist") > 0 Then newlinerow("dist") = drw("_dist")
                         End If
