@@ -966,30 +966,30 @@ Public Class clsAMNetwork
         m_FndValve = Nothing
         m_FndValve = New List(Of Integer)
         ' This has m_Nodes.Length + 1 slots, because ReDim takes an upper bound.
-        Dim m_FLineArr(m_Nodes.Length) As Integer
+        Dim Stat(m_Nodes.Length) As Integer
         For i As Integer = 0 To m_Nodes.Length
-            m_FLineArr(i) = -1
+            Stat(i) = -1
             ' Closed nodes arrive as a "|"-delimited string, and each id must be enclosed by
             ' pipes, e.g. "|12|40|". A closed node starts at 2, so it is never expanded, though
             ' edges into it are still listed.
             If argClosedNodes.Contains("|" & i.ToString & "|") Then
-                m_FLineArr(i) = 2
+                Stat(i) = 2
             End If
 
         Next
         ' Setting the start to 0 here overrides a closed start.
-        m_FLineArr(StartNode) = 0
+        Stat(StartNode) = 0
         ' If the start is a valve outside the filter zone, it is recorded and blocked, and the
         ' flood begins from StartNode2 instead. If StartNode2 is also such a valve, both are
         ' recorded and nothing is expanded. StartNode2 is only used when StartNode is a valve.
         If argValveIsolation Then
             If m_NodesType(StartNode) = 1 And CheckforFilterZone(StartNode) = False Then
                 m_FndValve.Add(StartNode)
-                m_FLineArr(StartNode) = 2
-                m_FLineArr(StartNode2) = 0
+                Stat(StartNode) = 2
+                Stat(StartNode2) = 0
                 If m_NodesType(StartNode2) = 1 And CheckforFilterZone(StartNode2) = False Then
                     m_FndValve.Add(StartNode2)
-                    m_FLineArr(StartNode2) = 2
+                    Stat(StartNode2) = 2
                 End If
             End If
         End If
@@ -997,16 +997,16 @@ Public Class clsAMNetwork
         ' Full passes repeat until one finds no state-0 node. Each node is expanded once.
         Do While cont = True
             cont = False
-            For i As Integer = 0 To m_FLineArr.Length - 1
-                If m_FLineArr(i) = 0 Then
-                    m_FLineArr(i) = 2
+            For i As Integer = 0 To Stat.Length - 1
+                If Stat(i) = 0 Then
+                    Stat(i) = 2
                     cont = True
                     For j As Integer = 1 To 5
                         fnode = m_LineArray(i, j)
 
                         If fnode <> 0 Then
-                            If m_FLineArr(fnode) <> 2 Then
-                                m_FLineArr(fnode) = 0
+                            If Stat(fnode) <> 2 Then
+                                Stat(fnode) = 0
                                 ' The line id is added whether or not the far node is already
                                 ' done, so m_FIDList can hold the same id more than once.
                                 m_FIDList.Add(m_LineFID(i, j))
@@ -1017,7 +1017,7 @@ Public Class clsAMNetwork
                                     If m_NodesType(fnode) = 1 And CheckforFilterZone(fnode) = False Then
                                         If m_FndValve Is Nothing Then m_FndValve = New List(Of Integer)
                                         m_FndValve.Add(fnode)
-                                        m_FLineArr(fnode) = 2
+                                        Stat(fnode) = 2
                                     End If
                                 End If
                             Else
@@ -1034,15 +1034,15 @@ Public Class clsAMNetwork
         ' zone go back to 0, leaving only those inside at 2.
         If argValveIsolation = False Then
             If m_FilterZone IsNot Nothing Then
-                For i As Integer = 0 To m_FLineArr.Length - 1
-                    If m_FLineArr(i) = 2 Then
-                        If CheckforFilterZone(i) = False Then m_FLineArr(i) = 0
+                For i As Integer = 0 To Stat.Length - 1
+                    If Stat(i) = 2 Then
+                        If CheckforFilterZone(i) = False Then Stat(i) = 0
                     End If
                 Next
             End If
 
         End If
-        Return m_FLineArr
+        Return Stat
 
     End Function
     Friend Function GetNodeDesc(argIndex As Integer) As String
@@ -1141,8 +1141,8 @@ Public Class clsAMNetwork
                         Dim fn As Integer = row("fromnode")
                         Dim tn As Integer = row("tonode")
                         Dim dst As Integer = row("dist")
-                        Dim arrow As Integer = row("ogc_fid")
-                        Dim f As Integer = row("ogc_fid")
+                        Dim vValve As Integer = row("ogc_fid")
+                        Dim vFid As Integer = row("ogc_fid")
 
                         If Not IsDBNull(row("description")) Then
                             dtstr = row("description")
@@ -1163,8 +1163,8 @@ Public Class clsAMNetwork
                                 m_LineDist(fn, i) = dst
                                 m_LineDesc(fn, i) = dtstr
                                 ' Both m_LineValve and m_LineFID hold the line's ogc_fid.
-                                m_LineValve(fn, i) = arrow
-                                m_LineFID(fn, i) = f
+                                m_LineValve(fn, i) = vValve
+                                m_LineFID(fn, i) = vFid
                                 If usegeo = True Then
                                     If geoObj IsNot Nothing Then
                                         m_LineGeom(fn, i) = geoObj
