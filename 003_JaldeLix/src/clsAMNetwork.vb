@@ -1226,13 +1226,13 @@ Public Class clsAMNetwork
         Dim stp As New PNT2D
         Dim srchnode As Integer
         Dim z As Boolean
-        Dim a As Boolean = False
+        Dim ValveON As Boolean = False
         Dim minnode As Integer
         Dim i As Integer
         Dim snode As Integer
         Dim lonode As Integer
         Dim cont As Boolean
-        Dim RetVal As Integer = 999999999
+        Dim mindist As Integer = 999999999
         Dim dbugtimer As New Stopwatch
         cont = True
         m_PointsF = Nothing
@@ -1272,7 +1272,7 @@ Public Class clsAMNetwork
                 End If
                 m_Search(srchnode) = True
                 cdist = m_Dist(srchnode)
-                RetVal = 999999999
+                mindist = 999999999
                 minnode = 0
                 found = False
                 For k As Integer = 1 To 5
@@ -1309,8 +1309,8 @@ Public Class clsAMNetwork
                                 ' The nearest neighbour improved in this step becomes the next
                                 ' node to expand. When none improved, minnode stays 0 and
                                 ' GetNextNode picks the next one.
-                                If m_Dist(m_LineArray(srchnode, k)) < RetVal Then
-                                    RetVal = m_Dist(m_LineArray(srchnode, k))
+                                If m_Dist(m_LineArray(srchnode, k)) < mindist Then
+                                    mindist = m_Dist(m_LineArray(srchnode, k))
                                     minnode = m_LineArray(srchnode, k)
                                 End If
                             End If
@@ -1340,7 +1340,7 @@ Public Class clsAMNetwork
                 m_PathDesc(0) = "Start|" & lonode.ToString & "|" & m_Dist(lonode).ToString
                 m_PathCnt = 1
                 Do While cont = True
-                    RetVal = m_Dist(srchnode)
+                    mindist = m_Dist(srchnode)
                     minnode = 0
 
                     For k As Integer = 1 To 5
@@ -1348,19 +1348,19 @@ Public Class clsAMNetwork
                         ' edge back to this node is -1. The start has distance 0, so it would fail
                         ' the "> 0" test used for other neighbours.
                         If m_LineArray(srchnode, k) = snode Then
-                            a = False
+                            ValveON = False
                             For p As Integer = 1 To 5
                                 If m_LineArray(snode, p) = srchnode Then
                                     If m_LineDist(snode, p) = -1 Then
-                                        a = True
+                                        ValveON = True
 
                                     End If
 
                                 End If
                             Next
-                            If a = False Then
+                            If ValveON = False Then
                                 minnode = m_LineArray(srchnode, k)
-                                RetVal = m_Dist(m_LineArray(srchnode, k))
+                                mindist = m_Dist(m_LineArray(srchnode, k))
                                 cdesc = m_LineDesc(srchnode, k)
 
                                 Exit For
@@ -1376,21 +1376,21 @@ Public Class clsAMNetwork
                                 ' back edge plus its own distance does not exceed the current
                                 ' node's distance is taken.
                                 If m_Dist(m_LineArray(srchnode, k)) > 0 Then
-                                    a = False
+                                    ValveON = False
                                     For p As Integer = 1 To 5
                                         If m_LineArray(m_LineArray(srchnode, k), p) = srchnode Then
                                             If m_LineDist(m_LineArray(srchnode, k), p) = -1 Then
-                                                a = True
+                                                ValveON = True
                                             End If
                                         End If
                                     Next
-                                    If a = False Then
-                                        If m_Dist(m_LineArray(srchnode, k)) < RetVal Then
+                                    If ValveON = False Then
+                                        If m_Dist(m_LineArray(srchnode, k)) < mindist Then
                                             For p As Integer = 1 To 5
                                                 If m_LineArray(m_LineArray(srchnode, k), p) = srchnode Then
-                                                    If m_LineDist(m_LineArray(srchnode, k), p) + m_Dist(m_LineArray(srchnode, k)) <= RetVal Then
+                                                    If m_LineDist(m_LineArray(srchnode, k), p) + m_Dist(m_LineArray(srchnode, k)) <= mindist Then
                                                         minnode = m_LineArray(srchnode, k)
-                                                        RetVal = m_Dist(m_LineArray(srchnode, k))
+                                                        mindist = m_Dist(m_LineArray(srchnode, k))
                                                         cdesc = m_LineDesc(srchnode, k)
                                                     End If
                                                 End If
@@ -1410,7 +1410,7 @@ Public Class clsAMNetwork
                         ReDim Preserve m_Path(m_PathCnt - 1)
                         ReDim Preserve m_PathDesc(m_PathCnt - 1)
                         m_Path(m_PathCnt - 1) = minnode
-                        m_PathDesc(m_PathCnt - 1) = cdesc & "|" & minnode.ToString & "|" & RetVal.ToString
+                        m_PathDesc(m_PathCnt - 1) = cdesc & "|" & minnode.ToString & "|" & mindist.ToString
                         If minnode = snode Then
                             Exit Do
                         Else
@@ -1444,13 +1444,13 @@ Public Class clsAMNetwork
         Dim stp As New PNT2D
         Dim srchnode As Integer
         Dim z As Boolean
-        Dim a As Boolean = False
+        Dim ValveON As Boolean = False
         Dim minnode As Integer
         Dim i As Integer
         Dim snode As Integer
         Dim lonode As Integer
         Dim cont As Boolean
-        Dim RetVal As Integer = 999999999
+        Dim mindist As Integer = 999999999
         Dim dbugtimer As New Stopwatch
         cont = True
         m_PointsF = Nothing
@@ -1487,7 +1487,7 @@ Public Class clsAMNetwork
                 End If
                 m_Search(srchnode) = True
                 cdist = m_Dist(srchnode)
-                RetVal = 999999999
+                mindist = 999999999
                 minnode = 0
                 found = False
                 For k As Integer = 1 To 5
@@ -1515,8 +1515,8 @@ Public Class clsAMNetwork
                                     End If
                                 Else
                                 End If
-                                If m_Dist(m_LineArray(srchnode, k)) < RetVal Then
-                                    RetVal = m_Dist(m_LineArray(srchnode, k))
+                                If m_Dist(m_LineArray(srchnode, k)) < mindist Then
+                                    mindist = m_Dist(m_LineArray(srchnode, k))
                                     minnode = m_LineArray(srchnode, k)
                                 End If
                             End If
@@ -1544,24 +1544,24 @@ Public Class clsAMNetwork
                 m_PathDesc(0) = "Start|" & lonode.ToString & "|" & m_Dist(lonode).ToString
                 m_PathCnt = 1
                 Do While cont = True
-                    RetVal = m_Dist(srchnode)
+                    mindist = m_Dist(srchnode)
                     minnode = 0
 
                     For k As Integer = 1 To 5
                         If m_LineArray(srchnode, k) = snode Then
-                            a = False
+                            ValveON = False
                             For p As Integer = 1 To 5
                                 If m_LineArray(snode, p) = srchnode Then
                                     If m_LineDist(snode, p) = -1 Then
-                                        a = True
+                                        ValveON = True
 
                                     End If
 
                                 End If
                             Next
-                            If a = False Then
+                            If ValveON = False Then
                                 minnode = m_LineArray(srchnode, k)
-                                RetVal = m_Dist(m_LineArray(srchnode, k))
+                                mindist = m_Dist(m_LineArray(srchnode, k))
                                 cdesc = m_LineDesc(srchnode, k)
 
                                 Exit For
@@ -1573,21 +1573,21 @@ Public Class clsAMNetwork
 
 
                                 If m_Dist(m_LineArray(srchnode, k)) > 0 Then
-                                    a = False
+                                    ValveON = False
                                     For p As Integer = 1 To 5
                                         If m_LineArray(m_LineArray(srchnode, k), p) = srchnode Then
                                             If m_LineDist(m_LineArray(srchnode, k), p) = -1 Then
-                                                a = True
+                                                ValveON = True
                                             End If
                                         End If
                                     Next
-                                    If a = False Then
-                                        If m_Dist(m_LineArray(srchnode, k)) < RetVal Then
+                                    If ValveON = False Then
+                                        If m_Dist(m_LineArray(srchnode, k)) < mindist Then
                                             For p As Integer = 1 To 5
                                                 If m_LineArray(m_LineArray(srchnode, k), p) = srchnode Then
-                                                    If m_LineDist(m_LineArray(srchnode, k), p) + m_Dist(m_LineArray(srchnode, k)) <= RetVal Then
+                                                    If m_LineDist(m_LineArray(srchnode, k), p) + m_Dist(m_LineArray(srchnode, k)) <= mindist Then
                                                         minnode = m_LineArray(srchnode, k)
-                                                        RetVal = m_Dist(m_LineArray(srchnode, k))
+                                                        mindist = m_Dist(m_LineArray(srchnode, k))
                                                         cdesc = m_LineDesc(srchnode, k)
                                                     End If
                                                 End If
@@ -1605,7 +1605,7 @@ Public Class clsAMNetwork
                         ReDim Preserve m_Path(m_PathCnt - 1)
                         ReDim Preserve m_PathDesc(m_PathCnt - 1)
                         m_Path(m_PathCnt - 1) = minnode
-                        m_PathDesc(m_PathCnt - 1) = cdesc & "|" & minnode.ToString & "|" & RetVal.ToString
+                        m_PathDesc(m_PathCnt - 1) = cdesc & "|" & minnode.ToString & "|" & mindist.ToString
                         If minnode = snode Then
                             Exit Do
                         Else
