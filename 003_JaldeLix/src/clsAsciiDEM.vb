@@ -347,7 +347,7 @@ Class clsAsciiDEM
             Try
                 lddX = 0.0#
                 lddY = 0.0#
-                Dim ldX As Integer = 6
+                Dim lHeaderLines As Integer = 6
 
                 For j As Integer = 0 To 6
                     Dim sModel As String = rReader.ReadLine
@@ -378,29 +378,29 @@ Class clsAsciiDEM
 
                 'Locate the Header information
                 If lddX <> 0 Then
-                    ldX = 7
+                    lHeaderLines = 7
                 Else
                     lddX = lSize
                     lddY = lSize
                 End If
 
                 'Total Rows and Cols
-                Dim lRows2 As Integer = lYCells + ldX
+                Dim lRows2 As Integer = lYCells + lHeaderLines
                 ' Rows are counted up from yllcorner. Int floors, so y exactly on the lower edge
                 ' gives 0, and that row is excluded by the test below.
-                Dim lColNum As Integer = Int((lY - lYcoord) / lddY)
-                Dim lRowNum As Integer
+                Dim lRowNum As Integer = Int((lY - lYcoord) / lddY)
+                Dim lColNum As Integer
 
-                If lColNum > 0 And lColNum < lYCells Then
+                If lRowNum > 0 And lRowNum < lYCells Then
                     'Based on Lower Left Coord we can find the appropriate cell number
-                    lColNum = lRows2 - lColNum
+                    lRowNum = lRows2 - lRowNum
 
                     'Read to The Row
                     rReader = New System.IO.StreamReader(m_File)
                     Dim sModel2 As String = ""
-                    ' Reading lColNum + 1 lines leaves sModel2 holding the line at zero-based
-                    ' index lColNum.
-                    For j As Integer = 0 To lColNum
+                    ' Reading lRowNum + 1 lines leaves sModel2 holding the line at zero-based
+                    ' index lRowNum.
+                    For j As Integer = 0 To lRowNum
                         sModel2 = rReader.ReadLine
                     Next
                     rReader.Close()
@@ -409,10 +409,10 @@ Class clsAsciiDEM
                     Dim sData As String = sModel2.Trim
                     Dim sModel As String() = sData.Split(" ")
 
-                    lRowNum = Int((lX - lXcoord) / lddX)
+                    lColNum = Int((lX - lXcoord) / lddX)
 
-                    If lRowNum >= 0 And lRowNum < lXCells Then
-                        Return sModel(lRowNum)
+                    If lColNum >= 0 And lColNum < lXCells Then
+                        Return sModel(lColNum)
                     End If
 
                 End If
@@ -596,7 +596,7 @@ Class clsAsciiDEM
             Try
                 lddX = 0.0#
                 lddY = 0.0#
-                Dim ldX As Integer = 6
+                Dim lHeaderLines As Integer = 6
 
                 For j As Integer = 0 To 6
                     Dim sModel As String = m_sDem(j)
@@ -624,36 +624,36 @@ Class clsAsciiDEM
 
                 'Locate the Header information
                 If lddX <> 0 Then
-                    ldX = 7
+                    lHeaderLines = 7
                 Else
                     lddX = lSize
                     lddY = lSize
                 End If
 
                 'Total Rows and Cols
-                Dim lRows2 As Integer = lYCells + ldX
-                Dim lRowNum As Integer
+                Dim lRows2 As Integer = lYCells + lHeaderLines
+                Dim lColNum As Integer
                 ' Rounded rather than floored. For example, with yllcorner 0 and cell size 10, y =
                 ' 25 becomes 20 after the shift and gives row 2 from the bottom.
-                Dim lColNum As Integer = Math.Round(((lY - lYcoord) / lddY))
+                Dim lRowNum As Integer = Math.Round(((lY - lYcoord) / lddY))
 
-                If lColNum >= 0 And lColNum < lYCells Then
+                If lRowNum >= 0 And lRowNum < lYCells Then
                     'Based on Lower Left Coord we can find the appropriate cell number
-                    lColNum = lRows2 - (lColNum)
+                    lRowNum = lRows2 - (lRowNum)
 
 
-                    Dim sData As String = m_sDem(lColNum - 1).Trim
+                    Dim sData As String = m_sDem(lRowNum - 1).Trim
                     Dim sfX As Double = ((lX - lXcoord) / lddX)
                     ' Assigning a Double to an Integer rounds to the nearest value, with halves
                     ' going to the even one.
-                    lRowNum = ((lX - lXcoord) / lddX)
+                    lColNum = ((lX - lXcoord) / lddX)
                     ' A column equal to ncols is accepted and clamped to the last column.
-                    If lRowNum >= 0 And lRowNum <= lXCells Then
-                        Dim ldX3 As Integer = lRowNum
-                        If ldX3 = lXCells Then
-                            ldX3 = ldX3 - 1
+                    If lColNum >= 0 And lColNum <= lXCells Then
+                        Dim lCol As Integer = lColNum
+                        If lCol = lXCells Then
+                            lCol = lCol - 1
                         End If
-                        Return m_LDEM(lColNum - 1)(ldX3)
+                        Return m_LDEM(lRowNum - 1)(lCol)
                     End If
                 End If
                 Return "NO DATA"
@@ -680,7 +680,7 @@ Class clsAsciiDEM
             Try
                 lddX = 0.0#
                 lddY = 0.0#
-                Dim ldX As Integer = 6
+                Dim lHeaderLines As Integer = 6
 
                 For j As Integer = 0 To 6
                     Dim sModel As String = m_Dem(j)
@@ -708,29 +708,29 @@ Class clsAsciiDEM
 
                 'Locate the Header information
                 If lddX <> 0 Then
-                    ldX = 7
+                    lHeaderLines = 7
                 Else
                     lddX = lSize
                     lddY = lSize
                 End If
 
                 'Total Rows and Cols
-                Dim lRows2 As Integer = lYCells + ldX
-                Dim lRowNum As Integer
+                Dim lRows2 As Integer = lYCells + lHeaderLines
+                Dim lColNum As Integer
                 ' Floors, so row 0 is the bottom row and is accepted by the test below.
-                Dim lColNum As Integer = Int((lY - lYcoord) / lddY)
+                Dim lRowNum As Integer = Int((lY - lYcoord) / lddY)
 
-                If lColNum >= 0 And lColNum < lYCells Then
+                If lRowNum >= 0 And lRowNum < lYCells Then
                     'Based on Lower Left Coord we can find the appropriate cell number
-                    lColNum = lRows2 - (lColNum)
+                    lRowNum = lRows2 - (lRowNum)
 
-                    Dim sData As String = m_Dem(lColNum - 1).Trim
+                    Dim sData As String = m_Dem(lRowNum - 1).Trim
                     Dim sModel As String() = sData.Split(" ")
 
 
-                    lRowNum = Int((lX - lXcoord) / lddX)
-                    If lRowNum >= 0 And lRowNum < lXCells Then
-                        Return sModel(lRowNum)
+                    lColNum = Int((lX - lXcoord) / lddX)
+                    If lColNum >= 0 And lColNum < lXCells Then
+                        Return sModel(lColNum)
                     End If
                 End If
                 Return "NO DATA"
