@@ -427,8 +427,8 @@ Public Class frmAddTool
             ' When no name part is stored, all four parts are filled by splitting the full street
             ' value instead.
             If txtSTRNAME.Text = "" Then
-                Dim xStrings As New clsNameAbbr
-                Dim stAddr As clsNameAbbr.StandardAddress = xStrings.SplitAddress(oRow("street"))
+                Dim nameAbbr As New clsNameAbbr
+                Dim stAddr As clsNameAbbr.StandardAddress = nameAbbr.SplitAddress(oRow("street"))
                 txtSTRDIR.Text = stAddr.StrDir
                 txtSTRNAME.Text = stAddr.StrName
                 txtSTRTYPE.Text = stAddr.StrType
@@ -569,7 +569,7 @@ Public Class frmAddTool
     Private Function GetCheckedListSQL(Optional argSelectedOnly As Boolean = False) As String
         Try
             Dim SQL As String = m_SQL & " where "
-            Dim cnt As Boolean = False
+            Dim found As Boolean = False
 
             For Each li As ListViewItem In ListView1.Items
                 If argSelectedOnly Then
@@ -579,7 +579,7 @@ Public Class frmAddTool
                         Dim oRows As System.Data.DataRow
                         oRows = m_DS.Tables(0).Rows(li.Tag)
                         SQL += "gsid = " & oRows("gsid") & " or "
-                        cnt = True
+                        found = True
 
                     End If
                 Else
@@ -587,7 +587,7 @@ Public Class frmAddTool
                         Dim oRows As System.Data.DataRow
                         oRows = m_DS.Tables(0).Rows(li.Tag)
                         SQL += "gsid = " & oRows("gsid") & " or "
-                        cnt = True
+                        found = True
                     End If
                 End If
 
@@ -596,7 +596,7 @@ Public Class frmAddTool
             ' gsid = 15 or " becomes "... where gsid = 12 or gsid = 15". When nothing matched,
             ' this cuts into " where " instead, but that text is thrown away just below.
             SQL = SQL.Remove(SQL.Length - 4)
-            If cnt = False Then
+            If found = False Then
                 SQL = ""
             End If
             Return SQL
