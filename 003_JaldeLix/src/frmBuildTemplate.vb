@@ -35,9 +35,9 @@ Class frmBuildTemplate
         ' becomes "Weekly.wfprint.xml" and "Weekly.WFPRINT.XML" stays as typed.
         If Not m_Name.ToLower.EndsWith(".wfprint.xml") Then m_Name = m_Name & ".wfprint.xml"
         If File.Exists(m_Pth & "\" & m_Name) Then
-            Dim argds = New DataSet()
-            argds.ReadXml(m_Pth & "\" & m_Name, XmlReadMode.ReadSchema)
-            m_ds = argds
+            Dim ds = New DataSet()
+            ds.ReadXml(m_Pth & "\" & m_Name, XmlReadMode.ReadSchema)
+            m_ds = ds
             ' Tables are read by position, so the file must hold Rows, Columns, Fields and
             ' Settings in exactly this order, the order the new-template branch below creates
             ' them.
@@ -65,33 +65,33 @@ Class frmBuildTemplate
         Else
             ' A name with no file behind it starts an empty template, which the SaveXML below
             ' writes straight to disk.
-            Dim argds = New DataSet("Grid")
-            Dim argdt1 = New DataTable("Rows")
-            argdt1.Columns.Add("RowID")
-            argdt1.Columns.Add("Header")
-            Dim argdt2 = New DataTable("Columns")
-            argdt2.Columns.Add("ColumnID")
-            argdt2.Columns.Add("RowID")
-            argdt2.Columns.Add("Width")
-            Dim argdt3 = New DataTable("Fields")
-            argdt3.Columns.Add("ColumnID")
-            argdt3.Columns.Add("Type")
-            argdt3.Columns.Add("Label")
-            argdt3.Columns.Add("Value")
-            argdt3.Columns.Add("Field")
-            Dim argdt4 = New DataTable("Settings")
-            argdt4.Columns.Add("TemplateName")
-            argdt4.Columns.Add("PhotoHeader", GetType(Boolean))
-            argdt4.Columns.Add("MapHeader", GetType(Boolean))
-            argds.Tables.Add(argdt1)
-            argds.Tables.Add(argdt2)
-            argds.Tables.Add(argdt3)
-            argds.Tables.Add(argdt4)
-            m_ds = argds
-            m_dt1 = argdt1
-            m_dt2 = argdt2
-            m_dt3 = argdt3
-            m_dt4 = argdt4
+            Dim ds = New DataSet("Grid")
+            Dim dt1 = New DataTable("Rows")
+            dt1.Columns.Add("RowID")
+            dt1.Columns.Add("Header")
+            Dim dt2 = New DataTable("Columns")
+            dt2.Columns.Add("ColumnID")
+            dt2.Columns.Add("RowID")
+            dt2.Columns.Add("Width")
+            Dim dt3 = New DataTable("Fields")
+            dt3.Columns.Add("ColumnID")
+            dt3.Columns.Add("Type")
+            dt3.Columns.Add("Label")
+            dt3.Columns.Add("Value")
+            dt3.Columns.Add("Field")
+            Dim dt4 = New DataTable("Settings")
+            dt4.Columns.Add("TemplateName")
+            dt4.Columns.Add("PhotoHeader", GetType(Boolean))
+            dt4.Columns.Add("MapHeader", GetType(Boolean))
+            ds.Tables.Add(dt1)
+            ds.Tables.Add(dt2)
+            ds.Tables.Add(dt3)
+            ds.Tables.Add(dt4)
+            m_ds = ds
+            m_dt1 = dt1
+            m_dt2 = dt2
+            m_dt3 = dt3
+            m_dt4 = dt4
         End If
         ClearHeaderText()
         ListView1.Items.Clear()
@@ -271,17 +271,17 @@ Class frmBuildTemplate
     End Sub
 
     Private Sub butAdd1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butAdd1.Click
-        Dim argfrmPickColumn = New frmPickColumn
+        Dim frmPick = New frmPickColumn
         For Each sfld In m_FList
-            argfrmPickColumn.ListBox1.Items.Add(sfld)
+            frmPick.ListBox1.Items.Add(sfld)
         Next
-        If argfrmPickColumn.ListBox1.Items.Count > 0 Then argfrmPickColumn.ListBox1.SelectedIndex = 0
-        argfrmPickColumn.ShowDialog()
+        If frmPick.ListBox1.Items.Count > 0 Then frmPick.ListBox1.SelectedIndex = 0
+        frmPick.ShowDialog()
         ' The picker is modal, so it is disposed explicitly below once its result has been read.
-        If argfrmPickColumn.Cancel Then
+        If frmPick.Cancel Then
             'do nothing
         Else
-            Dim val = argfrmPickColumn.ListBox1.SelectedItem.ToString
+            Dim val = frmPick.ListBox1.SelectedItem.ToString
             ' Index 0 is the field name and index 1 the alias, following the "Field|Alias" form of
             ' m_FList.
             Dim array1() As String = val.Split("|"c)
@@ -289,8 +289,8 @@ Class frmBuildTemplate
             r.SubItems.Add(array1(1))
             SaveDefinition()
         End If
-        argfrmPickColumn.Dispose()
-        argfrmPickColumn = Nothing
+        frmPick.Dispose()
+        frmPick = Nothing
     End Sub
     Private Sub SaveDefinition()
         Dim selhdr = cboHeaders.Text
@@ -454,22 +454,22 @@ Class frmBuildTemplate
     End Sub
 
     Private Sub butAdd2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butAdd2.Click
-        Dim argfrmPickColumn = New frmPickColumn
+        Dim frmPick = New frmPickColumn
         For Each sfld In m_FList
-            argfrmPickColumn.ListBox1.Items.Add(sfld)
+            frmPick.ListBox1.Items.Add(sfld)
         Next
-        If argfrmPickColumn.ListBox1.Items.Count > 0 Then argfrmPickColumn.ListBox1.SelectedIndex = 0
-        argfrmPickColumn.ShowDialog()
-        If argfrmPickColumn.Cancel Then
+        If frmPick.ListBox1.Items.Count > 0 Then frmPick.ListBox1.SelectedIndex = 0
+        frmPick.ShowDialog()
+        If frmPick.Cancel Then
             'do nothing
         Else
-            Dim val = argfrmPickColumn.ListBox1.SelectedItem.ToString
+            Dim val = frmPick.ListBox1.SelectedItem.ToString
             Dim array1() As String = val.Split("|"c)
             Dim r = ListView3.Items.Add(array1(0))
             r.SubItems.Add(array1(1))
             SaveDefinition()
         End If
-        argfrmPickColumn.Dispose()
-        argfrmPickColumn = Nothing
+        frmPick.Dispose()
+        frmPick = Nothing
     End Sub
 End Class
