@@ -106,9 +106,9 @@ Class clsGeoid12
                 Dim strArrayList As New List(Of String)
                 For i As Integer = 0 To 142
                     Dim strSplit2() As String = iGeoidData(iRod2 + i).Split(CChar(" "))
-                    For Each sFile As String In strSplit2
-                        If (Not sFile.Trim = "") Then
-                            strArrayList.Add(sFile)
+                    For Each sToken As String In strSplit2
+                        If (Not sToken.Trim = "") Then
+                            strArrayList.Add(sToken)
                         End If
                     Next
                 Next
@@ -379,9 +379,9 @@ Class clsGeoid12
                 Dim strArrayList As New List(Of String)
                 For i As Integer = 0 To 525
                     Dim strSplit2() As String = iGeoidData(iRod2 + i).Split(CChar(" "))
-                    For Each sFile As String In strSplit2
-                        If (Not sFile.Trim = "") Then
-                            strArrayList.Add(sFile)
+                    For Each sToken As String In strSplit2
+                        If (Not sToken.Trim = "") Then
+                            strArrayList.Add(sToken)
                         End If
                     Next
                 Next
