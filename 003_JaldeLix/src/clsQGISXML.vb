@@ -30,7 +30,7 @@ Class clsQGISXML
     ''' (10,20) and (30,40). Each text part is converted to the coordinate type implicitly, so a
     ''' part that is not a number throws.
     ''' </summary>
-    Private Function coordinatestoxml(ByVal argXY As String) As PNT2D()
+    Private Function CoordinatesToPoints(ByVal argXY As String) As PNT2D()
         Dim str As String = argXY
         Dim strary() As String = str.Split(",")
         Dim result(0 To CInt(strary.Length / 2) - 1) As PNT2D
@@ -108,7 +108,7 @@ Class clsQGISXML
                 ' are removed. [[1.5,2.5],[3.5,4.5]] becomes "1.5,2.5,3.5,4.5". Ring and part
                 ' boundaries of polygons and multi-geometries are not kept: all their positions
                 ' end up in one flat sequence. Positions must hold exactly two numbers, because
-                ' coordinatestoxml reads the list in pairs.
+                ' CoordinatesToPoints reads the list in pairs.
                 coordinates = coordinates.Replace(" ", "")
                 coordinates = coordinates.Replace("""", "")
                 coordinates = coordinates.Replace(vbCrLf, "")
@@ -399,7 +399,7 @@ Class clsQGISXML
 
                     ' The geometry values are written after the property copy, so they replace any
                     ' same-named source property for the fields each case sets.
-                    Dim results = coordinatestoxml(xObj.geometry)
+                    Dim results = CoordinatesToPoints(xObj.geometry)
                     Select Case xObj.type.ToLower
                         ' Only the first position is used. Min and max both equal it, and length,
                         ' area and vertex count are zero. An empty coordinate list throws here and
@@ -644,7 +644,7 @@ Class clsQGISXML
 
                     Next
 
-                    Dim results = coordinatestoxml(xObj.geometry)
+                    Dim results = CoordinatesToPoints(xObj.geometry)
                     Select Case xObj.type.ToLower
                         Case "point"
 
