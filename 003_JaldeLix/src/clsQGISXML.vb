@@ -203,34 +203,34 @@ Class clsQGISXML
             ' Scans the raw property text for a colon followed, one or two characters later, by a
             ' quote, which marks a text value. It records the positions of commas met while
             ' reading on from there to the quote ending the value, for the underscore swap below.
-            Dim x1 As Char() = properties.ToArray
+            Dim chars As Char() = properties.ToArray
             Dim CommaCheck As New List(Of Integer)
             Dim goodCommas As New List(Of Integer)
             Dim quoteCnt As Integer = 0
-            Dim xxx As Integer
-            For xx As Integer = 0 To x1.Length - 1
+            Dim j As Integer
+            For i As Integer = 0 To chars.Length - 1
                 quoteCnt = 0
-                If x1(xx) = ":" Then
+                If chars(i) = ":" Then
 
-                    If x1(xx + 1) = """"c Or x1(xx + 2) = """"c Then
+                    If chars(i + 1) = """"c Or chars(i + 2) = """"c Then
                         '  have value after ":"                      get comma that follows
-                        For xxx = xx To x1.Length - 1
-                            If x1(xxx) = """"c Then
+                        For j = i To chars.Length - 1
+                            If chars(j) = """"c Then
 
-                                If x1(xxx + 1) = "," Then
+                                If chars(j + 1) = "," Then
                                     quoteCnt = quoteCnt + 1
                                 End If
                             End If
                             If quoteCnt < 1 Then
-                                If x1(xxx) = "," Then
-                                    CommaCheck.Add(xxx)
+                                If chars(j) = "," Then
+                                    CommaCheck.Add(j)
                                 End If
                             Else
                                 Exit For
                             End If
 
                         Next
-                        xx = xxx
+                        i = j
                     End If
                 End If
 
