@@ -919,7 +919,7 @@ Class clsQGISXML
 
         Dim strArray() As String = System.IO.File.ReadAllLines(argFile)
 
-        Dim col_def As String = ""
+        Dim geomType As String = ""
         Dim colDef() As String
         Dim row_def As String
         Dim propList As New List(Of String)
@@ -1018,7 +1018,7 @@ Class clsQGISXML
             geometry = GetXMLStringValue("xy", row_def)
             If Not (geometry = "") Then
                 geometry = GetXMLStringValue("geometrytype", row_def)
-                col_def = geometry
+                geomType = geometry
                 layerdef = m_DS.Tables(0).Rows.Add
                 For Each xcol As DataColumn In m_DS.Tables(0).Columns
                     Dim tmp As String = xcol.Caption.ToLower
@@ -1085,10 +1085,10 @@ Class clsQGISXML
                     End Select
 
                 Next
-                ' col_def holds this record's geometrytype. Only point, polygon and polyline,
+                ' geomType holds this record's geometrytype. Only point, polygon and polyline,
                 ' ignoring case, get geometry fields; other types keep only their attribute
                 ' columns.
-                Select Case col_def.ToLower
+                Select Case geomType.ToLower
                     Case "point"
                         ' Any failure in the point case is ignored, leaving the row's geometry
                         ' fields unset.
@@ -1205,8 +1205,8 @@ Class clsQGISXML
         layerdef.Item("minimumzoom") = 1
         layerdef.Item("maximumzoom") = 19
         layerdef.Item("sdate") = DateTime.Now
-        ' col_def holds the geometrytype of the last record that had an <xy> value.
-        layerdef.Item("geometrytype") = col_def
+        ' geomType holds the geometrytype of the last record that had an <xy> value.
+        layerdef.Item("geometrytype") = geomType
         layerdef.Item("MaxDrawFeatures") = 500
         layerdef.Item("SearchPrompt") = "Search by " & m_DS.Tables("gslayer").Columns(0).Caption.ToUpper
         layerdef.Item("Description") = "GeoSearch Layer"
@@ -1250,7 +1250,7 @@ Class clsQGISXML
 
         Dim strArray() As String = System.IO.File.ReadAllLines(argFile)
 
-        Dim col_def As String = ""
+        Dim geomType As String = ""
         Dim colDef() As String
         Dim row_def As String
         Dim propList As New List(Of String)
@@ -1339,9 +1339,9 @@ Class clsQGISXML
                 'at this point need a list of fields, each gslayer will need to be populated into list 
                 'geometry
                 geometry = GetXMLStringValue("geometrytype", row_def)
-                ' col_def is set before the <wkt> check, so the layer's geometry type comes from
+                ' geomType is set before the <wkt> check, so the layer's geometry type comes from
                 ' the last record in the file, whether or not that record got a row.
-                col_def = geometry
+                geomType = geometry
                 line2 = GetXMLStringValue("wkt", row_def)
                 If Not (line2.Trim = "") Then
                     layerdef = m_DS.Tables(0).Rows.Add
@@ -1402,7 +1402,7 @@ Class clsQGISXML
                         End Select
 
                     Next
-                    Select Case col_def.ToLower
+                    Select Case geomType.ToLower
 
                         Case "point"
                             Try
@@ -1508,7 +1508,7 @@ Class clsQGISXML
             layerdef.Item("minimumzoom") = 1
             layerdef.Item("maximumzoom") = 19
             layerdef.Item("sdate") = DateTime.Now
-            layerdef.Item("geometrytype") = col_def
+            layerdef.Item("geometrytype") = geomType
             layerdef.Item("MaxDrawFeatures") = 500
             layerdef.Item("SearchPrompt") = "Search by " & m_DS.Tables("gslayer").Columns(0).Caption.ToUpper
             layerdef.Item("Description") = "GeoSearch Layer"
@@ -1554,7 +1554,7 @@ Class clsQGISXML
 
         Dim strArray() As String = System.IO.File.ReadAllLines(argFile)
 
-        Dim col_def As String = ""
+        Dim geomType As String = ""
         Dim colDef() As String
         Dim row_def As String
         Dim propList As New List(Of String)
@@ -1642,7 +1642,7 @@ Class clsQGISXML
             'at this point need a list of fields, each gslayer will need to be populated into list 
             'geometry
             geometry = GetXMLStringValue("geometrytype", row_def)
-            col_def = geometry
+            geomType = geometry
             For Each xcol As DataColumn In m_DS.Tables(0).Columns
                 Dim tmp As String = xcol.Caption.ToLower
                 Select Case tmp
@@ -1690,7 +1690,7 @@ Class clsQGISXML
                 End Select
 
             Next
-            Select Case col_def.ToLower
+            Select Case geomType.ToLower
                 ' Here the point case has no Try, so a failure in it throws to the caller.
                 Case "point"
                     'starting with point
@@ -1792,7 +1792,7 @@ Class clsQGISXML
         layerdef.Item("minimumzoom") = 1
         layerdef.Item("maximumzoom") = 19
         layerdef.Item("sdate") = DateTime.Now
-        layerdef.Item("geometrytype") = col_def
+        layerdef.Item("geometrytype") = geomType
         layerdef.Item("MaxDrawFeatures") = 500
         layerdef.Item("SearchPrompt") = "Search by " & m_DS.Tables("gslayer").Columns(0).Caption.ToUpper
         layerdef.Item("Description") = "GeoSearch Layer"
