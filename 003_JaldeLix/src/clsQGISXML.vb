@@ -1893,8 +1893,8 @@ Class clsQGISXML
         'need rules to create
 
         m_DS = BuildGseXMLDataset2(listColDefs)
-        Dim strName As String = ""
         Dim strGeomType As String = ""
+        Dim strValue As String = ""
         Dim pnts() As PNT2D
         Dim mydata() As PNT2D
         ' Sized Length - 2 because piece 0 is the header, so record idx fills slot idx - 1.
@@ -1902,11 +1902,11 @@ Class clsQGISXML
         ReDim pnts(0 To XMLArray.Length - 2)
         For idx As Integer = 1 To XMLArray.Length - 1
             Dim layerdef = m_DS.Tables(0).Rows.Add
-            Dim clsInst As String = XMLArray(idx)
-            strGeomType = GetXMLStringValue("geometrytype", clsInst)
-            ' strName keeps the record's geometrytype, while strGeomType is reused below as
+            Dim strRecord As String = XMLArray(idx)
+            strValue = GetXMLStringValue("geometrytype", strRecord)
+            ' strGeomType keeps the record's geometrytype, while strValue is reused below as
             ' scratch for every column value.
-            strName = strGeomType
+            strGeomType = strValue
             'at this point need a list of fields, each gslayer will need to be populated into list 
             'geometry
             'xy
@@ -1920,34 +1920,34 @@ Class clsQGISXML
                   "geocnt"
                     Case Else
                         If tmp = "muid_g" Then
-                            strGeomType = ""
-                            strGeomType = GetXMLStringValue(xcol.Caption.ToLower, clsInst)
-                            If strGeomType.Length < 3 Then
+                            strValue = ""
+                            strValue = GetXMLStringValue(xcol.Caption.ToLower, strRecord)
+                            If strValue.Length < 3 Then
                                 Dim gd As System.Guid = Guid.NewGuid
-                                strGeomType = gd.ToString
+                                strValue = gd.ToString
                             End If
-                            layerdef(xcol.Caption) = strGeomType
+                            layerdef(xcol.Caption) = strValue
 
                         Else
-                            strGeomType = GetXMLStringValue(xcol.Caption.ToLower, clsInst)
+                            strValue = GetXMLStringValue(xcol.Caption.ToLower, strRecord)
                             ' Here the final assignment is unguarded, so text that cannot be
                             ' stored in the column's type throws to the caller.
-                            If Not (strGeomType = "") And Not (strGeomType = "NULL") Then
+                            If Not (strValue = "") And Not (strValue = "NULL") Then
                                 If xcol.DataType.Name.ToLower = "datetime" Then
-                                    If Not IsDate(strGeomType) Then
+                                    If Not IsDate(strValue) Then
                                         'do nothing
                                     Else
-                                        layerdef(xcol.Caption) = strGeomType
+                                        layerdef(xcol.Caption) = strValue
                                     End If
                                 ElseIf xcol.MaxLength > 0 Then
-                                    If strGeomType.Length > xcol.MaxLength Then
-                                        layerdef(xcol.Caption) = strGeomType.Substring(0, xcol.MaxLength - 1)
+                                    If strValue.Length > xcol.MaxLength Then
+                                        layerdef(xcol.Caption) = strValue.Substring(0, xcol.MaxLength - 1)
 
                                     Else
-                                        layerdef(xcol.Caption) = strGeomType
+                                        layerdef(xcol.Caption) = strValue
                                     End If
                                 Else
-                                    layerdef(xcol.Caption) = strGeomType
+                                    layerdef(xcol.Caption) = strValue
                                 End If
                             End If
                         End If
@@ -1955,7 +1955,7 @@ Class clsQGISXML
                 End Select
 
             Next
-            Select Case strName.ToLower
+            Select Case strGeomType.ToLower
 
                 Case "point"
                     'starting with point
@@ -1963,11 +1963,11 @@ Class clsQGISXML
                     Dim y1 As Double
                     Dim ppnt As PNT2D
                     'x1
-                    strGeomType = GetXMLStringValue("x1", clsInst)
-                    x1 = Val(strGeomType)
+                    strValue = GetXMLStringValue("x1", strRecord)
+                    x1 = Val(strValue)
                     'y1
-                    strGeomType = GetXMLStringValue("y1", clsInst)
-                    y1 = Val(strGeomType)
+                    strValue = GetXMLStringValue("y1", strRecord)
+                    y1 = Val(strValue)
 
                     layerdef("x1") = x1
                     layerdef("y1") = y1
@@ -1989,10 +1989,10 @@ Class clsQGISXML
                     layerdef("m_arc") = ""
                     layerdef("m_arctype") = ""
                 Case "polygon"
-                    strGeomType = GetXMLStringValue("xy", clsInst)
+                    strValue = GetXMLStringValue("xy", strRecord)
                     ' Polygon text goes straight to GeoListtoPolygon, and no raw_wkt copy is kept
                     ' in this reader.
-                    Dim pntdata() As PNT2D = GeoListtoPolygon(strGeomType)
+                    Dim pntdata() As PNT2D = GeoListtoPolygon(strValue)
                     Dim gxml As String = ""
                     Dim xy2mgr As New clsToByteArray
                     gxml = xy2mgr.PointstoXML2(pntdata, "polygon")
@@ -2017,12 +2017,12 @@ Class clsQGISXML
                     layerdef("m_arctype") = ""
                     layerdef("geometry") = gxml
                 Case "polyline"
-                    strGeomType = GetXMLStringValue("xy", clsInst)
+                    strValue = GetXMLStringValue("xy", strRecord)
                     Dim pntLinedata() As PNT2D
-                    If strGeomType.ToLower.StartsWith("multilinestring") Then
-                        pntLinedata = GeoListtoPolygon(strGeomType)
+                    If strValue.ToLower.StartsWith("multilinestring") Then
+                        pntLinedata = GeoListtoPolygon(strValue)
                     Else
-                        pntLinedata = GeoListtoPolyline(strGeomType)
+                        pntLinedata = GeoListtoPolyline(strValue)
                     End If
 
                     Dim gxml As String = ""
@@ -2056,8 +2056,8 @@ Class clsQGISXML
         layerdef_gslayer.Item("minimumzoom") = 1
         layerdef_gslayer.Item("maximumzoom") = 19
         layerdef_gslayer.Item("sdate") = DateTime.Now
-        ' strName is the geometrytype of the last record in the file.
-        layerdef_gslayer.Item("geometrytype") = strName
+        ' strGeomType is the geometrytype of the last record in the file.
+        layerdef_gslayer.Item("geometrytype") = strGeomType
         layerdef_gslayer.Item("MaxDrawFeatures") = 500
         layerdef_gslayer.Item("SearchPrompt") = "Search by " & m_DS.Tables("gslayer").Columns(0).Caption.ToUpper
         layerdef_gslayer.Item("Description") = "GeoSearch Layer"
