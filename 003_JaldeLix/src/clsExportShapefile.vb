@@ -247,7 +247,7 @@ Public Class clsExportShapeFile
     End Sub
 
     Private Sub WriteArcsToShape()
-        Dim pt2 As New PNT2D
+        Dim maxPoint As New PNT2D
         Dim minPoint As PNT2D
         Dim fPos As Integer
 
@@ -286,7 +286,7 @@ Public Class clsExportShapeFile
 
 
             Dim plist As New List(Of PNT2D)
-            Dim DoTyper As Boolean = True
+            Dim useWkt As Boolean = True
 
 
             If DataTableColumnExists(m_DT, "geometry") Then
@@ -296,7 +296,7 @@ Public Class clsExportShapeFile
 
                         ' A non-empty geometry value takes precedence. The wkt column is read only
                         ' when geometry is absent, null or blank.
-                        DoTyper = False
+                        useWkt = False
 
                         ' << The geometry column should be stored in XML,
                         ' << check for validity FIRST!
@@ -329,23 +329,23 @@ Public Class clsExportShapeFile
                 End If
             End If
 
-            If DoTyper = True Then
+            If useWkt = True Then
                 If DataTableColumnExists(m_DT, "wkt") Then
                     Dim g As String = dr("wkt")
 
                     ' WKT naming a linestring is parsed as a polyline; anything else is parsed as
                     ' a polygon.
-                    Dim DT() As PNT2D
+                    Dim wktPoints() As PNT2D
 
                     ' Needed to change this double data layer for linestrings
                     ' if they really need it , they will have to pump it out again.
 
                     If g.ToLower.Contains("linestring") Then
-                        DT = GeoListtoPolyline(g)
+                        wktPoints = GeoListtoPolyline(g)
                     Else
-                        DT = GeoListtoPolygon(g)
+                        wktPoints = GeoListtoPolygon(g)
                     End If
-                    For Each pt As PNT2D In DT
+                    For Each pt As PNT2D In wktPoints
                         plist.Add(pt)
                     Next
 
@@ -362,8 +362,8 @@ Public Class clsExportShapeFile
             minPoint.X = minX
             minPoint.Y = minY
 
-            pt2.X = maxX
-            pt2.Y = maxY
+            maxPoint.X = maxX
+            maxPoint.Y = maxY
 
             If minX < m_Min.X Then m_Min.X = minX
             If minY < m_Min.Y Then m_Min.Y = minY
@@ -426,7 +426,7 @@ Public Class clsExportShapeFile
             m_BytePosition += 4 'FSR1: NO CASTING LOSS
             FilePut(1, minPoint, m_BytePosition)
             m_BytePosition += 16 'FSR1: NO CASTING LOSS
-            FilePut(1, pt2, m_BytePosition)
+            FilePut(1, maxPoint, m_BytePosition)
             m_BytePosition += 16 'FSR1: NO CASTING LOSS
 
             ' NumParts
