@@ -780,8 +780,8 @@ Class clsQGISXML
         Dim layerdef As DataRow
         Dim row_mm As DataRow
         Dim col_name As String
-        Dim g_lng As Double
-        Dim g_lat As Double
+        Dim lng As Double
+        Dim lat As Double
         Dim ptt As PNT2D
         Dim propList As List(Of String)
         'ODBC & Access ODBC
@@ -837,25 +837,25 @@ Class clsQGISXML
                     End Select
                 Next
                 ' latitude and longitude are preferred over ylat and xlong. When neither pair
-                ' exists, g_lng and g_lat keep the previous row's values, or zero on the first
+                ' exists, lng and lat keep the previous row's values, or zero on the first
                 ' row, since they are declared outside the loop. A null or non-numeric coordinate
                 ' throws, which ends the import through the Catch with the rows made so far and no
                 ' layer row.
                 If DataTableColumnExists(DS.Tables(0), "latitude") And DataTableColumnExists(DS.Tables(0), "longitude") Then
-                    g_lng = CDbl(rw.Item("longitude"))
-                    g_lat = CDbl(rw.Item("latitude"))
+                    lng = CDbl(rw.Item("longitude"))
+                    lat = CDbl(rw.Item("latitude"))
                 ElseIf DataTableColumnExists(DS.Tables(0), "ylat") And DataTableColumnExists(DS.Tables(0), "xlong") Then
-                    g_lng = CDbl(rw.Item("xlong"))
-                    g_lat = CDbl(rw.Item("ylat"))
+                    lng = CDbl(rw.Item("xlong"))
+                    lat = CDbl(rw.Item("ylat"))
                 End If
-                row_mm.Item("x1") = g_lng
-                row_mm.Item("y1") = g_lat
-                row_mm.Item("minx") = g_lng
-                row_mm.Item("maxx") = g_lng
-                row_mm.Item("miny") = g_lat
-                row_mm.Item("maxy") = g_lat
-                ptt.X = g_lng
-                ptt.Y = g_lat
+                row_mm.Item("x1") = lng
+                row_mm.Item("y1") = lat
+                row_mm.Item("minx") = lng
+                row_mm.Item("maxx") = lng
+                row_mm.Item("miny") = lat
+                row_mm.Item("maxy") = lat
+                ptt.X = lng
+                ptt.Y = lat
                 ptstAry(rowCnt - 1) = ptt
                 extentAry(rowCnt - 1) = ptt
                 row_mm.Item("geometrytype") = "point"
