@@ -14,7 +14,7 @@ Imports Xunit
 Public Class DialogsFromForm1Tests
 
     ''' <summary>
-    ''' Export Shapefiles of the snapshots (Form1.21): frmExportSettings' Cancel exports nothing; OK
+    ''' Export Shapefiles of the snapshots (Form1.SqlSetupSnapshots): frmExportSettings' Cancel exports nothing; OK
     ''' exports the checked snapshot and frmExportComplete opens on the new export folder.
     ''' </summary>
     <Fact>

@@ -249,7 +249,7 @@ Public Class MapTests
     End Sub
 
     ''' <summary>
-    ''' The dashboard view's Export Shapefile (Form1.32) on a layer of two points: the .shp (156 bytes)
+    ''' The dashboard view's Export Shapefile (Form1.CsvShapefileExport) on a layer of two points: the .shp (156 bytes)
     ''' and .shx (116 bytes) hold them as the format counts them; the .dbf goes through Jet OLE DB,
     ''' which Mono lacks, and the export says so.
     ''' </summary>
@@ -282,7 +282,7 @@ Public Class MapTests
     End Sub
 
     ''' <summary>
-    ''' The dashboard view's Send To Map (Form1.34) writes the view as zmapbnd.csv: a name holding
+    ''' The dashboard view's Send To Map (Form1.DashboardGridTools) writes the view as zmapbnd.csv: a name holding
     ''' double quotes keeps them, doubled inside its quoted field, and an empty name is an empty quoted
     ''' field, so every row keeps its columns. The converter (ogr2ogr) is missing here and says so.
     ''' </summary>
@@ -334,7 +334,7 @@ Public Class MapTests
     End Sub
 
     ''' <summary>
-    ''' Hydrant Calcs, Flow GPM (Form1.34) on the dashboard view: once confirmed, each row with a flow
+    ''' Hydrant Calcs, Flow GPM (Form1.DashboardGridTools) on the dashboard view: once confirmed, each row with a flow
     ''' pressure gets 29.83 D^2 C P^0.5 (a missing coefficient and diameter are 0.9 and 2.5) in the
     ''' grid and in its edit table; a row without a pressure keeps its value.
     ''' </summary>

@@ -1,5 +1,5 @@
 ' Stand-in for clsCloudAPI of GsGoCloudAPI, the client of the maker's sign-in and layer-cache web
-' service, which can't be had. frmAuthentication and Form1.4 sign in through AmToolsAuth, Form1.35
+' service, which can't be had. frmAuthentication and Form1.SqlQueries sign in through AmToolsAuth, Form1.CloudSettings
 ' and frmEditFeature ask ClearLayer to drop the service's cache of a layer. The sign-in stands for
 ' the licence, so it always refuses: AmToolsAuth returns Nothing, and no setting changes that.
 ' ClearLayer reaches no service and returns False. It lives in this project because it hands back

@@ -1,5 +1,5 @@
 ' Stand-in for DotSpatial.Projections.Datum, Spheroid, DatumType and Proj4Ellipsoid (the library can't
-' be had here). The program only fills a datum's settings (Form1.8 Button4); nothing reads them back,
+' be had here). The program only fills a datum's settings (Form1.AccountAndImport Button4); nothing reads them back,
 ' so they are plain holders and hand nothing on.
 Namespace DotSpatial.Projections
 

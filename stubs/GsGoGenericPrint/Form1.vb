@@ -1,5 +1,5 @@
 ' Stand-in for GsGoGenericPrint's Form1, the "Generic Report" that no package serves. JaldeLix
-' (Form1.20, frmEditFeature) and ZalraDor (frmDashboard.8) set ReportPath to the folder where they
+' (Form1.FeaturePrint, frmEditFeature) and ZalraDor (frmDashboard.RecordTools) set ReportPath to the folder where they
 ' left PrintFeature.xml (table "results": column Field, then Value or Value1..ValueN, one per
 ' feature), the photos of feature n as n_img1.jpg, n_img2.png, ... and genericlogo.png, then call
 ' ShowDialog. The form shows the report, one feature from a new page on (logo, the field and
