@@ -7,11 +7,11 @@ Imports NetTopologySuite.Geometries
 Imports Xunit
 
 ''' <summary>
-''' The module functions, classes and empty members filled for JaldeLix, each run through the job
+''' The module functions and classes of JaldeLix, each run through the job
 ''' that calls it.
 ''' </summary>
 <Collection("JaldeLix globals")>
-Public Class ModuleGapsTests
+Public Class ModuleJobsTests
 
     ''' <summary>
     ''' WGS84toNAD83 (the datum shift of the exports) on 38 N, 84 W: through ECEF and the
