@@ -80,7 +80,7 @@ Partial Public Class frmGPS2GIS
             c.HeaderText = "Source Match"
             c.Name = "cmb"
             c.MaxDropDownItems = 20
-            c.Items.AddRange(CType(recs, String()))
+            c.Items.AddRange(recs)
             ' With style Nothing, the cell shows no drop-down button until it is being edited.
             c.DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing
 
@@ -207,7 +207,7 @@ Partial Public Class frmGPS2GIS
             c.HeaderText = "Source Match"
             c.Name = "cmb"
             c.MaxDropDownItems = 20
-            c.Items.AddRange(CType(recs, String()))
+            c.Items.AddRange(recs)
             c.DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing
 
             DataGridView3.Columns.Add(c)

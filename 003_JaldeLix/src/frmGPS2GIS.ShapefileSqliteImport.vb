@@ -110,7 +110,7 @@ Partial Public Class frmGPS2GIS
             ' is the only link between a DBF row and its geometry.
             shpReader = New System.IO.BinaryReader(File.OpenRead(g_RootData & "\_Temp\" & "temp" & ".shp"))
             shpReader.ReadBytes(32)
-            Dim iShapeType As Integer = CInt(shpReader.ReadInt32())
+            Dim iShapeType As Integer = shpReader.ReadInt32()
             shpReader.ReadBytes(64)
 
             Dim bAddFeature As Boolean = False

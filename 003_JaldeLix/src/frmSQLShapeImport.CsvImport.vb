@@ -269,7 +269,7 @@ Partial Public Class frmSQLShapeImport
                                                     Case "double", "integer", "int16", "int32"
                                                         ' Val reads leading digits and yields 0 for text
                                                         ' that is not numeric. For example "12abc" gives 12.
-                                                        R.Item(C.Caption) = CDbl(Val(rs2.Item(strColumnName)))
+                                                        R.Item(C.Caption) = Val(rs2.Item(strColumnName))
 
                                                     Case Else
                                                         ' Columns starting with ord_ keep the full text.
@@ -319,7 +319,7 @@ Partial Public Class frmSQLShapeImport
                                                     End If
 
                                                 Case "double", "integer", "int16", "int32"
-                                                    R.Item(C.Caption) = CDbl(Val(GR.Cells(2).Value.ToString))
+                                                    R.Item(C.Caption) = Val(GR.Cells(2).Value.ToString)
 
 
                                                 Case Else
