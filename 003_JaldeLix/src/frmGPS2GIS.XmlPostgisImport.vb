@@ -111,8 +111,7 @@ Partial Public Class frmGPS2GIS
                         pnts = ReadGeometry(dr("geometry"))
 
                         If strGeomType2.ToLower = "polygon" Then
-                            Dim myText As String = toBytes.PointstoList2(pnts, "polygon")
-                            strtext2 = myText
+                            strtext2 = toBytes.PointstoList2(pnts, "polygon")
                         ElseIf strGeomType2.ToLower = "polyline" Then
                             strtext2 = toBytes.PointstoList2(pnts, "polyline")
                         End If
@@ -429,8 +428,7 @@ Partial Public Class frmGPS2GIS
                             pnts = ReadGeometry(dr("geometry"))
 
                             If strGeomType2 = "polygon" Then
-                                Dim myText As String = objTJ.PointstoList2(pnts, "polygon")
-                                strText2 = myText
+                                strText2 = objTJ.PointstoList2(pnts, "polygon")
                             ElseIf strGeomType2 = "polyline" Then
                                 strText2 = objTJ.PointstoList2(pnts, "polyline")
                             End If
