@@ -22,7 +22,7 @@ Partial Public Class frmGPS2GIS
         Dim dtPolyTable As DataTable
         Dim ds As DataSet
         Dim sqLite As String
-        Dim GSID As Integer = 0
+        Dim processedCount As Integer = 0
 
 
         Try
@@ -84,12 +84,12 @@ Partial Public Class frmGPS2GIS
             Dim arr() As PNT2D
 
             Dim clstoByte As New clsToByteArray
-            Dim bigloop As Boolean
+            Dim writeRow As Boolean
             Dim hasMuid As Boolean = False
-            Dim lNotUpdateAddress As Boolean
+            Dim lUpdateAddress As Boolean
             ' Stays True only when the layer has address, gsnum and gsstreet. Only then is an
             ' address split into gsnum and gsstreet.
-            lNotUpdateAddress = True
+            lUpdateAddress = True
             Dim hasLinkid As Boolean = False
             Dim hasrMuid As Boolean = False
 
@@ -97,7 +97,7 @@ Partial Public Class frmGPS2GIS
             ds2 = GetODBCDataSet(GsGO_CS(False, "60"), "select *, geo.ToString() as glist from " & Me.cboWorkflowTables.Text, "source")
             ListBox1.Items.Add("Data Reader Created")
 
-            bigloop = False
+            writeRow = False
 
             Dim hasEngineType As Boolean
             hasMuid = DataTableColumnExists(ds2.Tables(0), "muid_g")
@@ -128,15 +128,15 @@ Partial Public Class frmGPS2GIS
 
 
             If Not (DataTableColumnExists(dtPolyTable, "address")) Then
-                lNotUpdateAddress = False
+                lUpdateAddress = False
             End If
 
             If Not (DataTableColumnExists(dtPolyTable, "gsnum")) Then
-                lNotUpdateAddress = False
+                lUpdateAddress = False
             End If
 
             If Not (DataTableColumnExists(dtPolyTable, "gsstreet")) Then
-                lNotUpdateAddress = False
+                lUpdateAddress = False
             End If
 
             Dim sServerField As String = ""
@@ -215,23 +215,23 @@ Partial Public Class frmGPS2GIS
                     k = kList.IndexOf(sReturn)
                 End If
 
-                bigloop = False
+                writeRow = False
 
                 ' A source row is processed in only two cases. If it matches a local row and
                 ' argUpdate is True, that row is updated in place. If it matches none and
                 ' argUpdate is False, a row is appended. All other rows are skipped.
                 If k >= 0 Then
                     If k >= 0 Then
-                        If argUpdate Then bigloop = True
+                        If argUpdate Then writeRow = True
                     Else
-                        If Not argUpdate Then bigloop = True
+                        If Not argUpdate Then writeRow = True
                     End If
                 Else
-                    If Not (argUpdate) Then bigloop = True
+                    If Not (argUpdate) Then writeRow = True
                 End If
 
 
-                If bigloop Then
+                If writeRow Then
 
                     Dim drLocal As DataRow
                     If k >= 0 Then
@@ -249,7 +249,7 @@ Partial Public Class frmGPS2GIS
 
                     Dim mpx As Double = 0
                     Dim mpy As Double = 0
-                    GSID += 1
+                    processedCount += 1
                     For Each myColLocal As DataColumn In dtPolyTable.Columns
                         ' These columns are never filled from the mapping. muid_g is set below on
                         ' insert only, and wkt_geometry is set after the column loop.
@@ -307,7 +307,7 @@ Partial Public Class frmGPS2GIS
                                                         Dim snum As Integer = 0
                                                         Dim sStreet As String = ""
 
-                                                        If lNotUpdateAddress Then
+                                                        If lUpdateAddress Then
                                                             If myColLocal.Caption.ToLower = "address" Then
                                                                 ' Columns are visited in table order, so a mapped
                                                                 ' gsnum or gsstreet column that comes after address
@@ -481,8 +481,9 @@ Partial Public Class frmGPS2GIS
             adp.Update(ds, "import")
 
         Catch ex As Exception
-            ' GSID is the number of source rows taken into processing when the error occurred.
-            ListBox1.Items.Add("Error: " & CStr(GSID) & "-" & ex.Message)
+            ' processedCount is the number of source rows taken into processing when the error
+            ' occurred.
+            ListBox1.Items.Add("Error: " & CStr(processedCount) & "-" & ex.Message)
             ListBox1.Items.Add("FAILED")
             m_ErrorOccurred = True
         Finally
