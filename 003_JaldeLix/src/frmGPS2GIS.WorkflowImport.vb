@@ -13,11 +13,11 @@ Partial Public Class frmGPS2GIS
         Try
             Dim sCS As String = sConnect
             Dim bExists As Boolean = False
-            ' Despite its name, this path keeps the .shp extension, and the .prj and .dbf paths
-            ' are built from it. For example, roads.shp gives roads.prj and roads.dbf.
-            Dim strFullLayerNamenoExt As String = modJaldeLix.CheckforSlash(txtSHPFolder.Text) & cboSHPfiles.Text
+            ' This path keeps the .shp extension, and the .prj and .dbf paths are built from it.
+            ' For example, roads.shp gives roads.prj and roads.dbf.
+            Dim strFullLayerName As String = modJaldeLix.CheckforSlash(txtSHPFolder.Text) & cboSHPfiles.Text
 
-            Dim strPRJFile As String = System.IO.Path.ChangeExtension(strFullLayerNamenoExt, ".prj")
+            Dim strPRJFile As String = System.IO.Path.ChangeExtension(strFullLayerName, ".prj")
 
             Dim strProjection As String = ""
 
@@ -49,7 +49,7 @@ Partial Public Class frmGPS2GIS
                     Exit Sub
                 End If
 
-                If System.IO.File.Exists(strFullLayerNamenoExt) Then
+                If System.IO.File.Exists(strFullLayerName) Then
                     .Items.Add("Layer File Found")
                 Else
                     .Items.Add("Layer File NOT Found")
@@ -89,10 +89,10 @@ Partial Public Class frmGPS2GIS
                 ' copies.
                 modJaldeLix.CreateFolder(modJaldeLix.g_RootData & "\_temp")
 
-                System.IO.File.Copy(strFullLayerNamenoExt, modJaldeLix.g_RootData & "\_temp\temp.shp", True)
+                System.IO.File.Copy(strFullLayerName, modJaldeLix.g_RootData & "\_temp\temp.shp", True)
                 ' Cuts the last three characters and appends dbf, which assumes a three-letter
                 ' extension. For example, C:\d\roads.shp becomes C:\d\roads.dbf.
-                System.IO.File.Copy(strFullLayerNamenoExt.Substring(0, strFullLayerNamenoExt.Length - 3) & "dbf", modJaldeLix.g_RootData & "\_temp\temp.dbf", True)
+                System.IO.File.Copy(strFullLayerName.Substring(0, strFullLayerName.Length - 3) & "dbf", modJaldeLix.g_RootData & "\_temp\temp.dbf", True)
 
                 DSFile = Nothing
                 DSFile = modJaldeLix.GetDBFDataSet(modJaldeLix.g_RootData & "\_temp", "select * from temp")
@@ -192,7 +192,7 @@ Partial Public Class frmGPS2GIS
     ''' its target row, and an unmatched row appends a new one.
     ''' </summary>
     Private Sub UpdateTableWF(ByVal argUpdate As Boolean)
-        Dim iRowCnt As Integer
+        Dim iMatchIndex As Integer
         Dim iNewCnt As Integer
         Try
             Dim sCS As String = modJaldeLix.g_CS
@@ -280,7 +280,7 @@ Partial Public Class frmGPS2GIS
             Dim dsWF As DataSet = modJaldeLix.GetODBCDataSet(modJaldeLix.GsGO_CS(False, "60"), "select * from [" & cboWorkflowTables.Text.Replace("]", "]]") & "]", "source")
             ListBox1.Items.Add("Data Reader Created")
 
-            Dim bNewOnly As Boolean = False
+            Dim bWriteRow As Boolean = False
             bHasMUID_G = DataTableColumnExists(dsWF.Tables(0), "muid_g")
 
             Dim drWFX As DataTableReader = dsWF.CreateDataReader
@@ -310,7 +310,7 @@ Partial Public Class frmGPS2GIS
             While drWFX.Read
 
                 sWF_MUIG_G = ""
-                bNewOnly = False
+                bWriteRow = False
                 Dim sWFMUID_G As String = ""
 
                 ' A source without a geometrytype column treats every row as a point.
@@ -357,29 +357,29 @@ Partial Public Class frmGPS2GIS
 
                 ' IndexOf returns the first match, or -1 when there is none. If the target holds
                 ' duplicate muid_g values, only the first of them is reached.
-                iRowCnt = lstMuid_g.IndexOf(sWFMUID_G)
-                If iRowCnt >= 0 Then
-                    If iRowCnt >= 0 Then
+                iMatchIndex = lstMuid_g.IndexOf(sWFMUID_G)
+                If iMatchIndex >= 0 Then
+                    If iMatchIndex >= 0 Then
                         If argUpdate = True Then
-                            bNewOnly = True
+                            bWriteRow = True
                         End If
                     Else
                         If argUpdate = False Then
-                            bNewOnly = True
+                            bWriteRow = True
                         End If
                     End If
                 Else
                     If argUpdate = False Then
-                        bNewOnly = True
+                        bWriteRow = True
                     End If
                 End If
 
 
-                If bNewOnly = True Then
+                If bWriteRow = True Then
                     Dim drNEW As DataRow
 
-                    If iRowCnt >= 0 Then
-                        If iRowCnt >= 0 Then
+                    If iMatchIndex >= 0 Then
+                        If iMatchIndex >= 0 Then
                             drNEW = dtMain.Rows.Cast(Of DataRow)().First(Function(r) Not IsDBNull(r.Item("muid_g")) AndAlso r.Item("muid_g").ToString = sWFMUID_G)
                         Else
                             drNEW = dtMain.Rows.Add()
