@@ -29,9 +29,9 @@ Partial Public Class frmGPS2GIS
         Dim sql As String
         Dim gpsID As String
         Dim x, y As Double
-        Dim newRecord As Boolean
+        Dim writeRecord As Boolean
         Dim cmdBuilder As OdbcCommandBuilder
-        Dim utm2gis As clsToByteArray
+        Dim toBytes As clsToByteArray
         Dim g_CS As String
         Dim adp As OdbcDataAdapter
         Dim reader As DataTableReader
@@ -48,7 +48,7 @@ Partial Public Class frmGPS2GIS
         Dim gpsMuidGField As Boolean
         Dim f As Integer
         Dim gpsgeom As PNT2D()
-        Dim List1 As String
+        Dim geoText As String
         Dim newRow As DataRow
         Dim gpsrecnum As List(Of Integer)
         Dim record_count As Integer
@@ -71,7 +71,7 @@ Partial Public Class frmGPS2GIS
         Dim mediaCount As Integer
         Dim shortFile As String
         Dim shortPath As String
-        Dim skipGpsUpdate As Boolean
+        Dim usedGpsIdField As Boolean
         Dim gpsMediaColumnList As List(Of String)
         Dim MediaGUSIDList As List(Of String)
         Dim xmlSettings As XmlReaderSettings
@@ -141,7 +141,7 @@ Partial Public Class frmGPS2GIS
             record_count = 5000
 
 
-            utm2gis = New clsToByteArray
+            toBytes = New clsToByteArray
             gpsMuidGField = False
             chk_name = True
             exportDS = New DataSet
@@ -169,7 +169,7 @@ Partial Public Class frmGPS2GIS
 
             ListBox1.Items.Add("Data Reader Created")
 
-            newRecord = False
+            writeRecord = False
             gpsMuidGField = DataTableColumnExists(reader.GetSchemaTable, "muid_g")
             For f = 0 To reader.FieldCount - 1
                 If reader.GetName(f).ToLower = "muid_g" Then gpsMuidGField = True
@@ -182,11 +182,11 @@ Partial Public Class frmGPS2GIS
 
             'start import loop
             gpsID = ""
-            skipGpsUpdate = False 'this tells us that we used the gpsid field
+            usedGpsIdField = False 'this tells us that we used the gpsid field
             While reader.Read
                 gpsID = ""
                 mediafile = ""
-                newRecord = False
+                writeRecord = False
                 Try
                     ' If the export has no geometrytype column, the record is treated as a point.
                     gpsGeometryType = reader.Item("geometrytype")
@@ -205,13 +205,13 @@ Partial Public Class frmGPS2GIS
                         mediafile = ""
                     End If
                 Else
-                    skipGpsUpdate = False
+                    usedGpsIdField = False
                     For Each dgvr In Me.DataGridView3.Rows
                         If dgvr.Cells(0).Value.ToString.ToLower = "muid_g" Then
                             gpsID = dgvr.Cells(1).Value.ToString
                             ' "none" means the target column is unmapped.
                             If Not gpsID = "" And Not gpsID.ToLower = "none" Then
-                                skipGpsUpdate = True
+                                usedGpsIdField = True
                                 If Not IsDBNull(reader.Item(gpsID)) Then
                                     mediafile = reader.Item(gpsID)
                                 Else
@@ -223,7 +223,7 @@ Partial Public Class frmGPS2GIS
                     Next
 
                     ' A fresh GUID can never match, so in update mode such records are skipped.
-                    If skipGpsUpdate = False Then
+                    If usedGpsIdField = False Then
                         gpsNewGuid = System.Guid.NewGuid()
                         mediafile = gpsNewGuid.ToString
                     End If
@@ -236,18 +236,18 @@ Partial Public Class frmGPS2GIS
                 If matchid >= 0 Then
                     If matchid >= 0 Then
                         If argUpdate Then
-                            newRecord = True
+                            writeRecord = True
                         End If
                     Else
                         If Not argUpdate Then
-                            newRecord = True
+                            writeRecord = True
                         End If
                     End If
                 Else
-                    If Not argUpdate Then newRecord = True
+                    If Not argUpdate Then writeRecord = True
                 End If
 
-                If newRecord Then
+                If writeRecord Then
                     If matchid >= 0 Then
                         If matchid >= 0 Then
                             ' The row in dtb whose muid_g equals the matched key is used.
@@ -359,24 +359,24 @@ Partial Public Class frmGPS2GIS
                         End If
                     Next
                     newRow.Item("muid_g") = mediafile
-                    List1 = ""
+                    geoText = ""
                     Select Case gpsGeometryType.ToLower
                         Case "point"
                             ' Point text is built in x-then-y order, e.g. "point (500 600)".
-                            List1 = "point" & " (" & Convert.ToString(reader.Item("x1"), System.Globalization.CultureInfo.InvariantCulture) & " " & Convert.ToString(reader.Item("y1"), System.Globalization.CultureInfo.InvariantCulture) & ")"
+                            geoText = "point" & " (" & Convert.ToString(reader.Item("x1"), System.Globalization.CultureInfo.InvariantCulture) & " " & Convert.ToString(reader.Item("y1"), System.Globalization.CultureInfo.InvariantCulture) & ")"
                         Case "polyline", "polygon"
                             gpsgeom = ReadGeometry(reader.Item("geometry"))
                             If gpsGeometryType.ToLower = "polygon" Then
-                                List1 = utm2gis.PointstoList2(gpsgeom, "polygon")
+                                geoText = toBytes.PointstoList2(gpsgeom, "polygon")
                             ElseIf gpsGeometryType.ToLower = "polyline" Then
-                                List1 = utm2gis.PointstoList2(gpsgeom, "polyline")
+                                geoText = toBytes.PointstoList2(gpsgeom, "polyline")
                             End If
                     End Select
 
 
                     ' A failure to set geolist is ignored, so the row is still saved.
                     Try
-                        If List1 <> "" AndAlso DataTableColumnExists(newRow.Table, "geolist") Then newRow.Item("geolist") = List1
+                        If geoText <> "" AndAlso DataTableColumnExists(newRow.Table, "geolist") Then newRow.Item("geolist") = geoText
                     Catch ex_setgeolist As Exception
 
                     End Try
@@ -388,15 +388,15 @@ Partial Public Class frmGPS2GIS
             'get the geom - have to use the current table data for the Geometry Objects
             If LCase(gpsGeometryType) = "polyline" Or LCase(gpsGeometryType) = "polygon" Or LCase(gpsGeometryType) = "point" Then
                 'update the geom function
-                Dim cfd1 As New clsSQLTools
-                Dim sql_sssp As String
+                Dim geomTools As New clsSQLTools
+                Dim sqlGeom As String
                 ' Rebuilds geom for every row in the table from its geolist text, always with SRID
                 ' 4269.
-                sql_sssp = "update " & g_DB & ".dbo.[" & cboTargetFeature.Text.Replace("]", "]]") & "] set geom = geometry::STGeomFromText(GEOLIST, 4269)"
+                sqlGeom = "update " & g_DB & ".dbo.[" & cboTargetFeature.Text.Replace("]", "]]") & "] set geom = geometry::STGeomFromText(GEOLIST, 4269)"
                 ' MakeValid runs only when the rebuild reported success.
-                If cfd1.UpdateODBCTable2(g_CS, cboTargetFeature.Text, sql_sssp) = True Then
-                    sql_sssp = "update " & g_DB & ".dbo.[" & cboTargetFeature.Text.Replace("]", "]]") & "] set geom = geom.MakeValid()"
-                    cfd1.UpdateODBCTable2(g_CS, cboTargetFeature.Text, sql_sssp)
+                If geomTools.UpdateODBCTable2(g_CS, cboTargetFeature.Text, sqlGeom) = True Then
+                    sqlGeom = "update " & g_DB & ".dbo.[" & cboTargetFeature.Text.Replace("]", "]]") & "] set geom = geom.MakeValid()"
+                    geomTools.UpdateODBCTable2(g_CS, cboTargetFeature.Text, sqlGeom)
                 End If
             End If
             dirroot = g_RootMediaMapFolder
