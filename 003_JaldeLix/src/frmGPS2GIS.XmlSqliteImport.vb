@@ -14,7 +14,7 @@ Partial Public Class frmGPS2GIS
     Inherits System.Windows.Forms.Form
 
     Private Sub UpdateTableXMLSQLite(ByVal argUpdate As Boolean)
-        Dim strFileOut As String
+        Dim strWKT As String
         Dim k As Integer
         Dim dblDshift As Double
         Dim dblDX As Double
@@ -25,7 +25,7 @@ Partial Public Class frmGPS2GIS
         Dim sqLITELocation As String = m_sqLITE(4)
         Dim strTable As String = m_sqLITE(1)
         Dim strGeomField As String = m_sqLITE(2)
-        Dim blBboolean As Boolean
+        Dim blSplitAddress As Boolean
         Dim lngMaxRecordCount As Integer
         Dim xmlIntersect As BinaryReader
         Dim daQuery As SQLiteDataAdapter = Nothing
@@ -46,7 +46,7 @@ Partial Public Class frmGPS2GIS
             Next
             strSelect = strSelect.Trim.Trim(",") 'trim the trailing space and comma
             strSelect = strSelect & " from [" & strTable & "]"
-            Dim colDuplicateFieldValues As New List(Of String)
+            Dim lstExistingMuids As New List(Of String)
             Dim lstDataRows As New List(Of Integer) ' list of rows with values in field
 
             Dim recnum As Integer = 0
@@ -54,7 +54,7 @@ Partial Public Class frmGPS2GIS
                 ' Rows with a null muid_g are not listed, so they can never be matched by an
                 ' imported record.
                 If Not IsDBNull(dr1.Item("muid_g")) Then
-                    colDuplicateFieldValues.Add(dr1("muid_g"))
+                    lstExistingMuids.Add(dr1("muid_g"))
                     lstDataRows.Add(recnum)
                 End If
                 recnum = recnum + 1
@@ -78,8 +78,8 @@ Partial Public Class frmGPS2GIS
             lngMaxRecordCount = 5000
 
             Dim obj As New clsToByteArray
-            Dim blIntersect As Boolean = False
-            blBboolean = True
+            Dim blHasMuid As Boolean = False
+            blSplitAddress = True
 
 
             Dim i As Integer
@@ -108,15 +108,15 @@ Partial Public Class frmGPS2GIS
             Dim blUpdated As Boolean = False
 
             ' The schema check is backed by a case-insensitive scan of the reader's field names.
-            blIntersect = modJaldeLix.DataTableColumnExists(drExp.GetSchemaTable, "muid_g")
+            blHasMuid = modJaldeLix.DataTableColumnExists(drExp.GetSchemaTable, "muid_g")
             For i = 0 To drExp.FieldCount - 1
-                If drExp.GetName(i).ToLower = "muid_g" Then blIntersect = True
+                If drExp.GetName(i).ToLower = "muid_g" Then blHasMuid = True
             Next
-            If Not modJaldeLix.DataTableColumnExists(dtInsert, "address") Then blBboolean = False
-            If Not modJaldeLix.DataTableColumnExists(dtInsert, "gsnum") Then blBboolean = False
-            If Not modJaldeLix.DataTableColumnExists(dtInsert, "gsstreet") Then blBboolean = False
+            If Not modJaldeLix.DataTableColumnExists(dtInsert, "address") Then blSplitAddress = False
+            If Not modJaldeLix.DataTableColumnExists(dtInsert, "gsnum") Then blSplitAddress = False
+            If Not modJaldeLix.DataTableColumnExists(dtInsert, "gsstreet") Then blSplitAddress = False
             Dim strNewFieldName As String = ""
-            Dim strHasVerts As Boolean = False
+            Dim blHasKeyField As Boolean = False
             Do While drExp.Read
                 strNewFieldName = ""
                 blUpdated = False
@@ -128,7 +128,7 @@ Partial Public Class frmGPS2GIS
                 Catch ex As Exception
                     geomType = "point"
                 End Try
-                If blIntersect Then
+                If blHasMuid Then
                     If Not IsDBNull(drExp.Item("muid_g")) Then
                         gsid = drExp.Item("muid_g")
                     Else
@@ -136,13 +136,13 @@ Partial Public Class frmGPS2GIS
                     End If
                 Else
                     'This is the Old Pongo Code to get the gsID if there is no muid_g field
-                    strHasVerts = False
+                    blHasKeyField = False
                     Dim drRow As DataGridViewRow
                     For Each drRow In DataGridView3.Rows
                         If drRow.Cells.Item(0).Value.ToString.ToLower = "muid_g" Then
                             strNewFieldName = drRow.Cells.Item(1).Value.ToString
                             If strNewFieldName <> "" And strNewFieldName.ToLower <> "none" Then
-                                strHasVerts = True
+                                blHasKeyField = True
                                 If Not IsDBNull(drExp.Item(strNewFieldName)) Then
                                     gsid = drExp.Item(strNewFieldName)
                                 Else
@@ -153,7 +153,7 @@ Partial Public Class frmGPS2GIS
                     Next
                     ' With no grid mapping for muid_g, each record gets a fresh GUID. It never
                     ' matches an existing row, so it is only imported in insert mode.
-                    If Not strHasVerts Then
+                    If Not blHasKeyField Then
                         Dim newID As Guid = Guid.NewGuid()
                         gsid = newID.ToString()
                     End If
@@ -162,10 +162,10 @@ Partial Public Class frmGPS2GIS
                 ' IndexOf returns the first match, so when several rows share a muid_g only the
                 ' first is updated. lstDataRows turns that index into a row position in dtInsert.
                 ' This relies on both queries returning rows in the same order.
-                Dim intExistingrecordCnt As Integer = colDuplicateFieldValues.IndexOf(gsid)
+                Dim intExistingIndex As Integer = lstExistingMuids.IndexOf(gsid)
                 'Look for records in the cvs export, find matching dada in you dataGridView3 use to build strJSON string
-                If intExistingrecordCnt >= 0 Then 'There is a matching gsid in the Dictionary
-                    If intExistingrecordCnt >= 0 Then ' in the Intersct dictionary
+                If intExistingIndex >= 0 Then 'There is a matching gsid in the Dictionary
+                    If intExistingIndex >= 0 Then ' in the Intersct dictionary
                         ' In update mode only records whose gsid already exists are written. In
                         ' insert mode only records without a match are written.
                         If argUpdate = True Then
@@ -185,11 +185,11 @@ Partial Public Class frmGPS2GIS
                 If blUpdated = True Then
                     'python pongo script equivlent at show the iterate loop starting around line 2333
                     Dim newRow As DataRow
-                    If intExistingrecordCnt >= 0 Then 'the row exists on the server
-                        'intExistingrecordCnt is the index of the gsid in the Dictionary not row number on the server
+                    If intExistingIndex >= 0 Then 'the row exists on the server
+                        'intExistingIndex is the index of the gsid in the Dictionary not row number on the server
                         'get the actual row number using lstDataRows and find the relivent row number on the server
-                        If intExistingrecordCnt >= 0 Then
-                            newRow = dtInsert.Rows(lstDataRows(intExistingrecordCnt))
+                        If intExistingIndex >= 0 Then
+                            newRow = dtInsert.Rows(lstDataRows(intExistingIndex))
                         Else
                             newRow = dtInsert.Rows.Add
                             If modJaldeLix.DataTableColumnExists(dtInsert, "costfactor") Then
@@ -268,7 +268,7 @@ Partial Public Class frmGPS2GIS
                                                     newRow(dcMatch.Caption) = drExp(drColId).ToString
                                                     Dim j As Integer = 0
                                                     Dim txt As String = ""
-                                                    If blBboolean = True Then
+                                                    If blSplitAddress = True Then
                                                     End If
                                             End Select 'datatype 
                                         End If
@@ -314,7 +314,7 @@ Partial Public Class frmGPS2GIS
                     Dim strText As String = geomType.ToLower
                     Dim dblX As Double
                     Dim dblY As Double
-                    strFileOut = Nothing
+                    strWKT = Nothing
                     Select Case strText
                         Case "point"
                             dblX = drExp.Item("x1")
@@ -349,24 +349,24 @@ Partial Public Class frmGPS2GIS
                             ' For pointz targets a Z value of 0 is appended, giving "POINT (x y
                             ' 0)".
                             If strGeomField.ToLower = "pointz" Then
-                                strFileOut = "POINT (" & dblX.ToString(System.Globalization.CultureInfo.InvariantCulture) & " " & dblY.ToString(System.Globalization.CultureInfo.InvariantCulture) & " 0)"
+                                strWKT = "POINT (" & dblX.ToString(System.Globalization.CultureInfo.InvariantCulture) & " " & dblY.ToString(System.Globalization.CultureInfo.InvariantCulture) & " 0)"
                             Else
-                                strFileOut = "POINT (" & dblX.ToString(System.Globalization.CultureInfo.InvariantCulture) & " " & dblY.ToString(System.Globalization.CultureInfo.InvariantCulture) & ")"
+                                strWKT = "POINT (" & dblX.ToString(System.Globalization.CultureInfo.InvariantCulture) & " " & dblY.ToString(System.Globalization.CultureInfo.InvariantCulture) & ")"
                             End If
                         Case "polyline", "polygon"
                             Dim mypntarray() As PNT2D = modJaldeLix.ReadGeometry(drExp("geometry"))
                             If strText = "polygon" Then
-                                strFileOut = obj.PointstoList2(mypntarray, "polygon")
+                                strWKT = obj.PointstoList2(mypntarray, "polygon")
                             ElseIf strText = "polyline" Then
-                                strFileOut = obj.PointstoList2(mypntarray, "polyline")
+                                strWKT = obj.PointstoList2(mypntarray, "polyline")
                             End If
                     End Select
 
                     Try
                         ' The WKT is stored only when the table has a wkt_geometry column, and
                         ' errors while setting it are ignored.
-                        If strFileOut IsNot Nothing AndAlso DataTableColumnExists(newRow.Table, "wkt_geometry") Then
-                            newRow("wkt_geometry") = strFileOut
+                        If strWKT IsNot Nothing AndAlso DataTableColumnExists(newRow.Table, "wkt_geometry") Then
+                            newRow("wkt_geometry") = strWKT
                         End If
                     Catch ex As Exception
                     End Try
@@ -378,17 +378,17 @@ Partial Public Class frmGPS2GIS
             daQuery.Update(changedSet, "import") ' the entire data set is saved in one update command.
 
             'Process the media files that where found in importMedia
-            Dim sqLiteMediaSource As String = g_RootMediaMapFolder
+            Dim sqLiteMediaRoot As String = g_RootMediaMapFolder
             Dim targetSQLiteMediaPath As String = ""
             Dim strSplit() As String
             Dim targetFileName As String
-            Dim targetFileExt As String
+            Dim sourceFolder As String
             Dim lngMediaCount As Integer = 0
             For Each strMediaSource As String In mediaList
                 ' Entries are built as gsid|path, and only the first two parts are read. A "|"
                 ' inside either value shifts the split.
                 strSplit = strMediaSource.Split("|")
-                targetSQLiteMediaPath = sqLiteMediaSource & "\" & strSplit(0)
+                targetSQLiteMediaPath = sqLiteMediaRoot & "\" & strSplit(0)
                 ' Leading backslashes are trimmed so a relative path such as "\photos\a.jpg" is
                 ' appended to the import folder instead of being taken as rooted.
                 If Not chkMediaImportPath.Checked Then strSplit(1) = modJaldeLix.CheckforSlash(txtMediaImportPath.Text) & strSplit(1).TrimStart("\")
@@ -398,11 +398,11 @@ Partial Public Class frmGPS2GIS
                     ' "..\x.jpg" are dropped. When checked, the exported path is used as it
                     ' stands.
                     If File.Exists(strSplit(1)) AndAlso (chkMediaImportPath.Checked OrElse IsUnderFolder(modJaldeLix.CheckforSlash(txtMediaImportPath.Text), strSplit(1))) Then
-                        modJaldeLix.GetFileName(strSplit(1), targetFileName, targetFileExt)
+                        modJaldeLix.GetFileName(strSplit(1), targetFileName, sourceFolder)
                         ' The target folder is named after the gsid taken from the export, so the
                         ' final path is checked to still resolve under the media root before
                         ' anything is created or copied.
-                        If IsUnderFolder(sqLiteMediaSource & "\", targetSQLiteMediaPath & "\" & targetFileName) Then
+                        If IsUnderFolder(sqLiteMediaRoot & "\", targetSQLiteMediaPath & "\" & targetFileName) Then
                             modJaldeLix.CreateFolder(targetSQLiteMediaPath)
                             ' An existing file with the same name is overwritten. Failures are
                             ' swallowed per file so one bad file does not stop the rest, and only
