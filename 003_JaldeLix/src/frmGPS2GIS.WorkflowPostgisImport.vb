@@ -5,8 +5,8 @@ Partial Public Class frmGPS2GIS
     Private Function UpdateTableWFPostGeom(ByVal argUpdate As Boolean) As List(Of String)
         Dim qry As String
         Dim p1 As PNT2D
-        Dim alt As Double
-        Dim lat, lon As Double
+        Dim shiftXY As Double
+        Dim shiftX, shiftY As Double
         Dim dx, dy, dshift As Double
         Dim pnt As PNT2D
         Dim gt As String
@@ -16,7 +16,7 @@ Partial Public Class frmGPS2GIS
         Dim postGIS() As String = m_postGIS
         ' Slot 1 names the target layer and slot 2 is compared with "pointz" to choose 3D points.
         Dim pgis As String = postGIS(1)
-        Dim epsg As String = postGIS(2)
+        Dim layerGeomType As String = postGIS(2)
         Dim postgres As String = postGIS(3)
         Dim updatelist As List(Of String) = New List(Of String)
         Dim deletedList As List(Of String) = New List(Of String)
@@ -68,23 +68,23 @@ Partial Public Class frmGPS2GIS
             End If
             ' A row is processed only when its match state fits the mode. Found rows are handled
             ' in update mode and unfound rows in insert mode.
-            Dim procID As Boolean = False
+            Dim procRow As Boolean = False
             If (ptr >= 0) Then
                 If ptr >= 0 Then
                     If argUpdate Then
-                        procID = True
+                        procRow = True
                     End If
                 Else
                     If Not (argUpdate) Then
-                        procID = True
+                        procRow = True
                     End If
                 End If
             Else
                 If Not (argUpdate) Then
-                    procID = True
+                    procRow = True
                 End If
             End If
-            If procID Then
+            If procRow Then
                 gt = ""
                 Select Case gtype.ToLower
                     Case "point"
@@ -98,7 +98,7 @@ Partial Public Class frmGPS2GIS
                                 If rtable("enginetype").ToString.ToLower = "sbas" Then
                                     p1.X = rtable("x1")
                                     p1.Y = rtable("y1")
-                                    pnt = WGS84toNAD83(p1, lat, lon, alt)
+                                    pnt = WGS84toNAD83(p1, shiftX, shiftY, shiftXY)
                                     dx = pnt.X
                                     dy = pnt.Y
                                 Else
@@ -113,7 +113,7 @@ Partial Public Class frmGPS2GIS
                         ' dx=-97.1, dy=49.8 gives "POINT (-97.1 49.8 0)" for pointz layers.
                         ' ToString uses the invariant culture, so the WKT gets a period decimal
                         ' separator.
-                        If epsg.ToLower = "pointz" Then
+                        If layerGeomType.ToLower = "pointz" Then
                             gt = "POINT (" & dx.ToString(System.Globalization.CultureInfo.InvariantCulture) & " " & dy.ToString(System.Globalization.CultureInfo.InvariantCulture) & " 0)"
                         Else
                             gt = "POINT (" & dx.ToString(System.Globalization.CultureInfo.InvariantCulture) & " " & dy.ToString(System.Globalization.CultureInfo.InvariantCulture) & ")"
@@ -161,27 +161,27 @@ Partial Public Class frmGPS2GIS
         Dim cnt As Integer = 0
         Dim postGIS() As String = m_postGIS
         Dim pgis As String = postGIS(1)
-        Dim epsg As String = postGIS(2)
+        Dim layerGeomType As String = postGIS(2)
         Dim postgres As String = postGIS(3)
         Dim musidlist As List(Of String) = New List(Of String)
         Dim newGUIDlist As List(Of String) = New List(Of String)
         Dim hasLinkid As Boolean = False
         Try
             Dim conn As String = g_PostGIS
-            Dim target As String = ""
+            Dim sqlSelect As String = ""
             Dim qry As String
             ' The adapter's select lists every column except geom, so ad.Update never writes
             ' geometry, which UpdateTableWFPostGeom already set.
             Dim pdataset As DataSet = GetODBCDataSet(conn, "select * from """ & pgis & """", pgis)
-            target = "select "
+            sqlSelect = "select "
             For Each r As DataColumn In pdataset.Tables(0).Columns
                 If r.Caption.ToLower <> "geom" Then
-                    target = target & """" & r.Caption & """, "
+                    sqlSelect = sqlSelect & """" & r.Caption & """, "
                 End If
             Next
             ' "select a, b, " becomes "select a, b".
-            target = target.Trim.Trim(","c)
-            target = target & " from """ & pgis & """"
+            sqlSelect = sqlSelect.Trim.Trim(","c)
+            sqlSelect = sqlSelect & " from """ & pgis & """"
             Dim musidlistp As List(Of String) = New List(Of String)
             Dim idListp As List(Of Integer) = New List(Of Integer)
             Dim cntp As Integer = 0
@@ -196,7 +196,7 @@ Partial Public Class frmGPS2GIS
                 cntp += 1
             Next
             pdataset = Nothing
-            Using odbcConn As New OdbcConnection(g_PostGIS), ad As New Odbc.OdbcDataAdapter(target, odbcConn)
+            Using odbcConn As New OdbcConnection(g_PostGIS), ad As New Odbc.OdbcDataAdapter(sqlSelect, odbcConn)
             Dim d_set As New DataSet
             ad.Fill(d_set, "import")
             ' The command builder generates the update command for ad.Update from the adapter's
@@ -211,7 +211,7 @@ Partial Public Class frmGPS2GIS
             Dim dataTableSRID As Integer = 5000
             Dim toby As New clsToByteArray()
             Dim have_muid_g As Boolean = False
-            Dim ff As Boolean = True
+            Dim bSplitAddress As Boolean = True
             Dim ds As DataSet = GetODBCDataSet(GsGO_CS(False, "60"), "select * from " & cboWorkflowTables.Text, "import")
             Dim dreader As DataTableReader = ds.Tables(0).CreateDataReader
             Dim hasWLs As Boolean = DataTableColumnExists(ds.Tables(0), "enginetype")
@@ -230,13 +230,13 @@ Partial Public Class frmGPS2GIS
                 End If
             Next
             If Not DataTableColumnExists(dt, "address") Then
-                ff = False
+                bSplitAddress = False
             End If
             If Not DataTableColumnExists(dt, "gsnum") Then
-                ff = False
+                bSplitAddress = False
             End If
             If Not DataTableColumnExists(dt, "gsstreet") Then
-                ff = False
+                bSplitAddress = False
             End If
             Dim cboID As String = ""
             Dim foundCOMBO As Boolean = False
@@ -360,7 +360,7 @@ Partial Public Class frmGPS2GIS
                                                         rw(c.Caption) = dreader(cb).ToString
                                                         Dim cnt3d As Integer = 0
                                                         Dim cs As String = ""
-                                                        If ff Then
+                                                        If bSplitAddress Then
 
                                                         End If
 
