@@ -190,18 +190,18 @@ Partial Public Class frmGPS2GIS
             Dim iMaxNum As Integer = 5000
             Dim objTJ As New clsToByteArray
             Dim bGSDInserted As Boolean = False
-            Dim bGSD As Boolean = True
+            Dim bSplitAddress As Boolean = True
             Dim myDataSet As DataSet = New DataSet
             myDataSet.ReadXml(txtExportFolder.Text + "\" + cboExportFiles.Text, XmlReadMode.ReadSchema)
             Dim dr As DataTableReader = myDataSet.Tables(0).CreateDataReader 'myXMLData
             Dim mediaList As New List(Of String)
-            Dim AdditionalNotesList As New List(Of String)
+            Dim mediaFields As New List(Of String)
 
             If myDataSet Is Nothing = False Then
                 Dim dc As DataColumn
                 For Each dc In myDataSet.Tables(0).Columns
                     If dc.Caption.ToLower.StartsWith(txtMediaField.Text.ToLower) Then
-                        AdditionalNotesList.Add(dc.Caption)
+                        mediaFields.Add(dc.Caption)
                     End If
                 Next
             End If
@@ -221,13 +221,13 @@ Partial Public Class frmGPS2GIS
                 End If
             Next
             If Not DataTableColumnExists(aDataTable, "address") Then
-                bGSD = False
+                bSplitAddress = False
             End If
             If Not DataTableColumnExists(aDataTable, "gsnum") Then
-                bGSD = False
+                bSplitAddress = False
             End If
             If Not DataTableColumnExists(aDataTable, "gsstreet") Then
-                bGSD = False
+                bSplitAddress = False
             End If
             Dim textfield As String = ""
             Dim bmuidfieldexists As Boolean = False
@@ -302,7 +302,7 @@ Partial Public Class frmGPS2GIS
 
                     'Add Full File Path to the Attach file fields...
                     Dim fieldName As String
-                    For Each fieldName In AdditionalNotesList
+                    For Each fieldName In mediaFields
                         If Not IsDBNull(dr(fieldName)) Then
                             If dr(fieldName).ToString <> "" Then
                                 mediaList.Add(strText & "|" & dr(fieldName))
@@ -344,7 +344,7 @@ Partial Public Class frmGPS2GIS
                                                         aRowT(aColumn2.Caption) = dr(textfield2).ToString
                                                         Dim intNum As Integer = 0
                                                         Dim strLbl As String = ""
-                                                        If bGSD = True Then
+                                                        If bSplitAddress = True Then
                                                         End If
                                                 End Select
 
@@ -450,7 +450,7 @@ Partial Public Class frmGPS2GIS
 
             Dim sRootPath As String = g_RootMediaMapFolder
             Dim sFileName As String
-            Dim sThumbName As String
+            Dim sFileFolder As String
             Dim sMediaPath As String
             Dim sMediaPath2 As String
             Dim iCount As Integer = 0
@@ -463,7 +463,7 @@ Partial Public Class frmGPS2GIS
                 End If
                 Try
                     If System.IO.File.Exists(atest(1)) = True Then
-                        GetFileName(atest(1), sFileName, sThumbName)
+                        GetFileName(atest(1), sFileName, sFileFolder)
                         CreateFolder(sAdd)
                         System.IO.File.Copy(atest(1), sAdd + "\" + sFileName, True)
                         iCount += 1
