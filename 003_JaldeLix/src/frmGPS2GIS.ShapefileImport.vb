@@ -32,7 +32,7 @@ Partial Public Class frmGPS2GIS
 
             Dim p As PNT2D
 
-            Dim fadd As Boolean                             ' check if field exists
+            Dim muidExists As Boolean                       ' check if field exists
 
             ' =============================================================================
             '           GET THE IMPORT TABLE COLUMNS 
@@ -116,7 +116,7 @@ Partial Public Class frmGPS2GIS
             ' ======================================================================
             Dim iMaxArray As Integer = 5000
 
-            Dim strArray As New clsToByteArray
+            Dim toBytes As New clsToByteArray
             ' The shapefile header is 100 bytes: 32 bytes, then the Int32 shape type at offset 32,
             ' then 64 bytes of bounds. Codes used below: 1 point, 3 polyline, 5 polygon, 11
             ' PointZ, 13 PolylineZ, 15 PolygonZ, 23 PolylineM.
@@ -125,7 +125,7 @@ Partial Public Class frmGPS2GIS
             Dim shapetype As Integer = br.ReadInt32
             br.ReadBytes(64)
 
-            fadd = False
+            muidExists = False
             Dim AddAdditional As Boolean = True             ' add additional fields if exist
 
             Dim nz As Double = 0        ' zValue
@@ -154,13 +154,13 @@ Partial Public Class frmGPS2GIS
 
             Dim updateRow As Boolean = False
 
-            ' fadd is true when the .dbf has a muid_g column in any letter case. Otherwise the
-            ' grid mapping for muid_g supplies the key.
-            fadd = DataTableColumnExists(reader.GetSchemaTable, "muid_g")
+            ' muidExists is true when the .dbf has a muid_g column in any letter case. Otherwise
+            ' the grid mapping for muid_g supplies the key.
+            muidExists = DataTableColumnExists(reader.GetSchemaTable, "muid_g")
 
             For i = 0 To reader.FieldCount - 1
                 If reader.GetName(i).ToLower = "muid_g" Then
-                    fadd = True
+                    muidExists = True
                 End If
             Next
 
@@ -184,7 +184,7 @@ Partial Public Class frmGPS2GIS
                 '   FIND THE MUID_G
                 ' =====================================================================================
                 muid = ""
-                If fadd Then
+                If muidExists Then
                     If Not IsDBNull(reader("muid_g")) Then
                         muid = CStr(reader("muid_g"))
                     Else
@@ -517,11 +517,11 @@ Partial Public Class frmGPS2GIS
                                     ' where do you put this back into the row, than write the row ?
                                     '       START WITH POINTS, ADD THE POLYGON LATER
                                     If shapetype = 5 Or shapetype = 15 Then
-                                        pXML = strArray.PointstoXML2(p22, "polygon").ToString
-                                        pList = strArray.PointstoList2(p22, "polygon")
+                                        pXML = toBytes.PointstoXML2(p22, "polygon").ToString
+                                        pList = toBytes.PointstoList2(p22, "polygon")
                                     ElseIf shapetype = 3 Or shapetype = 13 Or shapetype = 23 Then
-                                        pXML = strArray.PointstoXML2(p22, "polyline").ToString
-                                        pList = strArray.PointstoList2(p22, "polyline")
+                                        pXML = toBytes.PointstoXML2(p22, "polyline").ToString
+                                        pList = toBytes.PointstoList2(p22, "polyline")
                                     End If
 
                                     Try
