@@ -30,10 +30,10 @@ Partial Public Class frmGPS2GIS
     ''' </summary>
     Private Sub UpdateTableSHPSQLite(ByVal argUpdate As Boolean)
         Dim strImportFileName As String = ""
-        Dim strImportTableName As String = ""
+        Dim strSelectAll As String = ""
 
         strImportFileName = m_sqLITE(4)
-        strImportTableName = "select * from [" & Replace(m_sqLITE(1), "]", "]]") & "]"
+        strSelectAll = "select * from [" & Replace(m_sqLITE(1), "]", "]]") & "]"
 
         Dim strTargetFeature As String = ""
 
@@ -49,7 +49,7 @@ Partial Public Class frmGPS2GIS
             Dim sqlDS As DataSet
             Dim pPath As String = strImportFileName
             Dim pType As String = "sqlite"
-            Dim strSQL As String = strImportTableName
+            Dim strSQL As String = strSelectAll
             Dim strSelectList As String = ""
 
             sqlDS = GetSQLite(pPath, strSQL, pType)
@@ -103,7 +103,7 @@ Partial Public Class frmGPS2GIS
             ' Shapes with this many points or more get no geometry text.
             Dim maxFeatures As Integer = 5000
 
-            Dim clsSqlFunctions As New clsToByteArray
+            Dim toBytes As New clsToByteArray
 
             ' The 100-byte shapefile header is skipped here: 32 bytes, then the 4-byte shape type,
             ' then 64 bytes. After that, records are read in sequence, and the reader's position
@@ -153,7 +153,7 @@ Partial Public Class frmGPS2GIS
             If Not DataTableColumnExists(shp, "gsstreet") Then bAddressSplit = False
 
             Dim strTargetMuidFieldName As String = ""
-            Dim bMediaField As Boolean = False
+            Dim bMuidMapped As Boolean = False
 
             While dtr.Read
                 bLoad = False
@@ -171,7 +171,7 @@ Partial Public Class frmGPS2GIS
                     End If
 
                 Else
-                    bMediaField = False
+                    bMuidMapped = False
                     ' Grid columns: cell 0 is the target column, cell 1 is the source field or
                     ' "none", and cell 2 is a default value used when the source is "none".
                     For Each strRow As DataGridViewRow In DataGridView3.Rows
@@ -180,7 +180,7 @@ Partial Public Class frmGPS2GIS
                             strTargetMuidFieldName = strRow.Cells(1).Value.ToString
 
                             If strTargetMuidFieldName <> "" And strTargetMuidFieldName.ToLower <> "none" Then
-                                bMediaField = True
+                                bMuidMapped = True
                                 If Not IsDBNull(dtr(strTargetMuidFieldName)) Then
                                     strMuidValue = dtr(strTargetMuidFieldName)
                                 Else
@@ -193,7 +193,7 @@ Partial Public Class frmGPS2GIS
 
                     ' A generated GUID cannot be in lstSqLiteRows, so a feature without a mapped
                     ' ID can only be loaded as a new row.
-                    If bMediaField = False Then
+                    If bMuidMapped = False Then
                         Dim objGuid As System.Guid = Guid.NewGuid()
                         strMuidValue = objGuid.ToString()
                     End If
@@ -506,11 +506,11 @@ Partial Public Class frmGPS2GIS
                                 ' stored geolist as it was.
                                 If Not argUpdate Then
                                     If iShapeType = 5 Or iShapeType = 15 Then
-                                        strWKTxml = clsSqlFunctions.PointstoXML2(polylineZ, "polygon").ToString
-                                        strWKT = clsSqlFunctions.PointstoList2(polylineZ, "polygon")
+                                        strWKTxml = toBytes.PointstoXML2(polylineZ, "polygon").ToString
+                                        strWKT = toBytes.PointstoList2(polylineZ, "polygon")
                                     ElseIf iShapeType = 3 Or iShapeType = 13 Or iShapeType = 23 Then
-                                        strWKTxml = clsSqlFunctions.PointstoXML2(polylineZ, "polyline").ToString
-                                        strWKT = clsSqlFunctions.PointstoList2(polylineZ, "polyline")
+                                        strWKTxml = toBytes.PointstoXML2(polylineZ, "polyline").ToString
+                                        strWKT = toBytes.PointstoList2(polylineZ, "polyline")
                                     End If
 
                                     Try
@@ -560,17 +560,17 @@ Partial Public Class frmGPS2GIS
                                 If Not IsDBNull(dtr("enginetype")) Then
                                     If dtr("enginetype").ToString.ToLower = "sbas" Then
 
-                                        Dim dms As New PNT2D
-                                        dms.X = dblX
-                                        dms.Y = dblY
+                                        Dim ptWGS84 As New PNT2D
+                                        ptWGS84.X = dblX
+                                        ptWGS84.Y = dblY
 
                                         Dim dblShiftX As Double
                                         Dim dblShiftY As Double
                                         Dim dblDShift As Double
-                                        Dim utm As New PNT2D
-                                        utm = WGS84toNAD83(dms, dblShiftX, dblShiftY, dblDShift)
-                                        dblPX = utm.X
-                                        dblPY = utm.Y
+                                        Dim ptNAD83 As New PNT2D
+                                        ptNAD83 = WGS84toNAD83(ptWGS84, dblShiftX, dblShiftY, dblDShift)
+                                        dblPX = ptNAD83.X
+                                        dblPY = ptNAD83.Y
 
                                         If bDX Then shpRow.Item("dx") = dblShiftX * 1000000
                                         If bDY Then shpRow.Item("dy") = dblShiftY * 1000000
@@ -625,7 +625,7 @@ Partial Public Class frmGPS2GIS
             da.Update(ds, "import")
 
             Dim strPicFolder As String = g_RootMediaMapFolder
-            Dim strThubFolder As String = ""
+            Dim strFeatureFolder As String = ""
             Dim iPix As Integer = 0
             For Each strMediaImage As String In lstMediaImages
 
@@ -634,7 +634,7 @@ Partial Public Class frmGPS2GIS
                 ' The ID becomes a folder name under the media map folder. IDs that would name
                 ' another path are skipped.
                 If Not IsSingleFolderName(strMediaItem(0)) Then Continue For
-                strThubFolder = strPicFolder & "\" & strMediaItem(0)
+                strFeatureFolder = strPicFolder & "\" & strMediaItem(0)
 
                 If chkMediaImportPath.Checked = False Then
                     ' When the box is unchecked, stored names are taken as relative to
@@ -649,10 +649,10 @@ Partial Public Class frmGPS2GIS
                         Dim strMediafile As String
                         GetFileName(strMediaItem(1), strMediafile, strMediafolder)
 
-                        CreateFolder(strThubFolder)
+                        CreateFolder(strFeatureFolder)
                         ' An existing file with the same name in the feature folder is
                         ' overwritten.
-                        System.IO.File.Copy(strMediaItem(1), strThubFolder & "\" & strMediafile, True)
+                        System.IO.File.Copy(strMediaItem(1), strFeatureFolder & "\" & strMediafile, True)
                         iPix += 1
 
                     End If
