@@ -160,9 +160,9 @@ Partial Public Class frmGPS2GIS
       If cboSHPfiles.Items.Count = 0 Then
         Dim SHPFiles() As String = Directory.GetFiles(txtSHPFolder.Text, "*.shp")
         For Each SHPFileNow As String In SHPFiles
-          Dim Folder As String, FileN As String
-          modJaldeLix.GetFileName(SHPFileNow, Folder, FileN)
-          cboSHPfiles.Items.Add(Folder)
+          Dim ShpName As String, ShpFolder As String
+          modJaldeLix.GetFileName(SHPFileNow, ShpName, ShpFolder)
+          cboSHPfiles.Items.Add(ShpName)
         Next
       End If
     End If

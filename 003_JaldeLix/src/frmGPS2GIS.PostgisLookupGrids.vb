@@ -44,12 +44,12 @@ Partial Public Class frmGPS2GIS
 
             sValue = ""
 
-            Dim shpfile As String = CheckforSlash(txtExportFolder.Text) & cboExportFiles.Text
+            Dim xmlFile As String = CheckforSlash(txtExportFolder.Text) & cboExportFiles.Text
 
             m_DsGPS = New DataSet
             ' ReadSchema applies an inline schema if the file has one, which sets the column
             ' types. Only Tables(0) is used, so the file must produce at least one table.
-            m_DsGPS.ReadXml(shpfile, XmlReadMode.ReadSchema)
+            m_DsGPS.ReadXml(xmlFile, XmlReadMode.ReadSchema)
             m_DsGIS = GetODBCDataSet(strConn, "select * from " & tbsplit & "", tbsplit)
 
             For Each col As DataColumn In m_DsGPS.Tables(0).Columns
@@ -177,7 +177,7 @@ Partial Public Class frmGPS2GIS
             Dim strConn As String = g_PostGIS
 
             sValue = ""
-            Dim shpfile As String = CheckforSlash(txtExportFolder.Text) & cboExportFiles.Text
+            Dim xmlFile As String = CheckforSlash(txtExportFolder.Text) & cboExportFiles.Text
 
             ' Here the source columns come from the workflow table chosen on tab 1, not from an
             ' XML file.
@@ -316,7 +316,7 @@ Partial Public Class frmGPS2GIS
     Private Sub cboExportFiles_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboExportFiles.DropDown
 
         'is local gse folder there?
-        Dim strFile, strExt As String
+        Dim strFile, strFolder As String
 
         ' The list is rebuilt every time it opens, so it reflects the folder's current files.
         cboExportFiles.Items.Clear()
@@ -325,7 +325,7 @@ Partial Public Class frmGPS2GIS
             If cboExportFiles.Items.Count = 0 Then
                 ' Only files ending in ".gse.xml" are offered.
                 For Each strPath As String In System.IO.Directory.GetFiles(txtExportFolder.Text, "*.gse.xml")
-                    modJaldeLix.GetFileName(strPath, strFile, strExt)
+                    modJaldeLix.GetFileName(strPath, strFile, strFolder)
                     cboExportFiles.Items.Add(strFile)
                 Next
             End If

@@ -299,16 +299,16 @@ Partial Public Class frmGPS2GIS
 
         Dim ConnString As String
         Dim ColString As String
-        Dim sGPSFeature As String = m_sqLITE(4)
-        Dim sGISFeature As String = m_sqLITE(1)
-        Dim sGISDb As String = m_sqLITE(2)
+        Dim sDB As String = m_sqLITE(4)
+        Dim sTable As String = m_sqLITE(1)
+        Dim sGeomType As String = m_sqLITE(2)
 
         Try
-            ConnString = sGPSFeature
+            ConnString = sDB
             ColString = ""
 
             m_DsGPS = GetDBFDataSetSchema(g_RootData & "\_temp", "select * from temp")
-            m_DsGIS = GetSQLite(ConnString, "select * from [" & sGISFeature & "]", "sqlite")
+            m_DsGIS = GetSQLite(ConnString, "select * from [" & sTable & "]", "sqlite")
 
             Dim dc As DataColumn
             Dim dc2 As DataColumn
