@@ -6,21 +6,21 @@ Partial Public Class frmSQLShapeImport
     ''' the delete fails.
     ''' </summary>
     Private Function ClearODBCTable(ByVal argConnString As String, ByVal argTable As String) As Boolean
-        Dim odbcage As New Odbc.OdbcDataAdapter
-        Dim odbmage_Conn As New Odbc.OdbcConnection(argConnString)
+        Dim adapter As New Odbc.OdbcDataAdapter
+        Dim conn As New Odbc.OdbcConnection(argConnString)
 
         Try
-            odbmage_Conn.Open()
+            conn.Open()
 
-            odbcage.DeleteCommand = odbmage_Conn.CreateCommand
-            odbcage.DeleteCommand.CommandText = "delete from " & argTable
-            odbcage.DeleteCommand.ExecuteNonQuery()
+            adapter.DeleteCommand = conn.CreateCommand
+            adapter.DeleteCommand.CommandText = "delete from " & argTable
+            adapter.DeleteCommand.ExecuteNonQuery()
 
-            odbmage_Conn.Close()
-            odbmage_Conn.Dispose()
+            conn.Close()
+            conn.Dispose()
         Catch ex As Exception
             ListBox1.Items.Add("Clear Error: " & ex.Message)
-            odbmage_Conn.Dispose()
+            conn.Dispose()
             Return False
         End Try
 
@@ -33,21 +33,21 @@ Partial Public Class frmSQLShapeImport
     ''' ClearODBCTable.
     ''' </summary>
     Private Function ClearFlagImport(ByVal argConnString As String, ByVal argTable As String) As Boolean
-        Dim odbcage As New Odbc.OdbcDataAdapter
-        Dim odbmage_Conn As New Odbc.OdbcConnection(argConnString)
+        Dim adapter As New Odbc.OdbcDataAdapter
+        Dim conn As New Odbc.OdbcConnection(argConnString)
 
         Try
-            odbmage_Conn.Open()
+            conn.Open()
 
-            odbcage.UpdateCommand = odbmage_Conn.CreateCommand
-            odbcage.UpdateCommand.CommandText = "update " & argTable & " set flagimport = 0"
-            odbcage.UpdateCommand.ExecuteNonQuery()
+            adapter.UpdateCommand = conn.CreateCommand
+            adapter.UpdateCommand.CommandText = "update " & argTable & " set flagimport = 0"
+            adapter.UpdateCommand.ExecuteNonQuery()
 
-            odbmage_Conn.Close()
-            odbmage_Conn.Dispose()
+            conn.Close()
+            conn.Dispose()
         Catch ex As Exception
             ListBox1.Items.Add("Clear Error: " & ex.Message)
-            odbmage_Conn.Dispose()
+            conn.Dispose()
             Return False
         End Try
 
@@ -178,20 +178,20 @@ Partial Public Class frmSQLShapeImport
         Call GetFileName(tmpFile, tmpName, tmpExt)
 
         Dim tmpType As String
-        Dim bolLevelCheck As Boolean
+        Dim bolSplitAddress As Boolean
         Dim intReccnt As Integer
         Dim myreader As System.IO.BinaryReader
         Dim cmdbldr As Odbc.OdbcCommandBuilder
         Dim MyToByteArray As clsToByteArray
         Dim connString As String
-        Dim odbcage As Odbc.OdbcDataAdapter
+        Dim odbcAdapter As Odbc.OdbcDataAdapter
         Dim ds, dsimport, dspk As DataSet, dtab As DataTable
-        Dim bolAdd As Boolean, bolFIPS As Boolean
+        Dim bolWrite As Boolean, bolMuidMapped As Boolean
         Dim tmpIDX As Integer
-        Dim colIDX As List(Of String)
+        Dim colMUID As List(Of String)
         Dim idx As Integer
         Dim strMUID As String
-        Dim bolGLID As Boolean
+        Dim bolHasMuid As Boolean
         Dim netx As Integer, neti As Integer, netj As Integer, netk As Integer
         Dim mynetwork As clsNetwork
         Dim tmpPT As PNT2D
@@ -220,7 +220,7 @@ Partial Public Class frmSQLShapeImport
         Dim tmpGeoList As String
         Dim tmpAREA2, tmpLENGTH As Double
         Dim tmpXMLXY As String
-        Dim x As clsWorkFlows
+        Dim wfTools As clsWorkFlows
         Dim tmpSTMT As String
 
         Try
@@ -249,27 +249,27 @@ Partial Public Class frmSQLShapeImport
             strImportTable = strImportTable.Trim(","c)
             strImportTable = strImportTable & " from " & cboSQL.Text
 
-            colIDX = New List(Of String)
+            colMUID = New List(Of String)
             rowIDX = New List(Of Integer)
             tmpIDX = 0
             ' rowIDX holds each ID's row position in this first result. It is later used to index
             ' dtab, so both selects must return rows in the same order.
             For Each tmr In dspk.Tables(0).Rows
                 If Not IsDBNull(tmr("muid_g")) Then
-                    colIDX.Add(tmr("muid_g"))
+                    colMUID.Add(tmr("muid_g"))
                     rowIDX.Add(tmpIDX)
                 End If
                 tmpIDX = tmpIDX + 1
             Next
             dspk = Nothing
 
-            odbcage = New Odbc.OdbcDataAdapter(strImportTable, New Odbc.OdbcConnection(connString))
+            odbcAdapter = New Odbc.OdbcDataAdapter(strImportTable, New Odbc.OdbcConnection(connString))
             dsimport = New DataSet
-            odbcage.Fill(dsimport, "import")
+            odbcAdapter.Fill(dsimport, "import")
             ' The command builder generates the insert and update statements used by
-            ' odbcage.Update below. The square-bracket quoting lets column names that are reserved
-            ' words still work.
-            cmdbldr = New Odbc.OdbcCommandBuilder(odbcage)
+            ' odbcAdapter.Update below. The square-bracket quoting lets column names that are
+            ' reserved words still work.
+            cmdbldr = New Odbc.OdbcCommandBuilder(odbcAdapter)
             cmdbldr.QuotePrefix = "["
             cmdbldr.QuoteSuffix = "]"
             mynetwork = New clsNetwork
@@ -278,8 +278,8 @@ Partial Public Class frmSQLShapeImport
 
             intReccnt = 5000
             MyToByteArray = New clsToByteArray
-            bolGLID = False
-            bolLevelCheck = True
+            bolHasMuid = False
+            bolSplitAddress = True
 
             ds = New DataSet
             ' Source geometry is reprojected to SRID 4269 and returned as WKT text in
@@ -304,23 +304,23 @@ Partial Public Class frmSQLShapeImport
 
             Dim drxx As DataTableReader = ds.Tables(0).CreateDataReader()
             ListBox1.Items.Add("Data Reader Created")
-            bolAdd = False
-            bolGLID = DataTableColumnExists(drxx.GetSchemaTable, "muid_g")
+            bolWrite = False
+            bolHasMuid = DataTableColumnExists(drxx.GetSchemaTable, "muid_g")
 
             For tmpIDX = 0 To drxx.FieldCount - 1
-                If drxx.GetName(tmpIDX).ToLower = "muid_g" Then bolGLID = True
+                If drxx.GetName(tmpIDX).ToLower = "muid_g" Then bolHasMuid = True
             Next
 
             ' Address splitting runs only when the target has address, gsnum and gsstreet.
-            If Not DataTableColumnExists(dtab, "address") Then bolLevelCheck = False
-            If Not DataTableColumnExists(dtab, "gsnum") Then bolLevelCheck = False
-            If Not DataTableColumnExists(dtab, "gsstreet") Then bolLevelCheck = False
+            If Not DataTableColumnExists(dtab, "address") Then bolSplitAddress = False
+            If Not DataTableColumnExists(dtab, "gsnum") Then bolSplitAddress = False
+            If Not DataTableColumnExists(dtab, "gsstreet") Then bolSplitAddress = False
 
             tmpFLD = ""
-            bolFIPS = False
+            bolMuidMapped = False
 
             While drxx.Read
-                bolAdd = False
+                bolWrite = False
                 tmpFLD = ""
                 strMUID = ""
 
@@ -334,21 +334,21 @@ Partial Public Class frmSQLShapeImport
                 ' comes from the source field mapped to muid_g in DataGridView3. If neither
                 ' applies, a new GUID is used, which never matches an existing row, so those rows
                 ' are only ever added.
-                If bolGLID Then
+                If bolHasMuid Then
                     If Not IsDBNull(drxx("muid_g")) Then
                         strMUID = drxx("muid_g")
                     Else
                         strMUID = ""
                     End If
                 Else
-                    bolFIPS = False
+                    bolMuidMapped = False
                     ' DataGridView3 cells: 0 is the target column, 1 is the source field or
                     ' "none", and 2 is a default value.
                     For Each ky In DataGridView3.Rows
                         If ky.Cells(0).Value.ToString.ToLower = "muid_g" Then
                             tmpFLD = ky.Cells(1).Value.ToString
                             If tmpFLD <> "" And tmpFLD.ToLower <> "none" Then
-                                bolFIPS = True
+                                bolMuidMapped = True
                                 If Not IsDBNull(drxx(tmpFLD)) Then
                                     strMUID = drxx(tmpFLD)
                                 Else
@@ -357,30 +357,30 @@ Partial Public Class frmSQLShapeImport
                             End If
                         End If
                     Next
-                    If bolFIPS = False Then
+                    If bolMuidMapped = False Then
                         Dim myUID As Guid = Guid.NewGuid()
                         strMUID = myUID.ToString
                     End If
                 End If
 
-                idx = colIDX.IndexOf(strMUID)
+                idx = colMUID.IndexOf(strMUID)
                 If idx >= 0 Then
                     If idx >= 0 Then
                         If argUpdate = True Then
-                            bolAdd = True
+                            bolWrite = True
                         End If
                     Else
                         If argUpdate = False Then
-                            bolAdd = True
+                            bolWrite = True
                         End If
                     End If
                 Else
                     If argUpdate = False Then
-                        bolAdd = True
+                        bolWrite = True
                     End If
                 End If
 
-                If bolAdd = True Then
+                If bolWrite = True Then
                     If idx >= 0 Then
                         If idx >= 0 Then
                             ' Existing rows are edited in place, so the adapter sends an update
@@ -440,7 +440,7 @@ Partial Public Class frmSQLShapeImport
                                                         drx(colx.Caption) = drxx(tmpCOLFLD).ToString
                                                         tmpNUM = 0
                                                         tmpSTREET = ""
-                                                        If bolLevelCheck Then
+                                                        If bolSplitAddress Then
                                                             If colx.Caption.ToLower = "address" Then
                                                                 ' Uses the value just written, so gsnum and gsstreet
                                                                 ' always match the stored address.
@@ -495,29 +495,29 @@ Partial Public Class frmSQLShapeImport
 
                     Select Case tmpType.ToLower
                         Case "point"
-                            Dim tmpGeoList11 As String = drxx("wkt_geometry")
-                            Dim tmpPTYYY As PNT2D = GeoListtoPNT2d(tmpGeoList11)
-                            drx("xlong") = tmpPTYYY.X
-                            drx("ylat") = tmpPTYYY.Y
-                            drx("minx") = tmpPTYYY.X
-                            drx("maxx") = tmpPTYYY.X
-                            drx("miny") = tmpPTYYY.Y
-                            drx("maxy") = tmpPTYYY.Y
+                            Dim tmpWKT As String = drxx("wkt_geometry")
+                            Dim tmpPoint As PNT2D = GeoListtoPNT2d(tmpWKT)
+                            drx("xlong") = tmpPoint.X
+                            drx("ylat") = tmpPoint.Y
+                            drx("minx") = tmpPoint.X
+                            drx("maxx") = tmpPoint.X
+                            drx("miny") = tmpPoint.Y
+                            drx("maxy") = tmpPoint.Y
                         Case "polyline", "polygon"
-                            Dim tmpGeoList11 As String = drxx("wkt_geometry")
+                            Dim tmpWKT As String = drxx("wkt_geometry")
                             ' Multi-part geometries are flattened into one point array, and
                             ' geolist is rebuilt from it. For single linestrings and polygons,
                             ' geolist keeps the source WKT unchanged.
-                            If tmpGeoList11.ToLower.StartsWith("multilinestring") Then
-                                tmpPNTS = GeoListtoPolygon(tmpGeoList11)
-                                tmpGeoList11 = GetGeomList("polyline", tmpPNTS)
-                            ElseIf tmpGeoList11.ToLower.StartsWith("linestring") Then
-                                tmpPNTS = GeoListtoPolyline(tmpGeoList11)
-                            ElseIf tmpGeoList11.ToLower.StartsWith("polygon") Then
-                                tmpPNTS = GeoListtoPolygon(tmpGeoList11)
-                            ElseIf tmpGeoList11.ToLower.StartsWith("multipolygon") Then
-                                tmpPNTS = GeoListtoMultipolygon(tmpGeoList11)
-                                tmpGeoList11 = GetGeomList("polygon", tmpPNTS)
+                            If tmpWKT.ToLower.StartsWith("multilinestring") Then
+                                tmpPNTS = GeoListtoPolygon(tmpWKT)
+                                tmpWKT = GetGeomList("polyline", tmpPNTS)
+                            ElseIf tmpWKT.ToLower.StartsWith("linestring") Then
+                                tmpPNTS = GeoListtoPolyline(tmpWKT)
+                            ElseIf tmpWKT.ToLower.StartsWith("polygon") Then
+                                tmpPNTS = GeoListtoPolygon(tmpWKT)
+                            ElseIf tmpWKT.ToLower.StartsWith("multipolygon") Then
+                                tmpPNTS = GeoListtoMultipolygon(tmpWKT)
+                                tmpWKT = GetGeomList("polygon", tmpPNTS)
                             End If
 
                             tmpMaxXY = MyToByteArray.GetMaxXY(tmpPNTS)
@@ -544,7 +544,7 @@ Partial Public Class frmSQLShapeImport
                             End If
 
                             Try
-                                If DataTableColumnExists(drx.Table, "geolist") Then drx("geolist") = tmpGeoList11
+                                If DataTableColumnExists(drx.Table, "geolist") Then drx("geolist") = tmpWKT
                                 ' CInt rounds the length to a whole number, to even on halves, so
                                 ' 12.5 becomes 12. A failure here leaves gslength and gsarea unset
                                 ' for the row, and the row is still saved.
@@ -559,21 +559,21 @@ Partial Public Class frmSQLShapeImport
             End While
 
             ' All added and changed rows are written in one call after the loop.
-            odbcage.Update(dsimport, "import")
+            odbcAdapter.Update(dsimport, "import")
 
             ' tmpType holds the type of the last row read, which is the same for all rows.
             If tmpType = "polyline" Or tmpType = "polygon" Then
-                x = New clsWorkFlows
+                wfTools = New clsWorkFlows
                 ' Rows left at xlong = 0 are deleted before geo is built, so only rows with a
                 ' computed position receive a geometry.
                 tmpSTMT = "Delete " & cboSQL.Text & " where xlong = 0"
-                x.RunDeleteQuery(m_ODBC.CS, tmpSTMT)
+                wfTools.RunDeleteQuery(m_ODBC.CS, tmpSTMT)
                 ' Builds geo from the geolist text with SRID 4326. MakeValid runs only if this
                 ' update succeeds.
                 tmpSTMT = "update " & cboSQL.Text & " set geo = geometry::STGeomFromText(GEOLIST, 4326)"
-                If x.UpdateODBCTable(m_ODBC.CS, cboSQL.Text, tmpSTMT) Then
+                If wfTools.UpdateODBCTable(m_ODBC.CS, cboSQL.Text, tmpSTMT) Then
                     tmpSTMT = "update " & cboSQL.Text & " set geo = geo.MakeValid()"
-                    x.UpdateODBCTable(m_ODBC.CS, cboSQL.Text, tmpSTMT)
+                    wfTools.UpdateODBCTable(m_ODBC.CS, cboSQL.Text, tmpSTMT)
                 End If
             End If
         Catch tmpExc As Exception
