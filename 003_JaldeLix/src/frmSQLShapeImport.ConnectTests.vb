@@ -13,12 +13,12 @@ Partial Public Class frmSQLShapeImport
     Private Sub ConnectPOSTGIS()
         Dim sgeomtype As String = ""
         Dim sqlgeomtype As String
-        Dim geomtype As String
+        Dim postCS As String
         Try
             Dim bok As Boolean = False
-            Dim ipsMUID As String = ""
+            Dim postLayer As String = ""
             Dim errMsg As String = ""
-            geomtype = g_PostGIS
+            postCS = g_PostGIS
             Dim frmPick As New frmPickTable
             For Each pTable As String In g_PostLayers
                 ' Each g_PostLayers entry must contain a ":" and only the part after the first one
@@ -28,14 +28,14 @@ Partial Public Class frmSQLShapeImport
             Next
             frmPick.ShowDialog()
             If frmPick.Cancel = False Then
-                ipsMUID = frmPick.ListBox1.SelectedItem
+                postLayer = frmPick.ListBox1.SelectedItem
             End If
             frmPick.Dispose()
             frmPick = Nothing
             ' Cancelling or picking nothing leaves the grid, log and Button2 as they were.
-            If ipsMUID = "" Then Exit Sub
+            If postLayer = "" Then Exit Sub
             bok = True
-            cboShp.Text = ipsMUID
+            cboShp.Text = postLayer
             ' The folder is saved before the test runs, so it is remembered even when the test
             ' fails.
             SaveSetting("GalveRio", "SQLImport", "SQLShpFolder", txtShpPath.Text)
@@ -75,7 +75,7 @@ Partial Public Class frmSQLShapeImport
                 End If
                 ' PostGIS reprojects each geometry to SRID 4269 and returns it as WKT in an added
                 ' wkt_geometry column, which the geometry check below reads.
-                ds = GetODBCDataSet(g_PostGIS, "select *, ST_AsText(ST_Transform(geom,4269)) as wkt_geometry from " & ipsMUID, ipsMUID)
+                ds = GetODBCDataSet(g_PostGIS, "select *, ST_AsText(ST_Transform(geom,4269)) as wkt_geometry from " & postLayer, postLayer)
                 Dim dt As DataTable
                 If Not ds Is Nothing Then
                     dt = ds.Tables(0)
@@ -111,7 +111,7 @@ Partial Public Class frmSQLShapeImport
                     End If
                     .Items.Add("Connection successful...")
                     Button2.Enabled = True
-                    CreateLookupGridPOSTGIS(g_PostGIS, ipsMUID)
+                    CreateLookupGridPOSTGIS(g_PostGIS, postLayer)
                 Else
                     .Items.Add("Unable to connect to Layer Attributes...")
                     .Items.Add("FAILED")
@@ -124,22 +124,22 @@ Partial Public Class frmSQLShapeImport
         End Try
     End Sub
     Private Sub ConnectSQLITE()
-        Dim geomtype As String = ""
+        Dim filePath As String = ""
         Dim tableName As String = ""
-        Dim layername As String = ""
+        Dim sgeomtype As String = ""
         Dim name As String
-        Dim filterExt As String
+        Dim folder As String
         Dim sqlgeomtype As String
         Try
-            ' geomtype and fileName are used as path holders here, not as geometry types.
-            Dim fileName As String = geomtype
+            ' filePath and fileName are used as path holders here.
+            Dim fileName As String = filePath
             Dim bok As Boolean = False
-            Dim ipsMUID As String = CheckforSlash(txtShpPath.Text) & cboShp.Text
-            geomtype = ipsMUID
+            Dim sourceFile As String = CheckforSlash(txtShpPath.Text) & cboShp.Text
+            filePath = sourceFile
 
             ' The SQLite table name is the file name up to its first dot, so "parcels.sqlite"
             ' reads table "parcels".
-            GetFileName(ipsMUID, name, filterExt)
+            GetFileName(sourceFile, name, folder)
             Dim temp() As String = name.Split(".")
             tableName = temp(0)
             SaveSetting("GalveRio", "SQLImport", "SQLShpFolder", txtShpPath.Text)
@@ -172,7 +172,7 @@ Partial Public Class frmSQLShapeImport
                     Exit Sub
                 End If
 
-                If File.Exists(ipsMUID) Then
+                If File.Exists(sourceFile) Then
                     .Items.Add("Layer File Found")
                 Else
                     .Items.Add("Layer File NOT Found")
@@ -180,8 +180,8 @@ Partial Public Class frmSQLShapeImport
                     Exit Sub
                 End If
 
-                ' fileName takes the full file path stored in geomtype above.
-                fileName = geomtype
+                ' fileName takes the full file path stored in filePath above.
+                fileName = filePath
                 ' Square brackets quote the table name, so names with spaces still parse.
                 ds = GetSQLite(fileName, "select * from [" & tableName & "]", "sqlite")
                 Dim dt As DataTable
@@ -190,20 +190,20 @@ Partial Public Class frmSQLShapeImport
                     .Items.Add("Connected to Layer Attributes Successfully...")
                     .Items.Add(dt.Rows.Count.ToString & " Records Found")
                     ' The geometry check needs a wkt_geometry column in the SQLite table. Without
-                    ' it, layername stays empty and only a wffeature of "lyr" would match.
+                    ' it, sgeomtype stays empty and only a wffeature of "lyr" would match.
                     If DataTableColumnExists(ds.Tables(0), "wkt_geometry") = True Then
                         Dim gWkt As String = ds.Tables(0).Rows(0).Item("wkt_geometry")
                         Dim wktParts() As String = gWkt.Split("(")
                         Select Case wktParts(0).ToLower.Trim.Replace(" ", "")
                             Case "point", "pointz", "multipoint", "multipointz"
-                                layername = "point"
+                                sgeomtype = "point"
                             Case "linestring", "linestringz", "multilinestring", "multilinestringz"
-                                layername = "polyline"
+                                sgeomtype = "polyline"
                             Case "polygon", "polygonz", "multipolygon", "multipolygonz"
-                                layername = "polygon"
+                                sgeomtype = "polygon"
                         End Select
                     End If
-                    If "lyr" & layername <> sqlgeomtype.ToLower Then
+                    If "lyr" & sgeomtype <> sqlgeomtype.ToLower Then
                         .Items.Add("Geometries DON'T Match")
                         .Items.Add("FAILED")
                         Exit Sub
@@ -230,7 +230,7 @@ Partial Public Class frmSQLShapeImport
     Private Sub ConnectSHP()
         Try
             Dim bok As Boolean = False
-            Dim ipsMUID As String = CheckforSlash(txtShpPath.Text) & cboShp.Text
+            Dim sourceFile As String = CheckforSlash(txtShpPath.Text) & cboShp.Text
             SaveSetting("GalveRio", "SQLImport", "SQLShpFolder", txtShpPath.Text)
             DataGridView3.DataSource = Nothing
             m_Transformer = Nothing
@@ -259,7 +259,7 @@ Partial Public Class frmSQLShapeImport
                     Exit Sub
                 End If
 
-                If File.Exists(ipsMUID) Then
+                If File.Exists(sourceFile) Then
                     .Items.Add("Layer File Found")
                 Else
                     .Items.Add("Layer File NOT Found")
@@ -269,10 +269,10 @@ Partial Public Class frmSQLShapeImport
                 ' The .shp and its .dbf are copied under the fixed name temp, overwriting any
                 ' earlier copy, so ReadShapeFile always finds them there.
                 CreateFolder(g_RootData & "\_temp")
-                File.Copy(ipsMUID, g_RootData & "\_temp\temp.shp", True)
+                File.Copy(sourceFile, g_RootData & "\_temp\temp.shp", True)
                 ' The last three characters of the path are replaced, so "C:\data\roads.shp"
                 ' becomes "C:\data\roads.dbf". A missing .dbf throws and is logged as FAILED.
-                File.Copy(ipsMUID.Substring(0, ipsMUID.Length - 3) & "dbf", g_RootData & "\_temp\temp.dbf", True)
+                File.Copy(sourceFile.Substring(0, sourceFile.Length - 3) & "dbf", g_RootData & "\_temp\temp.dbf", True)
                 ds = Nothing
                 ds = ReadShapeFile(g_RootData & "\_temp\temp.shp")
                 Dim dt As DataTable
@@ -303,7 +303,7 @@ Partial Public Class frmSQLShapeImport
     Private Sub ConnectCSVXML()
         Try
             Dim bok As Boolean = False
-            Dim ipsMUID As String = CheckforSlash(txtShpPath.Text) & cboShp.Text
+            Dim sourceFile As String = CheckforSlash(txtShpPath.Text) & cboShp.Text
             SaveSetting("GalveRio", "SQLImport", "SQLShpFolder", txtShpPath.Text)
             DataGridView3.DataSource = Nothing
             m_Transformer = Nothing
@@ -330,7 +330,7 @@ Partial Public Class frmSQLShapeImport
                     Exit Sub
                 End If
 
-                If File.Exists(ipsMUID) Then
+                If File.Exists(sourceFile) Then
                     .Items.Add("Layer File Found")
                 Else
                     .Items.Add("Layer File NOT Found")
@@ -341,7 +341,7 @@ Partial Public Class frmSQLShapeImport
                 ds = New DataSet
                 ' The CSV path is passed as the source and the file name itself, bracketed, is the
                 ' table.
-                ds = GetODBCDataSet(ipsMUID, "Select * from [" & cboShp.Text & "]", cboShp.Text)
+                ds = GetODBCDataSet(sourceFile, "Select * from [" & cboShp.Text & "]", cboShp.Text)
                 Dim dt As DataTable
                 If Not ds Is Nothing Then
                     dt = ds.Tables(0)
@@ -371,7 +371,7 @@ Partial Public Class frmSQLShapeImport
     Private Sub ConnectGSEXML()
         Try
             Dim bok As Boolean = False
-            Dim ipsMUID As String = CheckforSlash(txtShpPath.Text) & cboShp.Text
+            Dim sourceFile As String = CheckforSlash(txtShpPath.Text) & cboShp.Text
             SaveSetting("GalveRio", "SQLImport", "SQLShpFolder", txtShpPath.Text)
             DataGridView3.DataSource = Nothing
             m_Transformer = Nothing
@@ -398,7 +398,7 @@ Partial Public Class frmSQLShapeImport
                     Exit Sub
                 End If
 
-                If File.Exists(ipsMUID) Then
+                If File.Exists(sourceFile) Then
                     .Items.Add("Layer File Found")
                 Else
                     .Items.Add("Layer File NOT Found")
@@ -409,7 +409,7 @@ Partial Public Class frmSQLShapeImport
                 ds = New DataSet
                 ' DTDs are ignored and no resolver is set, so the file cannot pull in outside
                 ' documents or entities.
-                Using xr As System.Xml.XmlReader = System.Xml.XmlReader.Create(ipsMUID, New System.Xml.XmlReaderSettings With {.DtdProcessing = System.Xml.DtdProcessing.Ignore, .XmlResolver = Nothing})
+                Using xr As System.Xml.XmlReader = System.Xml.XmlReader.Create(sourceFile, New System.Xml.XmlReaderSettings With {.DtdProcessing = System.Xml.DtdProcessing.Ignore, .XmlResolver = Nothing})
                     ' ReadSchema takes the column types from the file's inline schema. These types
                     ' drive the later type-mismatch check.
                     ds.ReadXml(xr, XmlReadMode.ReadSchema)
@@ -444,7 +444,7 @@ Partial Public Class frmSQLShapeImport
     Private Sub ConnectBackupXML()
         Try
             Dim bok As Boolean = False
-            Dim ipsMUID As String = CheckforSlash(txtShpPath.Text) & cboShp.Text
+            Dim sourceFile As String = CheckforSlash(txtShpPath.Text) & cboShp.Text
             SaveSetting("GalveRio", "SQLImport", "SQLShpFolder", txtShpPath.Text)
             DataGridView3.DataSource = Nothing
             m_Transformer = Nothing
@@ -471,7 +471,7 @@ Partial Public Class frmSQLShapeImport
                     Exit Sub
                 End If
 
-                If File.Exists(ipsMUID) Then
+                If File.Exists(sourceFile) Then
                     ' The backup path matches the GSE XML path except for its messages and the
                     ' grid it builds.
                     .Items.Add("Backup File Found")
@@ -482,7 +482,7 @@ Partial Public Class frmSQLShapeImport
                 End If
                 ds = Nothing
                 ds = New DataSet
-                Using xr As System.Xml.XmlReader = System.Xml.XmlReader.Create(ipsMUID, New System.Xml.XmlReaderSettings With {.DtdProcessing = System.Xml.DtdProcessing.Ignore, .XmlResolver = Nothing})
+                Using xr As System.Xml.XmlReader = System.Xml.XmlReader.Create(sourceFile, New System.Xml.XmlReaderSettings With {.DtdProcessing = System.Xml.DtdProcessing.Ignore, .XmlResolver = Nothing})
                     ds.ReadXml(xr, XmlReadMode.ReadSchema)
                 End Using
                 Dim dt As DataTable
@@ -550,7 +550,7 @@ Partial Public Class frmSQLShapeImport
     Private Sub DataGridView3_CellValueChanged(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView3.CellValueChanged
         Dim curRow As System.Windows.Forms.DataGridViewRow = DataGridView3.Rows(e.RowIndex)
         Dim strCelValue As String = curRow.Cells(e.ColumnIndex).Value
-        Dim strNCAT As String = curRow.Cells(0).Value
+        Dim strTargetField As String = curRow.Cells(0).Value
         If e.ColumnIndex = 1 Then
             ' Both result cells are cleared first, so choosing "none" or an empty value does not
             ' leave an earlier result behind.
@@ -559,9 +559,9 @@ Partial Public Class frmSQLShapeImport
             If strCelValue.ToLower <> "none" And strCelValue.ToLower <> "" Then
                 Try
                     If DataTableColumnExists(m_DsGPS.Tables(0), strCelValue) = True Then
-                        If DataTableColumnExists(m_DsGIS.Tables(0), strNCAT) = True Then
+                        If DataTableColumnExists(m_DsGIS.Tables(0), strTargetField) = True Then
                             Dim typeGPS As String = m_DsGPS.Tables(0).Columns(strCelValue).DataType.Name
-                            Dim typeGIS As String = m_DsGIS.Tables(0).Columns(strNCAT).DataType.Name
+                            Dim typeGIS As String = m_DsGIS.Tables(0).Columns(strTargetField).DataType.Name
                             ' Only Double, Int32, Int16 and Single count as "number". Int64,
                             ' Decimal and other types show "other".
                             Select Case typeGPS.ToLower
