@@ -302,7 +302,7 @@ Partial Public Class frmSQLShapeImport
     ''' </summary>
     Private Sub cboShp_DropDown(sender As Object, e As System.EventArgs) Handles cboShp.DropDown
         Dim fname As String
-        Dim fnamenoextension As String
+        Dim folder As String
         Dim extension As String
         cboShp.Items.Clear()
         Dim files() As String
@@ -310,16 +310,16 @@ Partial Public Class frmSQLShapeImport
             ' Files are listed grouped by extension, in this order: .shp, .gse.xml, .backup.xml,
             ' .csv, .sqlite.
             files = Directory.GetFiles(txtShpPath.Text.TrimEnd("\"c), "*.shp")
-            For Each image As String In files
-                GetFileName(image, fname, fnamenoextension)
+            For Each filePath As String In files
+                GetFileName(filePath, fname, folder)
 
                 ' Get name of file only ("C:\Dir\example.aspx" to "example.aspx").
                 cboShp.Items.Add(fname)
 
             Next
             files = Directory.GetFiles(txtShpPath.Text.TrimEnd("\"c), "*.gse.xml")
-            For Each image As String In files
-                GetFileName(image, fname, fnamenoextension)
+            For Each filePath As String In files
+                GetFileName(filePath, fname, folder)
 
                 ' Get name of file only ("C:\Dir\example.aspx" to "example.aspx").
                 cboShp.Items.Add(fname)
@@ -327,24 +327,24 @@ Partial Public Class frmSQLShapeImport
             Next
 
             files = Directory.GetFiles(txtShpPath.Text.TrimEnd("\"c), "*.backup.xml")
-            For Each image As String In files
-                GetFileName(image, fname, fnamenoextension)
+            For Each filePath As String In files
+                GetFileName(filePath, fname, folder)
 
                 ' Get name of file only ("C:\Dir\example.aspx" to "example.aspx").
                 cboShp.Items.Add(fname)
 
             Next
             files = Directory.GetFiles(txtShpPath.Text.TrimEnd("\"c), "*.csv")
-            For Each image As String In files
-                GetFileName(image, fname, fnamenoextension)
+            For Each filePath As String In files
+                GetFileName(filePath, fname, folder)
 
                 ' Get name of file only ("C:\Dir\example.aspx" to "example.aspx").
                 cboShp.Items.Add(fname)
 
             Next
             files = Directory.GetFiles(txtShpPath.Text.TrimEnd("\"c), "*.sqlite")
-            For Each image As String In files
-                GetFileName(image, fname, fnamenoextension)
+            For Each filePath As String In files
+                GetFileName(filePath, fname, folder)
 
                 ' Get name of file only ("C:\Dir\example.aspx" to "example.aspx").
                 cboShp.Items.Add(fname)

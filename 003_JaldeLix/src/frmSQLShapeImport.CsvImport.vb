@@ -24,7 +24,7 @@ Partial Public Class frmSQLShapeImport
         Dim ds3 As DataSet
         Dim dt As DataTable
         Dim bnAddress As Boolean
-        Dim blnMode As Boolean
+        Dim blnHasMuid As Boolean
         Dim blnMatchGUID As Boolean
         Dim longACSPopulation As Integer
         Dim GUIDS As List(Of String)
@@ -112,17 +112,17 @@ Partial Public Class frmSQLShapeImport
 
             ListBox1.Items.Add("Data Reader Created")
 
-            Dim blnFoundRecord As Boolean = False
-            blnMode = False
+            Dim blnWriteRecord As Boolean = False
+            blnHasMuid = False
 
 
-            ' blnMode is set when the source carries its own muid_g column. The loop repeats the
+            ' blnHasMuid is set when the source carries its own muid_g column. The loop repeats the
             ' check by field name, ignoring case.
-            blnMode = DataTableColumnExists(rs2.GetSchemaTable, "muid_g")
+            blnHasMuid = DataTableColumnExists(rs2.GetSchemaTable, "muid_g")
 
             For intCount = 0 To rs2.FieldCount - 1
                 If rs2.GetName(intCount).ToLower = "muid_g" Then
-                    blnMode = True
+                    blnHasMuid = True
                 End If
             Next
 
@@ -139,17 +139,17 @@ Partial Public Class frmSQLShapeImport
                 bnAddress = False
             End If
 
-            Dim strGSID As String = ""
+            Dim strMuidField As String = ""
 
             blnMatchGUID = False
             While rs2.Read
 
-                blnFoundRecord = False
-                strGSID = ""
+                blnWriteRecord = False
+                strMuidField = ""
                 MUID = ""
                 Dim strGeomType As String = "point"
 
-                If blnMode = True Then
+                If blnHasMuid = True Then
                     If IsDBNull(rs2("muid_g")) = False Then
                         MUID = rs2("muid_g")
                     Else
@@ -161,11 +161,11 @@ Partial Public Class frmSQLShapeImport
                     blnMatchGUID = False
                     For Each GR As DataGridViewRow In Me.DataGridView3.Rows
                         If GR.Cells(0).Value.ToString.ToLower = "muid_g" Then 'Guid
-                            strGSID = GR.Cells(1).Value.ToString
-                            If strGSID <> "" And strGSID.ToLower <> "none" Then
+                            strMuidField = GR.Cells(1).Value.ToString
+                            If strMuidField <> "" And strMuidField.ToLower <> "none" Then
                                 blnMatchGUID = True
-                                If IsDBNull(rs2(strGSID)) = False Then
-                                    MUID = rs2(strGSID)
+                                If IsDBNull(rs2(strMuidField)) = False Then
+                                    MUID = rs2(strMuidField)
                                 Else
                                     MUID = ""
                                 End If
@@ -186,20 +186,20 @@ Partial Public Class frmSQLShapeImport
                 If intLoc >= 0 Then
                     If intLoc >= 0 Then
                         If argUpdate = True Then
-                            blnFoundRecord = True
+                            blnWriteRecord = True
                         End If
                     Else
                         If argUpdate = False Then
-                            blnFoundRecord = True
+                            blnWriteRecord = True
                         End If
                     End If
                 Else
                     If argUpdate = False Then
-                        blnFoundRecord = True
+                        blnWriteRecord = True
                     End If
                 End If
 
-                If blnFoundRecord = True Then
+                If blnWriteRecord = True Then
 
                     If intLoc >= 0 Then
                         If intLoc >= 0 Then

@@ -154,7 +154,7 @@ Partial Public Class frmSQLShapeImport
             DataGridView3.RowHeadersVisible = False
 
             Dim needWidth As Single
-            Dim percent As Single
+            Dim spareWidth As Single
             needWidth = DataGridView3.Columns(0).Width
 
             needWidth += DataGridView3.Columns(1).Width
@@ -166,9 +166,9 @@ Partial Public Class frmSQLShapeImport
             ' This is the spare width left after all six columns and may be negative. For example,
             ' a grid 800 wide with six 100-wide columns leaves 200, so Warnings becomes 100 + 200
             ' - 50 = 250.
-            percent = DataGridView3.Width - needWidth
+            spareWidth = DataGridView3.Width - needWidth
 
-            DataGridView3.Columns(5).Width = Math.Max(DataGridView3.Columns(5).MinimumWidth, CInt(DataGridView3.Columns(5).Width + percent - 50))
+            DataGridView3.Columns(5).Width = Math.Max(DataGridView3.Columns(5).MinimumWidth, CInt(DataGridView3.Columns(5).Width + spareWidth - 50))
 
             ' The buttons are enabled only once the grid has been fully built.
             butSaveLookup.Enabled = True
@@ -304,7 +304,7 @@ Partial Public Class frmSQLShapeImport
             DataGridView3.RowHeadersVisible = False
 
             Dim needWidth As Single
-            Dim percent As Single
+            Dim spareWidth As Single
             needWidth = DataGridView3.Columns(0).Width
 
             needWidth += DataGridView3.Columns(1).Width
@@ -313,11 +313,11 @@ Partial Public Class frmSQLShapeImport
             needWidth += DataGridView3.Columns(4).Width
             needWidth += DataGridView3.Columns(5).Width
 
-            percent = DataGridView3.Width - needWidth
+            spareWidth = DataGridView3.Width - needWidth
 
             ' This uses the same sizing as the shapefile grid: Warnings takes the spare width less
             ' 50.
-            DataGridView3.Columns(5).Width = Math.Max(DataGridView3.Columns(5).MinimumWidth, CInt(DataGridView3.Columns(5).Width + percent - 50))
+            DataGridView3.Columns(5).Width = Math.Max(DataGridView3.Columns(5).MinimumWidth, CInt(DataGridView3.Columns(5).Width + spareWidth - 50))
 
             butSaveLookup.Enabled = True
             butOpenLookup.Enabled = True

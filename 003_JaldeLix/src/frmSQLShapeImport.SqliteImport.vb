@@ -177,7 +177,7 @@ Partial Public Class frmSQLShapeImport
 
             Dim m_drreader As DataTableReader = DSFrom.Tables(0).CreateDataReader
             ListBox1.Items.Add("Data Reader Created")
-            Dim bRowMatched As Boolean
+            Dim bWriteRow As Boolean
 
             Dim bHasMUID_My_Field As Boolean = False
             bHasMUID_My_Field = DataTableColumnExists(m_drreader.GetSchemaTable, "muid_g")
@@ -200,7 +200,7 @@ Partial Public Class frmSQLShapeImport
             Dim bHascellMUID As Boolean = False
 
             While m_drreader.Read
-                bRowMatched = False
+                bWriteRow = False
                 cellMUID = ""
                 Dim sMUID_G As String = ""
                 Dim s_geom_testtype As String
@@ -263,15 +263,15 @@ Partial Public Class frmSQLShapeImport
                 ' If the muid_g is in the table create brow
                 If iKeyPositioninODBC >= 0 Then
                     If iKeyPositioninODBC >= 0 Then
-                        If argUpdate = True Then bRowMatched = True
+                        If argUpdate = True Then bWriteRow = True
                     Else
-                        If argUpdate = False Then bRowMatched = True
+                        If argUpdate = False Then bWriteRow = True
                     End If
                 Else
-                    If argUpdate = False Then bRowMatched = True
+                    If argUpdate = False Then bWriteRow = True
                 End If
 
-                If bRowMatched = True Then
+                If bWriteRow = True Then
 
                     Dim gRow As DataRow
 

@@ -20,13 +20,13 @@ Partial Public Class frmSQLShapeImport
             Dim srtP As IO.BinaryReader
             Dim adapter As OdbcDataAdapter
             Dim cb As OdbcCommandBuilder 'Auto update sql database table
-            Dim ptlat As clsToByteArray
+            Dim toBytes As clsToByteArray
             Dim TblCount As Integer
             Dim geoString As String, geoList As String, GEtype As String, tblAuditcosts As Integer
             Dim sCn As String
             Dim getval As Object
-            Dim shptable As String
-            Dim previous As String
+            Dim selectSql As String
+            Dim srcField As String
             Dim dt As DataTable
             Dim muids As List(Of String)
             Dim muidID As List(Of Integer)
@@ -36,7 +36,7 @@ Partial Public Class frmSQLShapeImport
             Dim shpDS As DataSet
             Dim mydsW As DataSet
             Dim dr As DataTableReader
-            Dim goTonextRow As Boolean
+            Dim processRow As Boolean
             Dim useAddress As Boolean
             Dim bcontinue As Boolean
             Dim sMuid_v As String
@@ -70,21 +70,21 @@ Partial Public Class frmSQLShapeImport
             getval = Nothing
 
             sCn = m_ODBC.CS
-            shptable = ""
+            selectSql = ""
             shpDS = modJaldeLix.GetODBCDataSet(m_ODBC.CS, "select * from " & cboSQL.Text, cboSQL.Text)
             'get list of fields to be updated
 
-            shptable = "select "
+            selectSql = "select "
             'set field names
             For Each col In shpDS.Tables(0).Columns
                 Select Case col.Caption.ToLower
                     Case "geo", "geometry"
                     Case Else
-                        shptable &= col.Caption & ", "
+                        selectSql &= col.Caption & ", "
                 End Select
             Next
             ' Removes the trailing separator, so "select a, b, " becomes "select a, b from tbl".
-            shptable = shptable.Trim : shptable = shptable.Trim(","c) : shptable &= " from " & cboSQL.Text
+            selectSql = selectSql.Trim : selectSql = selectSql.Trim(","c) : selectSql &= " from " & cboSQL.Text
 
             'Get list of existing muid_g in table
             muids = New List(Of String) : muidID = New List(Of Integer)
@@ -103,21 +103,21 @@ Partial Public Class frmSQLShapeImport
             ' For adding, the geometry column is read as well, so it can be written for new rows.
             ' Only the spatial geo column is left out.
             If Not argUpdate Then
-                shptable = "select "
+                selectSql = "select "
                 'set field names
                 For Each col In shpDS.Tables(0).Columns
                     Select Case col.Caption.ToLower
                         Case "geo"
                         Case Else
-                            shptable &= col.Caption & ", "
+                            selectSql &= col.Caption & ", "
                     End Select
                 Next
-                shptable = shptable.Trim : shptable = shptable.Trim(","c) : shptable &= " from " & cboSQL.Text
+                selectSql = selectSql.Trim : selectSql = selectSql.Trim(","c) : selectSql &= " from " & cboSQL.Text
             End If
 
             shpDS = Nothing
             'get data for that table
-            adapter = New OdbcDataAdapter(shptable, New System.Data.Odbc.OdbcConnection(sCn))
+            adapter = New OdbcDataAdapter(selectSql, New System.Data.Odbc.OdbcConnection(sCn))
             ds = New DataSet
             adapter.Fill(ds, "import")
             'var builds insert clause
@@ -129,14 +129,14 @@ Partial Public Class frmSQLShapeImport
             nt = New clsNetwork
 
             dt = ds.Tables(0) : If Not dt Is Nothing Then ListBox1.Items.Add(cboSQL.Text & " Opened for update")
-            batchLimit = 5000 : ptlat = New clsToByteArray
+            batchLimit = 5000 : toBytes = New clsToByteArray
             checkmuid_g = False
             useAddress = True
             'get the shape record
             mydsW = New DataSet : mydsW.ReadXml(txtShpPath.Text & "\" & cboShp.Text, XmlReadMode.ReadSchema)
             dr = mydsW.Tables(0).CreateDataReader
             ListBox1.Items.Add("Data Reader Created")
-            goTonextRow = False
+            processRow = False
             'lets add or update records
             checkmuid_g = DataTableColumnExists(dr.GetSchemaTable(), "muid_g")
             For i = 0 To dr.FieldCount - 1
@@ -149,12 +149,12 @@ Partial Public Class frmSQLShapeImport
             If Not DataTableColumnExists(dt, "address") Then useAddress = False
             If Not DataTableColumnExists(dt, "gsnum") Then useAddress = False
             If Not DataTableColumnExists(dt, "gsstreet") Then useAddress = False
-            previous = ""
+            srcField = ""
             bcontinue = False
             ' Any error in this loop, other than the length and area step, jumps to the outer
             ' Catch before adapter.Update, so no record of the file is saved.
             While dr.Read
-                previous = "" : sMuid_v = ""
+                srcField = "" : sMuid_v = ""
                 Try
                     ' A missing or unreadable geometrytype makes the record a point.
                     GEtype = dr("geometrytype") : GEtype = GEtype.ToLower
@@ -173,11 +173,11 @@ Partial Public Class frmSQLShapeImport
                     bcontinue = False
                     For Each Dgdrow In DataGridView3.Rows
                         If Dgdrow.Cells(0).Value.ToString.ToLower = "muid_g" Then
-                            previous = Dgdrow.Cells(1).Value.ToString
-                            If previous <> "" And previous.ToLower <> "none" Then
+                            srcField = Dgdrow.Cells(1).Value.ToString
+                            If srcField <> "" And srcField.ToLower <> "none" Then
                                 bcontinue = True
-                                If Not IsDBNull(dr.Item(previous)) Then
-                                    sMuid_v = dr.Item(previous)
+                                If Not IsDBNull(dr.Item(srcField)) Then
+                                    sMuid_v = dr.Item(srcField)
                                 Else
                                     sMuid_v = "" ' can be a sequential id later from source
                                 End If
@@ -193,18 +193,18 @@ Partial Public Class frmSQLShapeImport
 
                 ' The record is processed only for two cases: it matches and argUpdate is True, or
                 ' it does not match and argUpdate is False. Every other record is skipped.
-                goTonextRow = False
+                processRow = False
                 If rowIndex >= 0 Then
                     If rowIndex >= 0 Then
-                        If argUpdate Then goTonextRow = True
+                        If argUpdate Then processRow = True
                     Else
-                        If Not argUpdate Then goTonextRow = True
+                        If Not argUpdate Then processRow = True
                     End If
                 Else
-                    If Not argUpdate Then goTonextRow = True
+                    If Not argUpdate Then processRow = True
                 End If
 
-                If goTonextRow Then
+                If processRow Then
 
                     If rowIndex >= 0 Then
                         If rowIndex >= 0 Then
@@ -232,23 +232,23 @@ Partial Public Class frmSQLShapeImport
                             Case Else
                                 For Each Dgdrow In DataGridView3.Rows
                                     If col.Caption.ToLower = Dgdrow.Cells(0).Value.ToString.ToLower Then
-                                        previous = (Dgdrow.Cells(1).Value.ToString)
-                                        If previous <> "" And previous.ToLower <> "none" Then ' yes we found linkage
+                                        srcField = (Dgdrow.Cells(1).Value.ToString)
+                                        If srcField <> "" And srcField.ToLower <> "none" Then ' yes we found linkage
 
                                             ' A null source value leaves the column as it is: the
                                             ' old value on update, empty on insert.
-                                            If Not IsDBNull(dr.Item(previous)) Then
+                                            If Not IsDBNull(dr.Item(srcField)) Then
                                                 Select Case col.DataType.Name.ToLower
                                                     Case "datetime"
-                                                        If IsDate(dr.Item(previous).ToString) Then
-                                                            row.Item(col.Caption) = dr.Item(previous).ToString
+                                                        If IsDate(dr.Item(srcField).ToString) Then
+                                                            row.Item(col.Caption) = dr.Item(srcField).ToString
                                                         Else
                                                             ' An unparseable date that starts with a year above
                                                             ' 1900 becomes 1 January of that year, so "1985xx"
                                                             ' becomes "01/01/1985". The day-first and
                                                             ' month-first readings give the same date.
-                                                            If dr.Item(previous).ToString.Length >= 4 Then
-                                                                Dim sy As String = dr.Item(previous).ToString.Substring(0, 4)
+                                                            If dr.Item(srcField).ToString.Length >= 4 Then
+                                                                Dim sy As String = dr.Item(srcField).ToString.Substring(0, 4)
                                                                 If Val(sy) > 1900 Then
                                                                     sy = "01/01/" & sy
                                                                     If IsDate(sy) Then
@@ -261,9 +261,9 @@ Partial Public Class frmSQLShapeImport
                                                     Case "double", "integer", "int16", "int32"
                                                         ' Val reads only the leading number, so "12.5 ft"
                                                         ' gives 12.5 and non-numeric text gives 0.
-                                                        row.Item(col.Caption) = (Val(dr.Item(previous)))
+                                                        row.Item(col.Caption) = (Val(dr.Item(srcField)))
                                                     Case Else
-                                                        row.Item(col.Caption) = dr.Item(previous).ToString
+                                                        row.Item(col.Caption) = dr.Item(srcField).ToString
                                                         Dim hnum As Integer = 0, street As String = ""
                                                         If useAddress = True Then
                                                             If col.Caption.ToLower = "address" Then
@@ -326,9 +326,9 @@ Partial Public Class frmSQLShapeImport
                         Case "polyline", "polygon"
                             pnt2ds = nt.ReadGeometry(dr("geometry"))
                             If GEtype = "polygon" Then
-                                geoList = ptlat.PointstoList2(pnt2ds, "polygon") : If DataTableColumnExists(dt, "geometry") Then row.Item("geometry") = geoString
+                                geoList = toBytes.PointstoList2(pnt2ds, "polygon") : If DataTableColumnExists(dt, "geometry") Then row.Item("geometry") = geoString
                             ElseIf GEtype = "polyline" Then
-                                geoList = ptlat.PointstoList2(pnt2ds, "polyline")
+                                geoList = toBytes.PointstoList2(pnt2ds, "polyline")
                             End If
 
                             ' Failures in the geolist, length or area step are ignored, and the
