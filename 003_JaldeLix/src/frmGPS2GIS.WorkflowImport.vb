@@ -272,7 +272,7 @@ Partial Public Class frmGPS2GIS
                 ListBox1.Items.Add(cboTargetFeature.Text & " Opened for update")
             End If
 
-            Dim geomFromWKT As New clsToByteArray
+            Dim toBytes As New clsToByteArray
             Dim bHasMUID_G As Boolean = False
 
             Dim bSplitAddress As Boolean = True
@@ -504,9 +504,9 @@ Partial Public Class frmGPS2GIS
                             Dim pnt2DS() As modJaldeLix.PNT2D
                             pnt2DS = modJaldeLix.ReadGeometry(drWFX("geometry"))
                             If sGeomType.ToLower = "polygon" Then
-                                sGeomString = geomFromWKT.PointstoList2(pnt2DS, "polygon")
+                                sGeomString = toBytes.PointstoList2(pnt2DS, "polygon")
                             ElseIf sGeomType.ToLower = "polyline" Then
-                                sGeomString = geomFromWKT.PointstoList2(pnt2DS, "polyline")
+                                sGeomString = toBytes.PointstoList2(pnt2DS, "polyline")
                             End If
                         Case Else
                             'nothing

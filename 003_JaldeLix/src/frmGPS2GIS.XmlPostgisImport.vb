@@ -188,7 +188,7 @@ Partial Public Class frmGPS2GIS
             End If
 
             Dim iMaxNum As Integer = 5000
-            Dim objTJ As New clsToByteArray
+            Dim toBytes As New clsToByteArray
             Dim bGSDInserted As Boolean = False
             Dim bSplitAddress As Boolean = True
             Dim myDataSet As DataSet = New DataSet
@@ -428,9 +428,9 @@ Partial Public Class frmGPS2GIS
                             pnts = ReadGeometry(dr("geometry"))
 
                             If strGeomType2 = "polygon" Then
-                                strText2 = objTJ.PointstoList2(pnts, "polygon")
+                                strText2 = toBytes.PointstoList2(pnts, "polygon")
                             ElseIf strGeomType2 = "polyline" Then
-                                strText2 = objTJ.PointstoList2(pnts, "polyline")
+                                strText2 = toBytes.PointstoList2(pnts, "polyline")
                             End If
                     End Select
 
