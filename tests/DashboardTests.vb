@@ -4,7 +4,7 @@ Imports Xunit
 Imports ZalraDor
 
 ''' <summary>
-''' The SQL dashboard (002_ZalraDor frmDashboard), hosted the way JaldeLix's Form1 tlDashboard_Click
+''' The SQL dashboard (ZalraDor frmDashboard), hosted the way JaldeLix's Form1 tlDashboard_Click
 ''' opens it, on fixture T: a SQLite database made here in a temp folder and reached through the
 ''' SQL Server stand-in's ODBC driver name (data/odbc), with the report and activity lists beside it.
 ''' </summary>

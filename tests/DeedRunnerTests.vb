@@ -2,7 +2,7 @@ Imports DeedRunner10
 Imports Xunit
 
 ''' <summary>
-''' The deed engine of 001_DeedRunner10 as frmDrunManage uses it (DeedRunDLL, Deed, the .drn file), the
+''' The deed engine of DeedRunner10 as frmDrunManage uses it (DeedRunDLL, Deed, the .drn file), the
 ''' shapefile export cShpDeed, and the bearing and curve rules the deed's figures rest on.
 ''' </summary>
 Public Class DeedRunnerTests

@@ -69,7 +69,7 @@ Public Class Form1Tests
     ''' </summary>
     Private Shared Function StartProgram(argHome As String, argCommand As String) As Process
         Dim built As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c, "\"c))
-        Dim exe As String = RepoPath("003_JaldeLix", "src", "bin", built.Parent.Name, built.Name, "JaldeLix.exe")
+        Dim exe As String = RepoPath("JaldeLix", "bin", built.Parent.Name, built.Name, "JaldeLix.exe")
         Dim psi As New ProcessStartInfo("mono", """" & exe & """ " & argCommand) With {
             .UseShellExecute = False, .WorkingDirectory = argHome}
         psi.EnvironmentVariables("HOME") = argHome

@@ -84,9 +84,9 @@ Public Class FormsTests
     ''' </summary>
     Private Shared Function MissingDesignerResources() As List(Of String)
         Dim missing As New List(Of String)
-        For Each part In {Tuple.Create("003_JaldeLix", GetType(JaldeLix.Form1).Assembly), Tuple.Create("002_ZalraDor", GetType(ZalraDor.frmDashboard).Assembly),
-                          Tuple.Create("001_DeedRunner10", GetType(DeedRunner10.frmWorking).Assembly)}
-            For Each file In IO.Directory.GetFiles(RepoPath(part.Item1, "src"), "*.vb")
+        For Each part In {Tuple.Create("JaldeLix", GetType(JaldeLix.Form1).Assembly), Tuple.Create("ZalraDor", GetType(ZalraDor.frmDashboard).Assembly),
+                          Tuple.Create("DeedRunner10", GetType(DeedRunner10.frmWorking).Assembly)}
+            For Each file In IO.Directory.GetFiles(RepoPath(part.Item1), "*.vb")
                 Dim code As String = IO.File.ReadAllText(file)
                 Dim manager As Match = Regex.Match(code, "ComponentResourceManager\(GetType\((\w+)\)\)")
                 If Not manager.Success Then Continue For

@@ -1,6 +1,6 @@
 #!/usr/bin/env python3
 """Makes the cloud tables the program reads and writes, in the store that the GoStorageConnectionString
-setting of 003_JaldeLix/src/App.config names (UseDevelopmentStorage=true: the local Azurite), as the
+setting of JaldeLix/App.config names (UseDevelopmentStorage=true: the local Azurite), as the
 account's tables stand in the real service before the program runs. No rows. Tables that exist are
 kept. Usage: data/schema/make-tables.py"""
 import base64, email.utils, hashlib, hmac, json, os, re, time, urllib.error, urllib.request
@@ -11,7 +11,7 @@ TABLES = ["gocontainers", "goprojects", "goprojectweb", "goforms", "gopforms", "
 DEV = "AccountName=devstoreaccount1;TableEndpoint=http://127.0.0.1:10002/devstoreaccount1;AccountKey=" \
       "Eby8vdM02xNOcqFlqUwJPLlmEtlCDXJ1OUzFT50uSRZ6IFsuFq2UVErCz4I6tq/K1SZFPTOtr/KBHBeksoGMGw==;"
 
-config = open(os.path.join(os.path.dirname(__file__), "..", "..", "003_JaldeLix", "src", "App.config")).read()
+config = open(os.path.join(os.path.dirname(__file__), "..", "..", "JaldeLix", "App.config")).read()
 setting = re.search(r'key="GoStorageConnectionString"\s+value="([^"]*)"', config).group(1)
 if setting.replace(" ", "").lower().startswith("usedevelopmentstorage=true"):
     setting = DEV
