@@ -234,7 +234,7 @@ Partial Module modJaldeLix
 
 
     Friend Function WGS84toNAD83(p1 As PNT2D, ByRef DX As Double, ByRef DY As Double, ByRef DShift As Double) As PNT2D
-        Dim WSG83_LAT_H2, WSG83_LAT2, MSG83_LONG2 As Double
+        Dim shiftedX, shiftedY, shiftedZ As Double
         Dim REF_X, REF_Y, REF_Z As Double
         Dim ref_lat, REF_LONG, REF_H As Double
         Dim msg83_Long, msg83_lat, msg83_h As Double
@@ -270,12 +270,12 @@ Partial Module modJaldeLix
         SS2 = -0.009426
         SS3 = -0.011599
 
-        WSG83_LAT_H2 = Helmert_X(REF_X, REF_Y, REF_Z, DR1, SS2, SS3, DS)
-        WSG83_LAT2 = Helmert_Y(REF_X, REF_Y, REF_Z, DR2, SS, SS3, DS)
-        MSG83_LONG2 = Helmert_Z(REF_X, REF_Y, REF_Z, DR3, SS, SS2, DS)
-        msg83_lat = XYZ_to_Lat(WSG83_LAT_H2, WSG83_LAT2, MSG83_LONG2, semiM_WGS84, SemiM_WGS84_B)
-        msg83_h = XYZ_to_H(WSG83_LAT_H2, WSG83_LAT2, MSG83_LONG2, semiM_WGS84, SemiM_WGS84_B)
-        msg83_Long = XYZ_to_Long(WSG83_LAT_H2, WSG83_LAT2)
+        shiftedX = Helmert_X(REF_X, REF_Y, REF_Z, DR1, SS2, SS3, DS)
+        shiftedY = Helmert_Y(REF_X, REF_Y, REF_Z, DR2, SS, SS3, DS)
+        shiftedZ = Helmert_Z(REF_X, REF_Y, REF_Z, DR3, SS, SS2, DS)
+        msg83_lat = XYZ_to_Lat(shiftedX, shiftedY, shiftedZ, semiM_WGS84, SemiM_WGS84_B)
+        msg83_h = XYZ_to_H(shiftedX, shiftedY, shiftedZ, semiM_WGS84, SemiM_WGS84_B)
+        msg83_Long = XYZ_to_Long(shiftedX, shiftedY)
         DX = msg83_Long - p1.X
         DY = msg83_lat - p1.Y
         Dim p As New PNT2D
