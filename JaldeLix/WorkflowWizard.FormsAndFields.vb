@@ -30,7 +30,7 @@ Partial Public Class WorkflowWizard
 
         ListView1.View = View.List
 
-        m_P = g_Blob.QueryGoProjects(True)
+        m_Projects = g_Blob.QueryGoProjects(True)
 
         llExportTemplate.Visible = True
         If g_GoProject Is Nothing Then

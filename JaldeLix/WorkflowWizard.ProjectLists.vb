@@ -25,10 +25,10 @@ Partial Public Class WorkflowWizard
     Private Sub GetProjects()
         Try
             ListView2.Items.Clear()
-            If m_P Is Nothing Then Exit Sub
+            If m_Projects Is Nothing Then Exit Sub
             Dim LForm As GoFormEntity = Nothing
             If Not m_ActiveItem Is Nothing Then LForm = m_ActiveItem.Tag
-            For Each p As GoProjectEntity In m_P
+            For Each p As GoProjectEntity In m_Projects
                 Dim item As ListViewItem = ListView2.Items.Add(ProjectDisplayName(p))
                 item.Tag = p
                 If Not LForm Is Nothing Then
@@ -56,9 +56,9 @@ Partial Public Class WorkflowWizard
         Try
             ListView4.Items.Clear()
             cboProject.Items.Clear()
-            If m_P Is Nothing Then Exit Sub
+            If m_Projects Is Nothing Then Exit Sub
             Dim iSelect As Integer = 0
-            For Each p As GoProjectEntity In m_P
+            For Each p As GoProjectEntity In m_Projects
                 Dim item As ListViewItem = ListView4.Items.Add(ProjectDisplayName(p))
                 item.Tag = p
                 cboProject.Items.Add(ProjectDisplayName(p))

@@ -51,6 +51,6 @@ Partial Public Class WorkflowWizard
     ''' The list is Nothing until assigned, so a For Each over it before assignment throws a
     ''' NullReferenceException.
     ''' </summary>
-    Dim m_P As List(Of GalveRio.GoProjectEntity)
+    Dim m_Projects As List(Of GalveRio.GoProjectEntity)
 
 End Class

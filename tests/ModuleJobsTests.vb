@@ -49,7 +49,7 @@ Public Class ModuleJobsTests
         Dim stale As String = IO.Path.Combine(g_RootData, "GsGo", g_Blob.GoUser.GoUID, "p2", "GeoSearchLayers", "PolesInspection.gse.xml")
         IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(stale))
         IO.File.WriteAllText(stale, "old")
-        wiz.GetType().GetField("m_P", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(wiz, g_Blob.QueryGoProjects(True))
+        wiz.GetType().GetField("m_Projects", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(wiz, g_Blob.QueryGoProjects(True))
         CallPrivate(wiz, "GetMapProjects")
         wiz.txtWFName.Text = "Poles"
         wiz.txtWFTable.Text = "Poles"
