@@ -531,7 +531,7 @@ Partial Public Class Form1
       Dim lcSchema As String = ""
       Dim lcTable As String = ""
       Dim lcGeomType As String = ""
-      Dim lcGSIDPriaty As String = ""
+      Dim lcGSIDKey As String = ""
 
       lcConnection = modJaldeLix.g_PostGIS
       ListView1.Items.Clear()
@@ -553,11 +553,11 @@ Partial Public Class Form1
           lcSchema = lcLY(0)
           lcTable = lcLY(1)
           lcGeomType = lcLY(2)
-          lcGSIDPriaty = lcLY(3)
+          lcGSIDKey = lcLY(3)
 
           ' The gsid expression is aliased as GsID, and geometry is reprojected to SRID 4269 and
           ' returned as WKT. This is why the list shows 4269 for every layer.
-          lds = GetODBCDataSet(modJaldeLix.g_PostGIS, "select  " & lcGSIDPriaty & " as GsID, *, ST_AsText(ST_Transform(geom,4269)) as wkt_geometry from " & Chr(34) & lcTable & Chr(34), lcTable)
+          lds = GetODBCDataSet(modJaldeLix.g_PostGIS, "select  " & lcGSIDKey & " as GsID, *, ST_AsText(ST_Transform(geom,4269)) as wkt_geometry from " & Chr(34) & lcTable & Chr(34), lcTable)
 
           If Not lds Is Nothing Then
             ' The raw geometry column is dropped so that only the WKT form stays in the table.
