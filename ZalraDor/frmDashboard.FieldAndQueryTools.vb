@@ -195,8 +195,10 @@ Partial Public Class frmDashboard
                             Else
                                 dr.Item(2) = txtValue.Text
                             End If
+                        ' Upper case and find and replace keep the "<null>" marker of a null value, so Update
+                        ' skips that row.
                         Case "make upper case"
-                            dr.Item(2) = dr.Item(1).ToString.ToUpper
+                            dr.Item(2) = If(IsDBNull(dr1(txtColumn.Text)), "<null>", dr.Item(1).ToString.ToUpper)
                         Case "make lower case"
                             dr.Item(2) = dr.Item(1).ToString.ToLower
                         ' The value is split on "|": "St|Street" turns "Main St" into "Main
@@ -204,7 +206,7 @@ Partial Public Class frmDashboard
                         ' ends the preview, and Button6 stays disabled.
                         Case "find and replace (findstring|replacestring)"
                             Dim findReplace() As String = txtValue.Text.Split("|")
-                            dr.Item(2) = dr.Item(1).ToString.Replace(findReplace(0), findReplace(1))
+                            dr.Item(2) = If(IsDBNull(dr1(txtColumn.Text)), "<null>", dr.Item(1).ToString.Replace(findReplace(0), findReplace(1)))
                     End Select
 
                 Next

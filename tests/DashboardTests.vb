@@ -474,6 +474,23 @@ Public Class DashboardTests
         End Using
     End Sub
 
+    ''' <summary>Make Upper Case on a null value (hydrantid of gsid 2) leaves it null.</summary>
+    <Fact>
+    Public Sub Z15_FieldUpdateUpperCaseLeavesANullValueNull()
+        Dim d As frmDashboard = Host()
+        Using New Dialogs(Yes)
+            d.TabControl1.SelectedTab = d.TabPage3
+            Dim table As TreeNode = Node(d.TreeView2, "Hydrant Workflow\Hydrant")
+            d.TreeView2.SelectedNode = table
+            d.TreeView2.SelectedNode = table.Nodes("hydrantid")
+            d.TextBox2.Text = "gsid = 2"
+            Pick(d.cboOption, "Make Upper Case")
+            d.Button5.PerformClick()
+            d.Button6.PerformClick()
+            Assert.Equal(DBNull.Value, Scalar("select hydrantid from Hydrant where gsid = 2"))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub Z17_FlagReviewActsOnTheFilteredRows()
         Dim d As frmDashboard = Host()
