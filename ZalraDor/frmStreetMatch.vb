@@ -38,7 +38,7 @@ Public Class frmStreetMatch
         Dim oldstreet As String
 
 
-        newstreet = CType(lstGs.SelectedItem, String)
+        newstreet = lstGs.Text
 
         Me.Cursor = Cursors.WaitCursor
         Button1.Enabled = False
@@ -57,7 +57,7 @@ Public Class frmStreetMatch
                 nCmdStr = "update " & EditTable & " set " & "gsstreet = ?, " & " lastupdated = ?"
                 nCmdStr = nCmdStr & " where gsid = ?"
 
-                ' With no street picked, the street is written as an empty string.
+                ' The street is the text in the street box, typed or picked from its list.
                 If Not UpdateODBCTable(nObj.CN, EditTable, nCmdStr, New Object() {If(newstreet, ""), Date.Now.ToString, gsid}) Then
                     MessageBox.Show("Record " & gsid & " was not saved.")
                 End If

@@ -545,6 +545,24 @@ Public Class DashboardTests
         End Using
     End Sub
 
+    ''' <summary>Street Match writes the street typed in its street box (no list item picked) to the picked record.</summary>
+    <Fact>
+    Public Sub StreetMatchWritesATypedStreet()
+        Dim d As frmDashboard = Host()
+        Using New Dialogs(Sub(f)
+                              Dim m As frmStreetMatch = DirectCast(f, frmStreetMatch)
+                              m.ComboBox1.SelectedItem = "gsaddress"
+                              m.lstStreets.SelectedItem = "Oak Ave:2"
+                              m.lstGs.Text = "Elm St"
+                              m.Button1.PerformClick()
+                              m.Close()
+                          End Sub)
+            Open(d, "User Reports\Hydrants\My Hydrants")
+            d.StreetMatchToolToolStripMenuItem.PerformClick()
+            Assert.Equal("Elm St", Scalar("select gsstreet from Hydrant where gsid = 2"))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub Z25_YearPlusGsidIDs()
         Dim d As frmDashboard = Host()
