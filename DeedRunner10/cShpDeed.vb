@@ -203,6 +203,7 @@ Friend Class cShpDeed
         m_NumParts = 1
         m_Part = 0
         m_RecNum = 0
+        m_TotalFileSize = 0
         ' FilePut positions are 1-based, so byte 101 is the first byte after the 100-byte main
         ' header. Both files start their records there.
         m_BytePosition = 101
@@ -301,6 +302,7 @@ Friend Class cShpDeed
         m_NumParts = 1
         m_Part = 0
         m_RecNum = 0
+        m_TotalFileSize = 0
         m_BytePosition = 101
         m_BytePositionSHX = 101
 
@@ -366,6 +368,7 @@ Friend Class cShpDeed
         m_NumParts = 1
         m_Part = 0
         m_RecNum = 0
+        m_TotalFileSize = 0
         m_BytePosition = 101
         m_BytePositionSHX = 101
 

@@ -123,6 +123,18 @@ Public Class DeedRunnerTests
         End If
     End Sub
 
+    ''' <summary>A second export from the same cShpDeed gives the same header file length as the first.</summary>
+    <Fact>
+    Public Sub DeedExportedTwiceKeepsItsFileLength()
+        Dim folder As String = TestEnv.NewFolder() & IO.Path.DirectorySeparatorChar
+        Dim shp As New DeedRunner10.cShpDeed With {.Deed = NewDeed(New DeedRunDLL, 100, 100, Square), .TargetPath = folder, .TargetName = "first", .ShapeType = 3}
+        shp.WriteCallsFromDeedRunner()
+        shp.TargetName = "second"
+        shp.WriteCallsFromDeedRunner()
+        Dim b() As Byte = IO.File.ReadAllBytes(folder & "second.shp")
+        Assert.Equal(b.Length \ 2, BigEndian(b, 24))
+    End Sub
+
     ''' <summary>
     ''' Bearings in the four quadrants, a rotated deed, a deed that falls short (closure and the
     ''' bearing of the gap), and a curve on the square's last side: outward to the right, inward to
