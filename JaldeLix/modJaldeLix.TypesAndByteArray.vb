@@ -287,7 +287,7 @@ Public Class clsToByteArray
             DeleteFile(argFile)
 
             ' If the delete did not take effect, for example because the file is locked, nothing
-            ' is written and no error is raised.
+            ' is written and an IOException is raised.
             If Not System.IO.File.Exists(argFile) Then
                 Using fs As New System.IO.FileStream(argFile, IO.FileMode.Create)
                     Using bw As New System.IO.BinaryWriter(fs)
@@ -297,6 +297,8 @@ Public Class clsToByteArray
                         fs.Dispose()
                     End Using
                 End Using
+            Else
+                Throw New System.IO.IOException("Could not replace " & argFile)
             End If
         Catch ex As Exception
             Throw

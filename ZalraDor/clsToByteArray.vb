@@ -30,8 +30,8 @@ Public Class clsToByteArray
     Friend Sub WriteByteArraytoFile(ByVal argFile As String, ByVal argBytes As Byte())
         Try
             DeleteFile(argFile)
-            ' A failed delete is swallowed; if the file still exists, nothing is written and no
-            ' error is raised.
+            ' A failed delete is swallowed; if the file still exists, nothing is written and an
+            ' IOException is raised.
             If Not File.Exists(argFile) Then
                 Dim fs As New FileStream(argFile, FileMode.Create)
                 Dim w As New BinaryWriter(fs)
@@ -39,6 +39,8 @@ Public Class clsToByteArray
                 w.Close()
                 fs.Close()
                 fs.Dispose()
+            Else
+                Throw New IOException("Could not replace " & argFile)
             End If
         Catch ex As Exception
             Throw
