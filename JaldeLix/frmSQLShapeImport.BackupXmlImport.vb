@@ -122,7 +122,12 @@ Partial Public Class frmSQLShapeImport
             While reader.Read
                 guidfield = ""
                 Dim uuidval As String = ""
-                geomtype = "point"
+                Try
+                    ' A record without a readable geometrytype is treated as a point.
+                    geomtype = reader("geometrytype")
+                Catch ex As Exception
+                    geomtype = "point"
+                End Try
                 doupdate = False
                 ' The record's key comes from the file's own muid_g field. If there is none, it
                 ' comes from the source field mapped to muid_g in the grid. If that mapping is
@@ -278,7 +283,8 @@ Partial Public Class frmSQLShapeImport
                     Select Case geomtype.ToLower
                         Case "point"
                         Case "polyline", "polygon"
-                            dr("geometry") = reader("geometry")
+                            ' The update pass selects no geometry column, so only added rows get it.
+                            If DataTableColumnExists(importdt, "geometry") Then dr("geometry") = reader("geometry")
                             dr("minx") = reader("minx")
                             dr("maxx") = reader("maxx")
                             dr("miny") = reader("miny")

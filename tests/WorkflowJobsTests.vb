@@ -199,6 +199,41 @@ Public Class WorkflowJobsTests
         Assert.Contains("HydrantInspection", listed)
     End Sub
 
+    ''' <summary>
+    ''' The SQL layer import of a backup file of lines: the record whose key the table holds is
+    ''' updated with its extent, and the new record is added with its geometry and extent.
+    ''' </summary>
+    <Fact>
+    Public Sub BackupImportWritesLineRecordsWithTheirGeometry()
+        Dim folder As String = NewFolder()
+        Dim lines As DataTable = New DataSet("GsLayer").Tables.Add("Lines")
+        For Each c As String In {"muid_g", "NAME", "geometry", "geometrytype"}
+            lines.Columns.Add(c)
+        Next
+        For Each c As String In {"minx", "maxx", "miny", "maxy"}
+            lines.Columns.Add(c, GetType(Double))
+        Next
+        lines.Rows.Add("k1", "Main St", "g1", "polyline", -84.5, -84.4, 38, 38.1)
+        lines.Rows.Add("k2", "Oak St", "g2", "polyline", -84.3, -84.2, 38.2, 38.3)
+        lines.DataSet.WriteXml(IO.Path.Combine(folder, "lines.backup.xml"), XmlWriteMode.WriteSchema)
+        Dim cs As String = NewDb("create table Lines (gsid integer primary key, muid_g text, NAME text, minx real, maxx real, miny real, maxy real, geometry text)",
+                                 "insert into Lines (muid_g, NAME) values ('k1', 'old')")
+        SignedIn()
+        Using imp As New frmSQLShapeImport
+            imp.SetODBC(New ODBCConnectionInfo With {.CS = cs})
+            imp.txtShpPath.Text = folder
+            imp.cboShp.Text = "lines.backup.xml"
+            imp.cboSQL.Text = "Lines"
+            CallPrivate(imp, "Button1_Click", Nothing, EventArgs.Empty)
+            Assert.Contains("Connection successful...", imp.ListBox1.Items.Cast(Of String))
+            imp.DataGridView3.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells(0).Value = "NAME").Cells(1).Value = "NAME"
+            CallPrivate(imp, "Button2_Click", Nothing, EventArgs.Empty)
+        End Using
+        Dim rows As DataTable = Query(cs, "select muid_g, NAME, minx, maxy, geometry from Lines order by muid_g")
+        Assert.Equal({"k1", "Main St", "-84.5", "38.1", ""}, rows.Rows(0).ItemArray.Select(Function(v) v.ToString).ToArray)
+        Assert.Equal({"k2", "Oak St", "-84.3", "38.3", "g2"}, rows.Rows(1).ItemArray.Select(Function(v) v.ToString).ToArray)
+    End Sub
+
     ''' <summary>A Hydrant layer (one feature, HydrantType "Pillar &amp; cap") in the XML export folder, shown and selected in the dashboard.</summary>
     Private Shared Sub ShowHydrantLayer(main As Form1)
         Dim ds As DataSet = BuildGseXMLDataset({"HydrantType^(string)"})
