@@ -30,13 +30,15 @@ Partial Public Class frmZMap
 
             End If
             g_ProjectionDefault = modJaldeLix.g_KYSZProj4
-            ' The whole defaults.ini is rewritten. REFLAYER and HOTSPOT are written empty and
-            ' MAXZOOM and MAPCACHE are fixed, so any earlier values in those sections are lost.
+            ' The whole defaults.ini is rewritten. REFLAYER, HOTSPOT, MAXZOOM and MAPCACHE keep
+            ' their earlier values; a missing MAXZOOM or MAPCACHE is written as 19 or True.
+            Dim maxZoom As String = ReadINI(g_ZTMapFolder & "\defaults.ini", "[MAXZOOM]")
+            Dim mapCache As String = ReadINI(g_ZTMapFolder & "\defaults.ini", "[MAPCACHE]")
             Dim output As String = "[PROJ4]" & vbCrLf & g_ProjectionDefault & vbCrLf &
-                    "[REFLAYER]" & vbCrLf & "" & vbCrLf &
-                    "[HOTSPOT]" & vbCrLf & "" & vbCrLf
-            output = output & "[MAXZOOM]" & vbCrLf & "19" & vbCrLf
-            output = output & "[MAPCACHE]" & vbCrLf & "True" & vbCrLf
+                    "[REFLAYER]" & vbCrLf & ReadINI(g_ZTMapFolder & "\defaults.ini", "[REFLAYER]") & vbCrLf &
+                    "[HOTSPOT]" & vbCrLf & ReadINI(g_ZTMapFolder & "\defaults.ini", "[HOTSPOT]") & vbCrLf
+            output = output & "[MAXZOOM]" & vbCrLf & If(maxZoom = "", "19", maxZoom) & vbCrLf
+            output = output & "[MAPCACHE]" & vbCrLf & If(mapCache = "", "True", mapCache) & vbCrLf
 
             output = output & "[LOCATION]" & vbCrLf & strData
             Try

@@ -152,6 +152,18 @@ Public Class MapTests
     End Sub
 
     <Fact>
+    Public Sub SavingTheLocationKeepsTheOtherSettings()
+        Dim map As frmZMap = OpenMap()
+        Dim ini As String = (g_ZTMapFolder & "\defaults.ini").Replace("\", "/")
+        IO.File.WriteAllText(ini, String.Join(vbCrLf, "[PROJ4]", g_KYSZProj4, "[REFLAYER]", "roads.shp.gse.xml", "[HOTSPOT]", "spots", "[MAXZOOM]", "17", "[MAPCACHE]", "False", "[LOCATION]", "38,-84,12"))
+        map.butSaveLocation.PerformClick()
+        CType(g_Form, Form).Close()
+        Dim kept() As String = {"[REFLAYER]", "[HOTSPOT]", "[MAXZOOM]", "[MAPCACHE]"}.Select(Function(k) ReadINI(ini, k)).ToArray
+        IO.File.Delete(ini)
+        Assert.Equal({"roads.shp.gse.xml", "spots", "17", "False"}, kept)
+    End Sub
+
+    <Fact>
     Public Sub MeasuresALineAndAPolygon()
         Dim map As frmZMap = OpenMap()
         Dim gs As GMapOverlay = map.MainMap.Overlays.First(Function(o) o.Id = "gsoverlay")
