@@ -40,9 +40,9 @@ Class clsGeoid12
 
         Dim bLatLngOK As Boolean = False
 
-        ' Outside 130°W to 60°W and 24°N to 58°N, or when the file is absent, the function returns
-        ' 0. That cannot be told apart from a real height of 0.
-        If argLng >= -130 And argLng <= -60 Then
+        ' Outside 96°W (column origin 264) to 60°W and 24°N to 58°N, or when the file is absent,
+        ' the function returns 0. That cannot be told apart from a real height of 0.
+        If argLng >= -96 And argLng <= -60 Then
             If argLat >= 24 And argLat <= 58 Then
                 bLatLngOK = True
             End If
