@@ -465,7 +465,7 @@ Partial Module modJaldeLix
             'read pointXY, pointXYZ and pointXYZM
             dummy = br.ReadDouble
             dummy = br.ReadDouble
-            dummy = br.ReadDouble
+            If ms.Position < ms.Length Then dummy = br.ReadDouble
 
             ReadPointWKB = dummy
         Catch ex As Exception

@@ -286,6 +286,12 @@ Public Class ModuleJobsTests
         End Using
     End Sub
 
+    ''' <summary>ReadPointWKB reads the 21-byte XY point WritePointWKB makes, giving its last coordinate.</summary>
+    <Fact>
+    Public Sub PointWkbReadsBackAnXYPoint()
+        Assert.Equal("38", ReadPointWKB(WritePointWKB(-84, 38)))
+    End Sub
+
     ''' <summary>A project of the signed-in account in the cloud store's goprojects table.</summary>
     Private Sub AddProject(argID As String, argDescription As String)
         Dim context As TableServiceContext = CloudTables().GetDataServiceContext()
