@@ -104,9 +104,9 @@ Partial Public Class Form1
                             '
                             If System.IO.File.Exists(file & lookup) Then
                                 ' Lookup lines have the form display:source. A column is renamed
-                                ' when its caption occurs anywhere in the source part, and later
-                                ' matching lines win. With the line Site:site_id, a column
-                                ' captioned site becomes Site.
+                                ' when its caption is one of the comma-separated names of the
+                                ' source part, and later matching lines win. With the line
+                                ' Site:site_id,siteid, a column captioned site_id becomes Site.
                                 Dim lookupLines As String() = System.IO.File.ReadAllLines(file & lookup)
                                 m_INILookupList = lookupLines
 
@@ -124,7 +124,7 @@ Partial Public Class Form1
                                         Dim otxt As String = col.Caption
                                         For Each p As String In lookupLines
                                             Dim f As String() = p.Split(":")
-                                            If f.Length > 1 AndAlso f(1).ToLower.Contains(otxt.ToLower) Then
+                                            If f.Length > 1 AndAlso ("," & f(1).ToLower & ",").Contains("," & otxt.ToLower & ",") Then
                                                 otxt = f(0)
                                                 col.ColumnName = otxt
                                                 col.Caption = otxt
@@ -157,7 +157,7 @@ Partial Public Class Form1
                                             For Each p As String In lookupLines
                                                 Dim f As String() = p.Split(":")
 
-                                                If f.Length > 1 AndAlso f(1).ToLower.Contains(otxt.ToLower) Then
+                                                If f.Length > 1 AndAlso ("," & f(1).ToLower & ",").Contains("," & otxt.ToLower & ",") Then
                                                     otxt = f(0)
                                                 End If
                                             Next

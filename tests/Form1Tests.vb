@@ -371,4 +371,25 @@ Public Class Form1Tests
         Assert.Equal("p12", g_GoProject.GoProjectID)
     End Sub
 
+    ''' <summary>
+    ''' A Workflows dashboard query (an .ini node) with a lookup file: the column the lookup lists
+    ''' takes its display name, and a column whose name is only part of it (id beside site_id) keeps its own.
+    ''' </summary>
+    <Fact>
+    Public Sub DashboardLookupRenamesOnlyTheListedColumn()
+        Dim f1 As Form1 = StartSignedIn()
+        Dim folder As String = NewFolder()
+        Dim ini As String = Path.Combine(folder, "Sites_Summary.ini")
+        File.WriteAllText(ini, "[sql]" & vbCrLf & "q.sql" & vbCrLf & "[lookup]" & vbCrLf & "lookup.txt" & vbCrLf)
+        File.WriteAllText(Path.Combine(folder, "q.sql"), "select id, site_id from sites")
+        File.WriteAllText(Path.Combine(folder, "lookup.txt"), "Site:site_id")
+        ShowTabsOf(f1.TreeView2)
+        f1.cboSource.Text = "Workflows"
+        Dim node As TreeNode = f1.TreeView2.Nodes.Add(ini, "_Summary")
+        node.Tag = NewDb("create table sites (id integer, site_id text)", "insert into sites values (1, 's1')")
+        f1.TreeView2.SelectedNode = node
+        Dim rows As DataTable = CType(f1.DataGridView1.Tag, DataTable)
+        Assert.Equal({"id=1", "Site=s1"}, rows.Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName & "=" & rows.Rows(0)(c).ToString))
+    End Sub
+
 End Class
