@@ -162,7 +162,9 @@ Partial Public Class Form1
                     Dim strFeatureLayerName As String = ""
                     Dim tName As String = ""
                     Try
-                        strFeatureLayerName = TreeView2.SelectedNode.Text
+                        ' An inspection layer's node, such as HydrantInspection, reads the inspection
+                        ' templates of its feature layer, such as Hydrant_Inspection_0.
+                        strFeatureLayerName = System.Text.RegularExpressions.Regex.Replace(TreeView2.SelectedNode.Text, "inspection$", "", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
                         tName = TreeView2.SelectedNode.Text
                     Catch ex As Exception
                         AddGsGOErr("frmDesktop", "butPrintReport_Click_1", ex.Message)
@@ -206,7 +208,7 @@ Partial Public Class Form1
                     GetFileName(strWFTempPath, fName, fPath)
                     strWFTempPath = fPath & "wfprinttemplates\"
                     If System.IO.File.Exists(strWFTempPath & "\Inspection\" & strFeatureLayerName & "_Inspection_0.wfprint.xml") = True Then
-                        If tName.ToLower = "lyr" & strFeatureLayerName.ToLower & "inspection" Then
+                        If tName.ToLower = strFeatureLayerName.ToLower & "inspection" Then
                             pickForm.ListBox1.Items.Add("WF Inspection Template")
                         End If
 

@@ -306,4 +306,36 @@ Public Class DialogsFromForm1Tests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Print Selected on an inspection layer (the Workflows node HydrantInspection): frmPickTable offers
+    ''' the workflow's inspection template (Hydrant_Inspection_0), not its feature template.
+    ''' </summary>
+    <Fact>
+    Public Sub PrintPickOffersTheInspectionTemplateOfAnInspectionLayer()
+        Dim offered As String() = Nothing
+        Using main As Form1 = StartForm1()
+            main.TreeView2.SelectedNode = main.TreeView2.Nodes.Add("lyrHydrantInspection", "HydrantInspection")
+            g_RootData = NewFolder()
+            g_RootMediaMapFolder = NewFolder()
+            g_RootWebIDPath = IO.Path.Combine(NewFolder(), "web")
+            For Each kind As String In {"Inspection", "Feature"}
+                Dim templates As String = IO.Path.Combine(IO.Path.GetDirectoryName(g_RootWebIDPath), "wfprinttemplates", kind)
+                IO.Directory.CreateDirectory(templates)
+                IO.File.WriteAllText(IO.Path.Combine(templates, "Hydrant_" & kind & "_0.wfprint.xml"), "<x/>")
+            Next
+            main.DataGridView1.DataSource = Nothing
+            main.DataGridView1.Columns.Clear()
+            main.DataGridView1.Columns.Add("muid_g", "muid_g")
+            main.DataGridView1.Rows.Add("m-1")
+            main.DataGridView1.Rows(0).Selected = True
+            WhenShown(Of ZalraDor.frmPickTable)(Sub(d)
+                                                   offered = d.ListBox1.Items.Cast(Of Object).Select(Function(i) i.ToString).ToArray()
+                                                   d.Button1.PerformClick()
+                                               End Sub)
+            CallPrivate(main, "butPrintSelected_Click", main, EventArgs.Empty)
+        End Using
+        Assert.Contains("WF Inspection Template", offered)
+        Assert.DoesNotContain("WF Feature Template", offered)
+    End Sub
+
 End Class
