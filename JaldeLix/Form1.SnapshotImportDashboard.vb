@@ -180,6 +180,7 @@ Partial Public Class Form1
 
 
                 Catch ex As Exception
+                    e.Result = ex.Message
                 End Try
 
 
@@ -193,8 +194,13 @@ Partial Public Class Form1
 
         butImportSS.Enabled = True
         labelRunningSS.Visible = True
-        labelRunningSS.Text = "Complete..."
-        labelRunningSS.ForeColor = Color.Green
+        If e.Error IsNot Nothing OrElse (Not e.Cancelled AndAlso e.Result IsNot Nothing) Then
+            labelRunningSS.Text = "Import Failed..."
+            labelRunningSS.ForeColor = Color.Red
+        Else
+            labelRunningSS.Text = "Complete..."
+            labelRunningSS.ForeColor = Color.Green
+        End If
     End Sub
 
     Private Sub butImportSS_Click(sender As System.Object, e As System.EventArgs) Handles butImportSS.Click

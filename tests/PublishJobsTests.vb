@@ -494,4 +494,31 @@ Public Class PublishJobsTests
         main.Close()
     End Sub
 
+    ''' <summary>
+    ''' A snapshot imported to the local SQL database that fails (the SQL Server stand-in refuses the
+    ''' three-part table names the import uses) says "Import Failed...", not "Complete...".
+    ''' </summary>
+    <Fact>
+    Public Sub SnapshotImportThatFailsSaysSo()
+        Dim main As Form1 = StartForm1(NewFolder())
+        Dim ds As New DataSet
+        With ds.Tables.Add("hydrants")
+            .Columns.Add("muid_g", GetType(String))
+            .Columns.Add("x1", GetType(Double))
+            .Columns.Add("y1", GetType(Double))
+            .Rows.Add("h1", -84.5, 38.0)
+        End With
+        Dim file As String = IO.Path.Combine(NewFolder(), "hydrants.xml")
+        ds.WriteXml(file, XmlWriteMode.WriteSchema)
+        Dim item As ListViewItem = main.ListView6.Items.Add("Hydrants")
+        item.Name = file
+        item.Checked = True
+        Dim done As Boolean = False
+        AddHandler Field(Of System.ComponentModel.BackgroundWorker)(main, "_m_importSnapshot").RunWorkerCompleted, Sub() done = True
+        CallPrivate(main, "butImportSS_Click", main.butImportSS, EventArgs.Empty)
+        Pump(Function() done)
+        Assert.Equal("Import Failed...", main.labelRunningSS.Text)
+        main.Close()
+    End Sub
+
 End Class
