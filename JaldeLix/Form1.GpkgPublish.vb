@@ -411,6 +411,8 @@ Partial Public Class Form1
     End Sub
 
     Private Sub linkLabelMarkDeleted_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles linkLabelMarkDeleted.LinkClicked
+        ' The link starts enabled, before any layer is picked; with none selected it does nothing.
+        If Me.ListView2.SelectedItems.Count = 0 Then Exit Sub
         Try
             ' Only the first selected layer is used. The table name drops "lyr", the same way as
             ' in the undelete handler.

@@ -521,4 +521,14 @@ Public Class PublishJobsTests
         main.Close()
     End Sub
 
+    ''' <summary>The workflow list's Mark Selected Records Deleted link, enabled at the start, clicked before any layer is picked.</summary>
+    <Fact>
+    Public Sub MarkDeletedBeforeALayerIsPickedDoesNothing()
+        Dim main As Form1 = StartForm1(NewFolder())
+        Assert.True(main.linkLabelMarkDeleted.Enabled)
+        CallPrivate(main, "linkLabelMarkDeleted_LinkClicked", main.linkLabelMarkDeleted, New LinkLabelLinkClickedEventArgs(Nothing))
+        Assert.Null(main.DataGridView2.DataSource)
+        main.Close()
+    End Sub
+
 End Class
