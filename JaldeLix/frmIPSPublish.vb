@@ -360,8 +360,11 @@ Public Class frmIPSPublish
 
     End Sub
     Private Sub AddtoLog(argS As String)
-        ' Each entry is a local timestamp, a tab and the message.
-        m_Log.Add(DateTime.Now.ToString & vbTab & argS)
+        ' Each entry is a local timestamp, a tab and the message. The worker adds entries while
+        ' the timer's WriteLog reads the list, so both take its lock.
+        SyncLock m_Log
+            m_Log.Add(DateTime.Now.ToString & vbTab & argS)
+        End SyncLock
     End Sub
     ''' <summary>
     ''' Sets TextBox1, so it is called only from the UI thread. The worker adds entries through
@@ -369,8 +372,12 @@ Public Class frmIPSPublish
     ''' </summary>
     Private Sub WriteLog()
         Dim strLog As String = ""
+        Dim entries() As String
+        SyncLock m_Log
+            entries = m_Log.ToArray
+        End SyncLock
 
-        For Each str As String In m_Log
+        For Each str As String In entries
             strLog = strLog & str & vbNewLine
         Next
         strLog = strLog & vbNewLine
