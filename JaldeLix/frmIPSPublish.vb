@@ -294,9 +294,13 @@ Public Class frmIPSPublish
     End Sub
     Private Sub m_publishXMLWorker_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_publishXMLWorker.RunWorkerCompleted
         AddtoLog("Process Complete...")
-        ' m_Stop ends the chain between stages. It is set by the Stop checkbox or by a connection
-        ' failure, and Button1 resets it. The worker is no longer busy when this event
-        ' fires, which is why RunWorkerAsync can be called again below.
+        ' m_Stop ends the chain between stages. It is set by the Stop checkbox, by a connection
+        ' failure or by a stage that threw (e.Error), and Button1 resets it. The worker is no
+        ' longer busy when this event fires, which is why RunWorkerAsync can be called again below.
+        If e.Error IsNot Nothing Then
+            m_Errors.Add(e.Error)
+            m_Stop = True
+        End If
         If m_Stop Then
             AddtoLog("Process Stopped...")
             WriteLog()

@@ -320,6 +320,32 @@ Public Class PublishJobsTests
         main.Close()
     End Sub
 
+    ''' <summary>
+    ''' IPS Publish: the parcel XML picked in the list is gone by the time Process runs; the stage's
+    ''' error ends the run with Process enabled again and the error in the log.
+    ''' </summary>
+    <Fact>
+    Public Sub IpsPublishOfAVanishedParcelFileStopsAndEnablesProcess()
+        g_ArcGISExportFolder = NewFolder()
+        Dim parcels As New DataSet("parcels")
+        parcels.Tables.Add("parcel").Columns.Add("parcel_id")
+        parcels.Tables.Add("settings").Columns.Add("geometrytype")
+        parcels.Tables(1).Rows.Add("polygon")
+        Dim file As String = IO.Path.Combine(g_ArcGISExportFolder, "parcels.xml")
+        parcels.WriteXml(file, XmlWriteMode.WriteSchema)
+        Dim ips As New frmIPSPublish
+        ips.Show()
+        CallPrivate(ips, "cboXML_DropDown", ips.cboXML, EventArgs.Empty)
+        ips.cboXML.SelectedItem = "parcels.xml"
+        IO.File.Delete(file)
+        ips.Button1.PerformClick()
+        Pump(Function() ips.Button1.Enabled)
+        Dim log As String = ips.TextBox1.Text
+        ips.Close()
+        Assert.Contains("Process Stopped...", log)
+        Assert.Contains("Errors:", log)
+    End Sub
+
     ''' <summary>A new account's first project (none listed at sign-in): its cloud record and its local folders.</summary>
     <Fact>
     Public Sub ProjectCreatedInCloud()
