@@ -351,6 +351,7 @@ Partial Public Class frmAutoPublish
                         End If
                     End If
                 Else
+                    e.Cancel = True
                     Return
                 End If
             Next
@@ -358,6 +359,8 @@ Partial Public Class frmAutoPublish
             ' Any other exception ends the whole job and is logged under this separate name.
             AddGsGOErr("frmAutoPublish", "m_PubWorker_DoWork_2", ex.Message)
         End Try
+        ' Tells RunWorkerCompleted that Stop cancelled the run, so it leaves the timer off.
+        e.Cancel = m_PubWorker.CancellationPending
 
     End Sub
 

@@ -320,6 +320,40 @@ Public Class PublishJobsTests
         main.Close()
     End Sub
 
+    ''' <summary>Publishing's Start, then a cancel request (as Stop sends) while the checked layers upload: the run ends cancelled and leaves the publish timer off.</summary>
+    <Fact>
+    Public Sub PublishCancelledWhileUploadingLeavesTheTimerOff()
+        SignedIn()
+        Dim manager As Boolean = g_IsManager
+        g_IsManager = False
+        g_RootData = NewFolder()
+        g_GoProject = New GoProjectEntity(g_GoUID, "p" & Guid.NewGuid().ToString("N").Substring(0, 8)) With {.Description = "Test project"}
+        Dim layers As String = g_RootData & "\GsGo\" & g_GoUID & "\" & g_GoProject.GoProjectID & "\GeoSearchLayers"
+        IO.Directory.CreateDirectory(layers)
+        For i As Integer = 1 To 20
+            IO.File.WriteAllText(layers & "\Town" & i & "AddressGeoSearch.gse", "x")
+        Next
+        Try
+            Using pub As New frmAutoPublish
+                pub.LoadTable()
+                Assert.Equal(20, pub.TreeView1.Nodes(0).Nodes(0).Nodes.Count)
+                For Each layer As TreeNode In pub.TreeView1.Nodes(0).Nodes(0).Nodes
+                    layer.Checked = True
+                Next
+                CallPrivate(pub, "butPublish_Click", pub.butPublish, EventArgs.Empty)
+                Pump(Function() g_Blob.QueryBlobsList(g_GoProject.GoProjectID).Count > 0)
+                Dim worker As System.ComponentModel.BackgroundWorker = Field(Of System.ComponentModel.BackgroundWorker)(pub, "m_PubWorker")
+                worker.CancelAsync()
+                Pump(Function() Not worker.IsBusy)
+                Assert.False(worker.IsBusy)
+                Assert.InRange(g_Blob.QueryBlobsList(g_GoProject.GoProjectID).Count, 1, 19)
+                Assert.False(Field(Of Timer)(pub, "m_PubTimer").Enabled)
+            End Using
+        Finally
+            g_IsManager = manager
+        End Try
+    End Sub
+
     ''' <summary>
     ''' IPS Publish: the parcel XML picked in the list is gone by the time Process runs; the stage's
     ''' error ends the run with Process enabled again and the error in the log.
