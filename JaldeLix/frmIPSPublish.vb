@@ -106,11 +106,15 @@ Public Class frmIPSPublish
 
             Catch ex As Exception
                 ' A failed CREATE TABLE is recorded but does not set m_Stop, so the stage goes on.
-                m_Errors.Add(ex)
+                SyncLock m_Errors
+                    m_Errors.Add(ex)
+                End SyncLock
             End Try
 
         Catch ex As Exception
-            m_Errors.Add(ex)
+            SyncLock m_Errors
+                m_Errors.Add(ex)
+            End SyncLock
             m_Stop = True
         End Try
 
@@ -140,7 +144,9 @@ Public Class frmIPSPublish
                 myCN.Dispose()
                 myCN = Nothing
             Catch ex As Exception
-                m_Errors.Add(ex)
+                SyncLock m_Errors
+                    m_Errors.Add(ex)
+                End SyncLock
                 m_Stop = True
             End Try
 
@@ -385,9 +391,13 @@ Public Class frmIPSPublish
             strLog = strLog & str & vbNewLine
         Next
         strLog = strLog & vbNewLine
-        If m_Errors.Count > 0 Then
+        Dim errors() As Exception
+        SyncLock m_Errors
+            errors = m_Errors.ToArray
+        End SyncLock
+        If errors.Length > 0 Then
             strLog = strLog & "Errors:" & vbNewLine
-            For Each e As Exception In m_Errors
+            For Each e As Exception In errors
                 strLog = strLog & e.Message & vbNewLine
             Next
         End If
@@ -765,7 +775,9 @@ Public Class frmIPSPublish
 
                         Catch ex As Exception
                             AddtoLog("Error: " & tbl)
-                            m_Errors.Add(ex)
+                            SyncLock m_Errors
+                                m_Errors.Add(ex)
+                            End SyncLock
                         End Try
                         Try
                             ds.Dispose()
@@ -780,7 +792,9 @@ Public Class frmIPSPublish
                         End Try
                     Catch ex As Exception
                         AddtoLog("Error: " & tbl)
-                        m_Errors.Add(ex)
+                        SyncLock m_Errors
+                            m_Errors.Add(ex)
+                        End SyncLock
                     End Try
                 End If
 
