@@ -92,6 +92,7 @@ Partial Module modJaldeLix
             For Each l_Col In argDTSchema.Columns
 
                 If l_Col.Caption.ToLower() = "gsid" Then
+                    l_Count = l_Count + 1
                     Continue For
                 End If
 
