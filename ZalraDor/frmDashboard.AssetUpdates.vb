@@ -43,6 +43,7 @@ Partial Public Class frmDashboard
         Dim nRow As Object
         Dim sql As String
         Dim gsid As Integer
+        Dim bAnyErrors As Boolean = False
 
         Try
 
@@ -55,10 +56,11 @@ Partial Public Class frmDashboard
                 sql = sql & " where gsid = " & gsid.ToString
                 ' Every row opens and closes its own connection. A row that fails returns False
                 ' and the loop moves on to the next row.
-                UpdateODBCTable(nObj.CN, nRow("edittable"), sql)
+                If Not UpdateODBCTable(nObj.CN, nRow("edittable"), sql) Then bAnyErrors = True
             Next
+            If bAnyErrors Then MsgBox("Errors occurred during update" & vbCrLf & m_LastErr.Message, MsgBoxStyle.Critical, "DalneRex Go")
         Catch ex As Exception
-
+            MsgBox("Update stopped before all records were updated: " & ex.Message, MsgBoxStyle.Critical, "DalneRex Go")
         End Try
 
         ' An OrangeRed toolstrip makes the clear-filter handler run before the panel reloads.
@@ -170,6 +172,7 @@ Partial Public Class frmDashboard
         Dim nRow As Object
         Dim sql As String
         Dim gsid As Integer
+        Dim bAnyErrors As Boolean = False
 
         Try
 
@@ -179,10 +182,11 @@ Partial Public Class frmDashboard
                 ' the current culture; the text is not reformatted.
                 sql = "update " & nRow("edittable") & " set installationdate = '" & ss.Replace("'", "''") & "',  lastupdated = '" & Now.ToString & "'"
                 sql = sql & " where gsid = " & gsid.ToString
-                UpdateODBCTable(nObj.CN, nRow("edittable"), sql)
+                If Not UpdateODBCTable(nObj.CN, nRow("edittable"), sql) Then bAnyErrors = True
             Next
+            If bAnyErrors Then MsgBox("Errors occurred during update" & vbCrLf & m_LastErr.Message, MsgBoxStyle.Critical, "DalneRex Go")
         Catch ex As Exception
-
+            MsgBox("Update stopped before all records were updated: " & ex.Message, MsgBoxStyle.Critical, "DalneRex Go")
         End Try
 
         If ToolStrip1.BackColor = Color.OrangeRed Then
@@ -227,6 +231,7 @@ Partial Public Class frmDashboard
         Dim nRow As Object
         Dim sql As String
         Dim gsid As Integer
+        Dim bAnyErrors As Boolean = False
 
         Try
 
@@ -238,10 +243,11 @@ Partial Public Class frmDashboard
                 gsid = nRow("gsid")
                 sql = "update " & nRow("edittable") & " set lifecycle = '" & ss & "',  lastupdated = '" & Now.ToString & "'"
                 sql = sql & " where gsid = " & gsid.ToString
-                UpdateODBCTable(nObj.CN, nRow("edittable"), sql)
+                If Not UpdateODBCTable(nObj.CN, nRow("edittable"), sql) Then bAnyErrors = True
             Next
+            If bAnyErrors Then MsgBox("Errors occurred during update" & vbCrLf & m_LastErr.Message, MsgBoxStyle.Critical, "DalneRex Go")
         Catch ex As Exception
-
+            MsgBox("Update stopped before all records were updated: " & ex.Message, MsgBoxStyle.Critical, "DalneRex Go")
         End Try
 
         If ToolStrip1.BackColor = Color.OrangeRed Then
@@ -288,6 +294,7 @@ Partial Public Class frmDashboard
         Dim nRow As Object
         Dim sql As String
         Dim gsid As Integer
+        Dim bAnyErrors As Boolean = False
 
         Try
 
@@ -298,10 +305,11 @@ Partial Public Class frmDashboard
                 gsid = nRow("gsid")
                 sql = "update " & nRow("edittable") & " set costfactor = '" & ss & "',  lastupdated = '" & Now.ToString & "'"
                 sql = sql & " where gsid = " & gsid.ToString
-                UpdateODBCTable(nObj.CN, nRow("edittable"), sql)
+                If Not UpdateODBCTable(nObj.CN, nRow("edittable"), sql) Then bAnyErrors = True
             Next
+            If bAnyErrors Then MsgBox("Errors occurred during update" & vbCrLf & m_LastErr.Message, MsgBoxStyle.Critical, "DalneRex Go")
         Catch ex As Exception
-
+            MsgBox("Update stopped before all records were updated: " & ex.Message, MsgBoxStyle.Critical, "DalneRex Go")
         End Try
 
         If ToolStrip1.BackColor = Color.OrangeRed Then
@@ -342,6 +350,7 @@ Partial Public Class frmDashboard
         Dim nRow As Object
         Dim sql As String
         Dim gsid As Integer
+        Dim bAnyErrors As Boolean = False
 
         Try
             ' The flag is written as the literal text "No", the same form as "Yes" in the flag-on
@@ -352,10 +361,11 @@ Partial Public Class frmDashboard
                 gsid = nRow("gsid")
                 sql = "update " & nRow("edittable") & " set flagreview = '" & ss & "',  lastupdated = '" & Now.ToString & "'"
                 sql = sql & " where gsid = " & gsid.ToString
-                UpdateODBCTable(nObj.CN, nRow("edittable"), sql)
+                If Not UpdateODBCTable(nObj.CN, nRow("edittable"), sql) Then bAnyErrors = True
             Next
+            If bAnyErrors Then MsgBox("Errors occurred during update" & vbCrLf & m_LastErr.Message, MsgBoxStyle.Critical, "DalneRex Go")
         Catch ex As Exception
-
+            MsgBox("Update stopped before all records were updated: " & ex.Message, MsgBoxStyle.Critical, "DalneRex Go")
         End Try
 
         If ToolStrip1.BackColor = Color.OrangeRed Then
@@ -395,6 +405,7 @@ Partial Public Class frmDashboard
         Dim nRow As Object
         Dim sql As String
         Dim gsid As Integer
+        Dim bAnyErrors As Boolean = False
 
         Try
             ' This is the literal text "Yes", the counterpart of "No" in the flag-off edit.
@@ -403,10 +414,11 @@ Partial Public Class frmDashboard
                 gsid = nRow("gsid")
                 sql = "update " & nRow("edittable") & " set flagreview = '" & ss & "',  lastupdated = '" & Now.ToString & "'"
                 sql = sql & " where gsid = " & gsid.ToString
-                UpdateODBCTable(nObj.CN, nRow("edittable"), sql)
+                If Not UpdateODBCTable(nObj.CN, nRow("edittable"), sql) Then bAnyErrors = True
             Next
+            If bAnyErrors Then MsgBox("Errors occurred during update" & vbCrLf & m_LastErr.Message, MsgBoxStyle.Critical, "DalneRex Go")
         Catch ex As Exception
-
+            MsgBox("Update stopped before all records were updated: " & ex.Message, MsgBoxStyle.Critical, "DalneRex Go")
         End Try
 
         If ToolStrip1.BackColor = Color.OrangeRed Then

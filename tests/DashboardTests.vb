@@ -508,6 +508,20 @@ Public Class DashboardTests
         End Using
     End Sub
 
+    ''' <summary>Update Condition on a view whose asset columns its table lacks: the refused row updates are reported.</summary>
+    <Fact>
+    Public Sub UpdateConditionReportsRefusedRowUpdates()
+        Dim d As frmDashboard = Host()
+        Query(ConnectionFor("t1"), "drop view vwHydrant")
+        Query(ConnectionFor("t1"), "create view vwHydrant as select *, 'Hydrant' as edittable, xlong as m_x, 'POINT' as geometry, " &
+              "'Good' as assetcondition, 50 as lifecycle, null as installationdate from Hydrant where flagdelete = 0")
+        Using dlg As New Dialogs(Type("Poor"), Yes)
+            Open(d, "User Reports\Hydrants\My Hydrants")
+            Run(d, Sub() d.UpdateConditionToolStripMenuItem.PerformClick())
+            Assert.Contains("Errors occurred during update", dlg.Seen.Last())
+        End Using
+    End Sub
+
     <Fact>
     Public Sub Z33_RelatedRecords()
         Dim d As frmDashboard = Host()
