@@ -278,10 +278,11 @@ Partial Public Class frmDashboard
             Dim gsStreet As String
             Dim FH_Class As String
             Dim SQL As String
+            Dim bAnyErrors As Boolean = False
             For Each row As Object In dt.Rows
                 Dim GSID As Integer = row("gsid")
-                ' A null route cannot convert to String. The exception ends the whole loop.
-                Dim route As String = row("route")
+                ' A null route is read as an empty one.
+                Dim route As String = row("route").ToString
 
                 ' Meters are read in stop order, so the description follows the route.
                 rsOdbc = oCN.modGetOdbcDataReader(nObj.CN, "Select * from cismeters where route = '" & route.Replace("'", "''") & "' order by stop", "rt", "")
@@ -321,11 +322,12 @@ Partial Public Class frmDashboard
 
                 SQL = "update " & row("edittable") & " set description = '" & Description.Replace("'", "''") & "',  lastupdated = '" & Date.Now.ToString & "'"
                 SQL = SQL & " where gsid = " & GSID.ToString
-                UpdateODBCTable(nObj.CN, row("edittable"), SQL)
+                If Not UpdateODBCTable(nObj.CN, row("edittable"), SQL) Then bAnyErrors = True
             Next
+            If bAnyErrors Then MsgBox("Errors occurred during update" & vbCrLf & m_LastErr.Message, MsgBoxStyle.Critical, "DalneRex Go")
 
         Catch ex As Exception
-
+            MsgBox("Route description update stopped before all records were updated: " & ex.Message, MsgBoxStyle.Critical, "DalneRex Go")
         End Try
 
         If ToolStrip1.BackColor = Color.OrangeRed Then

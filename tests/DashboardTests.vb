@@ -616,6 +616,28 @@ Public Class DashboardTests
     End Sub
 
     ''' <summary>
+    ''' Route Description with no meter table says it stopped; with the table, a row with no route
+    ''' (gsid 1) doesn't stop the rows after it.
+    ''' </summary>
+    <Fact>
+    Public Sub RouteDescriptionReportsAFailedReadAndGoesPastARowWithNoRoute()
+        Dim d As frmDashboard = Host()
+        For Each sql As String In {"alter table Hydrant add column route nvarchar(50)", "alter table Hydrant add column description nvarchar(500)",
+                "update Hydrant set route = 'R1' where gsid <> 1"}
+            Query(ConnectionFor("t1"), sql)
+        Next
+        Using dlg As New Dialogs()
+            Open(d, "User Reports\Hydrants\My Hydrants")
+            Run(d, Sub() d.RouteDescriptionToolStripMenuItem.PerformClick())
+            Assert.Contains("stopped before all records were updated", dlg.Seen.Last())
+            Query(ConnectionFor("t1"), "create table cismeters (route nvarchar(50), stop int, gsmatch nvarchar(250), gsstreet nvarchar(250))")
+            Query(ConnectionFor("t1"), "insert into cismeters values ('R1', 1, '2 Oak Ave', 'Oak Ave')")
+            Run(d, Sub() d.RouteDescriptionToolStripMenuItem.PerformClick())
+            Assert.Equal("Start Route: R1 at 2 Oak Ave" & vbCrLf & "Oak Ave Cnt = 1" & vbCrLf & "End Route", Scalar("select description from Hydrant where gsid = 42"))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Road Search Model makes the RS- table on the dashboard's connection: its SQL Server SQL is refused
     ''' here, and the driver's trace of that connection shows it came.
     ''' </summary>
