@@ -334,6 +334,7 @@ Partial Public Class frmDashboard
             tCn.Close()
             tCn.Dispose()
         Catch ex As Exception
+            txtSQLMsg.Text = "Delete; Error: " & ex.Message
         End Try
     End Sub
 

@@ -417,6 +417,18 @@ Public Class DashboardTests
         End Using
     End Sub
 
+    ''' <summary>A delete the database refuses (a misspelt table) shows its error in the query tool.</summary>
+    <Fact>
+    Public Sub QueryToolShowsAFailedDelete()
+        Dim d As frmDashboard = Host()
+        Using New Dialogs()
+            d.TabControl1.SelectedTab = d.TabPage4
+            d.txtSQL.Text = "delete from Hydrants where gsid = 42"
+            d.Button1.PerformClick()
+            Assert.StartsWith("Delete; Error: ", d.txtSQLMsg.Text)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub Z14_SaveUserSqlReport()
         Dim d As frmDashboard = Host()
