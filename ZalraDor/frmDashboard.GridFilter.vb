@@ -95,12 +95,12 @@ Partial Public Class frmDashboard
         If Not g.DataSource Is Nothing Then
             Dim dt As DataTable = g.DataSource
             ' Both xlong and ylat must exist in the bound DataTable. The coordinates come from
-            ' those cells of the current row.
+            ' those cells of the current row; a null cell reads as zero.
             If DataTableColumnExists(dt, "xlong") AndAlso _
                 DataTableColumnExists(dt, "ylat") Then
 
-                lon = dr.Cells("xlong").Value
-                lat = dr.Cells("ylat").Value
+                lon = If(IsDBNull(dr.Cells("xlong").Value), 0, dr.Cells("xlong").Value)
+                lat = If(IsDBNull(dr.Cells("ylat").Value), 0, dr.Cells("ylat").Value)
                 ' A zero in either coordinate counts as missing, so points exactly on the equator
                 ' or prime meridian cannot be zoomed to.
                 If lon <> 0 And lat <> 0 Then
@@ -110,7 +110,7 @@ Partial Public Class frmDashboard
             End If
         End If
 
-        ' Reached when there is no data source, no coordinate columns, or a zero coordinate.
+        ' Reached when there is no data source, no coordinate columns, or a zero or null coordinate.
         MsgBox("Could not find valid X,Y", MsgBoxStyle.OkCancel, "DalneRex Go")
 
     End Sub

@@ -369,6 +369,19 @@ Public Class DashboardTests
         End Using
     End Sub
 
+    ''' <summary>Zoom To on a row whose longitude is null says it found no valid X,Y.</summary>
+    <Fact>
+    Public Sub ZoomToARowWithANullCoordinateSaysSo()
+        Dim d As frmDashboard = Host()
+        Scalar("update Hydrant set xlong = null where gsid = 2")
+        Using dlg As New Dialogs()
+            Open(d, "User Reports\Hydrants\My Hydrants")
+            d.DataGridView1.CurrentCell = d.DataGridView1.Rows(1).Cells("gsid")
+            d.butZoomTo.PerformClick()
+            Assert.Contains("Could not find valid X,Y", dlg.Seen.Last())
+        End Using
+    End Sub
+
     <Fact>
     Public Sub Z12_AddUserReport()
         Dim d As frmDashboard = Host()
