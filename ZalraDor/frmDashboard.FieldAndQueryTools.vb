@@ -352,6 +352,8 @@ Partial Public Class frmDashboard
             Catch ex As Exception
                 txtSQLMsg.Text = "Update; Error: " & ex.Message
             End Try
+            tCn.Close()
+            tCn.Dispose()
         Catch ex As Exception
         End Try
     End Sub

@@ -442,6 +442,22 @@ Public Class DashboardTests
         End Using
     End Sub
 
+    ''' <summary>An insert run from the query tool closes its connection: the driver's trace shows a close for each open.</summary>
+    <Fact>
+    Public Sub QueryToolClosesTheConnectionOfAnInsert()
+        Dim d As frmDashboard = Host()
+        Dim trace As String = Path.Combine(m_Folder, "trace.txt")
+        d.SetServerName("GalveRioSQL", ConnectionFor("[WEBID]") & "Tracefile=" & trace & ";")
+        Using New Dialogs()
+            d.TabControl1.SelectedTab = d.TabPage4
+            d.txtSQL.Text = "insert into Hydrant (gsid, muid_g) values (43, 'jkl')"
+            d.Button1.PerformClick()
+            Assert.Equal("Query; Number of rows affected: 1", d.txtSQLMsg.Text)
+            Dim lines() As String = File.ReadAllLines(trace)
+            Assert.Equal(lines.Count(Function(l) l.StartsWith("-- sqlite3_open")), lines.Count(Function(l) l.StartsWith("-- sqlite3_close")))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub Z14_SaveUserSqlReport()
         Dim d As frmDashboard = Host()
