@@ -381,6 +381,11 @@ Partial Module modJaldeLix
                 l_Cmd.Dispose()
                 l_Cmd = Nothing
             Catch ex As Exception
+                MsgBox("Error: Create DBF Failed. " & ex.Message)
+                l_conn.Close()
+                l_conn.Dispose()
+                l_conn = Nothing
+                Return False
             End Try
 
             l_conn.Close()
