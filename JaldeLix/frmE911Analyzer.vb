@@ -140,7 +140,7 @@ Friend Class frmE911Analyzer
 
 
             For Each dr As DataRow In ds.Tables(0).Rows
-                Dim ndMaster = CType(dr(0), String)
+                Dim ndMaster = dr(0).ToString
                 For Each mstr In mstable
                     If ndMaster.ToLower = mstr.ToLower Then dr(1) = mstr
                 Next
@@ -258,7 +258,7 @@ Friend Class frmE911Analyzer
         Dim frename As String = ""
 
         For Each row As DataRow In rdNames.Tables(0).Rows
-            frename = row("fullname")
+            frename = row("fullname").ToString
 
             Dim rdList = queryRoadsByName(frename)
 

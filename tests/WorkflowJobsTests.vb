@@ -848,6 +848,49 @@ Public Class WorkflowJobsTests
     End Sub
 
     ''' <summary>
+    ''' Form1's Analyzer (its button's tab page is on no tab control) on the local database (g_CS, Database=MASTER: a SQLite file in the current folder)
+    ''' holding layers roads and addrs. Its layer names come from gsgosettings.dbo.am_settings, which
+    ''' SQLite can't read, so they are set as those rows name them.
+    ''' </summary>
+    Private Shared Function OpenAnalyzer(main As Form1, ParamArray sql() As String) As frmE911Analyzer
+        For Each s As String In sql
+            Query("Driver={SQLite3};Database=MASTER;", s)
+        Next
+        CallPrivate(main, "butAnalyzer_Click", main.butAnalyzer, EventArgs.Empty)
+        Dim analyzer As frmE911Analyzer = Field(Of frmE911Analyzer)(main, "m_E911Analyzer")
+        GetType(frmE911Analyzer).GetField("m_AddTable", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(analyzer, "addrs")
+        GetType(frmE911Analyzer).GetField("m_RoadTable", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(analyzer, "roads")
+        Return analyzer
+    End Function
+
+    ''' <summary>
+    ''' A road layer with a segment that has no name: Compare Road to Master lists each road name (the
+    ''' missing one blank) with its line of the master street list, and the range tool numbers the named
+    ''' road's segment (odd on the left from 1, even on the right from 2) and passes over the other.
+    ''' </summary>
+    <Fact>
+    Public Sub AnalyzerTakesARoadSegmentWithoutAName()
+        Dim main As Form1 = StartForm1()
+        Dim cwd As String = Environment.CurrentDirectory
+        Environment.CurrentDirectory = NewFolder()
+        Try
+            Dim analyzer As frmE911Analyzer = OpenAnalyzer(main, "create table roads (gsid integer, fullname text, geolist text, comm_l text, comm_r text, rdlength real, msaghigh real, msaglow real, lfrom integer, lto integer, rfrom integer, rto integer)",
+                                                           "insert into roads (gsid, fullname, geolist) values (1, 'MAIN ST', 'LINESTRING (-84.5 38.0, -84.5 38.01)'), (2, NULL, 'LINESTRING (-84.4 38.0, -84.4 38.01)')")
+            IO.File.WriteAllLines("master.txt", {"Main St"})
+            analyzer.txtMasterStreetList.Text = IO.Path.GetFullPath("master.txt")
+            analyzer.TreeView1.SelectedNode = analyzer.TreeView1.Nodes.Find("repCompareNametoMaster", True).Single()
+            Dim report As DataTable = analyzer.DataGridView1.DataSource
+            Assert.Equal({"|", "MAIN ST|Main St"}, report.Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString & "|" & r(1).ToString))
+            CallPrivate(analyzer, "Button1_Click", analyzer.Button1, EventArgs.Empty)
+            Dim ranges As DataTable = Query("Driver={SQLite3};Database=MASTER;", "select gsid, lfrom, rfrom, rdlength > 3000 from roads order by gsid")
+            Assert.Equal({"1|1|2|1", "2|0|0|0"}, ranges.Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)))
+        Finally
+            Environment.CurrentDirectory = cwd
+            main.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' A layer's Go print template (GeoSearchLayers\printtemplates\&lt;layer&gt;.wfprint.xml, in the
     ''' case the program makes the project folder) is offered when printing a feature, and prints it.
     ''' </summary>
