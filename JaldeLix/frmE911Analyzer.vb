@@ -418,26 +418,26 @@ Friend Class frmE911Analyzer
         For Each row As DataRow In ds.Tables(0).Rows
             If Not IsDBNull(row("street")) Then
                 Dim s As String = row("street")
-                ' Only the first matching ending in this order applies. Replace changes every
-                ' occurrence in the uppercased name, so "DRIVE IN DRIVE" becomes "DR IN DR".
+                ' Only the first matching ending in this order applies, and only a last word that
+                ' is the whole suffix changes, so "DRIVE IN DRIVE" becomes "DRIVE IN DR".
                 If s.ToLower.EndsWith("circle") = True Then
-                    s = s.ToUpper.Replace("CIRCLE", "CIR")
+                    s = System.Text.RegularExpressions.Regex.Replace(s.ToUpper, "\bCIRCLE$", "CIR")
                 ElseIf s.ToLower.EndsWith("drive") = True Then
-                    s = s.ToUpper.Replace("DRIVE", "DR")
+                    s = System.Text.RegularExpressions.Regex.Replace(s.ToUpper, "\bDRIVE$", "DR")
                 ElseIf s.ToLower.EndsWith("lane") = True Then
-                    s = s.ToUpper.Replace("LANE", "LN")
+                    s = System.Text.RegularExpressions.Regex.Replace(s.ToUpper, "\bLANE$", "LN")
                 ElseIf s.ToLower.EndsWith("court") = True Then
-                    s = s.ToUpper.Replace("COURT", "CT")
+                    s = System.Text.RegularExpressions.Regex.Replace(s.ToUpper, "\bCOURT$", "CT")
                 ElseIf s.ToLower.EndsWith("parkway") = True Then
-                    s = s.ToUpper.Replace("PARKWAY", "PKWY")
+                    s = System.Text.RegularExpressions.Regex.Replace(s.ToUpper, "\bPARKWAY$", "PKWY")
                 ElseIf s.ToLower.EndsWith(" north") = True Then
-                    s = s.ToUpper.Replace("NORTH", "N")
+                    s = System.Text.RegularExpressions.Regex.Replace(s.ToUpper, "\bNORTH$", "N")
                 ElseIf s.ToLower.EndsWith(" south") = True Then
-                    s = s.ToUpper.Replace("SOUTH", "S")
+                    s = System.Text.RegularExpressions.Regex.Replace(s.ToUpper, "\bSOUTH$", "S")
                 ElseIf s.ToLower.EndsWith(" east") = True Then
-                    s = s.ToUpper.Replace("EAST", "E")
+                    s = System.Text.RegularExpressions.Regex.Replace(s.ToUpper, "\bEAST$", "E")
                 ElseIf s.ToLower.EndsWith(" west") = True Then
-                    s = s.ToUpper.Replace("WEST", "W")
+                    s = System.Text.RegularExpressions.Regex.Replace(s.ToUpper, "\bWEST$", "W")
                 End If
                 s = s.Replace("'", "")
                 s = s.Replace(".", "")

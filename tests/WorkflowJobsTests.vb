@@ -891,6 +891,27 @@ Public Class WorkflowJobsTests
     End Sub
 
     ''' <summary>
+    ''' The analyzer's street tool shortens the street type or direction that ends each address's
+    ''' street and writes the name back in capitals; a word before it that holds the same letters stays.
+    ''' </summary>
+    <Fact>
+    Public Sub AnalyzerShortensOnlyTheLastWordOfAStreet()
+        Dim main As Form1 = StartForm1()
+        Dim cwd As String = Environment.CurrentDirectory
+        Environment.CurrentDirectory = NewFolder()
+        Try
+            Dim analyzer As frmE911Analyzer = OpenAnalyzer(main, "create table addrs (muid_g text, street text)",
+                                                           "insert into addrs values ('a', 'Courtney Court'), ('b', 'Fairlane Lane'), ('c', 'Drive In Drive')")
+            CallPrivate(analyzer, "Button3_Click", analyzer.Button3, EventArgs.Empty)
+            Dim streets As DataTable = Query("Driver={SQLite3};Database=MASTER;", "select muid_g, street from addrs order by muid_g")
+            Assert.Equal({"a|COURTNEY CT", "b|FAIRLANE LN", "c|DRIVE IN DR"}, streets.Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)))
+        Finally
+            Environment.CurrentDirectory = cwd
+            main.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' A layer's Go print template (GeoSearchLayers\printtemplates\&lt;layer&gt;.wfprint.xml, in the
     ''' case the program makes the project folder) is offered when printing a feature, and prints it.
     ''' </summary>
