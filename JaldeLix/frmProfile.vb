@@ -616,7 +616,7 @@ Public Class frmProfile
         Dim xfile As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Dalnerex GO\DEMS\krs1_image.xyz"
         Dim yfile As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Dalnerex GO\DEMS\krs1_bband.xyz"
         Dim rfile As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Dalnerex GO\DEMS\krs1_rband.xyz"
-        Dim zfile As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Dalnerex GO\DEMS\krs1_bband.xyz"
+        Dim zfile As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Dalnerex GO\DEMS\krs1_gband.xyz"
         Dim wrkpnt() As String
 
         Dim ptX As Double

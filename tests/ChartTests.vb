@@ -56,6 +56,34 @@ Public Class ChartTests
     End Sub
 
     ''' <summary>
+    ''' The band merge joins krs1_image.xyz with the red, green and blue band files beside it, line by
+    ''' line, into image_new.xyz: x, y, the DEM elevation (no DEM picked: 0.0), then red, green and blue.
+    ''' </summary>
+    <Fact>
+    Public Sub BandMergeWritesTheRedGreenAndBlueBands()
+        g_RootWebIDPath = NewFolder()
+        g_GoProject = New GoProjectEntity("uid", "p1") With {.MapSyncType = "gs"}
+        Dim main As Form1 = StartForm1()
+        Dim profile As frmProfile = Field(Of frmProfile)(main, "m_Profile")
+        ' The merge's folder is written "Dalnerex GO\DEMS" (the DEMs folder on Windows, where case doesn't count)
+        Dim dems As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "Dalnerex GO", "DEMS")
+        IO.Directory.CreateDirectory(dems)
+        Dim names As String() = {"krs1_image", "krs1_rband", "krs1_gband", "krs1_bband"}
+        For i As Integer = 0 To 3
+            IO.File.WriteAllLines(IO.Path.Combine(dems, names(i) & ".xyz"), {"100.5 200.25 " & (10 * i), "101.5 200.25 " & (10 * i + 1)})
+        Next
+        Try
+            CallPrivate(profile, "Button1_Click", profile.Button1, EventArgs.Empty)
+            Assert.Equal({"100.50 200.25 0.0 10 20 30", "101.50 200.25 0.0 11 21 31"}, IO.File.ReadAllLines(IO.Path.Combine(dems, "image_new.xyz")))
+        Finally
+            For Each n As String In names.Concat({"image_new"})
+                IO.File.Delete(IO.Path.Combine(dems, n & ".xyz"))
+            Next
+            main.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Rows copied with an id column first and a line break at the end, as a layer's grid copies
     ''' them, pasted into the profile's grid: each row is kept as copied. Profile pressed before
     ''' anything is pasted does nothing.
