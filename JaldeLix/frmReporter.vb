@@ -448,7 +448,7 @@ Public Class frmReporter
         pages = New Dictionary(Of Integer, pageDetails)
 
         Dim printableWidth As Integer = CInt(PrintDocument1.DefaultPageSettings.PrintableArea.Width) - 40
-        Dim printableHeight As Integer = CInt(PrintDocument1.DefaultPageSettings.PrintableArea.Height) - 40 + Me.Label1.Height
+        Dim printableHeight As Integer = CInt(PrintDocument1.DefaultPageSettings.PrintableArea.Height) - 40 - Me.Label1.Height
 
         'first figure out how many pages wide we need
         Dim pageCtr As Integer = 0
