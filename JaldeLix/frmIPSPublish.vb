@@ -268,8 +268,8 @@ Public Class frmIPSPublish
                             End Select
                         Next
                         ' Every parcel row needs a parcel_id column. Without one this throws, and
-                        ' the outer Catch ends the import with no rows written and nothing added
-                        ' to m_Errors.
+                        ' the outer Catch ends the import with no rows written, adds the error to
+                        ' m_Errors and stops the chain.
                         newLine("pidn") = newLine("parcel_id").ToString
 
 
@@ -289,7 +289,10 @@ Public Class frmIPSPublish
                     End Try
 
                 Catch ex As Exception
-
+                    SyncLock m_Errors
+                        m_Errors.Add(ex)
+                    End SyncLock
+                    m_Stop = True
                 End Try
             End If
         End If
@@ -301,8 +304,9 @@ Public Class frmIPSPublish
     Private Sub m_publishXMLWorker_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_publishXMLWorker.RunWorkerCompleted
         AddtoLog("Process Complete...")
         ' m_Stop ends the chain between stages. It is set by the Stop checkbox, by a connection
-        ' failure or by a stage that threw (e.Error), and Button1 resets it. The worker is no
-        ' longer busy when this event fires, which is why RunWorkerAsync can be called again below.
+        ' failure, by a failed parcel import or by a stage that threw (e.Error), and Button1
+        ' resets it. The worker is no longer busy when this event fires, which is why
+        ' RunWorkerAsync can be called again below.
         If e.Error IsNot Nothing Then
             m_Errors.Add(e.Error)
             m_Stop = True

@@ -380,6 +380,45 @@ Public Class PublishJobsTests
         Assert.Contains("Errors:", log)
     End Sub
 
+    ''' <summary>
+    ''' IPS Publish's parcel stage on a parcel file with one row and the given column. The stand-in can't
+    ''' create the parcel table (SQL Server DDL), so a view of a table of its columns stands in for it;
+    ''' rows go through to that table. Returns the log once Process is enabled again.
+    ''' </summary>
+    Private Shared Function IpsParcelImport(column As String) As String
+        g_ArcGISExportFolder = NewFolder()
+        Dim parcels As New DataSet("parcels")
+        parcels.Tables.Add("parcel").Columns.Add(column)
+        parcels.Tables(0).Rows.Add("p-1")
+        parcels.Tables.Add("settings").Columns.Add("geometrytype")
+        parcels.Tables(1).Rows.Add("polygon")
+        parcels.WriteXml(IO.Path.Combine(g_ArcGISExportFolder, "parcels.xml"), XmlWriteMode.WriteSchema)
+        Dim db As String = IO.Path.Combine(Environment.CurrentDirectory, "ips_assessment")  ' g_IPS's database
+        Sqlite(db, "create table parcelrows (GsID integer primary key, parcel_id text, pidn text, xlong real, ylat real, geometrytype text, geojson text, geolist text)")
+        Sqlite(db, "create view xmllayerParcel as select * from parcelrows")
+        Try
+            Using ips As New frmIPSPublish
+                ips.Show()
+                CallPrivate(ips, "cboXML_DropDown", ips.cboXML, EventArgs.Empty)
+                ips.cboXML.SelectedItem = "parcels.xml"
+                ips.Button1.PerformClick()
+                Pump(Function() ips.Button1.Enabled)
+                Return ips.TextBox1.Text
+            End Using
+        Finally
+            Sqlite(db, "drop view xmllayerParcel")
+            Sqlite(db, "drop table parcelrows")
+        End Try
+    End Function
+
+    ''' <summary>IPS Publish of a parcel file without a parcel_id column: the failed import is in the log's errors.</summary>
+    <Fact>
+    Public Sub IpsPublishOfParcelsWithoutParcelIdShowsTheError()
+        Dim log As String = IpsParcelImport("name")
+        Assert.Contains("Process Stopped...", log)
+        Assert.Contains("'parcel_id'", log.Substring(log.IndexOf("Errors:")))
+    End Sub
+
     ''' <summary>A new account's first project (none listed at sign-in): its cloud record and its local folders.</summary>
     <Fact>
     Public Sub ProjectCreatedInCloud()
