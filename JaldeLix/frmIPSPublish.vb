@@ -278,14 +278,19 @@ Public Class frmIPSPublish
                         sda.Update(ds, "import")
                         ' geo is computed on the server from the geolist text with SRID 4326 after
                         ' the upload. MakeValid runs only when that first update returns True.
-                        ' Errors in this block are not added to m_Errors.
+                        ' A failed upload or geo update is added to m_Errors and stops the chain.
                         mySQL = "update " & aTable & " set geo = geometry::STGeomFromText(GEOLIST, 4326)"
                         If clo.UpdateODBCTable2(g_IPS, aTable, mySQL) Then
                             mySQL = "update " & aTable & " set geo = geo.MakeValid()"
                             clo.UpdateODBCTable2(g_IPS, aTable, mySQL)
+                        Else
+                            Throw New Exception("Geometry update failed: " & aTable)
                         End If
                     Catch ex As Exception
-
+                        SyncLock m_Errors
+                            m_Errors.Add(ex)
+                        End SyncLock
+                        m_Stop = True
                     End Try
 
                 Catch ex As Exception
@@ -774,6 +779,8 @@ Public Class frmIPSPublish
                                 ' geo is filled and made valid.
                                 CreateLayerIndex(GsGO_CS(True, "60"), ptMin.X, ptMin.Y, ptMax.X, ptMax.Y, LayerTable)
 
+                            Else
+                                Throw New Exception("Geometry update failed: " & LayerTable)
                             End If
 
 

@@ -419,6 +419,17 @@ Public Class PublishJobsTests
         Assert.Contains("'parcel_id'", log.Substring(log.IndexOf("Errors:")))
     End Sub
 
+    ''' <summary>
+    ''' IPS Publish of a parcel file whose rows go in but whose geo update fails (the stand-in has no
+    ''' geometry type): the failed update is in the log's errors.
+    ''' </summary>
+    <Fact>
+    Public Sub IpsPublishOfParcelsWhoseGeometryUpdateFailsShowsTheError()
+        Dim log As String = IpsParcelImport("parcel_id")
+        Assert.Contains("Process Stopped...", log)
+        Assert.Contains("Geometry update failed: xmllayerParcel", log)
+    End Sub
+
     ''' <summary>A new account's first project (none listed at sign-in): its cloud record and its local folders.</summary>
     <Fact>
     Public Sub ProjectCreatedInCloud()
