@@ -456,7 +456,10 @@ Friend Class cShpDeed
 
     Private Sub WriteShpFileFromDeedRunner()
         ' File number 1 is always the .shp and 2 the .shx. Every helper writes by these fixed
-        ' numbers.
+        ' numbers. Binary mode does not truncate, so files left by an earlier export of the same
+        ' name are removed first.
+        IO.File.Delete(m_TargetPath & m_TargetName & ".shp")
+        IO.File.Delete(m_TargetPath & m_TargetName & ".shx")
         FileOpen(1, m_TargetPath & m_TargetName & ".shp", OpenMode.Binary)
         FileOpen(2, m_TargetPath & m_TargetName & ".shx", OpenMode.Binary)
 
@@ -471,6 +474,8 @@ Friend Class cShpDeed
     End Sub
 
     Public Sub WriteCallsFromDeedRunner()
+        IO.File.Delete(m_TargetPath & m_TargetName & ".shp")
+        IO.File.Delete(m_TargetPath & m_TargetName & ".shx")
         FileOpen(1, m_TargetPath & m_TargetName & ".shp", OpenMode.Binary)
         FileOpen(2, m_TargetPath & m_TargetName & ".shx", OpenMode.Binary)
 
@@ -483,6 +488,8 @@ Friend Class cShpDeed
     End Sub
 
     Public Sub WriteCornersFromDeedRunner()
+        IO.File.Delete(m_TargetPath & m_TargetName & ".shp")
+        IO.File.Delete(m_TargetPath & m_TargetName & ".shx")
         FileOpen(1, m_TargetPath & m_TargetName & ".shp", OpenMode.Binary)
         FileOpen(2, m_TargetPath & m_TargetName & ".shx", OpenMode.Binary)
 

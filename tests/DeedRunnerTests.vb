@@ -135,6 +135,29 @@ Public Class DeedRunnerTests
         Assert.Equal(b.Length \ 2, BigEndian(b, 24))
     End Sub
 
+    ''' <summary>A square's export and then a triangle's to the same name: the files hold only the triangle's records.</summary>
+    <Theory>
+    <InlineData("calls")>
+    <InlineData("corners")>
+    <InlineData("boundary")>
+    Public Sub ShorterDeedExportedOverALongerOneKeepsItsOwnLength(kind As String)
+        Dim folder As String = TestEnv.NewFolder() & IO.Path.DirectorySeparatorChar
+        Dim dr As New DeedRunDLL
+        Dim shp As New DeedRunner10.cShpDeed With {.TargetPath = folder, .TargetName = "lot", .ShapeType = 3}
+        For Each aDeed As Deed In {NewDeed(dr, 100, 100, Square), NewDeed(dr, 100, 100, "N 90-00-00 E|100", "N 00-00-00 E|100", "S 45-00-00 W|141.4213562373095")}
+            shp.Deed = aDeed
+            Select Case kind
+                Case "calls" : shp.WriteCallsFromDeedRunner()
+                Case "corners" : shp.WriteCornersFromDeedRunner()
+                Case Else : shp.WriteShapeFromDeedRunner()
+            End Select
+        Next
+        For Each ext As String In {".shp", ".shx"}
+            Dim b() As Byte = IO.File.ReadAllBytes(folder & "lot" & ext)
+            Assert.Equal(b.Length \ 2, BigEndian(b, 24))
+        Next
+    End Sub
+
     ''' <summary>
     ''' Bearings in the four quadrants, a rotated deed, a deed that falls short (closure and the
     ''' bearing of the gap), and a curve on the square's last side: outward to the right, inward to
