@@ -5,7 +5,7 @@ Public Class frmBacPac
     Private m_CS As String = ""
 
     'Import BACPAC to local DB.
-    Private Sub ImportBacpac(argCS As String, argFile As String, argDB As String)
+    Private Function ImportBacpac(argCS As String, argFile As String, argDB As String) As Boolean
         Dim connectionString As String = argCS
 
         Dim Database As String
@@ -22,17 +22,19 @@ Public Class frmBacPac
             AddHandler services.ProgressChanged, AddressOf ProgressHandler
             AddHandler services.Message, AddressOf MessageHandler
 
-            ' Both Try blocks only log. No exception leaves this method, so the caller carries on
-            ' either way.
+            ' Both Try blocks only log. No exception leaves this method; it returns True only when
+            ' the import ran through.
             Try
                 services.ImportBacpac(package, argDB)
+                Return True
             Catch ex As Exception
                 AddtoToolLog("Error: " & ex.Message)
             End Try
         Catch ex As Exception
             AddtoToolLog("Error: " & ex.Message)
         End Try
-    End Sub
+        Return False
+    End Function
 
     'Export BACPAC from Server DB.
     Private Sub ExportBacpac(argCS As String, argDB As String)
@@ -192,13 +194,14 @@ Public Class frmBacPac
     End Sub
 
     Private Sub Button2_Click(sender As System.Object, e As System.EventArgs) Handles Button2.Click
-        ' ImportBacpac only logs its errors, so the settings update runs whether or not the import
-        ' succeeded.
+        ' ImportBacpac logs its errors and returns False, so the settings update runs only when the
+        ' import succeeded.
         If LocalDatabaseExists(txtDBName.Text) = False Then
             Me.Cursor = Cursors.WaitCursor
-            ImportBacpac(g_CS, ComboBox1.Text, txtDBName.Text)
-            Dim flows As New clsWorkFlows
-            flows.UpdateAMSettingsTable(g_CS, txtDBName.Text & ".webid", g_Acct)
+            If ImportBacpac(g_CS, ComboBox1.Text, txtDBName.Text) Then
+                Dim flows As New clsWorkFlows
+                flows.UpdateAMSettingsTable(g_CS, txtDBName.Text & ".webid", g_Acct)
+            End If
             txtToolLog.Text = m_Log
         Else
             txtToolLog.Text = "Database already exists."

@@ -140,6 +140,23 @@ Public Class OutsideLibraryJobsTests
     End Sub
 
     <Fact>
+    Public Sub BacpacImportOfABadFileWritesNoSettingForTheDatabase()
+        SignedIn()
+        Dim file As String = IO.Path.Combine(NewFolder(), "db1.bacpac")
+        IO.File.WriteAllText(file, "not a package")
+        JaldeLix.g_GsGoErrList.Clear()
+        Using f As New JaldeLix.frmBacPac
+            f.ComboBox1.Text = file
+            f.txtDBName.Text = "db1"
+            CallPrivate(f, "Button2_Click", f, EventArgs.Empty)
+            Assert.Contains("Error: ", f.txtToolLog.Text)
+        End Using
+        ' The stand-in refuses the settings table's three-part name, so a settings update that runs
+        ' leaves its error in the list.
+        Assert.DoesNotContain(JaldeLix.g_GsGoErrList, Function(e) e.errFunction = "UpdateWFTable_2")
+    End Sub
+
+    <Fact>
     Public Sub GenericReportShowsTheSelectedFeature()
         Dim pages As Integer = -1
         Using f As JaldeLix.Form1 = StartForm1()
