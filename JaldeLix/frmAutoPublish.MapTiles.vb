@@ -21,7 +21,7 @@ Partial Public Class frmAutoPublish
         Dim _outputFile As String
 
         ' Assumes the selected node is a project whose Tag is a GoProjectEntity. There is no Try
-        ' here, so anything else throws.
+        ' around this line, so anything else throws.
         _proj = TreeView1.SelectedNode.Tag
         _layersFolder = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\DalneRex Go\Manager\GsGo\" & _proj.GoUID & "\" & _proj.GoProjectID & "\GeoSearchLayers"
 
@@ -39,7 +39,11 @@ Partial Public Class frmAutoPublish
 
                 If File.Exists(_item.Name) Then
                     ' Overwrites a layer of the same name already in the project.
-                    File.Copy(_item.Name, _layersFolder & "\" & _file, True)
+                    Try
+                        File.Copy(_item.Name, _layersFolder & "\" & _file, True)
+                    Catch ex As Exception
+                        Call AddGsGOErr("frmAutoPublish", "butImportLayers_Click", ex.Message)
+                    End Try
                 End If
                 ' The tree is rebuilt after each file so the new layer shows up. The folder node
                 ' is then found by its Name key, which is the full folder path.

@@ -355,6 +355,46 @@ Public Class PublishJobsTests
     End Sub
 
     ''' <summary>
+    ''' Publishing's Import Layers when the project's layers folder is gone by the time the picker's
+    ''' OK is pressed: the copy's error is logged, the picker is disposed and the wait cursor reset.
+    ''' </summary>
+    <Fact>
+    Public Sub ImportLayersIntoAVanishedLayersFolderLogsTheError()
+        SignedIn()
+        Dim manager As Boolean = g_IsManager
+        g_IsManager = False
+        Dim docs As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
+        g_RootData = docs & "\DalneRex Go\Manager"
+        g_GoProject = New GoProjectEntity(g_GoUID, "p" & Guid.NewGuid().ToString("N").Substring(0, 8)) With {.Description = "Test project"}
+        Dim layers As String = g_RootData & "\GsGo\" & g_GoUID & "\" & g_GoProject.GoProjectID & "\GeoSearchLayers"
+        IO.Directory.CreateDirectory(layers)
+        Dim source As String = IO.Path.Combine(docs, g_GoProject.GoProjectID & ".gse.xml")
+        IO.File.WriteAllText(source, "<valves/>")
+        Dim picker As frmPickFolder = Nothing
+        g_GsGoErrList.Clear()
+        Try
+            Using pub As New frmAutoPublish
+                CallPrivate(pub, "BuildTree")
+                pub.TreeView1.SelectedNode = pub.TreeView1.Nodes(0).Nodes(0)
+                WhenShown(Of frmPickFolder)(Sub(f)
+                                                picker = f
+                                                f.TreeView1.SelectedNode = f.TreeView1.Nodes(0)
+                                                f.ListView1.Items(source).Checked = True
+                                                IO.Directory.Delete(layers)
+                                                f.Button2.PerformClick()
+                                            End Sub)
+                CallPrivate(pub, "butImportLayers_Click", pub.butImportLayers, EventArgs.Empty)
+                Assert.Equal(Cursors.Default, pub.Cursor)
+            End Using
+            Assert.True(picker.IsDisposed)
+            Assert.Contains(g_GsGoErrList, Function(e) e.errFunction = "butImportLayers_Click")
+        Finally
+            IO.File.Delete(source)
+            g_IsManager = manager
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' IPS Publish: the parcel XML picked in the list is gone by the time Process runs; the stage's
     ''' error ends the run with Process enabled again and the error in the log.
     ''' </summary>
