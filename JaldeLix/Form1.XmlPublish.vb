@@ -261,6 +261,7 @@ Partial Public Class Form1
                         End If
 
                     Catch ex As Exception
+                        Throw
                     Finally
                         cb.Dispose()
                         da.SelectCommand.Connection.Dispose()
@@ -268,11 +269,13 @@ Partial Public Class Form1
                     End Try
 
                 Catch ex As Exception
+                    e.Result = ex.Message
+                    Continue For
                 End Try
 
             End If
 
-            ' Runs for every file, even when the steps above failed.
+            ' Runs for every file whose steps above did not fail.
             UpdateGsLayer(n, lvit.SubItems(1).Text.ToLower, "NewWebLayer")
 
         Next
@@ -284,14 +287,14 @@ Partial Public Class Form1
     ''' buttons can be set here.
     ''' </summary>
     Private Sub m_publishXMLWorker_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_publishXMLWorker.RunWorkerCompleted
-        If e.Error Is Nothing Then
+        If e.Error Is Nothing AndAlso (e.Cancelled OrElse e.Result Is Nothing) Then
             labelPublishingXML.Text = "Publish Complete..."
             labelPublishingXML2.Text = "Publish Complete..."
             labelPublishingXML.ForeColor = Color.Green
             labelPublishingXML2.ForeColor = Color.Green
         Else
-            labelPublishingXML.Text = "Publish Failed: " & e.Error.Message
-            labelPublishingXML2.Text = "Publish Failed: " & e.Error.Message
+            labelPublishingXML.Text = "Publish Failed: " & If(e.Error Is Nothing, e.Result, e.Error.Message)
+            labelPublishingXML2.Text = "Publish Failed: " & If(e.Error Is Nothing, e.Result, e.Error.Message)
             labelPublishingXML.ForeColor = Color.Red
             labelPublishingXML2.ForeColor = Color.Red
         End If

@@ -671,6 +671,40 @@ Public Class PublishJobsTests
         main.Close()
     End Sub
 
+    ''' <summary>A point layer file, as the XML layer list names it, with one feature (a name when one is given).</summary>
+    Private Shared Function XmlLayer(main As Form1, name As String) As ListViewItem
+        Dim ds As New DataSet("GsLayer")
+        With ds.Tables.Add("Hydrants")
+            .Columns.Add("muid_g") : .Columns.Add("name")
+            .Columns.Add("x1", GetType(Double)) : .Columns.Add("y1", GetType(Double))
+            .Rows.Add("m-1", name, -84.5, 38.2)
+        End With
+        Dim file As String = IO.Path.Combine(NewFolder(), "Hydrants.shp.gse.xml")
+        ds.WriteXml(file, XmlWriteMode.WriteSchema)
+        Dim item As ListViewItem = main.ListView4.Items.Add(file, "Hydrants", 0)
+        item.SubItems.Add("point")
+        item.Checked = True
+        Return item
+    End Function
+
+    ''' <summary>
+    ''' A layer file published to GIS1 whose web table can't be written (the SQL Server stand-in can't
+    ''' make it) says "Publish Failed", not "Publish Complete...".
+    ''' </summary>
+    <Fact>
+    Public Sub XmlLayerPublishThatFailsSaysSo()
+        Dim main As Form1 = StartForm1(NewFolder())
+        ' A server name that Mono refuses at once (named pipes) keeps the gslayers provisioning from waiting.
+        g_GoContainer.ConnectionString = "Driver={SQL Server};Server=np:127.0.0.1;Database=" & IO.Path.Combine(NewFolder(), "gis1") & ";Uid=gsgo;Pwd=gsgo;"
+        XmlLayer(main, "Hydrant 1")
+        Dim done As Boolean = False
+        AddHandler Field(Of System.ComponentModel.BackgroundWorker)(main, "_m_publishXMLWorker").RunWorkerCompleted, Sub() done = True
+        CallPrivate(main, "butPublishXML_Click", main.butPublishXML, EventArgs.Empty)
+        Pump(Function() done)
+        Assert.StartsWith("Publish Failed", main.labelPublishingXML.Text)
+        main.Close()
+    End Sub
+
     ''' <summary>The workflow list's Mark Selected Records Deleted link, enabled at the start, clicked before any layer is picked.</summary>
     <Fact>
     Public Sub MarkDeletedBeforeALayerIsPickedDoesNothing()
