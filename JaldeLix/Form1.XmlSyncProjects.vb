@@ -13,8 +13,8 @@ Partial Public Class Form1
 
     ''' <summary>
     ''' Runs on the worker thread. For each listed sync file it upserts rows by muid_g into
-    ''' xmllayer&lt;name&gt;, deletes rows missing from the file, and rebuilds geo. Errors for a
-    ''' layer are swallowed, and UpdateGsLayer still runs for it.
+    ''' xmllayer&lt;name&gt;, deletes rows missing from the file, and rebuilds geo. An error for a
+    ''' layer is kept in e.Result, and UpdateGsLayer is skipped for it.
     ''' </summary>
     Private Sub m_publishSyncXMLWorker_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles m_publishSyncXMLWorker.DoWork
         Dim GsGoTools As New clsSQLTools
@@ -273,11 +273,12 @@ Partial Public Class Form1
                         End If
 
                     Catch ex As Exception
-
+                        Throw
                     End Try
 
                 Catch ex As Exception
-
+                    e.Result = ex.Message
+                    Continue For
                 End Try
             End If
             UpdateGsLayer(tablename, item.SubItems(1).Text.ToLower, "NewWebLayer")
@@ -287,14 +288,21 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Always reports completion, because DoWork swallows its errors. The buttons are
-    ''' re-enabled so another publish can start.
+    ''' Reports failure when a layer failed (e.Result set by DoWork) or DoWork threw. The buttons
+    ''' are re-enabled so another publish can start.
     ''' </summary>
     Private Sub m_publishSyncXMLWorker_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles m_publishSyncXMLWorker.RunWorkerCompleted
-        labelPublishingXML.Text = "Publish Complete..."
-        labelPublishingXML2.Text = "Publish Complete..."
-        labelPublishingXML.ForeColor = Color.Green
-        labelPublishingXML2.ForeColor = Color.Green
+        If e.Error IsNot Nothing OrElse (Not e.Cancelled AndAlso e.Result IsNot Nothing) Then
+            labelPublishingXML.Text = "Publish Failed..."
+            labelPublishingXML2.Text = "Publish Failed..."
+            labelPublishingXML.ForeColor = Color.Red
+            labelPublishingXML2.ForeColor = Color.Red
+        Else
+            labelPublishingXML.Text = "Publish Complete..."
+            labelPublishingXML2.Text = "Publish Complete..."
+            labelPublishingXML.ForeColor = Color.Green
+            labelPublishingXML2.ForeColor = Color.Green
+        End If
 
         butPublishXML.Enabled = True
         butPublishXML2.Enabled = True

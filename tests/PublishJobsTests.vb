@@ -705,6 +705,24 @@ Public Class PublishJobsTests
         main.Close()
     End Sub
 
+    ''' <summary>
+    ''' A layer file synced to GIS1 whose row the web table refuses (its name, which the table needs,
+    ''' is missing) says "Publish Failed...", not "Publish Complete...".
+    ''' </summary>
+    <Fact>
+    Public Sub XmlLayerSyncThatFailsSaysSo()
+        Dim main As Form1 = StartForm1(NewFolder())
+        g_GoContainer.ConnectionString = "Driver={SQL Server};Server=np:127.0.0.1;Database=" & IO.Path.Combine(NewFolder(), "gis1") & ";Uid=gsgo;Pwd=gsgo;"
+        Query(g_GoContainer.ConnectionString, "create table xmllayerHydrants (GsID integer primary key, muid_g text, name text not null, x1 real, y1 real, xlong real, ylat real, geometrytype text, geojson text, geolist text)")
+        XmlLayer(main, Nothing)
+        Dim done As Boolean = False
+        AddHandler Field(Of System.ComponentModel.BackgroundWorker)(main, "_m_publishSyncXMLWorker").RunWorkerCompleted, Sub() done = True
+        CallPrivate(main, "butPublishSyncXML_Click", main.butPublishSyncXML, EventArgs.Empty)
+        Pump(Function() done)
+        Assert.Equal("Publish Failed...", main.labelPublishingXML.Text)
+        main.Close()
+    End Sub
+
     ''' <summary>The workflow list's Mark Selected Records Deleted link, enabled at the start, clicked before any layer is picked.</summary>
     <Fact>
     Public Sub MarkDeletedBeforeALayerIsPickedDoesNothing()
