@@ -72,8 +72,8 @@ Partial Public Class Form1
                 ' so now we are bringing back all data in the destination table since the lastupdate or we are
                 ' bringing back all data in the table if it isn't there at all.
                 oFds = GetODBCDataSet(GsGO_CS(False, "60"), "select *, geo.ToString() as geolist from " & item.Name & " where lastupdated > '" & dtLastUpdate.ToString("s", System.Globalization.CultureInfo.InvariantCulture) & "'", item.Name)
-                ' Any failure abandons the rest of this layer silently, and the loop goes on to
-                ' the next layer.
+                ' Any failure abandons the rest of this layer and is kept in e.Result, and the
+                ' loop goes on to the next layer.
                 Try
                     ' so we gotta update the FGDC only if there is an insert or a 
                     ' update, forget about deletes
@@ -188,7 +188,7 @@ Partial Public Class Form1
                     End If
 
                 Catch ex As Exception
-
+                    e.Result = ex.Message
                 End Try
             End If
         Next ' layer loop
@@ -199,8 +199,13 @@ Partial Public Class Form1
         butSyncWF.Enabled = True
         butImportWF.Enabled = True
         labelRunning.Visible = True
-        labelRunning.Text = "Complete..."
-        labelRunning.ForeColor = Color.Green
+        If e.Error IsNot Nothing OrElse (Not e.Cancelled AndAlso e.Result IsNot Nothing) Then
+            labelRunning.Text = "Sync Failed..."
+            labelRunning.ForeColor = Color.Red
+        Else
+            labelRunning.Text = "Complete..."
+            labelRunning.ForeColor = Color.Green
+        End If
     End Sub
 
 #End Region
