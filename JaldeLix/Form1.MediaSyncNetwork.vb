@@ -32,6 +32,7 @@ Partial Public Class Form1
             Me.Cursor = Cursors.WaitCursor
             For Each drRow As DataGridViewRow In DataGridView8.SelectedRows
                 Dim sMuid As String = drRow.Cells("muid_g").Value
+                sBlobFiles = ","
 
                 Dim lstBlobs As List(Of GalveRio.GoCloudBlob) = g_Blob.QueryBlobs("lm/" & sMuid)
 
@@ -41,8 +42,8 @@ Partial Public Class Form1
                     ' below.
                     Dim sFileName = Bf.Name.Replace(":", "_")
                     If File.Exists(g_RootMediaMapFolder & "\" & sMuid & "\" & sFileName) Then
-                        ' Collects names already present locally; these are left as they are, not
-                        ' downloaded again, and not uploaded again.
+                        ' Collects this row's names already present locally, each between commas;
+                        ' these are left as they are, not downloaded again, and not uploaded again.
                         sBlobFiles &= sFileName & ","
                     Else
                         g_Blob.DownloadTo("lm/" & sMuid, Bf.Name, g_RootMediaMapFolder & "\" & sMuid)
@@ -65,7 +66,7 @@ Partial Public Class Form1
                             If sFileName.ToLower.EndsWith(".lst") Then
                             ElseIf sFileName.ToLower.EndsWith(".bak") Then
                             Else
-                                If sBlobFiles.ToLower.Contains(sFileName.ToLower) = True Then
+                                If sBlobFiles.ToLower.Contains("," & sFileName.ToLower & ",") = True Then
                                 Else
                                     ' Downloaded files are not added to sBlobFiles, so this
                                     ' existence check is what stops them being uploaded straight

@@ -241,6 +241,35 @@ Public Class Form1Tests
     End Sub
 
     ''' <summary>
+    ''' The media grid's Merge Local and Cloud uploads each selected row's local files that its cloud
+    ''' folder lacks: a.jpg where the cloud holds aa.jpg, and a name that only another row's cloud holds.
+    ''' </summary>
+    <Fact>
+    Public Sub MediaMergeUploadsEachRowsMissingFiles()
+        Dim f1 As Form1 = StartSignedIn()
+        g_RootMediaMapFolder = NewFolder()
+        For Each name As String In {"m1/aa.jpg", "m1/a.jpg", "m2/a.jpg", "m2/aa.jpg"}
+            Directory.CreateDirectory(Path.Combine(g_RootMediaMapFolder, Path.GetDirectoryName(name)))
+            File.WriteAllText(Path.Combine(g_RootMediaMapFolder, name), name)
+        Next
+        g_Blob.UploadTo("lm/m1", Path.Combine(g_RootMediaMapFolder, "m1", "aa.jpg"))
+        g_Blob.UploadTo("lm/m2", Path.Combine(g_RootMediaMapFolder, "m2", "a.jpg"))
+        Dim rows As New DataTable
+        rows.Columns.Add("muid_g")
+        rows.Rows.Add("m1")
+        rows.Rows.Add("m2")
+        ShowTabsOf(f1.DataGridView8)
+        f1.DataGridView8.DataSource = rows
+        f1.DataGridView8.SelectAll()
+        Assert.Equal(2, f1.DataGridView8.SelectedRows.Count)
+        Using answer As Timer = AnswerMessages(New List(Of String))
+            CallPrivate(f1, "MergeLocalAndCloudToolStripMenuItem_Click", f1.MergeLocalAndCloudToolStripMenuItem, EventArgs.Empty)
+        End Using
+        Assert.True(g_Blob.BlobExists("lm/m1", "a.jpg"))
+        Assert.True(g_Blob.BlobExists("lm/m2", "aa.jpg"))
+    End Sub
+
+    ''' <summary>
     ''' The dashboard's Address Dups Tool menu item opens the tool beside the grid; the tool follows
     ''' the grid's current row, moves that feature to the address found, and Form1 marks the row's
     ''' dupflg (FeatureUpdated); once the tool is closed (FormClosed) the menu opens a new one.
