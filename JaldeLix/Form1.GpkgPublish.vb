@@ -329,8 +329,8 @@ Partial Public Class Form1
 #End Region
 
     Private Sub butCopy_Click(sender As System.Object, e As System.EventArgs) Handles butCopy.Click
-        ' Clipboard.SetText throws on an empty string, so an empty text box raises here.
-        Clipboard.SetText(Me.txtsql5.Text)
+        ' Clipboard.SetText throws on an empty string, so an empty text box copies nothing.
+        If Me.txtsql5.Text <> "" Then Clipboard.SetText(Me.txtsql5.Text)
     End Sub
 
     Private Sub Label41_Click(sender As Object, e As EventArgs) Handles Label41.Click

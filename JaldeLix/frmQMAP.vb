@@ -1450,7 +1450,7 @@ Public Class frmQMAP
     End Sub
 
     Private Sub Button3_Click(sender As System.Object, e As System.EventArgs) Handles Button3.Click
-        Clipboard.SetText(txtSelectedID.Text)
+        If txtSelectedID.Text <> "" Then Clipboard.SetText(txtSelectedID.Text)
 
     End Sub
 

@@ -203,6 +203,15 @@ Public Class Form1Tests
         Assert.Equal("Select; Returned Rows = 1", f1.txtSQLMsg.Text)
     End Sub
 
+    ''' <summary>The dashboard's copy button with its SQL box still empty (no table picked) copies nothing and raises nothing.</summary>
+    <Fact>
+    Public Sub DashboardCopyWithTheSqlBoxEmptyDoesNothing()
+        Dim f1 As Form1 = StartSignedIn()
+        ShowTabsOf(f1.butCopy)
+        Assert.Equal("", f1.txtsql5.Text)
+        CallPrivate(f1, "butCopy_Click", f1.butCopy, EventArgs.Empty)
+    End Sub
+
     ''' <summary>
     ''' The media timer's Tick starts the media sync worker: its DoWork downloads the account's
     ''' cloud media (lm/&lt;muid&gt;) into the media folder and logs it, and RunWorkerCompleted sets

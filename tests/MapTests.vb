@@ -260,6 +260,19 @@ Public Class MapTests
         CType(g_Form, Form).Close()
     End Sub
 
+    ''' <summary>The QMap's Copy MUID_G before a feature is picked (its ID box still empty) copies nothing and raises nothing.</summary>
+    <Fact>
+    Public Sub QMapCopyBeforeAFeatureIsPickedDoesNothing()
+        OpenMap()
+        Dim closer As Timer = Answering(Sub(f) f.Close())
+        Dim q As New frmQMAP
+        closer.Stop()
+        Assert.Equal("", q.txtSelectedID.Text)
+        CallPrivate(q, "Button3_Click", q.Button3, EventArgs.Empty)
+        q.Dispose()
+        CType(g_Form, Form).Close()
+    End Sub
+
     ''' <summary>
     ''' The dashboard view's Export Shapefile (Form1.CsvShapefileExport) on a layer of two points: the .shp (156 bytes)
     ''' and .shx (116 bytes) hold them as the format counts them; the .dbf goes through Jet OLE DB,
