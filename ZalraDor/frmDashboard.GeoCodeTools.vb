@@ -32,10 +32,11 @@ Partial Public Class frmDashboard
         RaiseEvent ShowWorking("Updating FHRating...", True)
         Application.DoEvents()
 
-        ' Any exception ends the loop silently. Rows written before it keep their changes, and the
-        ' grid is still refilled below.
+        ' Any exception ends the loop and is shown. Rows written before it keep their changes, and
+        ' the grid is still refilled below.
         Try
             Dim oFH As clsGoHydrantCalc = New clsGoHydrantCalc
+            Dim bAnyErrors As Boolean = False
             For Each row As Object In dt.Rows
 
                 Dim Flow As Double = 0
@@ -61,7 +62,7 @@ Partial Public Class frmDashboard
                     ' records from several tables and each update goes to the row's own table.
                     SQL = "update " & row("edittable") & " set fhrating = '" & FH_Class & "',  lastupdated = '" & Date.Now.ToString & "'"
                     SQL = SQL & " where gsid = " & gsid.ToString
-                    UpdateODBCTable(nObj.CN, row("edittable"), SQL)
+                    If Not UpdateODBCTable(nObj.CN, row("edittable"), SQL) Then bAnyErrors = True
                 Else
                     ' With no flow, the rating is blanked only when one is stored, so rows that
                     ' are already empty get no write.
@@ -70,14 +71,15 @@ Partial Public Class frmDashboard
                         Dim gsid As Integer = row("gsid")
                         SQL = "update " & row("edittable") & " set fhrating = '" & FH_Class & "',  lastupdated = '" & Date.Now.ToString & "'"
                         SQL = SQL & " where gsid = " & gsid.ToString
-                        UpdateODBCTable(nObj.CN, row("edittable"), SQL)
+                        If Not UpdateODBCTable(nObj.CN, row("edittable"), SQL) Then bAnyErrors = True
                     End If
                 End If
 
             Next
+            If bAnyErrors Then MsgBox("Errors occurred during update" & vbCrLf & m_LastErr.Message, MsgBoxStyle.Critical, "DalneRex Go")
             oFH = Nothing
         Catch ex As Exception
-
+            MsgBox("Update stopped before all records were updated: " & ex.Message, MsgBoxStyle.Critical, "DalneRex Go")
         End Try
 
         ' When the toolstrip is OrangeRed, the clear-filter handler runs before the refill. Both
@@ -128,6 +130,7 @@ Partial Public Class frmDashboard
             Dim xvalue As Double
             Dim yvalue As Double
             Dim dsSearch As DataSet
+            Dim bAnyErrors As Boolean = False
             sSearch.GetGoGeoSearchInfo()
             ' The search is set up once and reused for every row.
             sSearch.InitializeSearch(modDashboard.g_RootWebIDPath & "\GeoSearchLayers\AddressGeoSearch.gse")
@@ -171,10 +174,11 @@ Partial Public Class frmDashboard
                 SQL = SQL & "ylat = '" & yvalue & "'"
 
                 SQL = SQL & " where gsid = " & gsid.ToString
-                UpdateODBCTable(nObj.CN, row("edittable"), SQL)
+                If Not UpdateODBCTable(nObj.CN, row("edittable"), SQL) Then bAnyErrors = True
             Next
+            If bAnyErrors Then MsgBox("Errors occurred during update" & vbCrLf & m_LastErr.Message, MsgBoxStyle.Critical, "DalneRex Go")
         Catch ex As Exception
-
+            MsgBox("Update stopped before all records were updated: " & ex.Message, MsgBoxStyle.Critical, "DalneRex Go")
         End Try
 
         If ToolStrip1.BackColor = Color.OrangeRed Then
@@ -215,6 +219,7 @@ Partial Public Class frmDashboard
         Dim i As Integer
         Dim gsStreet As String
         Dim SQL As String
+        Dim bAnyErrors As Boolean = False
 
         Try
 
@@ -233,12 +238,14 @@ Partial Public Class frmDashboard
                         SQL = "update " & row("edittable") & " set gsstreet = '" & gsStreet.Replace("'", "''") & "',  lastupdated = '" & Date.Now.ToString & "'"
 
                         SQL = SQL & " where gsid = " & i.ToString
-                        UpdateODBCTable(nObj.CN, row("edittable"), SQL)
+                        If Not UpdateODBCTable(nObj.CN, row("edittable"), SQL) Then bAnyErrors = True
                     End If
                 End If
 
             Next
+            If bAnyErrors Then MsgBox("Errors occurred during update" & vbCrLf & m_LastErr.Message, MsgBoxStyle.Critical, "DalneRex Go")
         Catch ex As Exception
+            MsgBox("Update stopped before all records were updated: " & ex.Message, MsgBoxStyle.Critical, "DalneRex Go")
         End Try
 
         If ToolStrip1.BackColor = Color.OrangeRed Then

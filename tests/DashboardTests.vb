@@ -356,6 +356,32 @@ Public Class DashboardTests
         End Using
     End Sub
 
+    ''' <summary>Update FHRating on rows the database refuses to change: the refused row updates are reported.</summary>
+    <Fact>
+    Public Sub UpdateFHRatingReportsRefusedRowUpdates()
+        Dim d As frmDashboard = Host()
+        Query(ConnectionFor("t1"), "create trigger locked before update on Hydrant begin select raise(abort, 'locked'); end")
+        Using dlg As New Dialogs(Yes)
+            Open(d, "User Reports\Hydrants\My Hydrants")
+            Run(d, Sub() d.UpdateFHRatingToolStripMenuItem.PerformClick())
+            Assert.Contains("Errors occurred during update", dlg.Seen.Last())
+        End Using
+    End Sub
+
+    ''' <summary>Calculate Lat Lng on a view whose match columns its table lacks: the refused row updates are reported.</summary>
+    <Fact>
+    Public Sub CalculateLatLngReportsRefusedRowUpdates()
+        Dim d As frmDashboard = Host()
+        Query(ConnectionFor("t1"), "drop view vwHydrant")
+        Query(ConnectionFor("t1"), "create view vwHydrant as select *, 'Hydrant' as edittable, xlong as m_x, 'POINT' as geometry, " &
+              "null as gsmatch, 0 as gsmatchcnt from Hydrant where flagdelete = 0")
+        Using dlg As New Dialogs(Yes)
+            Open(d, "User Reports\Hydrants\My Hydrants")
+            Run(d, Sub() d.CalculateLatLngToolStripMenuItem.PerformClick())
+            Assert.Contains("Errors occurred during update", dlg.Seen.Last())
+        End Using
+    End Sub
+
     <Fact>
     Public Sub Z10_ZoomToRaisesTheRowsLatLon()
         Dim d As frmDashboard = Host()
@@ -597,6 +623,18 @@ Public Class DashboardTests
             Run(d, Sub() d.FindAndReplaceStreetToolStripMenuItem.PerformClick())
             Assert.Equal("MAIN AVE", Scalar("select gsstreet from Hydrant where gsid = 1"))
             Assert.Equal("Oak Ave", Scalar("select gsstreet from Hydrant where gsid = 2"))
+        End Using
+    End Sub
+
+    ''' <summary>Find and Replace Street on rows the database refuses to change: the refused row updates are reported.</summary>
+    <Fact>
+    Public Sub FindAndReplaceStreetReportsRefusedRowUpdates()
+        Dim d As frmDashboard = Host()
+        Query(ConnectionFor("t1"), "create trigger locked before update on Hydrant begin select raise(abort, 'locked'); end")
+        Using dlg As New Dialogs(Type("st"), Type("Ave"), Yes)
+            Open(d, "User Reports\Hydrants\My Hydrants")
+            Run(d, Sub() d.FindAndReplaceStreetToolStripMenuItem.PerformClick())
+            Assert.Contains("Errors occurred during update", dlg.Seen.Last())
         End Using
     End Sub
 
