@@ -586,6 +586,7 @@ Partial Public Class frmDashboard
         RaiseEvent ShowWorking("Splitting Number...", True)
         Application.DoEvents()
 
+        Dim bAnyErrors As Boolean = False
         Try
             For Each dr In gdv.Rows
                 Dim gsid As Integer = dr("gsid")
@@ -614,17 +615,18 @@ Partial Public Class frmDashboard
                         Dim sSql As String
                         sSql = "update " & dr("edittable") & " set gsnum = '" & gsNum & "', gsstreet = '" & gsaddress.Replace("'", "''") & "', " & " lastupdated = '" & Date.Now.ToString & "'"
                         sSql &= " where gsid = " & gsid.ToString
-                        ' The result is not checked. An exception stops the remaining rows, but
-                        ' the panel below is still refilled.
-                        UpdateODBCTable(nObj.CN, dr("edittable"), sSql)
+                        ' A failed row is reported after the loop. An exception stops the remaining
+                        ' rows and is shown, but the panel below is still refilled.
+                        If Not UpdateODBCTable(nObj.CN, dr("edittable"), sSql) Then bAnyErrors = True
                     End If
 
                 End If
 
             Next
+            If bAnyErrors Then MsgBox("Errors occurred during update" & vbCrLf & m_LastErr.Message, MsgBoxStyle.Critical, "DalneRex Go")
 
         Catch ex As Exception
-
+            MsgBox("Update stopped before all records were updated: " & ex.Message, MsgBoxStyle.Critical, "DalneRex Go")
         End Try
 
         ' When the toolbar is OrangeRed, the view filter is cleared before refilling.

@@ -615,6 +615,18 @@ Public Class DashboardTests
         End Using
     End Sub
 
+    ''' <summary>Split House Number on rows the database refuses to change: the refused row updates are reported.</summary>
+    <Fact>
+    Public Sub SplitHouseNumberReportsRefusedRowUpdates()
+        Dim d As frmDashboard = Host()
+        Query(ConnectionFor("t1"), "create trigger locked before update on Hydrant begin select raise(abort, 'locked'); end")
+        Using dlg As New Dialogs()
+            Open(d, "User Reports\Hydrants\My Hydrants")
+            Run(d, Sub() d.SplitNumberFromAddressToolStripMenuItem.PerformClick())
+            Assert.Contains("Errors occurred during update", dlg.Seen.Last())
+        End Using
+    End Sub
+
     <Fact>
     Public Sub Z21_FindAndReplaceStreet()
         Dim d As frmDashboard = Host()
