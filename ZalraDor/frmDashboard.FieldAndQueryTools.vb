@@ -335,6 +335,7 @@ Partial Public Class frmDashboard
             tCn.Dispose()
         Catch ex As Exception
             txtSQLMsg.Text = "Delete; Error: " & ex.Message
+            tCn.Dispose()
         End Try
     End Sub
 
@@ -377,6 +378,7 @@ Partial Public Class frmDashboard
                 txtSQLMsg.Text = "Update; Number of rows affected: " & iRows
             Catch ex As Exception
                 txtSQLMsg.Text = "Update; Error: " & ex.Message
+                tCn.Dispose()
             End Try
         Catch ex As Exception
         End Try

@@ -484,6 +484,38 @@ Public Class DashboardTests
         End Using
     End Sub
 
+    ''' <summary>A delete the database refuses (a misspelt table) still closes its connection: the driver's trace shows a close for each open.</summary>
+    <Fact>
+    Public Sub QueryToolClosesTheConnectionOfAFailedDelete()
+        Dim d As frmDashboard = Host()
+        Dim trace As String = Path.Combine(m_Folder, "trace.txt")
+        d.SetServerName("GalveRioSQL", ConnectionFor("[WEBID]") & "Tracefile=" & trace & ";")
+        Using New Dialogs()
+            d.TabControl1.SelectedTab = d.TabPage4
+            d.txtSQL.Text = "delete from Hydrants where gsid = 42"
+            d.Button1.PerformClick()
+            Assert.StartsWith("Delete; Error: ", d.txtSQLMsg.Text)
+            Dim lines() As String = File.ReadAllLines(trace)
+            Assert.Equal(lines.Count(Function(l) l.StartsWith("-- sqlite3_open")), lines.Count(Function(l) l.StartsWith("-- sqlite3_close")))
+        End Using
+    End Sub
+
+    ''' <summary>An update the database refuses (a misspelt table) still closes its connection: the driver's trace shows a close for each open.</summary>
+    <Fact>
+    Public Sub QueryToolClosesTheConnectionOfAFailedUpdate()
+        Dim d As frmDashboard = Host()
+        Dim trace As String = Path.Combine(m_Folder, "trace.txt")
+        d.SetServerName("GalveRioSQL", ConnectionFor("[WEBID]") & "Tracefile=" & trace & ";")
+        Using New Dialogs()
+            d.TabControl1.SelectedTab = d.TabPage4
+            d.txtSQL.Text = "update Hydrants set status = 'closed' where gsid = 42"
+            d.Button1.PerformClick()
+            Assert.StartsWith("Update; Error: ", d.txtSQLMsg.Text)
+            Dim lines() As String = File.ReadAllLines(trace)
+            Assert.Equal(lines.Count(Function(l) l.StartsWith("-- sqlite3_open")), lines.Count(Function(l) l.StartsWith("-- sqlite3_close")))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub Z14_SaveUserSqlReport()
         Dim d As frmDashboard = Host()
