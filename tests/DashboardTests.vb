@@ -456,61 +456,23 @@ Public Class DashboardTests
         End Using
     End Sub
 
-    ''' <summary>A delete the database refuses (a misspelt table) shows its error in the query tool.</summary>
-    <Fact>
-    Public Sub QueryToolShowsAFailedDelete()
-        Dim d As frmDashboard = Host()
-        Using New Dialogs()
-            d.TabControl1.SelectedTab = d.TabPage4
-            d.txtSQL.Text = "delete from Hydrants where gsid = 42"
-            d.Button1.PerformClick()
-            Assert.StartsWith("Delete; Error: ", d.txtSQLMsg.Text)
-        End Using
-    End Sub
-
-    ''' <summary>An insert run from the query tool closes its connection: the driver's trace shows a close for each open.</summary>
-    <Fact>
-    Public Sub QueryToolClosesTheConnectionOfAnInsert()
+    ''' <summary>
+    ''' A statement run from the query tool closes its connection, whether it runs (an insert) or is
+    ''' refused (a misspelt table): the message says which, and the driver's trace shows a close for each open.
+    ''' </summary>
+    <Theory>
+    <InlineData("insert into Hydrant (gsid, muid_g) values (43, 'jkl')", "Query; Number of rows affected: 1")>
+    <InlineData("delete from Hydrants where gsid = 42", "Delete; Error: ")>
+    <InlineData("update Hydrants set status = 'closed' where gsid = 42", "Update; Error: ")>
+    Public Sub QueryToolClosesTheConnectionOfAStatement(sql As String, message As String)
         Dim d As frmDashboard = Host()
         Dim trace As String = Path.Combine(m_Folder, "trace.txt")
         d.SetServerName("GalveRioSQL", ConnectionFor("[WEBID]") & "Tracefile=" & trace & ";")
         Using New Dialogs()
             d.TabControl1.SelectedTab = d.TabPage4
-            d.txtSQL.Text = "insert into Hydrant (gsid, muid_g) values (43, 'jkl')"
+            d.txtSQL.Text = sql
             d.Button1.PerformClick()
-            Assert.Equal("Query; Number of rows affected: 1", d.txtSQLMsg.Text)
-            Dim lines() As String = File.ReadAllLines(trace)
-            Assert.Equal(lines.Count(Function(l) l.StartsWith("-- sqlite3_open")), lines.Count(Function(l) l.StartsWith("-- sqlite3_close")))
-        End Using
-    End Sub
-
-    ''' <summary>A delete the database refuses (a misspelt table) still closes its connection: the driver's trace shows a close for each open.</summary>
-    <Fact>
-    Public Sub QueryToolClosesTheConnectionOfAFailedDelete()
-        Dim d As frmDashboard = Host()
-        Dim trace As String = Path.Combine(m_Folder, "trace.txt")
-        d.SetServerName("GalveRioSQL", ConnectionFor("[WEBID]") & "Tracefile=" & trace & ";")
-        Using New Dialogs()
-            d.TabControl1.SelectedTab = d.TabPage4
-            d.txtSQL.Text = "delete from Hydrants where gsid = 42"
-            d.Button1.PerformClick()
-            Assert.StartsWith("Delete; Error: ", d.txtSQLMsg.Text)
-            Dim lines() As String = File.ReadAllLines(trace)
-            Assert.Equal(lines.Count(Function(l) l.StartsWith("-- sqlite3_open")), lines.Count(Function(l) l.StartsWith("-- sqlite3_close")))
-        End Using
-    End Sub
-
-    ''' <summary>An update the database refuses (a misspelt table) still closes its connection: the driver's trace shows a close for each open.</summary>
-    <Fact>
-    Public Sub QueryToolClosesTheConnectionOfAFailedUpdate()
-        Dim d As frmDashboard = Host()
-        Dim trace As String = Path.Combine(m_Folder, "trace.txt")
-        d.SetServerName("GalveRioSQL", ConnectionFor("[WEBID]") & "Tracefile=" & trace & ";")
-        Using New Dialogs()
-            d.TabControl1.SelectedTab = d.TabPage4
-            d.txtSQL.Text = "update Hydrants set status = 'closed' where gsid = 42"
-            d.Button1.PerformClick()
-            Assert.StartsWith("Update; Error: ", d.txtSQLMsg.Text)
+            Assert.StartsWith(message, d.txtSQLMsg.Text)
             Dim lines() As String = File.ReadAllLines(trace)
             Assert.Equal(lines.Count(Function(l) l.StartsWith("-- sqlite3_open")), lines.Count(Function(l) l.StartsWith("-- sqlite3_close")))
         End Using
