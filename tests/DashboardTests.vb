@@ -356,14 +356,25 @@ Public Class DashboardTests
         End Using
     End Sub
 
-    ''' <summary>Update FHRating on rows the database refuses to change: the refused row updates are reported.</summary>
-    <Fact>
-    Public Sub UpdateFHRatingReportsRefusedRowUpdates()
+    ''' <summary>
+    ''' A batch edit on rows the database refuses to change (a trigger aborts each update) reports the
+    ''' refused row updates. The typed answers go to its prompts, then Yes to its confirmation.
+    ''' </summary>
+    <Theory>
+    <InlineData("UpdateFHRatingToolStripMenuItem", "")>
+    <InlineData("FindAndReplaceStreetToolStripMenuItem", "st|Ave")>
+    <InlineData("SplitNumberFromAddressToolStripMenuItem", Nothing)>
+    Public Sub BatchEditReportsRefusedRowUpdates(menu As String, typed As String)
         Dim d As frmDashboard = Host()
         Query(ConnectionFor("t1"), "create trigger locked before update on Hydrant begin select raise(abort, 'locked'); end")
-        Using dlg As New Dialogs(Yes)
+        Dim answers As New List(Of Action(Of Form))
+        If typed IsNot Nothing Then
+            answers.AddRange(typed.Split({"|"c}, StringSplitOptions.RemoveEmptyEntries).Select(Function(t) Type(t)))
+            answers.Add(Yes)
+        End If
+        Using dlg As New Dialogs(answers.ToArray())
             Open(d, "User Reports\Hydrants\My Hydrants")
-            Run(d, Sub() d.UpdateFHRatingToolStripMenuItem.PerformClick())
+            Run(d, Sub() Field(Of ToolStripMenuItem)(d, "_" & menu).PerformClick())
             Assert.Contains("Errors occurred during update", dlg.Seen.Last())
         End Using
     End Sub
@@ -609,18 +620,6 @@ Public Class DashboardTests
         End Using
     End Sub
 
-    ''' <summary>Split House Number on rows the database refuses to change: the refused row updates are reported.</summary>
-    <Fact>
-    Public Sub SplitHouseNumberReportsRefusedRowUpdates()
-        Dim d As frmDashboard = Host()
-        Query(ConnectionFor("t1"), "create trigger locked before update on Hydrant begin select raise(abort, 'locked'); end")
-        Using dlg As New Dialogs()
-            Open(d, "User Reports\Hydrants\My Hydrants")
-            Run(d, Sub() d.SplitNumberFromAddressToolStripMenuItem.PerformClick())
-            Assert.Contains("Errors occurred during update", dlg.Seen.Last())
-        End Using
-    End Sub
-
     <Fact>
     Public Sub Z21_FindAndReplaceStreet()
         Dim d As frmDashboard = Host()
@@ -629,18 +628,6 @@ Public Class DashboardTests
             Run(d, Sub() d.FindAndReplaceStreetToolStripMenuItem.PerformClick())
             Assert.Equal("MAIN AVE", Scalar("select gsstreet from Hydrant where gsid = 1"))
             Assert.Equal("Oak Ave", Scalar("select gsstreet from Hydrant where gsid = 2"))
-        End Using
-    End Sub
-
-    ''' <summary>Find and Replace Street on rows the database refuses to change: the refused row updates are reported.</summary>
-    <Fact>
-    Public Sub FindAndReplaceStreetReportsRefusedRowUpdates()
-        Dim d As frmDashboard = Host()
-        Query(ConnectionFor("t1"), "create trigger locked before update on Hydrant begin select raise(abort, 'locked'); end")
-        Using dlg As New Dialogs(Type("st"), Type("Ave"), Yes)
-            Open(d, "User Reports\Hydrants\My Hydrants")
-            Run(d, Sub() d.FindAndReplaceStreetToolStripMenuItem.PerformClick())
-            Assert.Contains("Errors occurred during update", dlg.Seen.Last())
         End Using
     End Sub
 
