@@ -152,6 +152,12 @@ Partial Module modJaldeLix
 
             Next
 
+            If argGsImage Then
+                l_Cmd = New OleDbCommand("ALTER TABLE temp9x.dbf Add [GsImage] Char(250)", l_conn)
+                l_Cmd.ExecuteNonQuery()
+                l_Cmd.Dispose()
+            End If
+
             l_conn.Close()
             l_conn.Dispose()
             l_conn = Nothing
