@@ -237,8 +237,8 @@ Partial Public Class frmDashboard
 
             ' Val reads the leading number and stops at the first character it cannot use: "12
             ' yrs" becomes "12", and "abc" becomes "0". The result is plain digits, so no quote
-            ' doubling is needed.
-            ss = Val(ss).ToString
+            ' doubling is needed. A comma culture's decimal mark reads and is written as a point.
+            ss = Val(ss.Replace(Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator, ".")).ToString(Globalization.CultureInfo.InvariantCulture)
             For Each nRow In dt.Rows
                 gsid = nRow("gsid")
                 sql = "update " & nRow("edittable") & " set lifecycle = '" & ss & "',  lastupdated = '" & Now.ToString & "'"
@@ -299,8 +299,9 @@ Partial Public Class frmDashboard
         Try
 
             ' Val turns the input into plain digits: "1.5x" becomes "1.5", and non-numeric text
-            ' becomes "0".
-            ss = Val(ss).ToString
+            ' becomes "0". A comma typed as the decimal mark in a comma culture reads as a point,
+            ' and the value is written with a point in any culture.
+            ss = Val(ss.Replace(Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator, ".")).ToString(Globalization.CultureInfo.InvariantCulture)
             For Each nRow In dt.Rows
                 gsid = nRow("gsid")
                 sql = "update " & nRow("edittable") & " set costfactor = '" & ss & "',  lastupdated = '" & Now.ToString & "'"

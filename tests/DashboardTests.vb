@@ -594,6 +594,27 @@ Public Class DashboardTests
         End Using
     End Sub
 
+    ''' <summary>Update Cost Factor in a comma-decimal culture stores the typed fraction, written with a point.</summary>
+    <Fact>
+    Public Sub UpdateCostFactorStoresATypedFractionInACommaCulture()
+        Dim d As frmDashboard = Host()
+        Query(ConnectionFor("t1"), "alter table Hydrant add column costfactor nvarchar(50)")
+        Query(ConnectionFor("t1"), "drop view vwHydrant")
+        Query(ConnectionFor("t1"), "create view vwHydrant as select *, 'Hydrant' as edittable, xlong as m_x, 'POINT' as geometry, " &
+              "'Good' as assetcondition, 50 as lifecycle, null as installationdate from Hydrant where flagdelete = 0")
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Using New Dialogs(Type("1,5"), Yes)
+                Open(d, "User Reports\Hydrants\My Hydrants")
+                Run(d, Sub() d.UpdateCostFactorToolStripMenuItem.PerformClick())
+            End Using
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+        Assert.Equal("1.5", Scalar("select costfactor from Hydrant where gsid = 1"))
+    End Sub
+
     <Fact>
     Public Sub Z33_RelatedRecords()
         Dim d As frmDashboard = Host()
