@@ -178,7 +178,8 @@ Partial Public Class Form1
         ' first table is used.
         ds.ReadXml(lvItem.Name, XmlReadMode.ReadSchema)
 
-        Dim TabletemplateFolder As String = "C:\Projects\LANRIRA\templates\"
+        Dim TabletemplateFolder As String = CheckforSlash(g_RootData) & "templates\"
+        CreateFolder(TabletemplateFolder)
 
         Dim sData As String = ""
         For Each dc As DataColumn In ds.Tables(0).Columns
@@ -190,7 +191,8 @@ Partial Public Class Form1
             sData &= vbTab & "</tr>" & vbCrLf
         Next
 
-        ' Writes to a fixed folder and overwrites any existing "<item text>-tags.txt".
+        ' Writes to the templates folder of the program's data folder and overwrites any existing
+        ' "<item text>-tags.txt".
         File.WriteAllText(TabletemplateFolder & lvItem.Text & "-tags.txt", sData)
 
     End Sub

@@ -13,8 +13,8 @@ Imports Newtonsoft.Json.JsonSerializer
 ''' <summary>
 ''' Turns GeoJSON, CSV and XML layer files into the dataset made by BuildGseXMLDataset2. Each
 ''' Process function fills table 0 with one row per imported feature, then adds a single layer row
-''' to table 1. The dataset is held in m_DS, which every Process call reassigns. When a guarded call
-''' fails before reassigning it, the value from the previous call, or Nothing, is returned.
+''' to table 1. The dataset is held in m_DS, which every Process call reassigns. When a GeoJSON or
+''' CSV import fails inside its Try, Nothing is returned.
 ''' </summary>
 Class clsQGISXML
     Dim m_DS As DataSet = Nothing
@@ -280,11 +280,10 @@ Class clsQGISXML
     End Function
     ''' <summary>
     ''' Builds the dataset from a GeoJSON file read by JsontoList2. Columns come from the first
-    ''' feature's property names only. After that, only features whose type matches the first
-    ''' feature's type, ignoring case, get a row. Any exception inside the Try ends the import
-    ''' quietly, including a Nothing or empty feature list. m_DS is then returned as it stands:
-    ''' without the layer row if the failure came after the dataset was built, or the previous
-    ''' call's dataset if it came before.
+    ''' feature's property names; a later feature's other properties get a text column. Only
+    ''' features whose type matches the first feature's type, ignoring case, get a row. Any
+    ''' exception inside the Try ends the import, including a Nothing or empty feature list, and
+    ''' Nothing is returned.
     ''' </summary>
     Friend Function ProcessJSON2(argFile As String) As DataSet
 
@@ -372,8 +371,8 @@ Class clsQGISXML
                     layerdef = m_DS.Tables(0).Rows.Add
                     PropList.Clear()
                     ValueList.Clear()
-                    ' A property name that is not among the first feature's columns makes the row
-                    ' assignment below throw. That ends the whole import through the outer Catch.
+                    ' A property name that is not among the first feature's columns gets a text
+                    ' column before the row assignment below.
                     strProps = xObj.properties.Split(",")
                     For Each pcol As String In strProps
 
@@ -390,6 +389,7 @@ Class clsQGISXML
                     idx = idx + 1
                     For i = 0 To PropList.Count - 1
                         'load into row
+                        If Not m_DS.Tables(0).Columns.Contains(PropList(i)) Then m_DS.Tables(0).Columns.Add(PropList(i))
                         If PropList(i).ToLower = "timestamp" Then
                             layerdef(PropList(i)) = CStr(GPSTimestampToDateTime(ValueList(i)))
                         Else
@@ -532,7 +532,7 @@ Class clsQGISXML
             rect_extents(3).Y = layerdef.Item("miny")
             layerdef.Item("geometry") = xy.PointstoXML2(rect_extents, "polygon")
         Catch ex As Exception
-
+            m_DS = Nothing
         End Try
 
 
@@ -640,6 +640,7 @@ Class clsQGISXML
                     ' the file.
                     For i = 0 To PropList.Count - 1
                         'load into row
+                        If Not m_DS.Tables(0).Columns.Contains(PropList(i)) Then m_DS.Tables(0).Columns.Add(PropList(i))
                         layerdef(PropList(i)) = ValueList(i)
 
                     Next
@@ -759,7 +760,7 @@ Class clsQGISXML
             rect_extents(3).Y = layerdef.Item("miny")
             layerdef.Item("geometry") = xy.PointstoXML2(rect_extents, "polygon")
         Catch ex As Exception
-
+            m_DS = Nothing
         End Try
 
 
@@ -839,8 +840,7 @@ Class clsQGISXML
                 ' latitude and longitude are preferred over ylat and xlong. When neither pair
                 ' exists, lng and lat keep the previous row's values, or zero on the first
                 ' row, since they are declared outside the loop. A null or non-numeric coordinate
-                ' throws, which ends the import through the Catch with the rows made so far and no
-                ' layer row.
+                ' throws, which ends the import through the Catch, and Nothing is returned.
                 If DataTableColumnExists(DS.Tables(0), "latitude") And DataTableColumnExists(DS.Tables(0), "longitude") Then
                     lng = CDbl(rw.Item("longitude"))
                     lat = CDbl(rw.Item("latitude"))
@@ -904,7 +904,7 @@ Class clsQGISXML
             rect_extents(3).Y = layerdef.Item("miny")
             layerdef.Item("geometry") = xy.PointstoXML2(rect_extents, "polygon")
         Catch ex As Exception
-
+            m_DS = Nothing
         End Try
         Return m_DS
     End Function

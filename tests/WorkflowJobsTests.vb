@@ -791,7 +791,8 @@ Public Class WorkflowJobsTests
 
     ''' <summary>
     ''' Form1's QGIS XML refresh turns a .qgis.xml export into a GeoSearch layer, and the GeoJSON
-    ''' snapshot refresh turns a cloud snapshot into one (CSV snapshots go through Jet: Windows only).
+    ''' snapshot refresh turns a cloud snapshot into one (CSV snapshots go through Jet: Windows only);
+    ''' Save Tags writes a snapshot's template tags.
     ''' </summary>
     <Fact>
     Public Sub QgisExportAndGeoJsonSnapshotBecomeLayers()
@@ -811,14 +812,31 @@ Public Class WorkflowJobsTests
         IO.File.WriteAllText(snapshot, "{""type"":""FeatureCollection"",""features"":[{""type"":""Feature"",""geometry"":{""type"":""Point"",""coordinates"":[-84.5,38.1]},""properties"":{""name"":""a"",""size"":6}}," &
                              "{""type"":""Feature"",""geometry"":{""type"":""Point"",""coordinates"":[-84.4,38.2]},""properties"":{""name"":""b"",""size"":7}}]}")
         g_Blob.UploadTo("snapshots", snapshot)
+        ' A later feature with a property the first lacks, and a snapshot with no features after it
+        snapshot = IO.Path.Combine(NewFolder(), name & "m.json")
+        IO.File.WriteAllText(snapshot, "{""type"":""FeatureCollection"",""features"":[{""type"":""Feature"",""geometry"":{""type"":""Point"",""coordinates"":[-84.5,38.1]},""properties"":{""name"":""a""}}," &
+                             "{""type"":""Feature"",""geometry"":{""type"":""Point"",""coordinates"":[-84.4,38.2]},""properties"":{""name"":""b"",""color"":""red""}}]}")
+        g_Blob.UploadTo("snapshots", snapshot)
+        snapshot = IO.Path.Combine(NewFolder(), name & "z.json")
+        IO.File.WriteAllText(snapshot, "{""type"":""FeatureCollection"",""features"":[]}")
+        g_Blob.UploadTo("snapshots", snapshot)
         main.cboSSType.Text = "geojson"
         main.butRefreshSS.PerformClick()
+        Dim listWindow As IntPtr = main.ListView6.Handle ' a list's selection counts once it has its window
+        main.ListView6.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = name).Selected = True
+        CallPrivate(main, "butSaveTags_Click", main.butSaveTags, EventArgs.Empty)
         main.Close()
+        Assert.Contains("<td>{{=it.size}}</td>", IO.File.ReadAllText(IO.Path.Combine(g_RootData.Replace("\", "/"), "templates", name & "-tags.txt")))
         Dim item As ListViewItem = main.ListView6.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = name)
         Assert.Equal("point|2|-84.5|-84.4|38.1|38.2", String.Join("|", item.SubItems.Cast(Of ListViewItem.ListViewSubItem).Skip(1).Take(6).Select(Function(x) x.Text)))
         Dim snap As New DataSet
         snap.ReadXml(item.Name.Replace("\", "/"), XmlReadMode.ReadSchema)
         Assert.Equal({"a|6", "b|7"}, snap.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) r("name") & "|" & r("size")))
+        item = main.ListView6.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = name & "m")
+        snap = New DataSet
+        snap.ReadXml(item.Name.Replace("\", "/"), XmlReadMode.ReadSchema)
+        Assert.Equal({"a|", "b|red"}, snap.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) r("name") & "|" & r("color").ToString))
+        Assert.DoesNotContain(name & "z", main.ListView6.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
     End Sub
 
     ''' <summary>Form1's Reporter groups a copy of the grid by a field (letter case ignored) and gives each group's sum, least and greatest of another in miles, with counts.</summary>
