@@ -580,13 +580,18 @@ Public Class DashboardTests
         End Using
     End Sub
 
+    ''' <summary>Gives vwHydrant the asset columns that the Asset Management edits ask for (its table lacks them).</summary>
+    Private Sub ShowAssetColumns()
+        Query(ConnectionFor("t1"), "drop view vwHydrant")
+        Query(ConnectionFor("t1"), "create view vwHydrant as select *, 'Hydrant' as edittable, xlong as m_x, 'POINT' as geometry, " &
+              "'Good' as assetcondition, 50 as lifecycle, null as installationdate from Hydrant where flagdelete = 0")
+    End Sub
+
     ''' <summary>Update Condition on a view whose asset columns its table lacks: the refused row updates are reported.</summary>
     <Fact>
     Public Sub UpdateConditionReportsRefusedRowUpdates()
         Dim d As frmDashboard = Host()
-        Query(ConnectionFor("t1"), "drop view vwHydrant")
-        Query(ConnectionFor("t1"), "create view vwHydrant as select *, 'Hydrant' as edittable, xlong as m_x, 'POINT' as geometry, " &
-              "'Good' as assetcondition, 50 as lifecycle, null as installationdate from Hydrant where flagdelete = 0")
+        ShowAssetColumns()
         Using dlg As New Dialogs(Type("Poor"), Yes)
             Open(d, "User Reports\Hydrants\My Hydrants")
             Run(d, Sub() d.UpdateConditionToolStripMenuItem.PerformClick())
@@ -599,9 +604,7 @@ Public Class DashboardTests
     Public Sub UpdateCostFactorStoresATypedFractionInACommaCulture()
         Dim d As frmDashboard = Host()
         Query(ConnectionFor("t1"), "alter table Hydrant add column costfactor nvarchar(50)")
-        Query(ConnectionFor("t1"), "drop view vwHydrant")
-        Query(ConnectionFor("t1"), "create view vwHydrant as select *, 'Hydrant' as edittable, xlong as m_x, 'POINT' as geometry, " &
-              "'Good' as assetcondition, 50 as lifecycle, null as installationdate from Hydrant where flagdelete = 0")
+        ShowAssetColumns()
         Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
         Try
